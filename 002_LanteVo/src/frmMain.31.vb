@@ -1,0 +1,78 @@
+Option Strict Off
+Option Explicit On
+
+Partial Public Class frmMain
+    Inherits System.Windows.Forms.Form
+
+#Region " Events and Methods"
+
+    ''' <summary>
+    ''' SizeChanged also fires on plain resizes and on maximize, so every non-minimized change runs
+    ''' the reattach branch, not only a restore.
+    ''' </summary>
+    Private Sub frmMain_SizeChanged(sender As Object, e As System.EventArgs) Handles Me.SizeChanged
+        ' Every exception is swallowed, so a failed cast or a missing tool silently skips the
+        ' remaining owner changes.
+        Try
+            'added for timer fix
+            If WindowState = FormWindowState.Minimized Then
+                'disconnect the owner of the timer to prevent the taskbar button from staying
+                'active when the frmMain taskbar button minimized
+                If gi_TimerControlObject Is Nothing = False Then
+                    gi_TimerControlObject.Owner = Nothing
+                End If
+                ' With neither flag set, timers are searched among the MDI children. Otherwise
+                ' they are searched in mdlMain.Forms.
+                If gb_NonMdi = False And gb_TabMdi = False Then
+                    For Each child As Form In DefInstance.MdiChildren
+                        If child.Name.ToUpper = "FRMTIMER" Then
+                            child.Owner = Nothing
+                        End If
+                    Next
+                Else
+                    For Each child As Form In mdlMain.Forms
+                        If child.Name.ToUpper = "FRMTIMER" Then
+                            child.Owner = Nothing
+                        End If
+                    Next
+                End If
+            Else
+                'reconnect only if always on top
+                If gi_TimerControlObject Is Nothing = False Then
+                    ' The cast requires a frmTimerControl whose toolbar holds a "kAlwaysOnTop"
+                    ' state button.
+                    If CType(CType(gi_TimerControlObject, frmTimerControl).TB.Tools("kAlwaysOnTop"), Infragistics.Win.UltraWinToolbars.StateButtonTool).Checked = True Then
+                        gi_TimerControlObject.Owner = DefInstance
+                    End If
+                End If
+                If gb_NonMdi = False And gb_TabMdi = False Then
+                    For Each child As Form In DefInstance.MdiChildren
+                        If child.Name.ToUpper = "FRMTIMER" Then
+                            frmTimerControl.Owner = DefInstance
+                            If (CType(child, frmTimer)).chkTopmost.Checked = True Then child.Owner = DefInstance
+                        End If
+                    Next
+                Else
+                    For Each child As Form In mdlMain.Forms
+                        If child.Name.ToUpper = "FRMTIMER" Then
+                            frmTimerControl.Owner = DefInstance
+                            If (CType(child, frmTimer)).chkTopmost.Checked = True Then child.Owner = DefInstance
+                        End If
+                    Next
+
+                End If
+            End If
+
+        Catch ex As Exception
+
+        End Try
+    End Sub
+
+    Private Sub sbFrmMain_MouseHover(sender As Object, e As System.EventArgs) Handles sbFrmMain.MouseHover
+        ' Needs at least one status item. The text is copied on each hover, so the tooltip follows
+        ' later text changes.
+        DefInstance.sbFrmMain.Items.Item(0).ToolTipText = DefInstance.sbFrmMain.Items.Item(0).Text
+    End Sub
+
+#End Region
+End Class

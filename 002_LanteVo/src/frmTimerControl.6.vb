@@ -1,0 +1,76 @@
+Imports Infragistics.Win.UltraWinGrid
+
+
+Partial Public Class frmTimerControl
+    Inherits System.Windows.Forms.Form
+
+    Partial Private Class TimeSpent
+        Implements ICustomSummaryCalculator
+
+#Region "Variables"
+#End Region
+
+
+        Sub AggregateCustomSummary(ByVal summarySettings As Infragistics.Win.UltraWinGrid.SummarySettings, ByVal row As Infragistics.Win.UltraWinGrid.UltraGridRow) Implements ICustomSummaryCalculator.AggregateCustomSummary
+            On Error Resume Next
+
+
+            Dim exitHuors As String
+            Dim currH(), totH() As String
+
+
+            ' The TimeSpent column is read whatever the summary's source column is.
+            Dim cellValue = row.GetCellValue(summarySettings.SourceColumn.Band.Columns.Item("TimeSpent"))      'get time spent value from cell
+
+            ' Empty cells add nothing and leave the running total as it was.
+            If cellValue Is DBNull.Value Then
+
+                Exit Sub
+            End If
+
+            Dim current As String = cellValue.ToString     ' get the time string
+            Dim totalSecs, totalMilSecs As String
+
+            ' Expects hours, minutes and seconds joined by the first character of ls_TimeSep.
+            currH = current.Split(CChar(ls_TimeSep))       ' split time into hours, mins and secs
+
+
+            totH = totals.Split(CChar(ls_TimeSep))         ' split time into hours, mins and secs
+
+            '   Add h, m, s 
+            exitHuors = CStr(Int32.Parse(currH(0)) + Int32.Parse(totH(0)))  ' hours
+            totalSecs = CStr(Int32.Parse(currH(1)) + Int32.Parse(totH(1)))  ' minutes
+            totalMilSecs = CStr(Int32.Parse(currH(2)) + Int32.Parse(totH(2)))  ' seconds
+            ' If seconds > 59 then add 1 min and take the seconds modulo 60, and again if min > 59
+            ' add hour and take the minutes modulo 60
+            If Int32.Parse(totalMilSecs) > 59 Then
+
+                ' Seconds sum to at most 118 when each input is 59 or less, so one carry is
+                ' enough; 50+20 gives 1 minute 10 seconds.
+                totalSecs = CStr(Int32.Parse(totalSecs) + 1)
+                totalMilSecs = CStr(Int32.Parse(totalMilSecs) Mod 60)
+            End If
+
+            ' After that carry, minutes reach at most 119, so one carry to hours is enough.
+            If Int32.Parse(totalSecs) > 59 Then
+                exitHuors = CStr(Int32.Parse(exitHuors) + 1)
+                totalSecs = CStr(Int32.Parse(totalSecs) Mod 60)
+            End If
+
+            '   Asing to timeSpent total
+            If exitHuors.Length = 1 Then exitHuors = "0" & exitHuors
+            If totalSecs.Length = 1 Then totalSecs = "0" & totalSecs
+            If totalMilSecs.Length = 1 Then totalMilSecs = "0" & totalMilSecs
+            ' Kept in the same layout it is split from, because the next row parses it again.
+            totals = exitHuors & ls_TimeSep & totalSecs & ls_TimeSep & totalMilSecs
+
+        End Sub
+
+        Function EndCustomSummary(ByVal summarySettings As Infragistics.Win.UltraWinGrid.SummarySettings, ByVal rows As Infragistics.Win.UltraWinGrid.RowsCollection) As Object Implements ICustomSummaryCalculator.EndCustomSummary
+
+            Return totals
+        End Function
+
+
+    End Class
+End Class

@@ -1,0 +1,208 @@
+Imports Infragistics.Win.UltraWinToolbars
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmUpdate
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents txtMessage As System.Windows.Forms.RichTextBox
+    Friend WithEvents TB As Infragistics.Win.UltraWinToolbars.UltraToolbarsManager
+    Friend WithEvents frmUpdate_Fill_Panel As System.Windows.Forms.Panel
+    Friend WithEvents _frmUpdate_Toolbars_Dock_Area_Left As Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea
+    Friend WithEvents _frmUpdate_Toolbars_Dock_Area_Right As Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea
+    Friend WithEvents _frmUpdate_Toolbars_Dock_Area_Top As Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea
+    Friend WithEvents lblLink As System.Windows.Forms.LinkLabel
+    Friend WithEvents _frmUpdate_Toolbars_Dock_Area_Bottom As Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container
+        Dim UltraToolbar1 As Infragistics.Win.UltraWinToolbars.UltraToolbar = New Infragistics.Win.UltraWinToolbars.UltraToolbar("UltraToolbar1")
+        Dim kHelp As Infragistics.Win.UltraWinToolbars.ButtonTool = New Infragistics.Win.UltraWinToolbars.ButtonTool("kHelp")
+        Dim kDownload As Infragistics.Win.UltraWinToolbars.ButtonTool = New Infragistics.Win.UltraWinToolbars.ButtonTool("kDownload")
+        Dim kClose As Infragistics.Win.UltraWinToolbars.ButtonTool = New Infragistics.Win.UltraWinToolbars.ButtonTool("kClose")
+        Dim kHelp1 As Infragistics.Win.UltraWinToolbars.ButtonTool = New Infragistics.Win.UltraWinToolbars.ButtonTool("kHelp")
+        Dim Appearance1 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim kClose1 As Infragistics.Win.UltraWinToolbars.ButtonTool = New Infragistics.Win.UltraWinToolbars.ButtonTool("kClose")
+        Dim Appearance2 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim kDownload1 As Infragistics.Win.UltraWinToolbars.ButtonTool = New Infragistics.Win.UltraWinToolbars.ButtonTool("kDownload")
+        Dim Appearance3 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim klblLinkContainer As Infragistics.Win.UltraWinToolbars.ControlContainerTool = New Infragistics.Win.UltraWinToolbars.ControlContainerTool("klblLinkContainer")
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmUpdate))
+        Me.txtMessage = New System.Windows.Forms.RichTextBox
+        Me.TB = New Infragistics.Win.UltraWinToolbars.UltraToolbarsManager(Me.components)
+        Me.frmUpdate_Fill_Panel = New System.Windows.Forms.Panel
+        Me._frmUpdate_Toolbars_Dock_Area_Left = New Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea
+        Me._frmUpdate_Toolbars_Dock_Area_Right = New Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea
+        Me._frmUpdate_Toolbars_Dock_Area_Top = New Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea
+        Me._frmUpdate_Toolbars_Dock_Area_Bottom = New Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea
+        Me.lblLink = New System.Windows.Forms.LinkLabel
+        CType(Me.TB, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.frmUpdate_Fill_Panel.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'txtMessage
+        '
+        Me.txtMessage.BackColor = System.Drawing.Color.White
+        Me.txtMessage.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.txtMessage.Location = New System.Drawing.Point(15, 75)
+        Me.txtMessage.Name = "txtMessage"
+        Me.txtMessage.Size = New System.Drawing.Size(469, 197)
+        Me.txtMessage.TabIndex = 5
+        Me.txtMessage.Text = ""
+        '
+        'TB
+        '
+        Me.TB.DesignerFlags = 1
+        Me.TB.DockWithinContainer = Me
+        Me.TB.DockWithinContainerBaseType = GetType(System.Windows.Forms.Form)
+        Me.TB.ImageSizeSmall = New System.Drawing.Size(24, 24)
+        Me.TB.LockToolbars = True
+        Me.TB.MdiMergeable = False
+        Me.TB.RightAlignedMenus = Infragistics.Win.DefaultableBoolean.[True]
+        Me.TB.ShowFullMenusDelay = 500
+        Me.TB.Style = Infragistics.Win.UltraWinToolbars.ToolbarStyle.Office2007
+        UltraToolbar1.DockedColumn = 0
+        UltraToolbar1.DockedPosition = Infragistics.Win.UltraWinToolbars.DockedPosition.Bottom
+        UltraToolbar1.DockedRow = 0
+        UltraToolbar1.FloatingSize = New System.Drawing.Size(948, 32)
+        kHelp.InstanceProps.IsFirstInGroup = True
+        kDownload.InstanceProps.IsFirstInGroup = True
+        kClose.InstanceProps.IsFirstInGroup = True
+        UltraToolbar1.NonInheritedTools.AddRange(New Infragistics.Win.UltraWinToolbars.ToolBase() {kHelp, kDownload, kClose})
+        UltraToolbar1.Settings.AllowCustomize = Infragistics.Win.DefaultableBoolean.[False]
+        UltraToolbar1.Settings.AllowDockBottom = Infragistics.Win.DefaultableBoolean.[True]
+        UltraToolbar1.Settings.AllowDockLeft = Infragistics.Win.DefaultableBoolean.[False]
+        UltraToolbar1.Settings.AllowDockRight = Infragistics.Win.DefaultableBoolean.[False]
+        UltraToolbar1.Settings.AllowDockTop = Infragistics.Win.DefaultableBoolean.[True]
+        UltraToolbar1.Settings.AllowFloating = Infragistics.Win.DefaultableBoolean.[False]
+        UltraToolbar1.Settings.AllowHiding = Infragistics.Win.DefaultableBoolean.[False]
+        UltraToolbar1.Settings.CaptionPlacement = Infragistics.Win.TextPlacement.BelowImage
+        UltraToolbar1.Settings.FillEntireRow = Infragistics.Win.DefaultableBoolean.[True]
+        UltraToolbar1.Settings.GrabHandleStyle = Infragistics.Win.UltraWinToolbars.GrabHandleStyle.Caption
+        UltraToolbar1.Text = "TB"
+        Me.TB.Toolbars.AddRange(New Infragistics.Win.UltraWinToolbars.UltraToolbar() {UltraToolbar1})
+        Me.TB.ToolbarSettings.AllowDockBottom = Infragistics.Win.DefaultableBoolean.[True]
+        Me.TB.ToolbarSettings.AllowDockLeft = Infragistics.Win.DefaultableBoolean.[False]
+        Me.TB.ToolbarSettings.AllowDockRight = Infragistics.Win.DefaultableBoolean.[False]
+        Me.TB.ToolbarSettings.AllowDockTop = Infragistics.Win.DefaultableBoolean.[True]
+        Me.TB.ToolbarSettings.ToolDisplayStyle = Infragistics.Win.UltraWinToolbars.ToolDisplayStyle.ImageAndText
+        Appearance1.Image = My.Resources.Resources.Help
+        kHelp1.SharedPropsInternal.AppearancesSmall.Appearance = Appearance1
+        kHelp1.SharedPropsInternal.Caption = "Help"
+        kHelp1.SharedPropsInternal.Category = "Buttons"
+        kHelp1.SharedPropsInternal.Shortcut = System.Windows.Forms.Shortcut.F1
+        kHelp1.SharedPropsInternal.ToolTipText = "Click here to know more details about the Auto Update feature."
+        Appearance2.Image = My.Resources.Resources.Close
+        kClose1.SharedPropsInternal.AppearancesSmall.Appearance = Appearance2
+        kClose1.SharedPropsInternal.Caption = "Close"
+        kClose1.SharedPropsInternal.Category = "Buttons"
+        kClose1.SharedPropsInternal.ToolTipText = "Closes the screen."
+        Appearance3.Image = My.Resources.Resources.Download
+        kDownload1.SharedPropsInternal.AppearancesSmall.Appearance = Appearance3
+        kDownload1.SharedPropsInternal.Caption = "&Download"
+        kDownload1.SharedPropsInternal.Category = "Buttons"
+        kDownload1.SharedPropsInternal.ToolTipText = "Download the latest available update(s) from the BRINOMEX Software Inc."
+        klblLinkContainer.SharedPropsInternal.Width = 311
+        Me.TB.Tools.AddRange(New Infragistics.Win.UltraWinToolbars.ToolBase() {kHelp1, kClose1, kDownload1, klblLinkContainer})
+        '
+        'frmUpdate_Fill_Panel
+        '
+        Me.frmUpdate_Fill_Panel.BackColor = System.Drawing.Color.Transparent
+        Me.frmUpdate_Fill_Panel.Controls.Add(Me.txtMessage)
+        Me.frmUpdate_Fill_Panel.Cursor = System.Windows.Forms.Cursors.Default
+        Me.frmUpdate_Fill_Panel.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.frmUpdate_Fill_Panel.Location = New System.Drawing.Point(0, 0)
+        Me.frmUpdate_Fill_Panel.Name = "frmUpdate_Fill_Panel"
+        Me.frmUpdate_Fill_Panel.Size = New System.Drawing.Size(499, 295)
+        Me.frmUpdate_Fill_Panel.TabIndex = 0
+        '
+        '_frmUpdate_Toolbars_Dock_Area_Left
+        '
+        Me._frmUpdate_Toolbars_Dock_Area_Left.AccessibleRole = System.Windows.Forms.AccessibleRole.Grouping
+        Me._frmUpdate_Toolbars_Dock_Area_Left.BackColor = System.Drawing.Color.FromArgb(CType(CType(191, Byte), Integer), CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me._frmUpdate_Toolbars_Dock_Area_Left.DockedPosition = Infragistics.Win.UltraWinToolbars.DockedPosition.Left
+        Me._frmUpdate_Toolbars_Dock_Area_Left.ForeColor = System.Drawing.SystemColors.ControlText
+        Me._frmUpdate_Toolbars_Dock_Area_Left.Location = New System.Drawing.Point(0, 0)
+        Me._frmUpdate_Toolbars_Dock_Area_Left.Name = "_frmUpdate_Toolbars_Dock_Area_Left"
+        Me._frmUpdate_Toolbars_Dock_Area_Left.Size = New System.Drawing.Size(0, 295)
+        Me._frmUpdate_Toolbars_Dock_Area_Left.ToolbarsManager = Me.TB
+        '
+        '_frmUpdate_Toolbars_Dock_Area_Right
+        '
+        Me._frmUpdate_Toolbars_Dock_Area_Right.AccessibleRole = System.Windows.Forms.AccessibleRole.Grouping
+        Me._frmUpdate_Toolbars_Dock_Area_Right.BackColor = System.Drawing.Color.FromArgb(CType(CType(191, Byte), Integer), CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me._frmUpdate_Toolbars_Dock_Area_Right.DockedPosition = Infragistics.Win.UltraWinToolbars.DockedPosition.Right
+        Me._frmUpdate_Toolbars_Dock_Area_Right.ForeColor = System.Drawing.SystemColors.ControlText
+        Me._frmUpdate_Toolbars_Dock_Area_Right.Location = New System.Drawing.Point(499, 0)
+        Me._frmUpdate_Toolbars_Dock_Area_Right.Name = "_frmUpdate_Toolbars_Dock_Area_Right"
+        Me._frmUpdate_Toolbars_Dock_Area_Right.Size = New System.Drawing.Size(0, 295)
+        Me._frmUpdate_Toolbars_Dock_Area_Right.ToolbarsManager = Me.TB
+        '
+        '_frmUpdate_Toolbars_Dock_Area_Top
+        '
+        Me._frmUpdate_Toolbars_Dock_Area_Top.AccessibleRole = System.Windows.Forms.AccessibleRole.Grouping
+        Me._frmUpdate_Toolbars_Dock_Area_Top.BackColor = System.Drawing.Color.FromArgb(CType(CType(191, Byte), Integer), CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me._frmUpdate_Toolbars_Dock_Area_Top.DockedPosition = Infragistics.Win.UltraWinToolbars.DockedPosition.Top
+        Me._frmUpdate_Toolbars_Dock_Area_Top.ForeColor = System.Drawing.SystemColors.ControlText
+        Me._frmUpdate_Toolbars_Dock_Area_Top.Location = New System.Drawing.Point(0, 0)
+        Me._frmUpdate_Toolbars_Dock_Area_Top.Name = "_frmUpdate_Toolbars_Dock_Area_Top"
+        Me._frmUpdate_Toolbars_Dock_Area_Top.Size = New System.Drawing.Size(499, 0)
+        Me._frmUpdate_Toolbars_Dock_Area_Top.ToolbarsManager = Me.TB
+        '
+        '_frmUpdate_Toolbars_Dock_Area_Bottom
+        '
+        Me._frmUpdate_Toolbars_Dock_Area_Bottom.AccessibleRole = System.Windows.Forms.AccessibleRole.Grouping
+        Me._frmUpdate_Toolbars_Dock_Area_Bottom.BackColor = System.Drawing.Color.FromArgb(CType(CType(191, Byte), Integer), CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me._frmUpdate_Toolbars_Dock_Area_Bottom.DockedPosition = Infragistics.Win.UltraWinToolbars.DockedPosition.Bottom
+        Me._frmUpdate_Toolbars_Dock_Area_Bottom.ForeColor = System.Drawing.SystemColors.ControlText
+        Me._frmUpdate_Toolbars_Dock_Area_Bottom.Location = New System.Drawing.Point(0, 295)
+        Me._frmUpdate_Toolbars_Dock_Area_Bottom.Name = "_frmUpdate_Toolbars_Dock_Area_Bottom"
+        Me._frmUpdate_Toolbars_Dock_Area_Bottom.Size = New System.Drawing.Size(499, 55)
+        Me._frmUpdate_Toolbars_Dock_Area_Bottom.ToolbarsManager = Me.TB
+        '
+        'lblLink
+        '
+        Me.lblLink.BackColor = System.Drawing.Color.Transparent
+        Me.lblLink.LinkBehavior = System.Windows.Forms.LinkBehavior.AlwaysUnderline
+        Me.lblLink.Location = New System.Drawing.Point(176, 271)
+        Me.lblLink.Name = "lblLink"
+        Me.lblLink.Size = New System.Drawing.Size(311, 18)
+        Me.lblLink.TabIndex = 6
+        Me.lblLink.TabStop = True
+        Me.lblLink.Tag = "http://www.brinomex.example"
+        Me.lblLink.Text = "Click Here to read the log file of this release"
+        Me.lblLink.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'frmUpdate
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.BackgroundImage = My.Resources.Resources.frmUpdateBG
+        Me.ClientSize = New System.Drawing.Size(499, 350)
+        Me.Controls.Add(Me.lblLink)
+        Me.Controls.Add(Me.frmUpdate_Fill_Panel)
+        Me.Controls.Add(Me._frmUpdate_Toolbars_Dock_Area_Left)
+        Me.Controls.Add(Me._frmUpdate_Toolbars_Dock_Area_Right)
+        Me.Controls.Add(Me._frmUpdate_Toolbars_Dock_Area_Bottom)
+        Me.Controls.Add(Me._frmUpdate_Toolbars_Dock_Area_Top)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.Fixed3D
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.Name = "frmUpdate"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "Automatic Update Message"
+        CType(Me.TB, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.frmUpdate_Fill_Panel.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+End Class

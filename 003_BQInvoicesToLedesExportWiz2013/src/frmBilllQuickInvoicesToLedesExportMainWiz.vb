@@ -1,0 +1,681 @@
+Partial Public Class frmBilllQuickInvoicesToLedesExportMainWiz
+    Inherits System.Windows.Forms.Form
+
+#Region "Designer Partial code part2"
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponentPart3()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmBilllQuickInvoicesToLedesExportMainWiz))
+        Dim Appearance22 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance14 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance15 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance16 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance17 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance18 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance19 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance38 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance39 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance40 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance41 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance42 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance43 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance45 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance46 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance47 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance48 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance49 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance50 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance51 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance52 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance53 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance54 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance55 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance56 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance57 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance58 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance59 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance60 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim ValueListItem3 As Infragistics.Win.ValueListItem = New Infragistics.Win.ValueListItem
+        Dim ValueListItem4 As Infragistics.Win.ValueListItem = New Infragistics.Win.ValueListItem
+        Dim ValueListItem5 As Infragistics.Win.ValueListItem = New Infragistics.Win.ValueListItem
+        Dim ValueListItem1 As Infragistics.Win.ValueListItem = New Infragistics.Win.ValueListItem
+        Dim ValueListItem2 As Infragistics.Win.ValueListItem = New Infragistics.Win.ValueListItem
+        Dim ValueListItem6 As Infragistics.Win.ValueListItem = New Infragistics.Win.ValueListItem
+        Dim ValueListItem7 As Infragistics.Win.ValueListItem = New Infragistics.Win.ValueListItem
+        Dim ValueListItem8 As Infragistics.Win.ValueListItem = New Infragistics.Win.ValueListItem
+        Dim ValueListItem9 As Infragistics.Win.ValueListItem = New Infragistics.Win.ValueListItem
+        Dim ValueListItem10 As Infragistics.Win.ValueListItem = New Infragistics.Win.ValueListItem
+        Dim ValueListItem11 As Infragistics.Win.ValueListItem = New Infragistics.Win.ValueListItem
+        Dim Appearance61 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance62 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance63 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance64 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance65 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance66 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance67 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Dim Appearance68 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
+        Appearance22.BackColor = System.Drawing.SystemColors.Highlight
+        Appearance22.ForeColor = System.Drawing.SystemColors.HighlightText
+        Me.gridExpenseMapping.DisplayLayout.Override.ActiveRowAppearance = Appearance22
+        Me.gridExpenseMapping.DisplayLayout.Override.BorderStyleCell = Infragistics.Win.UIElementBorderStyle.Dotted
+        Me.gridExpenseMapping.DisplayLayout.Override.BorderStyleRow = Infragistics.Win.UIElementBorderStyle.Dotted
+        Appearance14.BackColor = System.Drawing.SystemColors.Window
+        Me.gridExpenseMapping.DisplayLayout.Override.CardAreaAppearance = Appearance14
+        Appearance15.BorderColor = System.Drawing.Color.Silver
+        Appearance15.TextTrimming = Infragistics.Win.TextTrimming.EllipsisCharacter
+        Me.gridExpenseMapping.DisplayLayout.Override.CellAppearance = Appearance15
+        Me.gridExpenseMapping.DisplayLayout.Override.CellClickAction = Infragistics.Win.UltraWinGrid.CellClickAction.EditAndSelectText
+        Me.gridExpenseMapping.DisplayLayout.Override.CellPadding = 0
+        Appearance16.BackColor = System.Drawing.SystemColors.Control
+        Appearance16.BackColor2 = System.Drawing.SystemColors.ControlDark
+        Appearance16.BackGradientAlignment = Infragistics.Win.GradientAlignment.Element
+        Appearance16.BackGradientStyle = Infragistics.Win.GradientStyle.Horizontal
+        Appearance16.BorderColor = System.Drawing.SystemColors.Window
+        Me.gridExpenseMapping.DisplayLayout.Override.GroupByRowAppearance = Appearance16
+        Appearance17.TextHAlignAsString = "Left"
+        Me.gridExpenseMapping.DisplayLayout.Override.HeaderAppearance = Appearance17
+        Me.gridExpenseMapping.DisplayLayout.Override.HeaderClickAction = Infragistics.Win.UltraWinGrid.HeaderClickAction.SortMulti
+        Me.gridExpenseMapping.DisplayLayout.Override.HeaderStyle = Infragistics.Win.HeaderStyle.WindowsXPCommand
+        Appearance18.BackColor = System.Drawing.SystemColors.Window
+        Appearance18.BorderColor = System.Drawing.Color.Silver
+        Me.gridExpenseMapping.DisplayLayout.Override.RowAppearance = Appearance18
+        Me.gridExpenseMapping.DisplayLayout.Override.RowSelectors = Infragistics.Win.DefaultableBoolean.[False]
+        Appearance19.BackColor = System.Drawing.SystemColors.ControlLight
+        Me.gridExpenseMapping.DisplayLayout.Override.TemplateAddRowAppearance = Appearance19
+        Me.gridExpenseMapping.DisplayLayout.ScrollBounds = Infragistics.Win.UltraWinGrid.ScrollBounds.ScrollToFill
+        Me.gridExpenseMapping.DisplayLayout.ScrollStyle = Infragistics.Win.UltraWinGrid.ScrollStyle.Immediate
+        Me.gridExpenseMapping.Location = New System.Drawing.Point(6, 20)
+        Me.gridExpenseMapping.Name = "gridExpenseMapping"
+        Me.gridExpenseMapping.Size = New System.Drawing.Size(551, 156)
+        Me.gridExpenseMapping.TabIndex = 0
+        Me.gridExpenseMapping.Text = "gridActMap"
+        Me.GroupBox8.Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.GroupBox8.BackColor = System.Drawing.Color.Transparent
+        Me.GroupBox8.Controls.Add(Me.cmdSaveExp)
+        Me.GroupBox8.Location = New System.Drawing.Point(152, 394)
+        Me.GroupBox8.Name = "GroupBox8"
+        Me.GroupBox8.Size = New System.Drawing.Size(563, 61)
+        Me.GroupBox8.TabIndex = 77
+        Me.GroupBox8.TabStop = False
+        Me.GroupBox8.Text = "Action"
+        Me.cmdSaveExp.Location = New System.Drawing.Point(481, 23)
+        Me.cmdSaveExp.Name = "cmdSaveExp"
+        Me.cmdSaveExp.Size = New System.Drawing.Size(70, 28)
+        Me.cmdSaveExp.TabIndex = 0
+        Me.cmdSaveExp.Text = "&Save"
+        Me.cmdSaveExp.UseVisualStyleBackColor = True
+        Me.UltraTabPageControl7.Controls.Add(Me.chkFixedProjects)
+        Me.UltraTabPageControl7.Controls.Add(Me.cmbProjectID)
+        Me.UltraTabPageControl7.Controls.Add(Me.Label21)
+        Me.UltraTabPageControl7.Controls.Add(Me.GroupBox6)
+        Me.UltraTabPageControl7.Controls.Add(Me.grbSuppressTE)
+        Me.UltraTabPageControl7.Controls.Add(Me.PictureBox9)
+        Me.UltraTabPageControl7.Controls.Add(Me.Label20)
+        Me.UltraTabPageControl7.Location = New System.Drawing.Point(-10000, -10000)
+        Me.UltraTabPageControl7.Name = "UltraTabPageControl7"
+        Me.UltraTabPageControl7.Size = New System.Drawing.Size(718, 458)
+        Appearance38.BackColor = System.Drawing.Color.Transparent
+        Appearance38.BackColor2 = System.Drawing.Color.Transparent
+        Me.chkFixedProjects.Appearance = Appearance38
+        Me.chkFixedProjects.BackColor = System.Drawing.Color.Transparent
+        Me.chkFixedProjects.BackColorInternal = System.Drawing.Color.Transparent
+        Me.chkFixedProjects.Location = New System.Drawing.Point(498, 33)
+        Me.chkFixedProjects.Name = "chkFixedProjects"
+        Me.chkFixedProjects.Size = New System.Drawing.Size(179, 20)
+        Me.chkFixedProjects.TabIndex = 2
+        Me.chkFixedProjects.Text = "Show Fixed Projects Only"
+        Me.chkFixedProjects.UseMnemonics = True
+        Me.cmbProjectID.DisplayLayout.BorderStyle = Infragistics.Win.UIElementBorderStyle.Solid
+        Me.cmbProjectID.DisplayLayout.CaptionVisible = Infragistics.Win.DefaultableBoolean.[False]
+        Appearance39.BackColor = System.Drawing.SystemColors.ActiveBorder
+        Appearance39.BackColor2 = System.Drawing.SystemColors.ControlDark
+        Appearance39.BackGradientStyle = Infragistics.Win.GradientStyle.Vertical
+        Appearance39.BorderColor = System.Drawing.SystemColors.Window
+        Me.cmbProjectID.DisplayLayout.GroupByBox.Appearance = Appearance39
+        Appearance40.ForeColor = System.Drawing.SystemColors.GrayText
+        Me.cmbProjectID.DisplayLayout.GroupByBox.BandLabelAppearance = Appearance40
+        Me.cmbProjectID.DisplayLayout.GroupByBox.BorderStyle = Infragistics.Win.UIElementBorderStyle.Solid
+        Appearance41.BackColor = System.Drawing.SystemColors.ControlLightLight
+        Appearance41.BackColor2 = System.Drawing.SystemColors.Control
+        Appearance41.BackGradientStyle = Infragistics.Win.GradientStyle.Horizontal
+        Appearance41.ForeColor = System.Drawing.SystemColors.GrayText
+        Me.cmbProjectID.DisplayLayout.GroupByBox.PromptAppearance = Appearance41
+        Me.cmbProjectID.DisplayLayout.MaxColScrollRegions = 1
+        Me.cmbProjectID.DisplayLayout.MaxRowScrollRegions = 1
+        Appearance42.BackColor = System.Drawing.SystemColors.Window
+        Appearance42.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.cmbProjectID.DisplayLayout.Override.ActiveCellAppearance = Appearance42
+        Appearance43.BackColor = System.Drawing.SystemColors.Highlight
+        Appearance43.ForeColor = System.Drawing.SystemColors.HighlightText
+        Me.cmbProjectID.DisplayLayout.Override.ActiveRowAppearance = Appearance43
+        Me.cmbProjectID.DisplayLayout.Override.BorderStyleCell = Infragistics.Win.UIElementBorderStyle.Dotted
+        Me.cmbProjectID.DisplayLayout.Override.BorderStyleRow = Infragistics.Win.UIElementBorderStyle.Dotted
+        Appearance45.BackColor = System.Drawing.SystemColors.Window
+        Me.cmbProjectID.DisplayLayout.Override.CardAreaAppearance = Appearance45
+        Appearance46.BorderColor = System.Drawing.Color.Silver
+        Appearance46.TextTrimming = Infragistics.Win.TextTrimming.EllipsisCharacter
+        Me.cmbProjectID.DisplayLayout.Override.CellAppearance = Appearance46
+        Me.cmbProjectID.DisplayLayout.Override.CellClickAction = Infragistics.Win.UltraWinGrid.CellClickAction.EditAndSelectText
+        Me.cmbProjectID.DisplayLayout.Override.CellPadding = 0
+        Appearance47.BackColor = System.Drawing.SystemColors.Control
+        Appearance47.BackColor2 = System.Drawing.SystemColors.ControlDark
+        Appearance47.BackGradientAlignment = Infragistics.Win.GradientAlignment.Element
+        Appearance47.BackGradientStyle = Infragistics.Win.GradientStyle.Horizontal
+        Appearance47.BorderColor = System.Drawing.SystemColors.Window
+        Me.cmbProjectID.DisplayLayout.Override.GroupByRowAppearance = Appearance47
+        Appearance48.TextHAlignAsString = "Left"
+        Me.cmbProjectID.DisplayLayout.Override.HeaderAppearance = Appearance48
+        Me.cmbProjectID.DisplayLayout.Override.HeaderClickAction = Infragistics.Win.UltraWinGrid.HeaderClickAction.SortMulti
+        Me.cmbProjectID.DisplayLayout.Override.HeaderStyle = Infragistics.Win.HeaderStyle.WindowsXPCommand
+        Appearance49.BackColor = System.Drawing.SystemColors.Window
+        Appearance49.BorderColor = System.Drawing.Color.Silver
+        Me.cmbProjectID.DisplayLayout.Override.RowAppearance = Appearance49
+        Me.cmbProjectID.DisplayLayout.Override.RowSelectors = Infragistics.Win.DefaultableBoolean.[False]
+        Appearance50.BackColor = System.Drawing.SystemColors.ControlLight
+        Me.cmbProjectID.DisplayLayout.Override.TemplateAddRowAppearance = Appearance50
+        Me.cmbProjectID.DisplayLayout.ScrollBounds = Infragistics.Win.UltraWinGrid.ScrollBounds.ScrollToFill
+        Me.cmbProjectID.DisplayLayout.ScrollStyle = Infragistics.Win.UltraWinGrid.ScrollStyle.Immediate
+        Me.cmbProjectID.DisplayLayout.ViewStyleBand = Infragistics.Win.UltraWinGrid.ViewStyleBand.OutlookGroupBy
+        Me.cmbProjectID.LimitToList = True
+        Me.cmbProjectID.Location = New System.Drawing.Point(264, 32)
+        Me.cmbProjectID.Name = "cmbProjectID"
+        Me.cmbProjectID.Size = New System.Drawing.Size(227, 22)
+        Me.cmbProjectID.TabIndex = 1
+        Me.Label21.BackColor = System.Drawing.Color.Transparent
+        Me.Label21.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label21.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label21.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.Label21.Location = New System.Drawing.Point(169, 33)
+        Me.Label21.Name = "Label21"
+        Me.Label21.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label21.Size = New System.Drawing.Size(89, 23)
+        Me.Label21.TabIndex = 0
+        Me.Label21.Tag = ""
+        Me.Label21.Text = "Project ID :"
+        Me.Label21.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.GroupBox6.Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.GroupBox6.BackColor = System.Drawing.Color.Transparent
+        Me.GroupBox6.Controls.Add(Me.btnClone)
+        Me.GroupBox6.Controls.Add(Me.btnSaveProjectEntry)
+        Me.GroupBox6.Location = New System.Drawing.Point(144, 417)
+        Me.GroupBox6.Name = "GroupBox6"
+        Me.GroupBox6.Size = New System.Drawing.Size(571, 41)
+        Me.GroupBox6.TabIndex = 0
+        Me.GroupBox6.TabStop = False
+        Me.GroupBox6.Text = "Action"
+        Me.btnClone.Location = New System.Drawing.Point(357, 12)
+        Me.btnClone.Name = "btnClone"
+        Me.btnClone.Size = New System.Drawing.Size(85, 26)
+        Me.btnClone.TabIndex = 18
+        Me.btnClone.Text = "&Clone Settings"
+        Me.btnClone.UseVisualStyleBackColor = True
+        Me.btnClone.Visible = False
+        Me.btnSaveProjectEntry.Location = New System.Drawing.Point(449, 12)
+        Me.btnSaveProjectEntry.Name = "btnSaveProjectEntry"
+        Me.btnSaveProjectEntry.Size = New System.Drawing.Size(85, 26)
+        Me.btnSaveProjectEntry.TabIndex = 17
+        Me.btnSaveProjectEntry.Text = "&Save"
+        Me.btnSaveProjectEntry.UseVisualStyleBackColor = True
+        Me.grbSuppressTE.Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.grbSuppressTE.BackColor = System.Drawing.Color.Transparent
+        Me.grbSuppressTE.Controls.Add(Me.chkSuppressTE)
+        Me.grbSuppressTE.Controls.Add(Me.txtTKName)
+        Me.grbSuppressTE.Controls.Add(Me.UltraCheckEditor1)
+        Me.grbSuppressTE.Controls.Add(Me.txtTotalAmount)
+        Me.grbSuppressTE.Controls.Add(Me.uchkTotalAmt)
+        Me.grbSuppressTE.Controls.Add(Me.txtDescription)
+        Me.grbSuppressTE.Controls.Add(Me.txtTimeKeeperID)
+        Me.grbSuppressTE.Controls.Add(Me.txtTaskCode)
+        Me.grbSuppressTE.Controls.Add(Me.txtAdjustmentAmount)
+        Me.grbSuppressTE.Controls.Add(Me.txtAmount)
+        Me.grbSuppressTE.Controls.Add(Me.txtUnits)
+        Me.grbSuppressTE.Controls.Add(Me.cmbUseDate)
+        Me.grbSuppressTE.Controls.Add(Me.cmbCustomFields)
+        Me.grbSuppressTE.Controls.Add(Me.chkSalesTax)
+        Me.grbSuppressTE.Controls.Add(Me.uchkCategory)
+        Me.grbSuppressTE.Controls.Add(Me.uchkUnits)
+        Me.grbSuppressTE.Controls.Add(Me.uchkAmount)
+        Me.grbSuppressTE.Controls.Add(Me.uchkAdjustmentAmount)
+        Me.grbSuppressTE.Controls.Add(Me.optExpense)
+        Me.grbSuppressTE.Controls.Add(Me.uchkDate)
+        Me.grbSuppressTE.Controls.Add(Me.optFee)
+        Me.grbSuppressTE.Controls.Add(Me.uchkTaskCode)
+        Me.grbSuppressTE.Controls.Add(Me.uchkProjectId)
+        Me.grbSuppressTE.Controls.Add(Me.uchkTimeKeeperID)
+        Me.grbSuppressTE.Controls.Add(Me.uchkDescription)
+        Me.grbSuppressTE.Location = New System.Drawing.Point(144, 140)
+        Me.grbSuppressTE.Name = "grbSuppressTE"
+        Me.grbSuppressTE.Size = New System.Drawing.Size(571, 277)
+        Me.grbSuppressTE.TabIndex = 81
+        Me.grbSuppressTE.TabStop = False
+        Appearance51.BackColor = System.Drawing.Color.Transparent
+        Appearance51.BackColor2 = System.Drawing.Color.Transparent
+        Me.chkSuppressTE.Appearance = Appearance51
+        Me.chkSuppressTE.BackColor = System.Drawing.Color.Transparent
+        Me.chkSuppressTE.BackColorInternal = System.Drawing.Color.Transparent
+        Me.chkSuppressTE.ImageTransparentColor = System.Drawing.Color.Empty
+        Me.chkSuppressTE.Location = New System.Drawing.Point(21, 12)
+        Me.chkSuppressTE.Name = "chkSuppressTE"
+        Me.chkSuppressTE.Size = New System.Drawing.Size(451, 20)
+        Me.chkSuppressTE.TabIndex = 3
+        Me.chkSuppressTE.Text = "Suppress time and expense to send summarized single line item using below values."
+        Me.chkSuppressTE.UseMnemonics = True
+        Me.txtTKName.AcceptsReturn = True
+        Appearance52.BackColor = System.Drawing.Color.White
+        Me.txtTKName.Appearance = Appearance52
+        Me.txtTKName.BackColor = System.Drawing.Color.White
+        Me.txtTKName.DisplayStyle = Infragistics.Win.EmbeddableElementDisplayStyle.Office2007
+        Me.txtTKName.Location = New System.Drawing.Point(120, 202)
+        Me.txtTKName.Name = "txtTKName"
+        Me.txtTKName.Size = New System.Drawing.Size(414, 21)
+        Me.txtTKName.TabIndex = 13
+        Appearance53.BackColor = System.Drawing.Color.Transparent
+        Appearance53.BackColor2 = System.Drawing.Color.Transparent
+        Me.UltraCheckEditor1.Appearance = Appearance53
+        Me.UltraCheckEditor1.BackColor = System.Drawing.Color.Transparent
+        Me.UltraCheckEditor1.BackColorInternal = System.Drawing.Color.Transparent
+        Me.UltraCheckEditor1.Checked = True
+        Me.UltraCheckEditor1.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.UltraCheckEditor1.Location = New System.Drawing.Point(21, 202)
+        Me.UltraCheckEditor1.Name = "UltraCheckEditor1"
+        Me.UltraCheckEditor1.Size = New System.Drawing.Size(97, 20)
+        Me.UltraCheckEditor1.Style = Infragistics.Win.EditCheckStyle.Checkbox
+        Me.UltraCheckEditor1.TabIndex = 0
+        Me.UltraCheckEditor1.TabStop = False
+        Me.UltraCheckEditor1.Text = "Timekeeper Name"
+        Me.UltraCheckEditor1.UseMnemonics = True
+        Appearance54.BackColor = System.Drawing.Color.White
+        Me.txtTotalAmount.Appearance = Appearance54
+        Me.txtTotalAmount.BackColor = System.Drawing.Color.White
+        Me.txtTotalAmount.DisplayStyle = Infragistics.Win.EmbeddableElementDisplayStyle.Office2007
+        Me.txtTotalAmount.Location = New System.Drawing.Point(357, 90)
+        Me.txtTotalAmount.MaskInput = "{double:-9.2}"
+        Me.txtTotalAmount.Name = "txtTotalAmount"
+        Me.txtTotalAmount.Nullable = True
+        Me.txtTotalAmount.NumericType = Infragistics.Win.UltraWinEditors.NumericType.[Double]
+        Me.txtTotalAmount.PromptChar = Global.Microsoft.VisualBasic.ChrW(32)
+        Me.txtTotalAmount.Size = New System.Drawing.Size(176, 21)
+        Me.txtTotalAmount.TabIndex = 9
+        Me.txtTotalAmount.UseAppStyling = False
+        Me.uchkTotalAmt.BackColor = System.Drawing.Color.Transparent
+        Me.uchkTotalAmt.BackColorInternal = System.Drawing.Color.Transparent
+        Me.uchkTotalAmt.Checked = True
+        Me.uchkTotalAmt.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.uchkTotalAmt.Location = New System.Drawing.Point(298, 90)
+        Me.uchkTotalAmt.Name = "uchkTotalAmt"
+        Me.uchkTotalAmt.Size = New System.Drawing.Size(58, 20)
+        Me.uchkTotalAmt.Style = Infragistics.Win.EditCheckStyle.Checkbox
+        Me.uchkTotalAmt.TabIndex = 0
+        Me.uchkTotalAmt.TabStop = False
+        Me.uchkTotalAmt.Text = "Total Amt"
+        Me.uchkTotalAmt.UseMnemonics = True
+        Me.txtDescription.AcceptsReturn = True
+        Appearance55.BackColor = System.Drawing.Color.White
+        Me.txtDescription.Appearance = Appearance55
+        Me.txtDescription.BackColor = System.Drawing.Color.White
+        Me.txtDescription.DisplayStyle = Infragistics.Win.EmbeddableElementDisplayStyle.Office2007
+        Me.txtDescription.Location = New System.Drawing.Point(120, 146)
+        Me.txtDescription.Name = "txtDescription"
+        Me.txtDescription.Size = New System.Drawing.Size(414, 21)
+        Me.txtDescription.TabIndex = 11
+        Me.txtTimeKeeperID.AcceptsReturn = True
+        Appearance56.BackColor = System.Drawing.Color.White
+        Me.txtTimeKeeperID.Appearance = Appearance56
+        Me.txtTimeKeeperID.BackColor = System.Drawing.Color.White
+        Me.txtTimeKeeperID.DisplayStyle = Infragistics.Win.EmbeddableElementDisplayStyle.Office2007
+        Me.txtTimeKeeperID.Location = New System.Drawing.Point(120, 174)
+        Me.txtTimeKeeperID.Name = "txtTimeKeeperID"
+        Me.txtTimeKeeperID.Size = New System.Drawing.Size(157, 21)
+        Me.txtTimeKeeperID.TabIndex = 12
+        Me.txtTaskCode.AcceptsReturn = True
+        Appearance57.BackColor = System.Drawing.Color.White
+        Me.txtTaskCode.Appearance = Appearance57
+        Me.txtTaskCode.BackColor = System.Drawing.Color.White
+        Me.txtTaskCode.DisplayStyle = Infragistics.Win.EmbeddableElementDisplayStyle.Office2007
+        Me.txtTaskCode.Location = New System.Drawing.Point(120, 118)
+        Me.txtTaskCode.Name = "txtTaskCode"
+        Me.txtTaskCode.Size = New System.Drawing.Size(157, 21)
+        Me.txtTaskCode.TabIndex = 10
+        Appearance58.BackColor = System.Drawing.Color.White
+        Me.txtAdjustmentAmount.Appearance = Appearance58
+        Me.txtAdjustmentAmount.BackColor = System.Drawing.Color.White
+        Me.txtAdjustmentAmount.DisplayStyle = Infragistics.Win.EmbeddableElementDisplayStyle.Office2007
+        Me.txtAdjustmentAmount.Location = New System.Drawing.Point(120, 90)
+        Me.txtAdjustmentAmount.MaskClipMode = Infragistics.Win.UltraWinMaskedEdit.MaskMode.Raw
+        Me.txtAdjustmentAmount.MaskDisplayMode = Infragistics.Win.UltraWinMaskedEdit.MaskMode.Raw
+        Me.txtAdjustmentAmount.MaskInput = "{double:-9.2}"
+        Me.txtAdjustmentAmount.Name = "txtAdjustmentAmount"
+        Me.txtAdjustmentAmount.Nullable = True
+        Me.txtAdjustmentAmount.NumericType = Infragistics.Win.UltraWinEditors.NumericType.[Double]
+        Me.txtAdjustmentAmount.PromptChar = Global.Microsoft.VisualBasic.ChrW(32)
+        Me.txtAdjustmentAmount.Size = New System.Drawing.Size(157, 21)
+        Me.txtAdjustmentAmount.TabIndex = 8
+        Me.txtAdjustmentAmount.UseAppStyling = False
+        Appearance59.BackColor = System.Drawing.Color.White
+        Me.txtAmount.Appearance = Appearance59
+        Me.txtAmount.BackColor = System.Drawing.Color.White
+        Me.txtAmount.DisplayStyle = Infragistics.Win.EmbeddableElementDisplayStyle.Office2007
+        Me.txtAmount.Location = New System.Drawing.Point(357, 62)
+        Me.txtAmount.Name = "txtAmount"
+        Me.txtAmount.Nullable = True
+        Me.txtAmount.NumericType = Infragistics.Win.UltraWinEditors.NumericType.[Double]
+        Me.txtAmount.PromptChar = Global.Microsoft.VisualBasic.ChrW(32)
+        Me.txtAmount.Size = New System.Drawing.Size(176, 21)
+        Me.txtAmount.TabIndex = 7
+        Me.txtAmount.UseAppStyling = False
+        Appearance60.BackColor = System.Drawing.Color.White
+        Me.txtUnits.Appearance = Appearance60
+        Me.txtUnits.BackColor = System.Drawing.Color.White
+        Me.txtUnits.DisplayStyle = Infragistics.Win.EmbeddableElementDisplayStyle.Office2007
+        Me.txtUnits.Location = New System.Drawing.Point(120, 62)
+        Me.txtUnits.Name = "txtUnits"
+        Me.txtUnits.Nullable = True
+        Me.txtUnits.NumericType = Infragistics.Win.UltraWinEditors.NumericType.[Double]
+        Me.txtUnits.PromptChar = Global.Microsoft.VisualBasic.ChrW(32)
+        Me.txtUnits.Size = New System.Drawing.Size(157, 21)
+        Me.txtUnits.TabIndex = 6
+        Me.txtUnits.UseAppStyling = False
+        Me.cmbUseDate.DropDownStyle = Infragistics.Win.DropDownStyle.DropDown
+        ValueListItem3.DataValue = "ValueListItem1"
+        ValueListItem3.DisplayText = "Today Date"
+        ValueListItem4.DataValue = "ValueListItem0"
+        ValueListItem4.DisplayText = "Use Billing End Date"
+        Me.cmbUseDate.Items.AddRange(New Infragistics.Win.ValueListItem() {ValueListItem3, ValueListItem4})
+        Me.cmbUseDate.Location = New System.Drawing.Point(120, 230)
+        Me.cmbUseDate.Name = "cmbUseDate"
+        Me.cmbUseDate.Size = New System.Drawing.Size(145, 21)
+        Me.cmbUseDate.TabIndex = 14
+        Me.cmbUseDate.Text = "Use Billing End Date"
+        Me.cmbCustomFields.DropDownStyle = Infragistics.Win.DropDownStyle.DropDown
+        ValueListItem5.DataValue = "ValueListItem1"
+        ValueListItem5.DisplayText = "ClientID"
+        ValueListItem1.DataValue = "ValueListItem0"
+        ValueListItem1.DisplayText = "ProjectID"
+        ValueListItem2.DataValue = "ValueListItem2"
+        ValueListItem2.DisplayText = "Custom 1"
+        ValueListItem6.DataValue = "ValueListItem3"
+        ValueListItem6.DisplayText = "Custom 2"
+        ValueListItem7.DataValue = "ValueListItem4"
+        ValueListItem7.DisplayText = "Custom 3"
+        ValueListItem8.DataValue = "ValueListItem5"
+        ValueListItem8.DisplayText = "Custom 4"
+        ValueListItem9.DataValue = "ValueListItem6"
+        ValueListItem9.DisplayText = "Custom 5"
+        ValueListItem10.DataValue = "ValueListItem7"
+        ValueListItem10.DisplayText = "Custom 6"
+        ValueListItem11.DataValue = "ValueListItem8"
+        ValueListItem11.DisplayText = "Custom 7"
+        Me.cmbCustomFields.Items.AddRange(New Infragistics.Win.ValueListItem() {ValueListItem5, ValueListItem1, ValueListItem2, ValueListItem6, ValueListItem7, ValueListItem8, ValueListItem9, ValueListItem10, ValueListItem11})
+        Me.cmbCustomFields.Location = New System.Drawing.Point(357, 230)
+        Me.cmbCustomFields.Name = "cmbCustomFields"
+        Me.cmbCustomFields.Size = New System.Drawing.Size(176, 21)
+        Me.cmbCustomFields.TabIndex = 15
+        Me.cmbCustomFields.Text = "ProjectID"
+        Appearance61.BackColor = System.Drawing.Color.Transparent
+        Appearance61.BackColor2 = System.Drawing.Color.Transparent
+        Me.chkSalesTax.Appearance = Appearance61
+        Me.chkSalesTax.BackColor = System.Drawing.Color.Transparent
+        Me.chkSalesTax.BackColorInternal = System.Drawing.Color.Transparent
+        Me.chkSalesTax.Location = New System.Drawing.Point(21, 258)
+        Me.chkSalesTax.Name = "chkSalesTax"
+        Me.chkSalesTax.Size = New System.Drawing.Size(189, 13)
+        Me.chkSalesTax.TabIndex = 16
+        Me.chkSalesTax.Text = "Sales tax as a separate line item."
+        Me.chkSalesTax.UseMnemonics = True
+        Me.chkSalesTax.Visible = False
+        Appearance62.BackColor = System.Drawing.Color.Transparent
+        Appearance62.BackColor2 = System.Drawing.Color.Transparent
+        Me.uchkCategory.Appearance = Appearance62
+        Me.uchkCategory.BackColor = System.Drawing.Color.Transparent
+        Me.uchkCategory.BackColorInternal = System.Drawing.Color.Transparent
+        Me.uchkCategory.Checked = True
+        Me.uchkCategory.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.uchkCategory.Enabled = False
+        Me.uchkCategory.Location = New System.Drawing.Point(21, 36)
+        Me.uchkCategory.Name = "uchkCategory"
+        Me.uchkCategory.Size = New System.Drawing.Size(97, 20)
+        Me.uchkCategory.Style = Infragistics.Win.EditCheckStyle.Checkbox
+        Me.uchkCategory.TabIndex = 0
+        Me.uchkCategory.Text = "Category"
+        Me.uchkCategory.UseMnemonics = True
+        Appearance63.BackColor = System.Drawing.Color.Transparent
+        Appearance63.BackColor2 = System.Drawing.Color.Transparent
+        Me.uchkUnits.Appearance = Appearance63
+        Me.uchkUnits.BackColor = System.Drawing.Color.Transparent
+        Me.uchkUnits.BackColorInternal = System.Drawing.Color.Transparent
+        Me.uchkUnits.Checked = True
+        Me.uchkUnits.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.uchkUnits.Location = New System.Drawing.Point(21, 62)
+        Me.uchkUnits.Name = "uchkUnits"
+        Me.uchkUnits.Size = New System.Drawing.Size(97, 20)
+        Me.uchkUnits.Style = Infragistics.Win.EditCheckStyle.Checkbox
+        Me.uchkUnits.TabIndex = 0
+        Me.uchkUnits.TabStop = False
+        Me.uchkUnits.Text = "Units"
+        Me.uchkUnits.UseMnemonics = True
+        Me.uchkAmount.BackColor = System.Drawing.Color.Transparent
+        Me.uchkAmount.BackColorInternal = System.Drawing.Color.Transparent
+        Me.uchkAmount.Checked = True
+        Me.uchkAmount.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.uchkAmount.Location = New System.Drawing.Point(298, 62)
+        Me.uchkAmount.Name = "uchkAmount"
+        Me.uchkAmount.Size = New System.Drawing.Size(58, 20)
+        Me.uchkAmount.Style = Infragistics.Win.EditCheckStyle.Checkbox
+        Me.uchkAmount.TabIndex = 0
+        Me.uchkAmount.TabStop = False
+        Me.uchkAmount.Text = "Amount"
+        Me.uchkAmount.UseMnemonics = True
+        Appearance64.BackColor = System.Drawing.Color.Transparent
+        Appearance64.BackColor2 = System.Drawing.Color.Transparent
+        Me.uchkAdjustmentAmount.Appearance = Appearance64
+        Me.uchkAdjustmentAmount.BackColor = System.Drawing.Color.Transparent
+        Me.uchkAdjustmentAmount.BackColorInternal = System.Drawing.Color.Transparent
+        Me.uchkAdjustmentAmount.Checked = True
+        Me.uchkAdjustmentAmount.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.uchkAdjustmentAmount.Location = New System.Drawing.Point(21, 90)
+        Me.uchkAdjustmentAmount.Name = "uchkAdjustmentAmount"
+        Me.uchkAdjustmentAmount.Size = New System.Drawing.Size(97, 20)
+        Me.uchkAdjustmentAmount.Style = Infragistics.Win.EditCheckStyle.Checkbox
+        Me.uchkAdjustmentAmount.TabIndex = 0
+        Me.uchkAdjustmentAmount.TabStop = False
+        Me.uchkAdjustmentAmount.Text = "Adjustment Amt"
+        Me.uchkAdjustmentAmount.UseMnemonics = True
+        Me.optExpense.AutoSize = True
+        Me.optExpense.BackColor = System.Drawing.Color.Transparent
+        Me.optExpense.Checked = True
+        Me.optExpense.Location = New System.Drawing.Point(120, 38)
+        Me.optExpense.Name = "optExpense"
+        Me.optExpense.Size = New System.Drawing.Size(43, 17)
+        Me.optExpense.TabIndex = 4
+        Me.optExpense.TabStop = True
+        Me.optExpense.Text = "Exp"
+        Me.optExpense.UseVisualStyleBackColor = False
+        Appearance65.BackColor = System.Drawing.Color.Transparent
+        Appearance65.BackColor2 = System.Drawing.Color.Transparent
+        Me.uchkDate.Appearance = Appearance65
+        Me.uchkDate.BackColor = System.Drawing.Color.Transparent
+        Me.uchkDate.BackColorInternal = System.Drawing.Color.Transparent
+        Me.uchkDate.Checked = True
+        Me.uchkDate.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.uchkDate.Location = New System.Drawing.Point(21, 230)
+        Me.uchkDate.Name = "uchkDate"
+        Me.uchkDate.Size = New System.Drawing.Size(97, 20)
+        Me.uchkDate.Style = Infragistics.Win.EditCheckStyle.Checkbox
+        Me.uchkDate.TabIndex = 0
+        Me.uchkDate.TabStop = False
+        Me.uchkDate.Text = "Date"
+        Me.uchkDate.UseMnemonics = True
+        Me.optFee.AutoSize = True
+        Me.optFee.BackColor = System.Drawing.Color.Transparent
+        Me.optFee.Location = New System.Drawing.Point(205, 38)
+        Me.optFee.Name = "optFee"
+        Me.optFee.Size = New System.Drawing.Size(43, 17)
+        Me.optFee.TabIndex = 5
+        Me.optFee.Text = "Fee"
+        Me.optFee.UseVisualStyleBackColor = False
+        Appearance66.BackColor = System.Drawing.Color.Transparent
+        Appearance66.BackColor2 = System.Drawing.Color.Transparent
+        Me.uchkTaskCode.Appearance = Appearance66
+        Me.uchkTaskCode.BackColor = System.Drawing.Color.Transparent
+        Me.uchkTaskCode.BackColorInternal = System.Drawing.Color.Transparent
+        Me.uchkTaskCode.Checked = True
+        Me.uchkTaskCode.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.uchkTaskCode.Location = New System.Drawing.Point(21, 118)
+        Me.uchkTaskCode.Name = "uchkTaskCode"
+        Me.uchkTaskCode.Size = New System.Drawing.Size(97, 20)
+        Me.uchkTaskCode.Style = Infragistics.Win.EditCheckStyle.Checkbox
+        Me.uchkTaskCode.TabIndex = 0
+        Me.uchkTaskCode.TabStop = False
+        Me.uchkTaskCode.Text = "Task Code"
+        Me.uchkTaskCode.UseMnemonics = True
+        Me.uchkProjectId.BackColor = System.Drawing.Color.Transparent
+        Me.uchkProjectId.BackColorInternal = System.Drawing.Color.Transparent
+        Me.uchkProjectId.Checked = True
+        Me.uchkProjectId.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.uchkProjectId.Location = New System.Drawing.Point(298, 230)
+        Me.uchkProjectId.Name = "uchkProjectId"
+        Me.uchkProjectId.Size = New System.Drawing.Size(58, 20)
+        Me.uchkProjectId.Style = Infragistics.Win.EditCheckStyle.Checkbox
+        Me.uchkProjectId.TabIndex = 0
+        Me.uchkProjectId.TabStop = False
+        Me.uchkProjectId.Text = "Project ID"
+        Me.uchkProjectId.UseMnemonics = True
+        Appearance67.BackColor = System.Drawing.Color.Transparent
+        Appearance67.BackColor2 = System.Drawing.Color.Transparent
+        Me.uchkTimeKeeperID.Appearance = Appearance67
+        Me.uchkTimeKeeperID.BackColor = System.Drawing.Color.Transparent
+        Me.uchkTimeKeeperID.BackColorInternal = System.Drawing.Color.Transparent
+        Me.uchkTimeKeeperID.Checked = True
+        Me.uchkTimeKeeperID.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.uchkTimeKeeperID.Location = New System.Drawing.Point(21, 174)
+        Me.uchkTimeKeeperID.Name = "uchkTimeKeeperID"
+        Me.uchkTimeKeeperID.Size = New System.Drawing.Size(97, 20)
+        Me.uchkTimeKeeperID.Style = Infragistics.Win.EditCheckStyle.Checkbox
+        Me.uchkTimeKeeperID.TabIndex = 0
+        Me.uchkTimeKeeperID.TabStop = False
+        Me.uchkTimeKeeperID.Text = "Timekeeper ID"
+        Me.uchkTimeKeeperID.UseMnemonics = True
+        Appearance68.BackColor = System.Drawing.Color.Transparent
+        Appearance68.BackColor2 = System.Drawing.Color.Transparent
+        Me.uchkDescription.Appearance = Appearance68
+        Me.uchkDescription.BackColor = System.Drawing.Color.Transparent
+        Me.uchkDescription.BackColorInternal = System.Drawing.Color.Transparent
+        Me.uchkDescription.Checked = True
+        Me.uchkDescription.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.uchkDescription.Location = New System.Drawing.Point(21, 146)
+        Me.uchkDescription.Name = "uchkDescription"
+        Me.uchkDescription.Size = New System.Drawing.Size(97, 20)
+        Me.uchkDescription.Style = Infragistics.Win.EditCheckStyle.Checkbox
+        Me.uchkDescription.TabIndex = 0
+        Me.uchkDescription.TabStop = False
+        Me.uchkDescription.Text = "Description"
+        Me.uchkDescription.UseMnemonics = True
+        Me.PictureBox9.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.PictureBox9.Cursor = System.Windows.Forms.Cursors.Default
+        Me.PictureBox9.Image = CType(resources.GetObject("PictureBox9.Image"), System.Drawing.Image)
+        Me.PictureBox9.Location = New System.Drawing.Point(0, 3)
+        Me.PictureBox9.Name = "PictureBox9"
+        Me.PictureBox9.Size = New System.Drawing.Size(138, 452)
+        Me.PictureBox9.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
+        Me.PictureBox9.TabIndex = 73
+        Me.PictureBox9.TabStop = False
+        Me.Label20.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label20.BackColor = System.Drawing.Color.Transparent
+        Me.Label20.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label20.Font = New System.Drawing.Font("Arial", 14.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label20.ForeColor = System.Drawing.Color.Black
+        Me.Label20.Location = New System.Drawing.Point(165, 3)
+        Me.Label20.Name = "Label20"
+        Me.Label20.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Label20.Size = New System.Drawing.Size(541, 24)
+        Me.Label20.TabIndex = 0
+        Me.Label20.Tag = "1000"
+        Me.Label20.Text = "Custom Settings (Summarized single line item)"
+        Me.Label20.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.UltraTabPageControl4.Controls.Add(Me.RadioButton2)
+        Me.UltraTabPageControl4.Controls.Add(Me.rd2kXML)
+        Me.UltraTabPageControl4.Controls.Add(Me.rd19998B)
+        Me.UltraTabPageControl4.Controls.Add(Me.lblBQExportDataFilePath)
+        Me.UltraTabPageControl4.Controls.Add(Me.Label27)
+        Me.UltraTabPageControl4.Controls.Add(Me.PictureBox4)
+        Me.UltraTabPageControl4.Controls.Add(Me.lblFinishMessage)
+        Me.UltraTabPageControl4.Controls.Add(Me.lblFinishMessageBody)
+        Me.UltraTabPageControl4.Controls.Add(Me.lblDoneMessage)
+        Me.UltraTabPageControl4.Location = New System.Drawing.Point(-10000, -10000)
+        Me.UltraTabPageControl4.Name = "UltraTabPageControl4"
+        Me.UltraTabPageControl4.Size = New System.Drawing.Size(718, 458)
+        Me.RadioButton2.AutoSize = True
+        Me.RadioButton2.BackColor = System.Drawing.Color.Transparent
+        Me.RadioButton2.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.RadioButton2.ForeColor = System.Drawing.Color.Blue
+        Me.RadioButton2.Location = New System.Drawing.Point(265, 192)
+        Me.RadioButton2.Name = "RadioButton2"
+        Me.RadioButton2.Size = New System.Drawing.Size(199, 20)
+        Me.RadioButton2.TabIndex = 59
+        Me.RadioButton2.Text = "Export to XML eBilling Format"
+        Me.RadioButton2.UseVisualStyleBackColor = False
+        Me.RadioButton2.Visible = False
+        Me.rd2kXML.AutoSize = True
+        Me.rd2kXML.BackColor = System.Drawing.Color.Transparent
+        Me.rd2kXML.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.rd2kXML.ForeColor = System.Drawing.Color.Blue
+        Me.rd2kXML.Location = New System.Drawing.Point(265, 164)
+        Me.rd2kXML.Name = "rd2kXML"
+        Me.rd2kXML.Size = New System.Drawing.Size(225, 20)
+        Me.rd2kXML.TabIndex = 58
+        Me.rd2kXML.Text = "Export to LEDES 2000 XML format"
+        Me.rd2kXML.UseVisualStyleBackColor = False
+        Me.rd19998B.AutoSize = True
+        Me.rd19998B.BackColor = System.Drawing.Color.Transparent
+        Me.rd19998B.Checked = True
+        Me.rd19998B.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.rd19998B.ForeColor = System.Drawing.Color.Blue
+        Me.rd19998B.Location = New System.Drawing.Point(265, 136)
+        Me.rd19998B.Name = "rd19998B"
+        Me.rd19998B.Size = New System.Drawing.Size(205, 20)
+        Me.rd19998B.TabIndex = 57
+        Me.rd19998B.TabStop = True
+        Me.rd19998B.Text = "Export to LEDES 1998B format"
+        Me.rd19998B.UseVisualStyleBackColor = False
+        Me.lblBQExportDataFilePath.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.lblBQExportDataFilePath.BackColor = System.Drawing.Color.Transparent
+        Me.lblBQExportDataFilePath.Cursor = System.Windows.Forms.Cursors.Default
+        Me.lblBQExportDataFilePath.Font = New System.Drawing.Font("Verdana", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblBQExportDataFilePath.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.lblBQExportDataFilePath.Location = New System.Drawing.Point(161, 253)
+        Me.lblBQExportDataFilePath.Name = "lblBQExportDataFilePath"
+        Me.lblBQExportDataFilePath.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.lblBQExportDataFilePath.Size = New System.Drawing.Size(538, 142)
+        Me.lblBQExportDataFilePath.TabIndex = 56
+        Me.lblBQExportDataFilePath.Tag = ""
+        Me.lblBQExportDataFilePath.Text = "The location of your LEDES export file will be : "
+        Me.Label27.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label27.BackColor = System.Drawing.Color.Transparent
+        Me.Label27.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer))
+        Me.Label27.Location = New System.Drawing.Point(628, 430)
+        Me.Label27.Name = "Label27"
+        Me.Label27.Size = New System.Drawing.Size(85, 15)
+        Me.Label27.TabIndex = 54
+        Me.Label27.Text = "Step 6 of 6"
+        Me.Label27.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.PictureBox4.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.PictureBox4.Cursor = System.Windows.Forms.Cursors.Default
+        Me.PictureBox4.Image = CType(resources.GetObject("PictureBox4.Image"), System.Drawing.Image)
+        Me.PictureBox4.Location = New System.Drawing.Point(0, 3)
+        Me.PictureBox4.Name = "PictureBox4"
+        Me.PictureBox4.Size = New System.Drawing.Size(138, 452)
+        Me.PictureBox4.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
+
+    End Sub
+#End Region
+
+
+End Class

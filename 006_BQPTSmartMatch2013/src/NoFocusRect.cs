@@ -1,0 +1,28 @@
+using System.Windows.Forms;
+
+namespace BQPTSmartMatch2013
+{		
+	internal class NoFocusRect : Infragistics.Win.IUIElementDrawFilter
+	{	
+		public NoFocusRect()
+		{			
+		}
+		/// <summary>
+		/// Returns true for every element passed in, reporting the phase as handled.
+		/// </summary>
+		public bool DrawElement( Infragistics.Win.DrawPhase drawPhase, ref Infragistics.Win.UIElementDrawParams drawParams)
+		{            
+			bool retVal = true;
+
+			return retVal;
+		}
+		public Infragistics.Win.DrawPhase GetPhasesToFilter(ref Infragistics.Win.UIElementDrawParams drawParams)
+		{
+            // Only the AfterDrawFocus phase is requested, so DrawElement is called for nothing
+            // else.
+            Infragistics.Win.DrawPhase retVal = Infragistics.Win.DrawPhase.AfterDrawFocus;
+
+			return retVal;
+		}		
+	}		
+}
