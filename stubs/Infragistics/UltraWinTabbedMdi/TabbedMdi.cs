@@ -1,0 +1,129 @@
+// Stand-in for Infragistics.Win.UltraWinTabbedMdi: while Enabled, the MDI children of MdiParent are
+// shown one at a time, filling the client area, with a row of tabs (one per child, in the order they
+// opened) above them to switch between them; when not Enabled they stay ordinary MDI windows.
+using System;
+using System.Collections.Generic;
+using System.ComponentModel;
+using System.Windows.Forms;
+
+namespace Infragistics.Win.UltraWinTabbedMdi
+{
+    public class UltraTabbedMdiManager : UltraComponentControlManagerBase
+    {
+        private Form mdiParent;
+        private bool enabled = true, syncing;
+        private readonly TabControl strip = new TabControl { Dock = DockStyle.Top, Height = 24 };
+        private readonly List<Form> children = new List<Form>();
+
+        public UltraTabbedMdiManager() { strip.SelectedIndexChanged += OnTabSelected; }
+        public UltraTabbedMdiManager(IContainer container) : base(container) { strip.SelectedIndexChanged += OnTabSelected; }
+
+        public event PropertyChangedEventHandler PropertyChanged;
+
+        public Form MdiParent
+        {
+            get => mdiParent;
+            set
+            {
+                if (mdiParent != null) mdiParent.MdiChildActivate -= OnChildActivate;
+                mdiParent = value;
+                if (mdiParent != null) mdiParent.MdiChildActivate += OnChildActivate;
+                Sync();
+            }
+        }
+
+        public bool Enabled
+        {
+            get => enabled;
+            set
+            {
+                if (enabled == value) return;
+                enabled = value;
+                Sync();
+                if (!Initializing) PropertyChanged?.Invoke(this, new PropertyChangedEventArgs(this, nameof(Enabled)));
+            }
+        }
+
+        protected override void OnEndInit() => Sync();
+
+        private void OnChildActivate(object sender, EventArgs e) => Sync();
+
+        private void OnTabSelected(object sender, EventArgs e)
+        {
+            if (syncing || strip.SelectedIndex < 0 || strip.SelectedIndex >= children.Count) return;
+            children[strip.SelectedIndex].Activate();
+        }
+
+        private void OnChildTextChanged(object sender, EventArgs e)
+        {
+            int i = children.IndexOf((Form)sender);
+            if (i >= 0 && i < strip.TabPages.Count) strip.TabPages[i].Text = ((Form)sender).Text;
+        }
+
+        private void OnChildClosed(object sender, FormClosedEventArgs e)
+        {
+            var child = (Form)sender;
+            child.TextChanged -= OnChildTextChanged;
+            child.FormClosed -= OnChildClosed;
+            children.Remove(child);
+            Sync();
+        }
+
+        /// <summary>Shows a tab per open child and fills the client area with the active one.</summary>
+        private void Sync()
+        {
+            if (Initializing || mdiParent == null || syncing) return;
+            syncing = true;
+            try
+            {
+                children.RemoveAll(child =>
+                {
+                    if (!child.IsDisposed && child.MdiParent == mdiParent) return false;
+                    child.TextChanged -= OnChildTextChanged;
+                    child.FormClosed -= OnChildClosed;
+                    return true;
+                });
+                if (!enabled)
+                {
+                    strip.Parent = null;
+                    foreach (var child in children)
+                    {
+                        child.TextChanged -= OnChildTextChanged;
+                        child.FormClosed -= OnChildClosed;
+                        if (child.WindowState == FormWindowState.Maximized) child.WindowState = FormWindowState.Normal;
+                    }
+                    children.Clear();
+                    return;
+                }
+                foreach (var child in mdiParent.MdiChildren)
+                    if (child.Visible && !children.Contains(child))
+                    {
+                        children.Add(child);
+                        child.TextChanged += OnChildTextChanged;
+                        child.FormClosed += OnChildClosed;
+                    }
+                while (strip.TabPages.Count > children.Count) strip.TabPages.RemoveAt(strip.TabPages.Count - 1);
+                for (int i = 0; i < children.Count; i++)
+                {
+                    if (i >= strip.TabPages.Count) strip.TabPages.Add(new TabPage());
+                    strip.TabPages[i].Text = children[i].Text;
+                }
+                if (strip.Parent != mdiParent)
+                {
+                    // Docked just before the client area, so the tabs sit over the children, inside the toolbars.
+                    mdiParent.Controls.Add(strip);
+                    foreach (Control control in mdiParent.Controls)
+                        if (control is MdiClient client) { mdiParent.Controls.SetChildIndex(strip, mdiParent.Controls.GetChildIndex(client) + 1); break; }
+                }
+                strip.Visible = children.Count > 0;
+                Form active = mdiParent.ActiveMdiChild;
+                if (active != null && children.Contains(active))
+                {
+                    strip.SelectedIndex = children.IndexOf(active);
+                    if (active.WindowState != FormWindowState.Maximized) active.WindowState = FormWindowState.Maximized;
+                }
+            }
+            finally { syncing = false; }
+        }
+    }
+}
