@@ -72,6 +72,7 @@ namespace Infragistics.Win.UltraWinTabControl
 
         public UltraTabControlBase()
         {
+            SetStyle(ControlStyles.SupportsTransparentBackColor, true);
             Tabs = new UltraTabsCollection(this);
             Controls.Add(tabControl);
             tabControl.Selecting += (s, e) =>
@@ -158,7 +159,12 @@ namespace Infragistics.Win.UltraWinTabControl
                 }
             }
             finally { selecting = false; }
-            if (selected == null || selected.Control != this) OnSelected();
+            // The first tab is selected as the control is set up, without events.
+            if (selected == null || selected.Control != this)
+            {
+                int i = tabControl.SelectedIndex;
+                selected = i >= 0 && i < Tabs.Count ? Tabs[i] : null;
+            }
         }
     }
 

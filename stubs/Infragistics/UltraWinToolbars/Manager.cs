@@ -480,12 +480,18 @@ namespace Infragistics.Win.UltraWinToolbars
                     strip.Dock = DockStyle.Top;
                     strip.LayoutStyle = ToolStripLayoutStyle.HorizontalStackWithOverflow;
                     strip.Parent = window;
-                    window.ClientSize = strip.GetPreferredSize(Size.Empty);
+                    Size preferred = strip.GetPreferredSize(Size.Empty);
+                    window.ClientSize = preferred;
                     window.Location = toolbar.FloatingLocation;
                     Form owner = container.FindForm();
                     if (owner != null && owner.IsMdiChild) owner = owner.MdiParent;
                     bool ownerShown = owner != null && owner.Visible && container.Visible;
-                    if (show && ownerShown) { if (window.Owner != owner) window.Owner = owner; window.Show(); }
+                    if (show && ownerShown)
+                    {
+                        if (window.Owner != owner) window.Owner = owner;
+                        window.Show();
+                        window.Size = new Size(preferred.Width + window.Width - window.ClientSize.Width, preferred.Height + window.Height - window.ClientSize.Height);
+                    }
                     else window.Hide();
                     continue;
                 }

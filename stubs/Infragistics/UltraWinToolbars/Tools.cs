@@ -270,7 +270,9 @@ namespace Infragistics.Win.UltraWinToolbars
         internal virtual string[] ItemTexts()
         {
             var list = new System.Collections.Generic.List<string>();
-            if (Root.ValueList != null) foreach (var item in Root.ValueList.ValueListItems) list.Add(item.DisplayText);
+            if (Root.ValueList != null)
+                foreach (var item in Root.ValueList.ValueListItems)
+                    list.Add(string.IsNullOrEmpty(item.DisplayText) ? Convert.ToString(item.DataValue) : item.DisplayText);
             return list.ToArray();
         }
     }
