@@ -110,10 +110,9 @@ namespace Infragistics.Win.UltraWinTabbedMdi
                 }
                 if (strip.Parent != mdiParent)
                 {
-                    // Docked just before the client area, so the tabs sit over the children, inside the toolbars.
+                    // Docked after every other edge control, so the tabs sit over the children, inside the toolbars and panes.
                     mdiParent.Controls.Add(strip);
-                    foreach (Control control in mdiParent.Controls)
-                        if (control is MdiClient client) { mdiParent.Controls.SetChildIndex(strip, mdiParent.Controls.GetChildIndex(client) + 1); break; }
+                    mdiParent.Controls.SetChildIndex(strip, 0);
                 }
                 strip.Visible = children.Count > 0;
                 Form active = mdiParent.ActiveMdiChild;

@@ -412,7 +412,7 @@ namespace Infragistics.Win.UltraWinToolbars
         {
             if (!Live) return;
             foreach (var item in AllItems())
-                if (key == null || SameKey(item, key)) Apply(item);
+                if (item.Tag is ToolBase && (key == null || SameKey(item, key))) Apply(item);
         }
 
         private void Apply(ToolStripItem item)
