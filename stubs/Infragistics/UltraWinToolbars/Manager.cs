@@ -244,7 +244,6 @@ namespace Infragistics.Win.UltraWinToolbars
                 foreach (var menu in contextMenus)
                     if (string.Equals(contextMenuKeys[(Control)menu.Tag], popup.Key, StringComparison.OrdinalIgnoreCase)) Fill(menu.Items, popup.Tools, null, new HashSet<string>(StringComparer.OrdinalIgnoreCase));
             }
-            RefreshTool(null);
         }
 
         /// <summary>Builds every toolbar and context menu afresh.</summary>

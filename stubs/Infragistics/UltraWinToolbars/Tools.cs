@@ -359,6 +359,7 @@ namespace Infragistics.Win.UltraWinToolbars
         {
             if (Exists(tool.Key)) throw new ArgumentException("A tool with the key '" + tool.Key + "' already exists.");
             base.Place(tool);
+            manager.RefreshTool(tool.Key); // instances placed before their root show its settings now
         }
 
         /// <summary>Removes the root tool with the tool's key and every instance of it on toolbars and menus.</summary>
