@@ -190,14 +190,14 @@ namespace Infragistics.Win.UltraWinToolbars
 
         protected override void OnEndInit() => Rebuild();
 
-        private bool Live => !Initializing && updating == 0 && container != null && !IsDisposedManager;
-        private bool IsDisposedManager;
+        private bool disposed;
+        private bool Live => !Initializing && updating == 0 && container != null && !disposed;
 
         protected override void Dispose(bool disposing)
         {
             if (disposing)
             {
-                IsDisposedManager = true;
+                disposed = true;
                 ShortcutFilter.Unregister(this);
                 foreach (var form in floating.Values) form.Dispose();
                 foreach (var menu in contextMenus) menu.Dispose();
@@ -239,7 +239,7 @@ namespace Infragistics.Win.UltraWinToolbars
             if (owner is UltraToolbar) { Rebuild(); return; }
             if (owner is PopupToolBase popup)
             {
-                foreach (var item in AllItems())
+                foreach (var item in new List<ToolStripItem>(AllItems()))
                     if (item is ToolStripDropDownItem dropDown && SameKey(item, popup.Key)) Fill(dropDown.DropDownItems, popup.Tools, null, new HashSet<string>(StringComparer.OrdinalIgnoreCase) { popup.Key });
                 foreach (var menu in contextMenus)
                     if (string.Equals(contextMenuKeys[(Control)menu.Tag], popup.Key, StringComparison.OrdinalIgnoreCase)) Fill(menu.Items, popup.Tools, null, new HashSet<string>(StringComparer.OrdinalIgnoreCase));
