@@ -1,0 +1,590 @@
+// Stand-in for Infragistics' drop-down grids: UltraDropDownBase (a grid whose rows drop down as a
+// list, used by a grid column as its value list), UltraCombo (a text box with that list, keeping the
+// value member's value and the display member's text apart) and UltraDropDown; also the cell of a
+// grid column with a value list and the editor it drops its list from.
+using System;
+using System.Collections.Generic;
+using System.ComponentModel;
+using System.Drawing;
+using System.Globalization;
+using System.Linq;
+using System.Windows.Forms;
+
+namespace Infragistics.Win.UltraWinGrid
+{
+    /// <summary>Shows a control in a pop-up under its owner.</summary>
+    internal static class Popup
+    {
+        public static ToolStripDropDown Show(Control owner, Control content, Size size, Action closed)
+        {
+            var popup = new ToolStripDropDown { Padding = Padding.Empty, AutoClose = true, DropShadowEnabled = false };
+            content.Dock = DockStyle.None;
+            content.Size = size;
+            var host = new ToolStripControlHost(content) { Padding = Padding.Empty, Margin = Padding.Empty, AutoSize = false, Size = size };
+            popup.Items.Add(host);
+            popup.Closed += (s, e) =>
+            {
+                popup.Items.Remove(host);
+                host.Control.Parent?.Controls.Remove(content);
+                closed?.Invoke();
+            };
+            popup.Show(owner, new Point(0, owner.Height));
+            return popup;
+        }
+    }
+
+    /// <summary>A text box with a button that drops down a list: the face of UltraCombo and of a list cell being edited.</summary>
+    internal class ComboFace : UserControl
+    {
+        public readonly TextBox Box = new TextBox { BorderStyle = BorderStyle.None, Dock = DockStyle.Fill };
+        public readonly Button Arrow = new Button { Dock = DockStyle.Right, Width = 17, FlatStyle = FlatStyle.Flat, TabStop = false };
+        public event EventHandler DropRequested;
+
+        public ComboFace()
+        {
+            Arrow.FlatAppearance.BorderSize = 0;
+            Arrow.Paint += (s, e) =>
+            {
+                int x = Arrow.Width / 2, y = Arrow.Height / 2;
+                e.Graphics.FillPolygon(Arrow.Enabled ? SystemBrushes.ControlText : SystemBrushes.GrayText,
+                    new[] { new Point(x - 4, y - 2), new Point(x + 4, y - 2), new Point(x, y + 2) });
+            };
+            Arrow.Click += (s, e) => { Box.Focus(); DropRequested?.Invoke(this, EventArgs.Empty); };
+            Controls.Add(Box);
+            Controls.Add(Arrow);
+            BackColor = SystemColors.Window;
+            ActiveControl = Box;
+        }
+
+        protected override void OnGotFocus(EventArgs e) { base.OnGotFocus(e); Box.Focus(); }
+
+        protected override void OnLayout(LayoutEventArgs e)
+        {
+            base.OnLayout(e);
+            Box.Margin = Padding.Empty;
+            Padding = new Padding(2, Math.Max(0, (Height - Box.PreferredHeight) / 2), 0, 0);
+        }
+    }
+
+    public class UltraDropDownBase : UltraGridBase, IValueList
+    {
+        private UltraGridRow selectedRow;
+        private ToolStripDropDown popup;
+        private Action<UltraGridRow> closedWith;
+        private bool picked;
+
+        public UltraDropDownBase()
+        {
+            View.MultiSelect = false;
+            View.RowHeadersVisible = false;
+            View.BorderStyle = BorderStyle.FixedSingle;
+            View.CellClick += (s, e) => { if (e.RowIndex >= 0 && popup != null) PickHighlighted(); };
+        }
+
+        internal override bool FollowsPosition => false;
+
+        public string DisplayMember { get; set; }
+        public string ValueMember { get; set; }
+        public int DropDownWidth { get; set; }
+        public int MaxDropDownItems { get; set; } = 8;
+
+        public event RowSelectedEventHandler RowSelected;
+        public event CancelEventHandler BeforeDropDown;
+        public event DropDownEventHandler AfterDropDown;
+        public event DropDownEventHandler AfterCloseUp;
+
+        /// <summary>The row picked from the list; setting it raises RowSelected.</summary>
+        public UltraGridRow SelectedRow
+        {
+            get => selectedRow;
+            set => SetSelectedRow(value, true);
+        }
+
+        internal virtual void SetSelectedRow(UltraGridRow row, bool fire)
+        {
+            if (row == selectedRow) return;
+            selectedRow = row;
+            ShowSelection();
+            if (fire) RowSelected?.Invoke(this, new RowSelectedEventArgs(row));
+        }
+
+        /// <summary>Selecting a row of a drop-down picks it.</summary>
+        internal override void SelectRow(UltraGridRow row, bool select)
+        {
+            if (select) SelectedRow = row;
+            else if (selectedRow == row) SelectedRow = null;
+        }
+
+        internal override void OnSelectionChanged() { }
+
+        private UltraGridColumn Column(string key)
+        {
+            var band = Rows.Band;
+            if (band == null || band.Columns.Count == 0) return null;
+            return !string.IsNullOrEmpty(key) && band.Columns.Exists(key) ? band.Columns[key] : null;
+        }
+
+        internal UltraGridColumn ValueColumn => Column(ValueMember) ?? Column(DisplayMember) ?? (Rows.Band?.Columns.Count > 0 ? Rows.Band.Columns[0] : null);
+        internal UltraGridColumn DisplayColumn => Column(DisplayMember) ?? ValueColumn;
+
+        internal object ValueOf(UltraGridRow row) => row == null || ValueColumn == null ? null : row.Cells[ValueColumn].Value;
+        internal string TextOf(UltraGridRow row) => row == null || DisplayColumn == null ? "" : DisplayColumn.FormatValue(row.Cells[DisplayColumn].Value);
+
+        internal UltraGridRow FindRowByValue(object value)
+        {
+            if (value == null || value is DBNull || ValueColumn == null) return null;
+            string text = Convert.ToString(value, CultureInfo.CurrentCulture);
+            return Rows.Items.FirstOrDefault(r => !r.IsAddRow && (Equals(ValueOf(r), value)
+                || string.Equals(Convert.ToString(ValueOf(r), CultureInfo.CurrentCulture), text, StringComparison.OrdinalIgnoreCase)));
+        }
+
+        internal UltraGridRow FindRowByText(string text)
+        {
+            if (string.IsNullOrEmpty(text)) return null;
+            return Rows.Items.FirstOrDefault(r => !r.IsAddRow && string.Equals(TextOf(r), text, StringComparison.OrdinalIgnoreCase));
+        }
+
+        string IValueList.GetText(object dataValue)
+        {
+            var row = FindRowByValue(dataValue);
+            return row == null ? null : TextOf(row);
+        }
+
+        object IValueList.GetValue(string text)
+        {
+            var row = FindRowByText(text);
+            return row == null ? text : ValueOf(row);
+        }
+
+        IEnumerable<ValueListItem> IValueList.Items => Rows.Items.Select(r => new ValueListItem(ValueOf(r), TextOf(r)));
+
+        internal bool IsListDroppedDown => popup != null;
+
+        /// <summary>Drops the list down under <paramref name="owner"/>; when it closes, <paramref name="closed"/> gets the picked row (null when none).</summary>
+        internal bool ShowDropDown(Control owner, object currentValue, Action<UltraGridRow> closed)
+        {
+            if (popup != null) return true;
+            var e = new CancelEventArgs();
+            BeforeDropDown?.Invoke(this, e);
+            if (e.Cancel) return false;
+            var row = FindRowByValue(currentValue);
+            if (row != null) SetSelectedRow(row, false);
+            closedWith = closed;
+            picked = false;
+            ApplyLayout();
+            RefreshDisplay();
+            int shown = Math.Max(1, Math.Min(View.RowCount, MaxDropDownItems));
+            int width = DropDownWidth > 0 ? DropDownWidth
+                : Math.Max(owner.Width, View.Columns.Cast<DataGridViewColumn>().Sum(c => c.Width) + SystemInformation.VerticalScrollBarWidth + 4);
+            int height = (View.ColumnHeadersVisible ? View.ColumnHeadersHeight : 0) + shown * View.RowTemplate.Height + 4;
+            popup = Popup.Show(owner, View, new Size(width, height), OnPopupClosed);
+            Highlight(selectedRow);
+            AfterDropDown?.Invoke(this, new DropDownEventArgs());
+            return true;
+        }
+
+        private void OnPopupClosed()
+        {
+            popup = null;
+            AfterCloseUp?.Invoke(this, new DropDownEventArgs());
+            var done = closedWith;
+            closedWith = null;
+            done?.Invoke(picked ? selectedRow : null);
+        }
+
+        internal void CloseDropDown() => popup?.Close();
+
+        private void Highlight(UltraGridRow row)
+        {
+            if (row == null) return;
+            ActiveRow = row;
+            ScrollRowIntoView(row);
+        }
+
+        /// <summary>Moves the highlight in the open list by a number of rows.</summary>
+        internal void MoveHighlight(int delta)
+        {
+            if (View.RowCount == 0) return;
+            int i = View.CurrentCell?.RowIndex ?? -1;
+            i = Math.Max(0, Math.Min(View.RowCount - 1, i + delta));
+            View.CurrentCell = View[Math.Max(0, View.CurrentCell?.ColumnIndex ?? 0), i];
+        }
+
+        /// <summary>Picks the highlighted row of the open list and closes it.</summary>
+        internal void PickHighlighted()
+        {
+            var row = ActiveRow;
+            if (row != null)
+            {
+                picked = true;
+                SetSelectedRow(row, true);
+            }
+            CloseDropDown();
+        }
+    }
+
+    public class UltraDropDown : UltraDropDownBase
+    {
+    }
+
+    public class UltraCombo : UltraDropDownBase
+    {
+        private readonly ComboFace face = new ComboFace { Dock = DockStyle.Fill };
+        private object value;
+        private bool settingText;
+        private UltraComboStyle dropDownStyle;
+        private Appearance appearance;
+
+        public UltraCombo()
+        {
+            Controls.Add(face);
+            Size = new Size(120, 21);
+            face.DropRequested += (s, e) => Open();
+            face.Box.TextChanged += OnBoxTextChanged;
+            face.Box.KeyDown += OnBoxKeyDown;
+            face.Box.KeyPress += OnBoxKeyPress;
+            face.Box.KeyUp += (s, e) => OnKeyUp(e);
+            face.Box.GotFocus += (s, e) => OnGotFocus(e);
+            face.Box.LostFocus += (s, e) => OnLostFocus(e);
+            face.Box.Click += (s, e) => OnClick(e);
+            face.Box.MouseDown += (s, e) => OnMouseDown(e);
+            face.Box.MouseUp += (s, e) => OnMouseUp(e);
+        }
+
+        public event EventHandler ValueChanged;
+
+        public UltraComboStyle DropDownStyle
+        {
+            get => dropDownStyle;
+            set { dropDownStyle = value; face.Box.ReadOnly = ReadOnly || value == UltraComboStyle.DropDownList; }
+        }
+
+        public bool LimitToList { get; set; }
+        public EmbeddableElementDisplayStyle DisplayStyle { get; set; }
+        public UIElementBorderStyle BorderStyle { get; set; }
+
+        private bool readOnly;
+        public bool ReadOnly
+        {
+            get => readOnly;
+            set { readOnly = value; face.Arrow.Enabled = !value; DropDownStyle = dropDownStyle; }
+        }
+
+        public Appearance Appearance
+        {
+            get => Appearances.Get(ref appearance, ApplyAppearance);
+            set => Appearances.Set(ref appearance, value, ApplyAppearance);
+        }
+
+        private void ApplyAppearance()
+        {
+            if (appearance == null) return;
+            if (!appearance.BackColor.IsEmpty) face.Box.BackColor = face.BackColor = appearance.BackColor;
+            if (!appearance.ForeColor.IsEmpty) face.Box.ForeColor = appearance.ForeColor;
+            var font = appearance.FontData.ToFont(Font);
+            if (font != null) face.Box.Font = font;
+        }
+
+        /// <summary>The value member's value of the picked row (or what was typed when it is in no row).</summary>
+        public object Value
+        {
+            get => value;
+            set
+            {
+                var row = FindRowByValue(value);
+                SetSelectedRow(row, true);
+                if (row == null) SetValueAndText(value, value == null || value is DBNull ? "" : Convert.ToString(value, CultureInfo.CurrentCulture));
+            }
+        }
+
+        /// <summary>The text shown: the display member's text of the picked row, or what was typed.</summary>
+        public override string Text
+        {
+            get => face?.Box.Text ?? base.Text;
+            set
+            {
+                if (face == null) { base.Text = value; return; }
+                var row = FindRowByText(value);
+                if (row != null) SetSelectedRow(row, true);
+                else
+                {
+                    if (SelectedRow != null) SetSelectedRow(null, true);
+                    SetValueAndText(string.IsNullOrEmpty(value) ? null : value, value ?? "");
+                }
+            }
+        }
+
+        public bool IsDroppedDown => IsListDroppedDown;
+
+        public bool IsItemInList() => FindRowByText(Text) != null || (value != null && FindRowByValue(value) != null);
+
+        public bool PerformAction(UltraComboAction actionCode)
+        {
+            if (actionCode == UltraComboAction.Dropdown) return Open();
+            CloseDropDown();
+            return true;
+        }
+
+        internal override void SetSelectedRow(UltraGridRow row, bool fire)
+        {
+            bool changed = row != SelectedRow;
+            base.SetSelectedRow(row, fire);
+            if (changed && row != null) SetValueAndText(ValueOf(row), TextOf(row));
+            else if (changed) SetValueAndText(null, "");
+        }
+
+        private void SetValueAndText(object newValue, string text)
+        {
+            if (newValue is DBNull) newValue = null;
+            bool changed = !Equals(value, newValue);
+            value = newValue;
+            if (face.Box.Text != text)
+            {
+                settingText = true;
+                try { face.Box.Text = text; } finally { settingText = false; }
+            }
+            if (changed) ValueChanged?.Invoke(this, EventArgs.Empty);
+        }
+
+        private void OnBoxTextChanged(object sender, EventArgs e)
+        {
+            OnTextChanged(EventArgs.Empty);
+            if (settingText) return;
+            // Typed text picks the row it names; text in no row is the value itself.
+            string text = face.Box.Text;
+            var row = FindRowByText(text);
+            if (row != null) { base.SetSelectedRow(row, true); SetValueAndText(ValueOf(row), text); }
+            else
+            {
+                if (SelectedRow != null) base.SetSelectedRow(null, true);
+                SetValueAndText(text.Length == 0 ? null : text, text);
+            }
+        }
+
+        private bool Open()
+        {
+            if (ReadOnly || !Enabled) return false;
+            return ShowDropDown(face, value, row => { if (row != null) SetSelectedRow(row, false); face.Box.Focus(); });
+        }
+
+        private void OnBoxKeyDown(object sender, KeyEventArgs e)
+        {
+            OnKeyDown(e);
+            if (e.Handled) return;
+            if (IsListDroppedDown)
+            {
+                switch (e.KeyCode)
+                {
+                    case Keys.Down: MoveHighlight(1); e.Handled = true; break;
+                    case Keys.Up: MoveHighlight(-1); e.Handled = true; break;
+                    case Keys.Enter: PickHighlighted(); e.Handled = true; break;
+                    case Keys.Escape: CloseDropDown(); e.Handled = true; break;
+                }
+            }
+            else if (e.KeyCode == Keys.F4 || (e.Alt && e.KeyCode == Keys.Down)) { Open(); e.Handled = true; }
+            else if (!ReadOnly && (e.KeyCode == Keys.Down || e.KeyCode == Keys.Up))
+            {
+                var items = Rows.Items.Where(r => !r.IsFilteredOut && !r.Hidden).ToList();
+                int i = SelectedRow == null ? -1 : items.IndexOf(SelectedRow);
+                i += e.KeyCode == Keys.Down ? 1 : -1;
+                if (i >= 0 && i < items.Count) SelectedRow = items[i];
+                e.Handled = true;
+            }
+        }
+
+        private void OnBoxKeyPress(object sender, KeyPressEventArgs e)
+        {
+            OnKeyPress(e);
+            if (e.Handled || dropDownStyle != UltraComboStyle.DropDownList || ReadOnly || char.IsControl(e.KeyChar)) return;
+            // A key in a drop-down list picks the next row whose text starts with it.
+            var items = Rows.Items.Where(r => !r.IsFilteredOut && !r.Hidden).ToList();
+            int start = SelectedRow == null ? 0 : items.IndexOf(SelectedRow) + 1;
+            for (int n = 0; n < items.Count; n++)
+            {
+                var r = items[(start + n) % items.Count];
+                if (TextOf(r).StartsWith(e.KeyChar.ToString(), StringComparison.CurrentCultureIgnoreCase)) { SelectedRow = r; break; }
+            }
+            e.Handled = true;
+        }
+
+        protected override void OnValidating(CancelEventArgs e)
+        {
+            base.OnValidating(e);
+            if (LimitToList && dropDownStyle != UltraComboStyle.DropDownList && Text.Length > 0 && !IsItemInList())
+            {
+                e.Cancel = true;
+                face.Box.SelectAll();
+            }
+        }
+
+        protected override void OnEnabledChanged(EventArgs e)
+        {
+            base.OnEnabledChanged(e);
+            face.Arrow.Enabled = Enabled && !ReadOnly;
+        }
+    }
+
+    /// <summary>The cell of a grid column with a value list: shows the list's text, edits through a drop-down list.</summary>
+    internal class ValueListCell : DataGridViewTextBoxCell
+    {
+        public override Type EditType => typeof(ListEditingControl);
+        public override Type ValueType => typeof(object);
+    }
+
+    /// <summary>Edits a value-list cell: a text box whose button drops down the column's value list or drop-down grid.</summary>
+    internal class ListEditingControl : ComboFace, IDataGridViewEditingControl
+    {
+        private UltraGridBase grid;
+        private UltraGridCell cell;
+        private ToolStripDropDown listPopup;
+        private ListBox listBox;
+        private bool hasPicked, settingText;
+        private object pickedValue;
+        private string pickedText;
+
+        public ListEditingControl()
+        {
+            Box.TextChanged += (s, e) =>
+            {
+                if (settingText) return;
+                EditingControlValueChanged = true;
+                EditingControlDataGridView?.NotifyCurrentCellDirty(true);
+            };
+            Box.KeyDown += OnBoxKeyDown;
+            DropRequested += (s, e) => DroppedDown = !DroppedDown;
+        }
+
+        public void Setup(UltraGridBase owner, UltraGridCell editing)
+        {
+            grid = owner;
+            cell = editing;
+            hasPicked = false;
+            var style = editing.Column.Style;
+            Box.ReadOnly = style == ColumnStyle.DropDownList;
+            SetText(editing.Column.FormatValue(editing.Value));
+        }
+
+        private void SetText(string text)
+        {
+            settingText = true;
+            try { Box.Text = text; } finally { settingText = false; }
+        }
+
+        /// <summary>The value of the item picked from the list, while the text still shows it.</summary>
+        public bool TryGetPickedValue(out object value)
+        {
+            value = pickedValue;
+            return hasPicked && Box.Text == pickedText;
+        }
+
+        private void Pick(object value, string text)
+        {
+            hasPicked = true;
+            pickedValue = value;
+            pickedText = text;
+            Box.Text = text;
+            Box.SelectAll();
+        }
+
+        private UltraDropDownBase DropDownGrid => cell?.Column.ValueList as UltraDropDownBase;
+
+        public bool DroppedDown
+        {
+            get => listPopup != null || (DropDownGrid?.IsListDroppedDown ?? false);
+            set
+            {
+                if (value == DroppedDown || cell == null) return;
+                if (!value) { listPopup?.Close(); DropDownGrid?.CloseDropDown(); return; }
+                if (!grid.FireBeforeCellListDropDown(cell)) return;
+                var target = cell;
+                if (DropDownGrid is UltraDropDownBase dd)
+                {
+                    dd.ShowDropDown(this, cell.Value, row =>
+                    {
+                        if (row != null && cell == target) Pick(dd.ValueOf(row), dd.TextOf(row));
+                        grid.FireAfterCellListCloseUp(target);
+                    });
+                    return;
+                }
+                var items = cell.Column.ValueList?.Items.ToList() ?? new List<ValueListItem>();
+                listBox = new ListBox { BorderStyle = BorderStyle.FixedSingle, IntegralHeight = false };
+                foreach (var item in items) listBox.Items.Add(item);
+                var current = (cell.Column.ValueList as ValueList)?.FindByDataValue(cell.Value);
+                if (current != null) listBox.SelectedItem = current;
+                listBox.Click += (s, e) => PickFromList();
+                int height = Math.Max(1, Math.Min(items.Count, 8)) * listBox.ItemHeight + 4;
+                listPopup = Popup.Show(this, listBox, new Size(Math.Max(Width, 80), height), () =>
+                {
+                    listPopup = null;
+                    grid.FireAfterCellListCloseUp(target);
+                });
+            }
+        }
+
+        private void PickFromList()
+        {
+            if (listBox?.SelectedItem is ValueListItem item) Pick(item.DataValue, item.DisplayText);
+            listPopup?.Close();
+        }
+
+        private void OnBoxKeyDown(object sender, KeyEventArgs e)
+        {
+            if (e.Handled) return;
+            var dd = DropDownGrid;
+            bool open = DroppedDown;
+            if (!open && (e.KeyCode == Keys.F4 || (e.Alt && e.KeyCode == Keys.Down))) { DroppedDown = true; e.Handled = true; return; }
+            if (!open) return;
+            switch (e.KeyCode)
+            {
+                case Keys.Down:
+                case Keys.Up:
+                    int delta = e.KeyCode == Keys.Down ? 1 : -1;
+                    if (dd != null) dd.MoveHighlight(delta);
+                    else if (listBox != null && listBox.Items.Count > 0)
+                        listBox.SelectedIndex = Math.Max(0, Math.Min(listBox.Items.Count - 1, listBox.SelectedIndex + delta));
+                    e.Handled = true;
+                    break;
+                case Keys.Enter:
+                    if (dd != null) dd.PickHighlighted(); else PickFromList();
+                    e.Handled = true;
+                    break;
+                case Keys.Escape:
+                    DroppedDown = false;
+                    e.Handled = true;
+                    break;
+            }
+        }
+
+        public DataGridView EditingControlDataGridView { get; set; }
+        public object EditingControlFormattedValue { get => Box.Text; set => SetText(Convert.ToString(value, CultureInfo.CurrentCulture)); }
+        public int EditingControlRowIndex { get; set; }
+        public bool EditingControlValueChanged { get; set; }
+        public Cursor EditingPanelCursor => Cursors.Default;
+        public bool RepositionEditingControlOnValueChange => false;
+        public object GetEditingControlFormattedValue(DataGridViewDataErrorContexts context) => Box.Text;
+
+        public void ApplyCellStyleToEditingControl(DataGridViewCellStyle style)
+        {
+            Font = Box.Font = style.Font;
+            BackColor = Box.BackColor = style.BackColor.A == 255 ? style.BackColor : SystemColors.Window;
+            Box.ForeColor = style.ForeColor;
+        }
+
+        public bool EditingControlWantsInputKey(Keys keyData, bool dataGridViewWantsInputKey)
+        {
+            switch (keyData & Keys.KeyCode)
+            {
+                case Keys.Left: case Keys.Right: case Keys.Home: case Keys.End: case Keys.F4:
+                    return true;
+                case Keys.Up: case Keys.Down: case Keys.Enter: case Keys.Escape:
+                    return DroppedDown || (keyData & Keys.Alt) != 0;
+            }
+            return !dataGridViewWantsInputKey;
+        }
+
+        public void PrepareEditingControlForEdit(bool selectAll)
+        {
+            if (selectAll) Box.SelectAll(); else Box.SelectionStart = Box.Text.Length;
+        }
+    }
+}

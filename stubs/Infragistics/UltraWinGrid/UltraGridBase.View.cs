@@ -1,0 +1,778 @@
+// Stand-in for how Infragistics' grid shows itself: a DataGridView in virtual mode draws the rows of
+// UltraGridBase (child rows under their expanded parents, the template add row where AllowAddNew
+// puts it), takes the user's edits, clicks, sorting and selection back to the grid, paints cells
+// through the grid's draw filter, and a footer shows the band's summaries.
+using System;
+using System.Collections.Generic;
+using System.ComponentModel;
+using System.Data;
+using System.Drawing;
+using System.Globalization;
+using System.Linq;
+using System.Windows.Forms;
+
+namespace Infragistics.Win.UltraWinGrid
+{
+    /// <summary>The DataGridView a grid draws with.</summary>
+    internal class GridView : DataGridView
+    {
+        public GridView() { DoubleBuffered = true; }
+
+        /// <summary>Keys the grid's own KeyDown handlers take before the view moves the current cell.</summary>
+        public Func<KeyEventArgs, bool> PreviewKey;
+
+        protected override bool ProcessDataGridViewKey(KeyEventArgs e) => (PreviewKey != null && PreviewKey(e)) || base.ProcessDataGridViewKey(e);
+    }
+
+    public partial class UltraGridBase
+    {
+        internal GridView View { get; private set; }
+        internal UltraGridRow TemplateRow;
+        private readonly List<UltraGridRow> display = new List<UltraGridRow>();
+        private List<UltraGridColumn> shownColumns = new List<UltraGridColumn>();
+        private readonly Dictionary<UltraGridBand, List<UltraGridColumn>> bandColumns = new Dictionary<UltraGridBand, List<UltraGridColumn>>();
+        private bool layoutDirty, displayDirty, scheduled, quiet;
+        private const int IndentStep = 16;
+
+        private void CreateView()
+        {
+            View = new GridView
+            {
+                Dock = DockStyle.Fill,
+                VirtualMode = true,
+                AllowUserToAddRows = false,
+                AllowUserToDeleteRows = false,
+                AllowUserToOrderColumns = false,
+                SelectionMode = DataGridViewSelectionMode.FullRowSelect,
+                EditMode = DataGridViewEditMode.EditOnKeystrokeOrF2,
+                BorderStyle = BorderStyle.None,
+                BackgroundColor = SystemColors.Window,
+                RowHeadersWidth = 20,
+            };
+            View.CellValueNeeded += OnCellValueNeeded;
+            View.CellValuePushed += OnCellValuePushed;
+            View.CellFormatting += OnCellFormatting;
+            View.CellParsing += OnCellParsing;
+            View.CellBeginEdit += OnCellBeginEdit;
+            View.CellEndEdit += (s, e) => { if (displayDirty || layoutDirty) ScheduleDisplay(); };
+            View.CellValidating += (s, e) => { if (!quiet && View.IsCurrentCellInEditMode && !FireBeforeExitEditMode()) e.Cancel = true; };
+            View.EditingControlShowing += OnEditingControlShowing;
+            View.CurrentCellDirtyStateChanged += (s, e) => { if (!quiet && View.IsCurrentCellDirty && CellAt(View.CurrentCell) is UltraGridCell c) FireCellChange(c); };
+            View.RowValidating += OnRowValidating;
+            View.CellLeave += (s, e) => { if (!quiet) FireBeforeCellDeactivate(); };
+            View.CurrentCellChanged += OnCurrentCellChanged;
+            View.CellClick += OnCellClick;
+            View.CellDoubleClick += OnCellDoubleClick;
+            View.CellContentClick += (s, e) => { if (!quiet && CellAt(e.RowIndex, e.ColumnIndex) is UltraGridCell c && View.Columns[e.ColumnIndex] is DataGridViewButtonColumn) FireClickCellButton(c); };
+            View.ColumnHeaderMouseClick += OnColumnHeaderMouseClick;
+            View.SelectionChanged += OnViewSelectionChanged;
+            View.DataError += (s, e) => { e.ThrowException = false; ReportError("Unable to update the data value: " + e.Exception?.Message, e.Exception); };
+            View.CellPainting += OnCellPainting;
+            View.PreviewKey = OnPreviewKey;
+            View.KeyDown += (s, e) => { if (!e.Handled) OnViewKeyDown(e); };
+            View.KeyPress += (s, e) => OnKeyPress(e);
+            View.KeyUp += (s, e) => OnKeyUp(e);
+            View.MouseDown += (s, e) => OnMouseDown(Translate(e));
+            View.MouseUp += (s, e) => OnMouseUp(Translate(e));
+            View.Click += (s, e) => OnClick(e);
+            View.DoubleClick += (s, e) => OnDoubleClick(e);
+            View.GotFocus += (s, e) => OnGotFocus(e);
+            View.LostFocus += (s, e) => OnLostFocus(e);
+            View.Scroll += (s, e) => ShowFooter();
+            View.ColumnWidthChanged += (s, e) => ShowFooter();
+        }
+
+        private MouseEventArgs Translate(MouseEventArgs e)
+        {
+            Point p = PointToClient(View.PointToScreen(e.Location));
+            return new MouseEventArgs(e.Button, e.Clicks, p.X, p.Y, e.Delta);
+        }
+
+        #region Refreshing what is shown
+
+        internal void ScheduleDisplay()
+        {
+            displayDirty = true;
+            if (scheduled || !IsHandleCreated) return;
+            scheduled = true;
+            BeginInvoke(new Action(() =>
+            {
+                scheduled = false;
+                if (displayDirty || layoutDirty) RefreshDisplay();
+            }));
+        }
+
+        protected override void OnHandleCreated(EventArgs e)
+        {
+            base.OnHandleCreated(e);
+            if (displayDirty || layoutDirty) ScheduleDisplay();
+        }
+
+        /// <summary>Puts the layout's columns onto the view.</summary>
+        internal void ApplyLayout()
+        {
+            layoutDirty = false;
+            if (updateDepth > 0) { layoutDirty = true; return; }
+            var layout = DisplayLayout;
+            UltraGridBand band = rows.Band ?? (layout.Bands.Count > 0 ? layout.Bands[0] : null);
+            bandColumns.Clear();
+            foreach (var b in layout.Bands) bandColumns[b] = b.VisibleOrder.Where(c => !c.Hidden).ToList();
+            var cols = band == null ? new List<UltraGridColumn>() : bandColumns[band];
+            bool wasQuiet = quiet;
+            quiet = true;
+            try
+            {
+                if (View.IsCurrentCellInEditMode) View.EndEdit();
+                bool same = cols.Count == View.Columns.Count && cols.Count == shownColumns.Count;
+                for (int i = 0; same && i < cols.Count; i++)
+                    same = cols[i] == shownColumns[i] && Equals(View.Columns[i].Tag, KindOf(cols[i]));
+                if (!same)
+                {
+                    View.RowCount = 0;
+                    View.Columns.Clear();
+                    foreach (var c in cols) View.Columns.Add(MakeColumn(c));
+                    displayDirty = true;
+                }
+                shownColumns = cols;
+                var fit = layout.AutoFitStyle;
+                for (int i = 0; i < cols.Count; i++)
+                {
+                    var c = cols[i];
+                    var v = View.Columns[i];
+                    v.HeaderText = c.Header.Caption;
+                    v.ToolTipText = c.Header.ToolTipText ?? "";
+                    v.SortMode = DataGridViewColumnSortMode.Programmatic;
+                    v.HeaderCell.SortGlyphDirection = c.SortIndicator == SortIndicator.Ascending ? SortOrder.Ascending
+                        : c.SortIndicator == SortIndicator.Descending ? SortOrder.Descending : SortOrder.None;
+                    int width = c.SetWidth > 0 ? c.SetWidth : 100;
+                    bool fill = fit == AutoFitStyle.ResizeAllColumns || (fit == AutoFitStyle.ExtendLastColumn && i == cols.Count - 1);
+                    v.AutoSizeMode = fill ? DataGridViewAutoSizeColumnMode.Fill : DataGridViewAutoSizeColumnMode.None;
+                    if (fill) { v.FillWeight = Math.Max(1, width); v.MinimumWidth = fit == AutoFitStyle.ExtendLastColumn ? width : 5; }
+                    else { v.MinimumWidth = 5; v.Width = width; }
+                    v.Frozen = layout.UseFixedHeaders && c.Header.Fixed && cols.Take(i).All(p => p.Header.Fixed);
+                    var headerAlign = Align(c.Header.AppearanceOrNull?.TextHAlign ?? HAlign.Default, band.Override.HeaderAppearanceOrNull, layout.Override.HeaderAppearanceOrNull);
+                    if (headerAlign.HasValue) v.HeaderCell.Style.Alignment = headerAlign.Value;
+                    var cellAlign = Align(c.CellAppearanceOrNull?.TextHAlign ?? HAlign.Default, band.Override.CellAppearanceOrNull, layout.Override.CellAppearanceOrNull);
+                    if (cellAlign.HasValue) v.DefaultCellStyle.Alignment = cellAlign.Value;
+                    v.DefaultCellStyle.WrapMode = DataGridViewTriState.False;
+                }
+                if (band != null)
+                {
+                    View.ColumnHeadersVisible = band.ColHeadersVisible;
+                    if (band.ColHeaderLines > 1)
+                    {
+                        View.ColumnHeadersDefaultCellStyle.WrapMode = DataGridViewTriState.True;
+                        View.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing;
+                        View.ColumnHeadersHeight = 6 + band.ColHeaderLines * Font.Height;
+                    }
+                    View.RowHeadersVisible = band.Resolve(o => (int)o.RowSelectors, 0) != (int)DefaultableBoolean.False;
+                    int selectorWidth = band.Resolve(o => o.RowSelectorWidth, 0);
+                    View.RowHeadersWidth = selectorWidth > 3 ? selectorWidth : 20;
+                    var selectType = band.RowSelectType;
+                    View.MultiSelect = selectType != SelectType.Single && selectType != SelectType.None;
+                    View.AllowUserToResizeColumns = (AllowColSizing)band.Resolve(o => (int)o.AllowColSizing, 0) != AllowColSizing.None;
+                    int height = Math.Max(band.Resolve(o => o.DefaultRowHeight, 0), band.Resolve(o => o.MinRowHeight, 0));
+                    if (height > 0) View.RowTemplate.Height = height;
+                    View.ReadOnly = !band.AllowsUpdate;
+                    View.EditMode = band.CellClick == CellClickAction.RowSelect ? DataGridViewEditMode.EditProgrammatically : DataGridViewEditMode.EditOnKeystrokeOrF2;
+                    var back = layout.Appearance.BackColor;
+                    if (!back.IsEmpty) View.BackgroundColor = back;
+                    var headerAppearance = layout.Override.HeaderAppearanceOrNull;
+                    if (headerAppearance != null && !headerAppearance.BackColor.IsEmpty)
+                    {
+                        View.EnableHeadersVisualStyles = false;
+                        View.ColumnHeadersDefaultCellStyle.BackColor = headerAppearance.BackColor;
+                        if (!headerAppearance.ForeColor.IsEmpty) View.ColumnHeadersDefaultCellStyle.ForeColor = headerAppearance.ForeColor;
+                    }
+                }
+            }
+            finally { quiet = wasQuiet; }
+            ShowFooter();
+        }
+
+        private static DataGridViewContentAlignment? Align(HAlign own, Appearance band, Appearance layout)
+        {
+            HAlign a = own != HAlign.Default ? own : band != null && band.TextHAlign != HAlign.Default ? band.TextHAlign : layout?.TextHAlign ?? HAlign.Default;
+            switch (a)
+            {
+                case HAlign.Left: return DataGridViewContentAlignment.MiddleLeft;
+                case HAlign.Center: return DataGridViewContentAlignment.MiddleCenter;
+                case HAlign.Right: return DataGridViewContentAlignment.MiddleRight;
+            }
+            return null;
+        }
+
+        private static bool IsCheckBox(UltraGridColumn c) => c.Style == ColumnStyle.CheckBox || (c.DataType == typeof(bool) && c.ValueList == null);
+        private static string KindOf(UltraGridColumn c) => IsCheckBox(c) ? "check" : c.ValueList != null ? "list" : "text";
+
+        private static DataGridViewColumn MakeColumn(UltraGridColumn c)
+        {
+            DataGridViewColumn v;
+            switch (KindOf(c))
+            {
+                case "check": v = new DataGridViewCheckBoxColumn { ValueType = typeof(bool) }; break;
+                case "list": v = new DataGridViewColumn(new ValueListCell()) { ValueType = typeof(object) }; break;
+                default: v = new DataGridViewTextBoxColumn { ValueType = typeof(object) }; break;
+            }
+            v.Name = c.Key;
+            v.Tag = KindOf(c);
+            return v;
+        }
+
+        /// <summary>Shows the rows again: which rows show, in what order, and the active and selected ones.</summary>
+        internal void RefreshDisplay()
+        {
+            if (updateDepth > 0 || View.IsCurrentCellInEditMode) { displayDirty = true; return; }
+            if (layoutDirty) ApplyLayout();
+            displayDirty = false;
+            display.Clear();
+            bool top = TemplateRow != null && IsOnTop(TemplateRow.Band.AddNewStyle);
+            if (top) display.Add(TemplateRow);
+            AddShown(rows.Items, 0);
+            if (TemplateRow != null && !top) display.Add(TemplateRow);
+            bool wasQuiet = quiet;
+            quiet = true;
+            try
+            {
+                int count = View.Columns.Count == 0 ? 0 : display.Count;
+                if (View.RowCount != count) View.RowCount = count;
+                ShowActiveCell();
+                ShowSelection();
+            }
+            finally { quiet = wasQuiet; }
+            View.Invalidate();
+            ShowFooter();
+        }
+
+        private void AddShown(List<UltraGridRow> items, int depth)
+        {
+            foreach (var r in items)
+            {
+                if (r.Hidden || r.IsFilteredOut) continue;
+                display.Add(r);
+                if (r.Expanded && DisplayLayout.ViewStyle == ViewStyle.MultiBand)
+                    foreach (var child in ChildBands(r.Band)) AddShown(r.ChildRows(child).Items, depth + 1);
+            }
+        }
+
+        private IEnumerable<UltraGridBand> ChildBands(UltraGridBand band) => DisplayLayout.Bands.Where(b => b.ParentBand == band);
+
+        private static int Depth(UltraGridRow r) { int d = 0; for (var p = r.ParentRow; p != null; p = p.ParentRow) d++; return d; }
+
+        private bool HasChildRows(UltraGridRow r)
+        {
+            if (DisplayLayout.ViewStyle != ViewStyle.MultiBand || !r.Band.Expandable) return false;
+            DataRow dr = r.DataRow;
+            if (dr == null || dr.RowState == DataRowState.Detached || dr.RowState == DataRowState.Deleted) return false;
+            return ChildBands(r.Band).Any(b => b.Relation != null && dr.GetChildRows(b.Relation).Length > 0);
+        }
+
+        internal int DisplayIndexOf(UltraGridRow row) { int i = display.IndexOf(row); return i < 0 ? int.MaxValue : i; }
+
+        internal void ShowActiveCell()
+        {
+            if (View == null) return;
+            bool wasQuiet = quiet;
+            quiet = true;
+            try
+            {
+                int r = activeRow == null ? -1 : display.IndexOf(activeRow);
+                if (r < 0 || View.Columns.Count == 0)
+                {
+                    if (View.CurrentCell != null && !View.IsCurrentCellInEditMode) View.CurrentCell = null;
+                    return;
+                }
+                int c = activeCell != null ? ColumnsOf(activeRow).IndexOf(activeCell.Column) : -1;
+                if (c < 0 || c >= View.Columns.Count) c = View.CurrentCell != null ? View.CurrentCell.ColumnIndex : FirstVisibleColumn();
+                if (c < 0) return;
+                if (View.CurrentCell == null || View.CurrentCell.RowIndex != r || View.CurrentCell.ColumnIndex != c)
+                    View.CurrentCell = View[c, r];
+            }
+            catch (InvalidOperationException) { }
+            finally { quiet = wasQuiet; }
+        }
+
+        private int FirstVisibleColumn()
+        {
+            foreach (DataGridViewColumn v in View.Columns) if (v.Visible) return v.Index;
+            return -1;
+        }
+
+        internal void ShowSelection()
+        {
+            if (View == null) return;
+            bool wasQuiet = quiet;
+            quiet = true;
+            try
+            {
+                var wanted = new HashSet<int>(Selected.Rows.List.Select(r => display.IndexOf(r)).Where(i => i >= 0));
+                foreach (DataGridViewRow vr in View.SelectedRows)
+                    if (!wanted.Contains(vr.Index)) vr.Selected = false;
+                foreach (int i in wanted) if (i < View.RowCount) View.Rows[i].Selected = true;
+            }
+            finally { quiet = wasQuiet; }
+        }
+
+        internal void InvalidateRow(UltraGridRow row)
+        {
+            int i = display.IndexOf(row);
+            if (i >= 0 && i < View.RowCount) View.InvalidateRow(i);
+        }
+
+        internal void InvalidateColumn(UltraGridColumn column) => View.Invalidate();
+
+        internal void OnSummariesChanged() => ShowFooter();
+
+        internal int? ShownColumnWidth(UltraGridColumn column)
+        {
+            int i = shownColumns.IndexOf(column);
+            return i >= 0 && i < View.Columns.Count ? View.Columns[i].Width : (int?)null;
+        }
+
+        internal void ScrollRowIntoView(UltraGridRow row)
+        {
+            if (displayDirty) RefreshDisplay();
+            int i = display.IndexOf(row);
+            if (i < 0 || i >= View.RowCount) return;
+            if (i < View.FirstDisplayedScrollingRowIndex || i >= View.FirstDisplayedScrollingRowIndex + View.DisplayedRowCount(false))
+                View.FirstDisplayedScrollingRowIndex = i;
+        }
+
+        #endregion
+
+        #region Cells of the view
+
+        private List<UltraGridColumn> ColumnsOf(UltraGridRow row) =>
+            row.Band == rows.Band || !bandColumns.TryGetValue(row.Band, out var cols) ? shownColumns : cols;
+
+        private UltraGridRow RowAt(int rowIndex) => rowIndex >= 0 && rowIndex < display.Count ? display[rowIndex] : null;
+
+        private UltraGridCell CellAt(int rowIndex, int columnIndex)
+        {
+            var row = RowAt(rowIndex);
+            if (row == null || columnIndex < 0) return null;
+            var cols = ColumnsOf(row);
+            return columnIndex < cols.Count ? row.Cells[cols[columnIndex]] : null;
+        }
+
+        private UltraGridCell CellAt(DataGridViewCell c) => c == null ? null : CellAt(c.RowIndex, c.ColumnIndex);
+
+        private void OnCellValueNeeded(object sender, DataGridViewCellValueEventArgs e)
+        {
+            var cell = CellAt(e.RowIndex, e.ColumnIndex);
+            if (cell == null) return;
+            object value;
+            try { value = cell.Value; }
+            catch (Exception ex) when (ex is DataException || ex is ArgumentException) { return; }
+            e.Value = View.Columns[e.ColumnIndex] is DataGridViewCheckBoxColumn ? ToBool(value) : value;
+        }
+
+        private static bool ToBool(object value)
+        {
+            if (value == null || value is DBNull) return false;
+            if (value is bool b) return b;
+            if (value is string s) return bool.TryParse(s, out b) ? b : double.TryParse(s, out double d) && d != 0;
+            try { return Convert.ToDouble(value, CultureInfo.InvariantCulture) != 0; } catch (InvalidCastException) { return false; }
+        }
+
+        private void OnCellValuePushed(object sender, DataGridViewCellValueEventArgs e)
+        {
+            var cell = CellAt(e.RowIndex, e.ColumnIndex);
+            if (cell == null || !CanEdit(cell)) return;
+            object value = e.Value;
+            if (value is bool b && cell.Column.DataType != typeof(bool))
+            {
+                object old = cell.Value;
+                bool negative = old != null && !(old is DBNull) && !(old is bool) && Convert.ToDouble(old, CultureInfo.InvariantCulture) < 0;
+                value = b ? (negative ? -1 : 1) : 0;
+            }
+            if (!Equals(value, cell.Value) || cell.Row.IsTemplate) SetCellValue(cell, value);
+        }
+
+        /// <summary>Whether the user may change a cell: the band allows updates and the column's activation allows editing.</summary>
+        internal bool CanEdit(UltraGridCell cell) =>
+            cell.Row.Band.AllowsUpdate && cell.Column.CellActivation == Activation.AllowEdit && cell.Row.Band.CellClick != CellClickAction.RowSelect;
+
+        private void OnCellFormatting(object sender, DataGridViewCellFormattingEventArgs e)
+        {
+            var cell = CellAt(e.RowIndex, e.ColumnIndex);
+            if (cell == null) return;
+            var row = cell.Row;
+            var band = row.Band;
+            var o = band.Override;
+            var lo = DisplayLayout.Override;
+            var style = e.CellStyle;
+            Apply(style, lo.RowAppearanceOrNull, o.RowAppearanceOrNull);
+            if (e.RowIndex % 2 == 1) Apply(style, lo.RowAlternateAppearanceOrNull, o.RowAlternateAppearanceOrNull);
+            Apply(style, lo.CellAppearanceOrNull, o.CellAppearanceOrNull, cell.Column.CellAppearanceOrNull);
+            if (row.IsTemplate || row.IsAddRow) Apply(style, lo.TemplateAddRowAppearanceOrNull, o.TemplateAddRowAppearanceOrNull);
+            Apply(style, row.AppearanceOrNull, cell.AppearanceOrNull);
+            if (row == activeRow) ApplySelection(style, lo.ActiveRowAppearanceOrNull, o.ActiveRowAppearanceOrNull);
+            if (cell.Column.CellActivation == Activation.Disabled) style.ForeColor = SystemColors.GrayText;
+            if (e.ColumnIndex == 0 && (row.ParentRow != null || DisplayLayout.Bands.Count > 1 && DisplayLayout.ViewStyle == ViewStyle.MultiBand))
+                style.Padding = new Padding(Depth(row) * IndentStep + IndentStep, 0, 0, 0);
+            if (View.Columns[e.ColumnIndex] is DataGridViewCheckBoxColumn) return;
+            object value = e.Value;
+            if (cell.Column.ValueList is ValueList vl && vl.DisplayStyle == ValueListDisplayStyle.Picture && vl.FindByDataValue(value)?.Appearance.GetImage() != null)
+                e.Value = "";
+            else e.Value = cell.Column.FormatValue(value);
+            e.FormattingApplied = true;
+        }
+
+        private static void Apply(DataGridViewCellStyle style, params Appearance[] appearances)
+        {
+            foreach (var a in appearances)
+            {
+                if (a == null) continue;
+                if (!a.BackColor.IsEmpty) style.BackColor = a.BackColor;
+                if (!a.ForeColor.IsEmpty) style.ForeColor = a.ForeColor;
+                var font = a.FontData.ToFont(style.Font);
+                if (font != null) style.Font = font;
+                var align = Align(a.TextHAlign, null, null);
+                if (align.HasValue) style.Alignment = align.Value;
+            }
+        }
+
+        private static void ApplySelection(DataGridViewCellStyle style, params Appearance[] appearances)
+        {
+            foreach (var a in appearances)
+            {
+                if (a == null) continue;
+                if (!a.BackColor.IsEmpty) style.SelectionBackColor = a.BackColor;
+                if (!a.ForeColor.IsEmpty) style.SelectionForeColor = a.ForeColor;
+                var font = a.FontData.ToFont(style.Font);
+                if (font != null) style.Font = font;
+            }
+        }
+
+        private void OnCellParsing(object sender, DataGridViewCellParsingEventArgs e)
+        {
+            var cell = CellAt(e.RowIndex, e.ColumnIndex);
+            if (cell == null) return;
+            if (View.EditingControl is ListEditingControl list && list.TryGetPickedValue(out object picked))
+            {
+                e.Value = picked;
+                e.ParsingApplied = true;
+                return;
+            }
+            string text = Convert.ToString(e.Value, CultureInfo.CurrentCulture);
+            if (TryParse(cell.Column, text, out object value)) { e.Value = value; e.ParsingApplied = true; }
+        }
+
+        /// <summary>Turns typed text into a value of the column's type (through its value list first).</summary>
+        internal static bool TryParse(UltraGridColumn column, string text, out object value)
+        {
+            value = DBNull.Value;
+            if (column.ValueList != null && !string.IsNullOrEmpty(text)) text = Convert.ToString(column.ValueList.GetValue(text), CultureInfo.CurrentCulture);
+            if (string.IsNullOrWhiteSpace(text)) return column.DataType != typeof(string) || (value = "") != null;
+            Type type = column.DataType;
+            var culture = column.FormatInfo ?? CultureInfo.CurrentCulture;
+            try
+            {
+                if (type == typeof(string)) value = text;
+                else if (type == typeof(Guid)) value = new Guid(text);
+                else if (type == typeof(DateTime)) value = DateTime.Parse(text, culture);
+                else if (type == typeof(bool)) value = bool.TryParse(text, out bool b) ? b : decimal.Parse(text, NumberStyles.Any, culture) != 0;
+                else if (type == typeof(decimal)) value = decimal.Parse(text, NumberStyles.Any, culture);
+                else if (type == typeof(double) || type == typeof(float)) value = Convert.ChangeType(double.Parse(text, NumberStyles.Any, culture), type, culture);
+                else if (type.IsPrimitive) value = Convert.ChangeType(decimal.Parse(text, NumberStyles.Any, culture), type, culture);
+                else value = Convert.ChangeType(text, type, culture);
+                return true;
+            }
+            catch (Exception ex) when (ex is FormatException || ex is OverflowException || ex is InvalidCastException) { return false; }
+        }
+
+        private void OnCellBeginEdit(object sender, DataGridViewCellCancelEventArgs e)
+        {
+            var cell = CellAt(e.RowIndex, e.ColumnIndex);
+            if (cell == null || !CanEdit(cell)) e.Cancel = true;
+        }
+
+        private void OnEditingControlShowing(object sender, DataGridViewEditingControlShowingEventArgs e)
+        {
+            var cell = CellAt(View.CurrentCell);
+            if (cell == null) return;
+            var control = e.Control;
+            control.KeyDown -= OnEditorKeyDown;
+            control.KeyDown += OnEditorKeyDown;
+            control.KeyPress -= OnEditorKeyPress;
+            control.KeyPress += OnEditorKeyPress;
+            if (control is TextBox box)
+            {
+                box.MaxLength = cell.Column.MaxLength > 0 ? cell.Column.MaxLength : 32767;
+                object value = cell.Value;
+                // Numbers and dates are edited as plain values, not in their display format.
+                if (cell.Column.ValueList == null && (value is IFormattable) && !(value is Enum))
+                    box.Text = Convert.ToString(value, cell.Column.FormatInfo ?? CultureInfo.CurrentCulture);
+            }
+            if (control is ListEditingControl list) list.Setup(this, cell);
+        }
+
+        private void OnEditorKeyDown(object sender, KeyEventArgs e) => OnKeyDown(e);
+        private void OnEditorKeyPress(object sender, KeyPressEventArgs e) => OnKeyPress(e);
+
+        private bool OnPreviewKey(KeyEventArgs e)
+        {
+            if (quiet) return false;
+            OnKeyDown(e);
+            return e.Handled;
+        }
+
+        private void OnViewKeyDown(KeyEventArgs e)
+        {
+            if (e.KeyCode == Keys.Delete && !View.IsCurrentCellInEditMode && activeRow != null && activeRow.Band.AllowsDelete && !View.ReadOnly)
+            {
+                if (Selected.Rows.Count == 0) SelectRow(activeRow, true);
+                DeleteSelectedRows();
+                e.Handled = true;
+            }
+        }
+
+        internal string EditText(UltraGridCell cell)
+        {
+            if (View == null || !View.IsCurrentCellInEditMode || CellAt(View.CurrentCell) != cell) return null;
+            return View.EditingControl?.Text ?? Convert.ToString(View.CurrentCell.EditedFormattedValue, CultureInfo.CurrentCulture);
+        }
+
+        internal bool IsCellDroppedDown(UltraGridCell cell) =>
+            View.IsCurrentCellInEditMode && CellAt(View.CurrentCell) == cell && View.EditingControl is ListEditingControl list && list.DroppedDown;
+
+        internal void DropDownCell(UltraGridCell cell, bool drop)
+        {
+            if (drop)
+            {
+                if (cell.Column.ValueList == null) return;
+                ActiveCell = cell;
+                if (!View.IsCurrentCellInEditMode) View.BeginEdit(true);
+                if (View.EditingControl is ListEditingControl list) list.DroppedDown = true;
+            }
+            else if (View.EditingControl is ListEditingControl list && CellAt(View.CurrentCell) == cell) list.DroppedDown = false;
+        }
+
+        #endregion
+
+        #region The user moving, clicking, sorting and selecting
+
+        private void OnRowValidating(object sender, DataGridViewCellCancelEventArgs e)
+        {
+            if (quiet) return;
+            var row = RowAt(e.RowIndex);
+            if (row == null || row != activeRow) return;
+            if ((row.Dirty || row.IsAddRow) && !CommitRow(row)) e.Cancel = true;
+        }
+
+        private void OnCurrentCellChanged(object sender, EventArgs e)
+        {
+            if (quiet) return;
+            var current = View.CurrentCell;
+            var row = current == null ? null : RowAt(current.RowIndex);
+            if (row != activeRow)
+            {
+                if (row != null && row.IsTemplate) { activeRow = row; activeCell = null; }
+                else SetActiveRow(row, false);
+            }
+            var cell = CellAt(current);
+            if (cell != null && cell != activeCell)
+            {
+                activeCell = cell;
+                if (FireBeforeCellActivate(cell)) FireAfterCellActivate();
+            }
+        }
+
+        private void OnCellClick(object sender, DataGridViewCellEventArgs e)
+        {
+            if (quiet) return;
+            if (e.RowIndex < 0 && e.ColumnIndex < 0)
+            {
+                var band = rows.Band;
+                if (band != null && (RowSelectorHeaderStyle)band.Resolve(o => (int)o.RowSelectorHeaderStyle, 0) == RowSelectorHeaderStyle.ColumnChooserButton)
+                    ShowColumnChooser(band);
+                return;
+            }
+            var cell = CellAt(e.RowIndex, e.ColumnIndex);
+            if (cell == null) return;
+            if (e.ColumnIndex == 0 && ToggleArea(cell.Row, e.RowIndex)) return;
+            FireClickCell(cell);
+            var action = cell.Row.Band.CellClick;
+            if ((action == CellClickAction.Edit || action == CellClickAction.EditAndSelectText) && CanEdit(cell)
+                && !(View.Columns[e.ColumnIndex] is DataGridViewCheckBoxColumn) && !View.IsCurrentCellInEditMode)
+                View.BeginEdit(true);
+        }
+
+        /// <summary>A click on the expansion box of a row with child rows opens or closes them.</summary>
+        private bool ToggleArea(UltraGridRow row, int rowIndex)
+        {
+            if (!HasChildRows(row) && !row.Expanded) return false;
+            Point p = View.PointToClient(Cursor.Position);
+            Rectangle r = View.GetCellDisplayRectangle(0, rowIndex, false);
+            int x = r.X + Depth(row) * IndentStep;
+            if (p.X < x || p.X > x + IndentStep) return false;
+            row.Expanded = !row.Expanded;
+            RefreshDisplay();
+            return true;
+        }
+
+        private void OnCellDoubleClick(object sender, DataGridViewCellEventArgs e)
+        {
+            if (quiet) return;
+            var row = RowAt(e.RowIndex);
+            if (row == null || row.IsTemplate) return;
+            var cell = CellAt(e.RowIndex, e.ColumnIndex);
+            if (cell != null) FireDoubleClickCell(cell);
+            FireDoubleClickRow(row);
+        }
+
+        private void OnColumnHeaderMouseClick(object sender, DataGridViewCellMouseEventArgs e)
+        {
+            var band = rows.Band;
+            if (band == null || e.Button != MouseButtons.Left || e.ColumnIndex < 0 || e.ColumnIndex >= shownColumns.Count) return;
+            var action = band.HeaderClick;
+            if (action == HeaderClickAction.Select) return;
+            var column = shownColumns[e.ColumnIndex];
+            var next = column.SortIndicator == SortIndicator.Ascending ? SortIndicator.Descending : SortIndicator.Ascending;
+            if (action != HeaderClickAction.SortMulti || (ModifierKeys & Keys.Control) == 0)
+                foreach (var other in band.SortedColumns.ToList()) if (other != column) other.SortIndicatorQuiet(SortIndicator.None);
+            column.SortIndicatorQuiet(next);
+            ApplyLayout();
+            OnSortChanged(band, true);
+        }
+
+        private void OnViewSelectionChanged(object sender, EventArgs e)
+        {
+            if (quiet) return;
+            var list = Selected.Rows.List;
+            var shown = new List<UltraGridRow>();
+            foreach (DataGridViewRow vr in View.SelectedRows)
+                if (RowAt(vr.Index) is UltraGridRow r && !r.IsTemplate) shown.Add(r);
+            shown.Sort((a, b) => display.IndexOf(a).CompareTo(display.IndexOf(b)));
+            list.RemoveAll(r => display.Contains(r) && !shown.Contains(r));
+            foreach (var r in shown) if (!list.Contains(r)) list.Add(r);
+            FireAfterSelectChange();
+        }
+
+        private void ShowColumnChooser(UltraGridBand band)
+        {
+            if (!FireBeforeColumnChooserDisplayed()) return;
+            var box = new CheckedListBox { CheckOnClick = true, BorderStyle = BorderStyle.None, IntegralHeight = false };
+            var columns = band.VisibleOrder.Where(c => c.ExcludeFromColumnChooser != ExcludeFromColumnChooser.True).ToList();
+            foreach (var c in columns) box.Items.Add(c.ColumnChooserCaption ?? c.Header.Caption, !c.Hidden);
+            box.ItemCheck += (s, e) => columns[e.Index].Hidden = e.NewValue != CheckState.Checked;
+            box.Size = new Size(180, Math.Min(300, 4 + columns.Count * box.ItemHeight));
+            var popup = new ToolStripDropDown { Padding = Padding.Empty };
+            popup.Items.Add(new ToolStripControlHost(box) { Padding = Padding.Empty, AutoSize = false, Size = box.Size });
+            popup.Show(View, new Point(0, View.ColumnHeadersHeight));
+        }
+
+        #endregion
+
+        #region Painting
+
+        private void OnCellPainting(object sender, DataGridViewCellPaintingEventArgs e)
+        {
+            var cell = CellAt(e.RowIndex, e.ColumnIndex);
+            if (cell == null) return;
+            var filter = DrawFilter;
+            var parts = e.PaintParts;
+            var p = default(UIElementDrawParams);
+            var phases = DrawPhase.None;
+            if (filter != null)
+            {
+                p = new UIElementDrawParams(new CellUIElement(e.CellBounds), e.Graphics, View.GridColor);
+                phases = filter.GetPhasesToFilter(ref p);
+                // A filter that handles the element's own drawing takes over its borders; the
+                // cell's background and content (its child elements) are still drawn.
+                if ((phases & DrawPhase.BeforeDrawElement) != 0 && filter.DrawElement(DrawPhase.BeforeDrawElement, ref p))
+                    parts &= ~DataGridViewPaintParts.Border;
+                if ((phases & DrawPhase.BeforeDrawFocus) != 0 && filter.DrawElement(DrawPhase.BeforeDrawFocus, ref p))
+                    parts &= ~DataGridViewPaintParts.Focus;
+            }
+            e.Paint(e.ClipBounds, parts & (DataGridViewPaintParts.Background | DataGridViewPaintParts.SelectionBackground));
+            var back = cell.AppearanceOrNull?.ImageBackground;
+            if (back != null)
+                using (var brush = new TextureBrush(back)) e.Graphics.FillRectangle(brush, Rectangle.Inflate(e.CellBounds, -1, -1));
+            e.Paint(e.ClipBounds, parts & ~(DataGridViewPaintParts.Background | DataGridViewPaintParts.SelectionBackground));
+            PaintImage(e, cell);
+            if (e.ColumnIndex == 0) PaintExpansion(e, cell.Row);
+            if ((phases & DrawPhase.AfterDrawFocus) != 0) filter.DrawElement(DrawPhase.AfterDrawFocus, ref p);
+            if ((phases & DrawPhase.AfterDrawElement) != 0) filter.DrawElement(DrawPhase.AfterDrawElement, ref p);
+            e.Handled = true;
+        }
+
+        private static void PaintImage(DataGridViewCellPaintingEventArgs e, UltraGridCell cell)
+        {
+            Image image = null;
+            HAlign align = HAlign.Left;
+            if (cell.Column.ValueList is ValueList vl && vl.DisplayStyle != ValueListDisplayStyle.DisplayText && vl.DisplayStyle != ValueListDisplayStyle.DataValue)
+            {
+                var item = vl.FindByDataValue(cell.Value);
+                image = item?.Appearance.GetImage();
+                align = item?.Appearance.ImageHAlign ?? HAlign.Left;
+            }
+            if (image == null) image = cell.AppearanceOrNull?.GetImage();
+            if (image == null) return;
+            Rectangle r = e.CellBounds;
+            int h = Math.Min(image.Height, r.Height - 2), w = image.Width * h / Math.Max(1, image.Height);
+            int x = align == HAlign.Center ? r.X + (r.Width - w) / 2 : align == HAlign.Right ? r.Right - w - 2 : r.X + 2;
+            e.Graphics.DrawImage(image, new Rectangle(x, r.Y + (r.Height - h) / 2, w, h));
+        }
+
+        private void PaintExpansion(DataGridViewCellPaintingEventArgs e, UltraGridRow row)
+        {
+            if (!HasChildRows(row) && !row.Expanded) return;
+            Rectangle r = e.CellBounds;
+            int x = r.X + Depth(row) * IndentStep + 3, y = r.Y + (r.Height - 9) / 2;
+            var g = e.Graphics;
+            g.FillRectangle(SystemBrushes.Window, x, y, 8, 8);
+            g.DrawRectangle(SystemPens.ControlDark, x, y, 8, 8);
+            g.DrawLine(SystemPens.ControlText, x + 2, y + 4, x + 6, y + 4);
+            if (!row.Expanded) g.DrawLine(SystemPens.ControlText, x + 4, y + 2, x + 4, y + 6);
+        }
+
+        #endregion
+
+        #region Summary footer
+
+        private Panel footer;
+
+        /// <summary>Shows the first band's summaries in a strip under the rows (grids only).</summary>
+        internal void AddFooter()
+        {
+            footer = new Panel { Dock = DockStyle.Bottom, Height = Font.Height + 8, Visible = false };
+            footer.Paint += PaintFooter;
+            Controls.Add(footer);
+        }
+
+        private void PaintFooter(object sender, PaintEventArgs e)
+        {
+            var band = rows.Band;
+            if (band == null) return;
+            var summaryAppearance = band.Override.SummaryValueAppearanceOrNull ?? DisplayLayout.Override.SummaryValueAppearanceOrNull;
+            if (summaryAppearance != null && !summaryAppearance.BackColor.IsEmpty)
+                using (var brush = new SolidBrush(summaryAppearance.BackColor)) e.Graphics.FillRectangle(brush, footer.ClientRectangle);
+            var values = rows.SummaryValues;
+            var color = summaryAppearance != null && !summaryAppearance.ForeColor.IsEmpty ? summaryAppearance.ForeColor : SystemColors.ControlText;
+            foreach (var v in values)
+            {
+                var column = v.SummarySettings.SummaryPositionColumn ?? v.SummarySettings.SourceColumn;
+                int i = shownColumns.IndexOf(column);
+                Rectangle cellRect = i >= 0 ? View.GetColumnDisplayRectangle(i, false) : Rectangle.Empty;
+                if (cellRect.Width == 0) cellRect = new Rectangle(footer.Width - 160, 0, 156, footer.Height);
+                var r = new Rectangle(cellRect.X, 0, cellRect.Width, footer.Height);
+                var flags = TextFormatFlags.VerticalCenter | TextFormatFlags.EndEllipsis |
+                    (v.SummarySettings.SummaryPosition == SummaryPosition.Left ? TextFormatFlags.Left
+                    : v.SummarySettings.SummaryPosition == SummaryPosition.Center ? TextFormatFlags.HorizontalCenter : TextFormatFlags.Right);
+                TextRenderer.DrawText(e.Graphics, v.SummaryText, Font, r, color, flags);
+            }
+        }
+
+        internal void ShowFooter()
+        {
+            if (footer == null) return;
+            bool any = rows.Band != null && rows.Band.Summaries.Count > 0;
+            if (footer.Visible != any) footer.Visible = any;
+            footer.Invalidate();
+        }
+
+        #endregion
+    }
+}
