@@ -65,7 +65,9 @@ Partial Public Class frmGenDialog
     ''' This is the dialog mode passed to the constructor. It is separate from the m_DialogType
     ''' string field.
     ''' </summary>
+#If False Then ' DialogType stands twice; the build takes the full property of frmGenDialog.2.vb.
     Public Property DialogType As frmGenDialog.DlgType
+#End If
 
     Public Sub New(ByVal dgType As frmGenDialog.DlgType, Optional ByVal AccountDetail As String = "")
         InitializeComponent()
