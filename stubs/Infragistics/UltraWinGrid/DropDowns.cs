@@ -429,6 +429,13 @@ namespace Infragistics.Win.UltraWinGrid
     {
         public override Type EditType => typeof(ListEditingControl);
         public override Type ValueType => typeof(object);
+        public override object Clone() => new ValueListCell();
+
+        // The text box cell would put its own text box in place of the list editor.
+        public override void InitializeEditingControl(int rowIndex, object initialFormattedValue, DataGridViewCellStyle dataGridViewCellStyle)
+        {
+            if (DataGridView?.EditingControl is IDataGridViewEditingControl editor) editor.EditingControlFormattedValue = initialFormattedValue;
+        }
     }
 
     /// <summary>Edits a value-list cell: a text box whose button drops down the column's value list or drop-down grid.</summary>

@@ -20,8 +20,16 @@ namespace Infragistics.Win.UltraWinGrid
 
         /// <summary>Keys the grid's own KeyDown handlers take before the view moves the current cell.</summary>
         public Func<KeyEventArgs, bool> PreviewKey;
+        /// <summary>Asked before the current cell moves (row, column); false keeps it where it is.</summary>
+        public Func<int, int, bool> CellChanging;
 
         protected override bool ProcessDataGridViewKey(KeyEventArgs e) => (PreviewKey != null && PreviewKey(e)) || base.ProcessDataGridViewKey(e);
+
+        protected override bool SetCurrentCellAddressCore(int columnIndex, int rowIndex, bool setAnchorCellAddress, bool validateCurrentCell, bool throughMouseClick)
+        {
+            if (CellChanging != null && !CellChanging(rowIndex, columnIndex)) return false;
+            return base.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick);
+        }
     }
 
     public partial class UltraGridBase
@@ -52,20 +60,22 @@ namespace Infragistics.Win.UltraWinGrid
             View.CellValueNeeded += OnCellValueNeeded;
             View.CellValuePushed += OnCellValuePushed;
             View.CellFormatting += OnCellFormatting;
-            View.CellParsing += OnCellParsing;
             View.CellBeginEdit += OnCellBeginEdit;
             View.CellEndEdit += (s, e) => { if (displayDirty || layoutDirty) ScheduleDisplay(); };
             View.CellValidating += (s, e) => { if (!quiet && View.IsCurrentCellInEditMode && !FireBeforeExitEditMode()) e.Cancel = true; };
             View.EditingControlShowing += OnEditingControlShowing;
-            View.CurrentCellDirtyStateChanged += (s, e) => { if (!quiet && View.IsCurrentCellDirty && CellAt(View.CurrentCell) is UltraGridCell c) FireCellChange(c); };
-            View.RowValidating += OnRowValidating;
-            View.CellLeave += (s, e) => { if (!quiet) FireBeforeCellDeactivate(); };
+            View.CellChanging = OnViewCellChanging;
+            View.CellMouseDown += OnCellMouseDown;
+            View.Leave += (s, e) => { if (!quiet && (UpdateMode == UpdateMode.OnCellChangeOrLostFocus || UpdateMode == UpdateMode.OnRowChangeOrLostFocus)) UpdateActiveRow(); };
             View.CurrentCellChanged += OnCurrentCellChanged;
             View.CellClick += OnCellClick;
             View.CellDoubleClick += OnCellDoubleClick;
-            View.CellContentClick += (s, e) => { if (!quiet && CellAt(e.RowIndex, e.ColumnIndex) is UltraGridCell c && View.Columns[e.ColumnIndex] is DataGridViewButtonColumn) FireClickCellButton(c); };
+            View.CellContentClick += (s, e) =>
+            {
+                if (quiet || !(CellAt(e.RowIndex, e.ColumnIndex) is UltraGridCell c)) return;
+                if (View.Columns[e.ColumnIndex] is DataGridViewCheckBoxColumn && CanEdit(c)) FireCellChange(c);
+            };
             View.ColumnHeaderMouseClick += OnColumnHeaderMouseClick;
-            View.SelectionChanged += OnViewSelectionChanged;
             View.DataError += (s, e) => { e.ThrowException = false; ReportError("Unable to update the data value: " + e.Exception?.Message, e.Exception); };
             View.CellPainting += OnCellPainting;
             View.PreviewKey = OnPreviewKey;
@@ -165,11 +175,11 @@ namespace Infragistics.Win.UltraWinGrid
                         View.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing;
                         View.ColumnHeadersHeight = 6 + band.ColHeaderLines * Font.Height;
                     }
-                    View.RowHeadersVisible = band.Resolve(o => (int)o.RowSelectors, 0) != (int)DefaultableBoolean.False;
+                    var selectors = (DefaultableBoolean)band.Resolve(o => (int)o.RowSelectors, 0);
+                    View.RowHeadersVisible = selectors == DefaultableBoolean.True || (selectors == DefaultableBoolean.Default && FollowsPosition);
                     int selectorWidth = band.Resolve(o => o.RowSelectorWidth, 0);
                     View.RowHeadersWidth = selectorWidth > 3 ? selectorWidth : 20;
-                    var selectType = band.RowSelectType;
-                    View.MultiSelect = selectType != SelectType.Single && selectType != SelectType.None;
+                    View.MultiSelect = false;
                     View.AllowUserToResizeColumns = (AllowColSizing)band.Resolve(o => (int)o.AllowColSizing, 0) != AllowColSizing.None;
                     int height = Math.Max(band.Resolve(o => o.DefaultRowHeight, 0), band.Resolve(o => o.MinRowHeight, 0));
                     if (height > 0) View.RowTemplate.Height = height;
@@ -298,20 +308,7 @@ namespace Infragistics.Win.UltraWinGrid
             return -1;
         }
 
-        internal void ShowSelection()
-        {
-            if (View == null) return;
-            bool wasQuiet = quiet;
-            quiet = true;
-            try
-            {
-                var wanted = new HashSet<int>(Selected.Rows.List.Select(r => display.IndexOf(r)).Where(i => i >= 0));
-                foreach (DataGridViewRow vr in View.SelectedRows)
-                    if (!wanted.Contains(vr.Index)) vr.Selected = false;
-                foreach (int i in wanted) if (i < View.RowCount) View.Rows[i].Selected = true;
-            }
-            finally { quiet = wasQuiet; }
-        }
+        internal void ShowSelection() => View?.Invalidate();
 
         internal void InvalidateRow(UltraGridRow row)
         {
@@ -380,6 +377,15 @@ namespace Infragistics.Win.UltraWinGrid
             var cell = CellAt(e.RowIndex, e.ColumnIndex);
             if (cell == null || !CanEdit(cell)) return;
             object value = e.Value;
+            if (View.EditingControl is ListEditingControl list && list.TryGetPickedValue(out object picked)) value = picked;
+            else if (value is string text && !(View.Columns[e.ColumnIndex] is DataGridViewCheckBoxColumn))
+            {
+                if (!TryParse(cell.Column, text, out value))
+                {
+                    ReportError("Unable to update the data value: '" + text + "' is not a valid " + cell.Column.DataType.Name + ".", null);
+                    return;
+                }
+            }
             if (value is bool b && cell.Column.DataType != typeof(bool))
             {
                 object old = cell.Value;
@@ -408,6 +414,13 @@ namespace Infragistics.Win.UltraWinGrid
             if (row.IsTemplate || row.IsAddRow) Apply(style, lo.TemplateAddRowAppearanceOrNull, o.TemplateAddRowAppearanceOrNull);
             Apply(style, row.AppearanceOrNull, cell.AppearanceOrNull);
             if (row == activeRow) ApplySelection(style, lo.ActiveRowAppearanceOrNull, o.ActiveRowAppearanceOrNull);
+            if (Selected.Rows.List.Contains(row))
+            {
+                style.BackColor = style.SelectionBackColor = SystemColors.Highlight;
+                style.ForeColor = style.SelectionForeColor = SystemColors.HighlightText;
+                Apply(style, lo.SelectedRowAppearanceOrNull, o.SelectedRowAppearanceOrNull);
+                ApplySelection(style, lo.SelectedRowAppearanceOrNull, o.SelectedRowAppearanceOrNull);
+            }
             if (cell.Column.CellActivation == Activation.Disabled) style.ForeColor = SystemColors.GrayText;
             if (e.ColumnIndex == 0 && (row.ParentRow != null || DisplayLayout.Bands.Count > 1 && DisplayLayout.ViewStyle == ViewStyle.MultiBand))
                 style.Padding = new Padding(Depth(row) * IndentStep + IndentStep, 0, 0, 0);
@@ -443,20 +456,6 @@ namespace Infragistics.Win.UltraWinGrid
                 var font = a.FontData.ToFont(style.Font);
                 if (font != null) style.Font = font;
             }
-        }
-
-        private void OnCellParsing(object sender, DataGridViewCellParsingEventArgs e)
-        {
-            var cell = CellAt(e.RowIndex, e.ColumnIndex);
-            if (cell == null) return;
-            if (View.EditingControl is ListEditingControl list && list.TryGetPickedValue(out object picked))
-            {
-                e.Value = picked;
-                e.ParsingApplied = true;
-                return;
-            }
-            string text = Convert.ToString(e.Value, CultureInfo.CurrentCulture);
-            if (TryParse(cell.Column, text, out object value)) { e.Value = value; e.ParsingApplied = true; }
         }
 
         /// <summary>Turns typed text into a value of the column's type (through its value list first).</summary>
@@ -497,6 +496,8 @@ namespace Infragistics.Win.UltraWinGrid
             control.KeyDown += OnEditorKeyDown;
             control.KeyPress -= OnEditorKeyPress;
             control.KeyPress += OnEditorKeyPress;
+            var box0 = control as TextBox ?? (control as ListEditingControl)?.Box;
+            if (box0 != null) { box0.TextChanged -= OnEditorTextChanged; box0.TextChanged += OnEditorTextChanged; }
             if (control is TextBox box)
             {
                 box.MaxLength = cell.Column.MaxLength > 0 ? cell.Column.MaxLength : 32767;
@@ -509,6 +510,7 @@ namespace Infragistics.Win.UltraWinGrid
         }
 
         private void OnEditorKeyDown(object sender, KeyEventArgs e) => OnKeyDown(e);
+        private void OnEditorTextChanged(object sender, EventArgs e) { if (!quiet && View.IsCurrentCellInEditMode && CellAt(View.CurrentCell) is UltraGridCell c) FireCellChange(c); }
         private void OnEditorKeyPress(object sender, KeyPressEventArgs e) => OnKeyPress(e);
 
         private bool OnPreviewKey(KeyEventArgs e)
@@ -520,9 +522,8 @@ namespace Infragistics.Win.UltraWinGrid
 
         private void OnViewKeyDown(KeyEventArgs e)
         {
-            if (e.KeyCode == Keys.Delete && !View.IsCurrentCellInEditMode && activeRow != null && activeRow.Band.AllowsDelete && !View.ReadOnly)
+            if (e.KeyCode == Keys.Delete && !View.IsCurrentCellInEditMode && Selected.Rows.Count > 0 && rows.Band != null && rows.Band.AllowsDelete)
             {
-                if (Selected.Rows.Count == 0) SelectRow(activeRow, true);
                 DeleteSelectedRows();
                 e.Handled = true;
             }
@@ -531,7 +532,9 @@ namespace Infragistics.Win.UltraWinGrid
         internal string EditText(UltraGridCell cell)
         {
             if (View == null || !View.IsCurrentCellInEditMode || CellAt(View.CurrentCell) != cell) return null;
-            return View.EditingControl?.Text ?? Convert.ToString(View.CurrentCell.EditedFormattedValue, CultureInfo.CurrentCulture);
+            return View.EditingControl is IDataGridViewEditingControl editor
+                ? Convert.ToString(editor.GetEditingControlFormattedValue(DataGridViewDataErrorContexts.Formatting), CultureInfo.CurrentCulture)
+                : Convert.ToString(View.CurrentCell.EditedFormattedValue, CultureInfo.CurrentCulture);
         }
 
         internal bool IsCellDroppedDown(UltraGridCell cell) =>
@@ -553,19 +556,30 @@ namespace Infragistics.Win.UltraWinGrid
 
         #region The user moving, clicking, sorting and selecting
 
-        private void OnRowValidating(object sender, DataGridViewCellCancelEventArgs e)
+        /// <summary>The user moving to another row updates the row being left first; a refused update keeps the user there.</summary>
+        private bool OnViewCellChanging(int rowIndex, int columnIndex)
         {
-            if (quiet) return;
-            var row = RowAt(e.RowIndex);
-            if (row == null || row != activeRow) return;
-            if ((row.Dirty || row.IsAddRow) && !CommitRow(row)) e.Cancel = true;
+            if (quiet) return true;
+            var row = RowAt(rowIndex);
+            if (activeRow == null || row == activeRow) return true;
+            if (View.IsCurrentCellInEditMode && !View.EndEdit()) return false;
+            if (!FireBeforeCellDeactivate()) return false;
+            return !(activeRow.Dirty || activeRow.IsAddRow) || CommitRow(activeRow);
+        }
+
+        private void UpdateActiveRow()
+        {
+            if (activeRow == null) return;
+            if (View.IsCurrentCellInEditMode && !View.EndEdit()) return;
+            if (activeRow.Dirty || activeRow.IsAddRow) CommitRow(activeRow);
         }
 
         private void OnCurrentCellChanged(object sender, EventArgs e)
         {
             if (quiet) return;
             var current = View.CurrentCell;
-            var row = current == null ? null : RowAt(current.RowIndex);
+            if (current == null) return;
+            var row = RowAt(current.RowIndex);
             if (row != activeRow)
             {
                 if (row != null && row.IsTemplate) { activeRow = row; activeCell = null; }
@@ -637,18 +651,45 @@ namespace Infragistics.Win.UltraWinGrid
             OnSortChanged(band, true);
         }
 
-        private void OnViewSelectionChanged(object sender, EventArgs e)
+        /// <summary>Clicks on a row selector (or anywhere, when clicks select rows) select rows; Ctrl adds, Shift extends.</summary>
+        private void OnCellMouseDown(object sender, DataGridViewCellMouseEventArgs e)
         {
-            if (quiet) return;
+            if (quiet || e.Button != MouseButtons.Left || e.RowIndex < 0) return;
+            var row = RowAt(e.RowIndex);
+            if (row == null || row.IsTemplate) return;
+            var type = row.Band.RowSelectType;
+            if (type == SelectType.None) return;
             var list = Selected.Rows.List;
-            var shown = new List<UltraGridRow>();
-            foreach (DataGridViewRow vr in View.SelectedRows)
-                if (RowAt(vr.Index) is UltraGridRow r && !r.IsTemplate) shown.Add(r);
-            shown.Sort((a, b) => display.IndexOf(a).CompareTo(display.IndexOf(b)));
-            list.RemoveAll(r => display.Contains(r) && !shown.Contains(r));
-            foreach (var r in shown) if (!list.Contains(r)) list.Add(r);
+            bool ctrl = (ModifierKeys & Keys.Control) != 0, shift = (ModifierKeys & Keys.Shift) != 0;
+            bool selects = e.ColumnIndex < 0 || row.Band.CellClick == CellClickAction.RowSelect || ctrl || shift;
+            if (!selects)
+            {
+                if (list.Count == 0) return;
+                list.Clear();
+            }
+            else if (type == SelectType.Single || (!ctrl && !shift))
+            {
+                list.Clear();
+                list.Add(row);
+                selectionAnchor = row;
+            }
+            else if (ctrl)
+            {
+                if (!list.Remove(row)) list.Add(row);
+                selectionAnchor = row;
+            }
+            else
+            {
+                int a = selectionAnchor == null ? e.RowIndex : Math.Max(0, display.IndexOf(selectionAnchor));
+                list.Clear();
+                for (int i = Math.Min(a, e.RowIndex); i <= Math.Max(a, e.RowIndex); i++)
+                    if (!display[i].IsTemplate) list.Add(display[i]);
+            }
+            View.Invalidate();
             FireAfterSelectChange();
         }
+
+        private UltraGridRow selectionAnchor;
 
         private void ShowColumnChooser(UltraGridBand band)
         {

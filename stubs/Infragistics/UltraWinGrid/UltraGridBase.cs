@@ -352,7 +352,7 @@ namespace Infragistics.Win.UltraWinGrid
                 }
             }
             ShowActiveCell();
-            if (On(GridEventIds.AfterRowActivate)) AfterRowActivate?.Invoke(this, EventArgs.Empty);
+            if (row != null && On(GridEventIds.AfterRowActivate)) AfterRowActivate?.Invoke(this, EventArgs.Empty);
             return true;
         }
 
@@ -484,7 +484,6 @@ namespace Infragistics.Win.UltraWinGrid
         /// <summary>Deletes the selected rows, asking the user first unless BeforeRowsDeleted turns that off.</summary>
         public void DeleteSelectedRows()
         {
-            if (Selected.Rows.Count == 0 && activeRow != null && View.SelectedRows.Count > 0) SelectRow(activeRow, true);
             DeleteRows(Selected.Rows.List.ToArray(), true);
         }
 
