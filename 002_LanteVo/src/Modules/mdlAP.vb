@@ -1,0 +1,202 @@
+Option Strict Off
+Option Explicit On
+
+Imports System.Data.OleDb
+
+''' <summary>
+''' Accounting helpers: account balances from APTransactionDetails (each line books its Debit- or
+''' CreditAmount on ThisAccountID; a balance is debits less credits), the kind of an account,
+''' deposit accounts, registers and the reconciliations a changed transaction touches.
+''' </summary>
+Module mdlAP
+
+#Region "Balances"
+    ''' <summary>Every account's balance: columns AccountID and Balance (debits less credits).</summary>
+    Public Function gf_AccountBalanceDataTable() As DataTable
+        Return gf_GetDataTable("SELECT ThisAccountID AS AccountID, SUM(IIF(DebitAmount IS NULL, 0, DebitAmount)) - SUM(IIF(CreditAmount IS NULL, 0, CreditAmount)) AS Balance " &
+                               "FROM APTransactionDetails WHERE ThisAccountID IS NOT NULL GROUP BY ThisAccountID", Nothing)
+    End Function
+
+    ''' <summary>One account's balance (debits less credits).</summary>
+    Public Function gf_AccountBalance(ByVal pAccountID As Object) As Double
+        If pAccountID Is Nothing OrElse IsDBNull(pAccountID) OrElse CStr(pAccountID) = "" Then Return 0
+        Using lcmd As New OleDbCommand("SELECT SUM(IIF(DebitAmount IS NULL, 0, DebitAmount)) - SUM(IIF(CreditAmount IS NULL, 0, CreditAmount)) FROM APTransactionDetails WHERE ThisAccountID = ?", gf_Connection(Nothing))
+            lcmd.Parameters.AddWithValue("?", CStr(pAccountID))
+            Return Val(lcmd.ExecuteScalar() & "")
+        End Using
+    End Function
+
+    ''' <summary>The balance of a bank account.</summary>
+    Public Function gf_GetBankBalance(ByVal pAccountID As Object) As Double
+        Return gf_AccountBalance(pAccountID)
+    End Function
+
+    ''' <summary>Fills a combo with the accounts money can be deposited to (bank and other current asset: types 2 and 12).</summary>
+    Public Sub gp_fillDepositAccountCombo(ByVal pCombo As Infragistics.Win.UltraWinGrid.UltraCombo)
+        pCombo.DataSource = gf_GetDataTable("SELECT AccountID, AccountID + ' . ' + AccountName AS Account, AccountTypeID FROM AccountList " &
+                                            "WHERE (AccountTypeID = 2 OR AccountTypeID = 12) AND IsInActive = 0 ORDER BY AccountID", Nothing)
+        pCombo.ValueMember = "AccountID"
+        pCombo.DisplayMember = "Account"
+    End Sub
+#End Region
+
+#Region "Kinds of accounts"
+    Private Function ff_AccountType(ByVal psAccountID As String, ByRef pbExcludedFromBS As Boolean) As String
+        Using lcmd As New OleDbCommand("SELECT AccountTypeList.AccountTypeName, AccountTypeList.ExcludeFromBalanceSheet FROM AccountList INNER JOIN AccountTypeList ON AccountList.AccountTypeID = AccountTypeList.AccountTypeID WHERE AccountList.AccountID = ?", gf_Connection(Nothing))
+            lcmd.Parameters.AddWithValue("?", If(psAccountID, ""))
+            Using lrd As OleDbDataReader = lcmd.ExecuteReader
+                If Not lrd.Read Then Return ""
+                pbExcludedFromBS = Not IsDBNull(lrd(1)) AndAlso CDbl(lrd(1)) <> 0
+                Return lrd(0) & ""
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' Whether an account (psAccountID), or an account type when pbByTypeName (its name in
+    ''' psTypeName), belongs on the balance sheet; psTypeName receives the account's type name.
+    ''' </summary>
+    Public Function gf_IsBalanceSheetAccount(ByRef psTypeName As String, ByVal pbByTypeName As Boolean, ByVal psAccountID As String) As Boolean
+        Dim lb_Excluded As Boolean
+        If pbByTypeName Then
+            Using lcmd As New OleDbCommand("SELECT ExcludeFromBalanceSheet FROM AccountTypeList WHERE AccountTypeName = ?", gf_Connection(Nothing))
+                lcmd.Parameters.AddWithValue("?", If(psTypeName, ""))
+                Dim lo As Object = lcmd.ExecuteScalar()
+                If lo Is Nothing Then Return False
+                Return IsDBNull(lo) OrElse CDbl(lo) = 0
+            End Using
+        End If
+        psTypeName = ff_AccountType(psAccountID, lb_Excluded)
+        Return psTypeName <> "" AndAlso Not lb_Excluded
+    End Function
+
+    ''' <summary>"CREDIT" for accounts that grow by credits (payables, liabilities, credit cards, equity, income), else "DEBIT"; psTypeName receives the type name.</summary>
+    Public Function gf_IsCreditOrDebitAccount(ByRef psTypeName As String, ByVal pbByTypeName As Boolean, ByVal psAccountID As String) As String
+        Dim lb_Excluded As Boolean
+        If Not pbByTypeName Then psTypeName = ff_AccountType(psAccountID, lb_Excluded)
+        Dim ls As String = If(psTypeName, "").ToUpper
+        For Each ls_Credit As String In New String() {"PAYABLE", "LIABILITY", "CREDIT CARD", "EQUITY", "INCOME", "LOAN"}
+            If ls.Contains(ls_Credit) Then Return "CREDIT"
+        Next
+        Return "DEBIT"
+    End Function
+
+    ''' <summary>
+    ''' The transaction type of an entry against the account: on a bank account a credit to the
+    ''' other side (psCredit "1") is a deposit and a debit (psDebit "1") a check; elsewhere a
+    ''' journal entry. -1 when the account is unknown.
+    ''' </summary>
+    Public Function gf_GetTransactionType(ByVal psAccountID As String, ByVal psPayeeType As String, ByVal psPayeeID As String, ByVal psDebit As String, ByVal psCredit As String,
+                                          ByVal pb1 As Boolean, ByVal pb2 As Boolean, ByVal pb3 As Boolean, ByVal pb4 As Boolean, ByVal ps5 As String) As Integer
+        Dim lb_Excluded As Boolean
+        Dim ls_Type As String = ff_AccountType(psAccountID, lb_Excluded)
+        If ls_Type = "" Then Return -1
+        If ls_Type.ToUpper.Contains("BANK") Then
+            If psCredit = "1" Then Return TransactionType.Deposit
+            If psDebit = "1" Then Return TransactionType.Check
+        End If
+        Return TransactionType.JournalEntry
+    End Function
+
+    ''' <summary>An account's level: 0 (piBase) at the top, one more than its parent's below it.</summary>
+    Public Function gf_GetAccountLevel(ByVal psAccountID As String, ByVal pParentAccountID As Object, ByVal piBase As Integer) As Integer
+        Dim ls_Parent As String = If(pParentAccountID Is Nothing OrElse IsDBNull(pParentAccountID), "", CStr(pParentAccountID).Trim)
+        If ls_Parent = "" OrElse ls_Parent = psAccountID Then Return piBase
+        Using lcmd As New OleDbCommand("SELECT AccountLevel FROM AccountList WHERE AccountID = ?", gf_Connection(Nothing))
+            lcmd.Parameters.AddWithValue("?", ls_Parent)
+            Return CInt(Val(lcmd.ExecuteScalar() & "")) + 1
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' The ORDER BY of account lists: by type, then by the first column selected (the account
+    ''' number; the type for AccountTypeList, whose queries use the clause with "AccountList"
+    ''' replaced), or by the second (the name) when pbByName.
+    ''' </summary>
+    Public Function gf_SetAccountOrderBy(ByVal pbByName As Boolean, ByVal pbDescending As Boolean) As String
+        Dim ls_Dir As String = If(pbDescending, " DESC", "")
+        Return "AccountList.AccountTypeID" & ls_Dir & ", " & If(pbByName, "2", "1") & ls_Dir
+    End Function
+#End Region
+
+#Region "Registers and reconciliation"
+    ''' <summary>Opens the account's register (as the Use Register menu does).</summary>
+    Public Function gf_OpenJournal(ByVal psAccountTypeName As String, ByVal psAccountID As String) As Boolean
+        Dim lTool As New Infragistics.Win.UltraWinToolbars.ButtonTool(psAccountID)
+        lTool.SharedProps.Tag = psAccountTypeName
+        With frmMain.DefInstance
+            .fp_AccountRegister(.MainMenu, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(lTool, Nothing))
+        End With
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' The reconciled lines of a transaction that the changes in pdtDetails (its
+    ''' APTransactionDetails rows) would alter: ReconID, ChangeType ("DELETED"/"MODIFIED"),
+    ''' APDetailID, NewAmount, OriginalAmount. When a line belongs to a finished reconciliation
+    ''' the user is asked first; pbStop is set when he declines.
+    ''' </summary>
+    Public Function gf_CheckAndUpdateSplitEntryRenconciliation(ByVal pdtDetails As DataTable, ByRef pbStop As Boolean, ByVal psTransactionID As String) As DataTable
+        Dim ldt As New DataTable
+        ldt.Columns.Add("ReconID") : ldt.Columns.Add("ChangeType") : ldt.Columns.Add("APDetailID")
+        ldt.Columns.Add("NewAmount", GetType(Double)) : ldt.Columns.Add("OriginalAmount", GetType(Double))
+        pbStop = False
+        Dim lb_Final As Boolean = False
+        For Each lRow As DataRow In pdtDetails.Rows
+            If lRow.RowState <> DataRowState.Deleted AndAlso lRow.RowState <> DataRowState.Modified Then Continue For
+            If Not lRow.HasVersion(DataRowVersion.Original) Then Continue For
+            If psTransactionID <> "" AndAlso ff_Guid(lRow("APTransactionID", DataRowVersion.Original)) <> ff_Guid(psTransactionID) Then Continue For
+            Dim lo_Recon As Object = lRow("ReconID", DataRowVersion.Original)
+            If IsDBNull(lo_Recon) OrElse CStr(lo_Recon) = "" Then Continue For
+            Dim ld_Old As Double = ff_Amount(lRow, DataRowVersion.Original)
+            Dim ld_New As Double = If(lRow.RowState = DataRowState.Deleted, 0, ff_Amount(lRow, DataRowVersion.Current))
+            If lRow.RowState = DataRowState.Modified AndAlso ld_New = ld_Old Then Continue For
+            ldt.Rows.Add(ff_Guid(lo_Recon), If(lRow.RowState = DataRowState.Deleted, "DELETED", "MODIFIED"), ff_Guid(lRow("APTransDetailID", DataRowVersion.Original)), ld_New, ld_Old)
+            Using lcmd As New OleDbCommand("SELECT IsDraftRecon FROM Reconciliation WHERE ReconID = ?", gf_Connection(Nothing))
+                lcmd.Parameters.AddWithValue("?", New Guid(ff_Guid(lo_Recon)))
+                Dim ls As String = lcmd.ExecuteScalar() & ""
+                If ls <> "" AndAlso ls <> "-1" AndAlso ls.ToUpper <> "TRUE" AndAlso ls <> "1" Then lb_Final = True
+            End Using
+        Next
+        If lb_Final AndAlso MessageBox.Show("This transaction is part of a finished reconciliation. Changing it will change that reconciliation. Continue?", My.Resources.ApplicationName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then pbStop = True
+        Return ldt
+    End Function
+
+    Private Function ff_Guid(ByVal pValue As Object) As String
+        Return CStr(pValue & "").Replace("{", "").Replace("}", "").Trim.ToLower
+    End Function
+
+    Private Function ff_Amount(ByVal pRow As DataRow, ByVal pVersion As DataRowVersion) As Double
+        Dim lo As Object = pRow("DebitAmount", pVersion)
+        If IsDBNull(lo) Then lo = pRow("CreditAmount", pVersion)
+        Return Val(lo & "")
+    End Function
+
+    ''' <summary>
+    ''' Carries a changed reconciled line into its reconciliation: its Debits or Credits move by
+    ''' the difference, and a line that is gone or now 0 leaves the reconciliation.
+    ''' </summary>
+    Public Sub gp_UpdateReconDiscrepancy(ByVal psReconID As String, ByVal psChangeType As Object, ByVal psAPDetailID As String, ByVal pNewAmount As Object, ByVal pOriginalAmount As Object)
+        Dim lg_Recon As New Guid(psReconID.Replace("{", "").Replace("}", ""))
+        Dim lg_Detail As New Guid(psAPDetailID.Replace("{", "").Replace("}", ""))
+        Dim ld_Delta As Double = Val(pNewAmount & "") - Val(pOriginalAmount & "")
+        Dim ls_Column As String = "Debits"
+        Using lcmd As New OleDbCommand("SELECT DebitAmount FROM APTransactionDetails WHERE APTransDetailID = ?", gf_Connection(Nothing))
+            lcmd.Parameters.AddWithValue("?", lg_Detail)
+            If (lcmd.ExecuteScalar() & "") = "" Then ls_Column = "Credits"
+        End Using
+        Using lcmd As New OleDbCommand("UPDATE Reconciliation SET " & ls_Column & " = IIF(" & ls_Column & " IS NULL, 0, " & ls_Column & ") + ? WHERE ReconID = ?", gf_Connection(Nothing))
+            lcmd.Parameters.AddWithValue("?", ld_Delta)
+            lcmd.Parameters.AddWithValue("?", lg_Recon)
+            lcmd.ExecuteNonQuery()
+        End Using
+        If CStr(psChangeType).ToUpper = "DELETED" OrElse Val(pNewAmount & "") = 0 Then
+            Using lcmd As New OleDbCommand("UPDATE APTransactionDetails SET ReconID = NULL, IsCleared = 0 WHERE APTransDetailID = ?", gf_Connection(Nothing))
+                lcmd.Parameters.AddWithValue("?", lg_Detail)
+                lcmd.ExecuteNonQuery()
+            End Using
+        End If
+    End Sub
+#End Region
+
+End Module
