@@ -76,7 +76,7 @@ Partial Module mdlGProc
         Dim lnf As NumberFormatInfo = NumberFormatInfo.CurrentInfo
         Dim ls As String = CStr(pValue).Trim
         Dim lb_Neg As Boolean = ls.StartsWith("(") AndAlso ls.EndsWith(")")
-        ls = ls.Replace(lnf.CurrencySymbol, "").Replace(lnf.NumberGroupSeparator, "").Replace("(", "").Replace(")", "").Replace(" ", "")
+        ls = New String(ls.Replace(lnf.NumberGroupSeparator, "").Where(Function(c) Char.IsDigit(c) OrElse c = "-"c OrElse CStr(c) = lnf.NumberDecimalSeparator).ToArray)
         Dim ld As Double
         If Not Double.TryParse(ls, NumberStyles.Number, lnf, ld) Then Return "0"
         Return If(lb_Neg, -ld, ld).ToString(CultureInfo.InvariantCulture)
