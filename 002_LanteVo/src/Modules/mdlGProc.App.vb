@@ -267,11 +267,10 @@ Partial Module mdlGProc
             lTimer.Dispose()
             Return False
         End If
-        Dim lo As Object = lTimer
-        If psProjectID <> "" Then lo.cmbProj.Value = psProjectID
-        If psActivityID <> "" Then lo.cmbAC.Value = psActivityID
-        If psEmployeeID <> "" Then lo.cmbEmp.Value = psEmployeeID
-        If psDescription <> "" Then lo.txtDesc.Text = psDescription
+        If psProjectID <> "" Then lTimer.cmbProj.Value = psProjectID
+        If psActivityID <> "" Then lTimer.cmbAC.Value = psActivityID
+        If psEmployeeID <> "" Then lTimer.cmbEmp.Value = psEmployeeID
+        If psDescription <> "" Then lTimer.txtDesc.Text = psDescription
         Dim lMain As Form = Application.OpenForms("frmMain")
         If gb_NonMdi OrElse gb_TabMdi OrElse lMain Is Nothing Then
             lTimer.ShowInTaskbar = True
@@ -280,7 +279,7 @@ Partial Module mdlGProc
         End If
         lTimer.Show()
         lTimer.BringToFront()
-        If pbStart Then lo.cmdStart_Click()
+        If pbStart Then lTimer.cmdStart_Click()
         Return True
     End Function
 
@@ -305,7 +304,7 @@ Partial Module mdlGProc
         End Try
         If li_Count = 0 Then Exit Sub
         If Not pbQuiet AndAlso MessageBox.Show("There are " & li_Count & " unsaved timer(s) from an earlier session. Open them now?", My.Resources.ApplicationName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then Exit Sub
-        Dim lMain As Object = Application.OpenForms("frmMain")
+        Dim lMain As frmMain = TryCast(Application.OpenForms("frmMain"), frmMain)
         If lMain Is Nothing Then Exit Sub
         lMain.mnuTimeExp(lMain.MainMenu, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(lMain.MainMenu.Tools("mnuViewTimer"), Nothing))
     End Sub

@@ -324,10 +324,10 @@ Partial Module mdlGProc
     End Sub
 
     ''' <summary>Saves (pbLoad False) or restores the visibility and docking of the main window's toolbars.</summary>
-    Public Sub gp_LoadSaveToolbar(ByVal pForm As Object, ByVal pbLoad As Boolean)
+    Public Sub gp_LoadSaveToolbar(ByVal pForm As frmMain, ByVal pbLoad As Boolean)
         Try
             Dim lTB As UltraToolbarsManager = pForm.MainMenu
-            Dim ls_Section As String = CStr(pForm.Name) & "\Toolbars"
+            Dim ls_Section As String = pForm.Name & "\Toolbars"
             For i As Integer = 0 To lTB.Toolbars.Count - 1
                 With lTB.Toolbars(i)
                     If pbLoad Then
@@ -348,7 +348,7 @@ Partial Module mdlGProc
     ''' <summary>Shows a confirmation in the main window's status bar ("" clears it); pbBeep also sounds.</summary>
     Public Sub gp_ShowConfirmMessage(ByVal psMessage As String, ByVal pbBeep As Boolean, ByVal pbStatusBar As Boolean)
         If pbBeep AndAlso psMessage <> "" Then Media.SystemSounds.Asterisk.Play()
-        Dim lMain As Object = Application.OpenForms("frmMain")
+        Dim lMain As frmMain = TryCast(Application.OpenForms("frmMain"), frmMain)
         If lMain Is Nothing Then Exit Sub
         Try
             lMain.sbFrmMain.Items(0).Text = psMessage

@@ -135,14 +135,14 @@ Partial Module mdlSecurity
             {"mnuViewActivity", 1}, {"mnuViewClient", 6}, {"mnuViewEmployee", 9}, {"mnuViewFee", 11}, {"mnuViewFeeExp", 12},
             {"mnuViewExpense", 21}, {"mnuProjectsBudget", 5}, {"mnuProjectsEstimate", 33}, {"kChartOfAccount", 45},
             {"kMakeDeposits", 57}, {"kAllocateUnits", 54}, {"kLogViewer", 35}}
-        Dim lMain As Object = Application.OpenForms("frmMain")
+        Dim lMain As frmMain = TryCast(Application.OpenForms("frmMain"), frmMain)
         If lMain Is Nothing Then Exit Sub
         Dim lb_All As Boolean = Not gb_SecurityOn OrElse gs_UserID.Trim.ToUpper = "SUPERVISOR"
         For Each lKV As KeyValuePair(Of String, Integer) In la
             If psKey <> "" AndAlso Not String.Equals(psKey, lKV.Key, StringComparison.OrdinalIgnoreCase) Then Continue For
             Try
                 Dim lb_Allowed As Boolean = lb_All OrElse gi_MainSec(lKV.Value) <> 0
-                Dim lTool As Object = lMain.MainMenu.Tools(lKV.Key)
+                Dim lTool As Infragistics.Win.UltraWinToolbars.ToolBase = lMain.MainMenu.Tools(lKV.Key)
                 lTool.SharedProps.Enabled = lb_Allowed
                 If gb_HideFeaturesThatIDontHaveAccess Then lTool.SharedProps.Visible = lb_Allowed
             Catch ex As Exception
