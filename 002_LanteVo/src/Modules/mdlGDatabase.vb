@@ -71,13 +71,25 @@ Module mdlGDatabase
         End Using
     End Function
 
-    ''' <summary>First value of a query as text: "" when there is none, or "0" when pbReturnNumber.</summary>
+    ''' <summary>
+    ''' First value of a query as text: "" when there is none, or "0" when pbReturnNumber. A query
+    ''' that fails gives the same (as the chart of accounts' own transaction copy of this does).
+    ''' </summary>
     Public Function gf_ExecuteQueryScalar(ByVal pSQL As String, Optional ByVal pCN As Object = Nothing, Optional ByVal pbReturnNumber As Boolean = False) As String
-        Using lcmd As New OleDbCommand(pSQL, gf_Connection(pCN))
-            Dim lo As Object = lcmd.ExecuteScalar()
-            If lo Is Nothing OrElse IsDBNull(lo) OrElse lo.ToString = "" Then Return If(pbReturnNumber, "0", "")
-            Return lo.ToString
-        End Using
+        Dim ls As String = ""
+        Try
+            If pSQL.Trim <> "" Then
+                Using lcmd As New OleDbCommand(pSQL, gf_Connection(pCN))
+                    lcmd.CommandTimeout = 90
+                    Dim lo As Object = lcmd.ExecuteScalar()
+                    If lo IsNot Nothing AndAlso Not IsDBNull(lo) Then ls = lo.ToString
+                End Using
+            End If
+        Catch ex As Exception
+            ls = ""
+        End Try
+        If pbReturnNumber AndAlso ls = "" Then Return "0"
+        Return ls
     End Function
 
     ' Stored passwords use one reversible encoding, the same wherever they are written or read:

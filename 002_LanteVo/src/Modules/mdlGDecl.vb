@@ -63,10 +63,9 @@ Module mdlGDecl
         ClosingInprogress = 2
     End Enum
 
-    ''' <summary>Default place of a form with no stored position (gp_SetFormPosition).</summary>
+    ''' <summary>Form placement passed to gp_SetFormPosition (Left: the form's own minimum width).</summary>
     Public Enum SetPosition
-        Center = 0
-        Left = 1
+        Left = 0
     End Enum
 
     ''' <summary>Database engine behind a connection (BQConnection, TimeEntry).</summary>

@@ -251,34 +251,36 @@ Partial Module mdlGProc
 
 #Region "Windows"
     ''' <summary>
-    ''' Restores a form's saved place, size and state (BQ2013\form\Left, Top, Width, Height,
-    ''' State). Without a saved place it goes to the left edge (SetPosition.Left) or is centred;
-    ''' pbKeepSize leaves the size alone; pbDialog places it on the screen, not in the main window.
+    ''' Restores a form's saved bounds (BQ2013\form\Left, Top, Width, Height) or its maximized
+    ''' State "2". Without saved values it is centred (gp_GetDefaultXY; a modal form relative to
+    ''' the main window) at its minimum size: piMinWidth/piMinHeight when not 0, else the form's
+    ''' MinimumSize, else its size (as the timer control's own copy, fp_SetFormPosition, does).
     ''' </summary>
-    Public Sub gp_SetFormPosition(ByVal pForm As Form, ByVal piDefault As Integer, ByVal piOffset As Integer, ByVal pbKeepSize As Boolean, ByVal pbDialog As Boolean)
-        Dim ls_Left As String = gf_GetRegSetting("BQ2013", pForm.Name, "Left", "")
-        Dim ls_Top As String = gf_GetRegSetting("BQ2013", pForm.Name, "Top", "")
-        Dim ls_Width As String = gf_GetRegSetting("BQ2013", pForm.Name, "Width", "")
-        Dim ls_Height As String = gf_GetRegSetting("BQ2013", pForm.Name, "Height", "")
-        If Not pbKeepSize AndAlso IsNumeric(ls_Width) AndAlso IsNumeric(ls_Height) AndAlso CInt(ls_Width) > 50 AndAlso CInt(ls_Height) > 50 Then
-            pForm.Size = New Size(CInt(ls_Width), CInt(ls_Height))
+    Public Sub gp_SetFormPosition(ByVal pForm As Form, Optional ByVal piMinWidth As Integer = 0, Optional ByVal piMinHeight As Integer = 0, Optional ByVal pbMdiAlways As Boolean = False, Optional ByVal pbModal As Boolean = False)
+        Dim li_MinWidth As Integer = If(piMinWidth <> 0, piMinWidth, If(pForm.MinimumSize.Width <> 0, pForm.MinimumSize.Width, pForm.Width))
+        Dim li_MinHeight As Integer = If(piMinHeight <> 0, piMinHeight, If(pForm.MinimumSize.Height <> 0, pForm.MinimumSize.Height, pForm.Height))
+        If gf_GetRegSetting("BQ2013", pForm.Name, "State", "0") = "2" Then
+            pForm.WindowState = FormWindowState.Maximized
+            Exit Sub
         End If
-        Dim lArea As Rectangle = Screen.FromControl(pForm).WorkingArea
-        If Not pbDialog AndAlso pForm.MdiParent IsNot Nothing Then lArea = New Rectangle(Point.Empty, pForm.MdiParent.ClientSize)
+        Dim li_Left, li_Top As Integer
+        gp_GetDefaultXY(pForm.Width, pForm.Height, li_Left, li_Top)
+        Dim lMain As Form = Application.OpenForms("frmMain")
+        If pbModal AndAlso lMain IsNot Nothing AndAlso lMain IsNot pForm Then
+            li_Left += lMain.Left
+            li_Top += lMain.Top
+        End If
         pForm.StartPosition = FormStartPosition.Manual
-        If IsNumeric(ls_Left) AndAlso IsNumeric(ls_Top) AndAlso CInt(ls_Left) > -pForm.Width + 20 AndAlso CInt(ls_Top) >= -10 Then
-            pForm.Location = New Point(CInt(ls_Left), CInt(ls_Top))
-        ElseIf piDefault = SetPosition.Left Then
-            pForm.Location = New Point(lArea.Left, lArea.Top + piOffset)
-        Else
-            pForm.Location = New Point(lArea.Left + Math.Max(0, (lArea.Width - pForm.Width) \ 2), lArea.Top + Math.Max(0, (lArea.Height - pForm.Height) \ 2) + piOffset)
-        End If
-        If gf_GetRegSetting("BQ2013", pForm.Name, "State", "0") = "2" Then pForm.WindowState = FormWindowState.Maximized
+        pForm.SetBounds(ff_RegInt(pForm.Name, "Left", li_Left), ff_RegInt(pForm.Name, "Top", li_Top), ff_RegInt(pForm.Name, "Width", li_MinWidth), ff_RegInt(pForm.Name, "Height", li_MinHeight))
     End Sub
 
-    ''' <summary>The top-left corner that centres a window of the given size on the primary screen.</summary>
+    ''' <summary>
+    ''' The top-left corner that centres a window of the given size in the main window (relative
+    ''' to it), or on the primary screen when the main window is not open.
+    ''' </summary>
     Public Sub gp_GetDefaultXY(ByVal piWidth As Integer, ByVal piHeight As Integer, ByRef piLeft As Integer, ByRef piTop As Integer)
-        Dim lArea As Rectangle = Screen.PrimaryScreen.WorkingArea
+        Dim lMain As Form = Application.OpenForms("frmMain")
+        Dim lArea As Rectangle = If(lMain Is Nothing, Screen.PrimaryScreen.WorkingArea, New Rectangle(Point.Empty, lMain.ClientSize))
         piLeft = lArea.Left + Math.Max(0, (lArea.Width - piWidth) \ 2)
         piTop = lArea.Top + Math.Max(0, (lArea.Height - piHeight) \ 2)
     End Sub
