@@ -68,11 +68,6 @@ Module mdlGDecl
         Left = 0
     End Enum
 
-    ''' <summary>Database engine behind a connection (BQConnection, TimeEntry).</summary>
-    Public Enum DataBaseType
-        MSAccess = 0
-        SQL = 1
-    End Enum
 
     ''' <summary>AP transaction types (APTransactionDetails.TransactionType; deposits use 3).</summary>
     Public Enum TransactionType
@@ -175,3 +170,9 @@ Module mdlGDecl
 #End Region
 
 End Module
+
+''' <summary>Database engine behind a connection (BQConnection, TimeEntry).</summary>
+Public Enum DataBaseType
+    MSAccess = 0
+    SQL = 1
+End Enum
