@@ -156,7 +156,7 @@ Module GetRegistrySettings
     End Sub
 
     ''' <summary>Saves the column widths of a drop-down combo.</summary>
-    Public Sub gp_RegistrySaveCombColWidths(ByVal pFormName As String, ByVal pCombo As UltraCombo)
+    Public Sub gp_RegistrySaveCombColWidths(ByVal pFormName As String, ByVal pCombo As UltraDropDownBase)
         Dim ls_Section As String = ff_GridSection(pFormName, pCombo)
         With pCombo.DisplayLayout.Bands(0)
             For i As Integer = 0 To .Columns.Count - 1
