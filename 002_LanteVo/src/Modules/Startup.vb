@@ -1,0 +1,281 @@
+Option Strict Off
+Option Explicit On
+Imports System.Data.OleDb
+Imports System.IO
+
+Partial Module mdlMain
+
+    ' Registry key (under the program's own root) that names the last company and its provider.
+    Friend Const gs_StartupRegPath As String = "SOFTWARE\BQE\BQ2013\"
+
+    '*******************************************************************************
+    'Effect: program start. Opens the last company (or creates one the first time), reads
+    '        the company and its settings, checks the licence, logs the user in, fills the
+    '        security arrays and runs the main window.
+    'Called by: the run time (start object LanteVo.mdlMain)
+    '*******************************************************************************
+    Public Sub Main()
+        Dim lf_Splash As frmSplash
+        Dim li_LicRV As Integer
+
+        System.Windows.Forms.Application.EnableVisualStyles()
+        System.Windows.Forms.Application.SetCompatibleTextRenderingDefault(False)
+
+        lf_Splash = New frmSplash
+        lf_Splash.Show()
+        lp_Progress(lf_Splash, "Opening company...", 10)
+
+        'STEP 1: open the last company, or create one the first time
+        If Not gf_OpenStartupCompany() Then
+            lf_Splash.Close()
+            End
+        End If
+
+        'STEP 2: company information and settings
+        lp_Progress(lf_Splash, "Reading company information...", 35)
+        gp_GetCompanyInfo(True)
+
+        'STEP 3: licence; with no key entered the program runs as an evaluation copy
+        lp_Progress(lf_Splash, "Checking licence...", 50)
+        li_LicRV = gf_LicKeyCheck60()
+        If li_LicRV = 999 Then
+            gb_InEvalMode = True
+        ElseIf li_LicRV = 0 Then
+            gb_InEvalMode = False
+        Else
+            lf_Splash.Close()
+            MsgBox(My.Resources.ApplicationName & " CheckTimeLock returned the error number " & li_LicRV, MsgBoxStyle.Critical, "TimeLock Error")
+            End
+        End If
+        frmMain.dbSet()
+
+        'STEP 4: log in; one retry, a second failure ends the program
+        lp_Progress(lf_Splash, "Logging in...", 65)
+        lf_Splash.Hide()
+        gp_SecurityCheck()
+        If gb_LoginFailed Then
+            gp_SecurityCheck()
+            If gb_LoginFailed Then
+                End
+            End If
+        End If
+        lf_Splash.Show()
+
+        'STEP 5: rights and the remaining settings
+        lp_Progress(lf_Splash, "Loading security, please wait...", 80)
+        gp_fillSecurityArrays()
+        gp_GetReportDir()
+        gp_GetDefInvNames()
+        gp_GetLastInvNum(-1)
+
+        'STEP 6: the main window; the rest of the start-up runs once it is shown
+        lp_Progress(lf_Splash, "Loading " & My.Resources.ApplicationName & "...", 95)
+        Dim lf_Main As frmMain = frmMain.DefInstance
+        lf_Main.fp_LoadHotList()
+        AddHandler lf_Main.Shown, AddressOf lp_MainShown
+        lf_Splash.Close()
+        lf_Splash.Dispose()
+        System.Windows.Forms.Application.Run(lf_Main)
+    End Sub
+
+    '*******************************************************************************
+    'Effect: finishes the start-up once the main window is on screen: lets menu clicks
+    '        through, applies the user's menu rights, opens the navigator and reminders.
+    '*******************************************************************************
+    Private Sub lp_MainShown(ByVal sender As Object, ByVal e As EventArgs)
+        Dim lf_Main As frmMain = CType(sender, frmMain)
+        RemoveHandler lf_Main.Shown, AddressOf lp_MainShown
+
+        ' frmMain_Load leaves the flag set after restoring the state buttons.
+        lf_Main.fb_IgnoreToolClick = False
+
+        Try
+            gp_ModifyMainMenu("")
+            gp_CheckUnsavedTimersAtStartup(True)
+
+            If GetRegistrySettings.gf_GetRegistryPrefs("GENERAL", "ON/OFF_NAVIGATOR") & "" <> "1" Then
+                lf_Main.fp_LoadNavigator(lf_Main.fp_GetDefaultNavigator(), "")
+            End If
+            System.Windows.Forms.Application.DoEvents()
+            If GetRegistrySettings.gf_GetRegSetting("BQ2013", "GENERAL", "START_REMINDER", "0") <> "0" Then
+                lf_Main.fp_viewReminders()
+            End If
+        Catch ex As Exception
+            gp_ExceptionHandler(ex, False, False)
+        End Try
+    End Sub
+
+    Private Sub lp_Progress(ByVal pf_Splash As frmSplash, ByVal ps_Text As String, ByVal pi_Value As Integer)
+        pf_Splash.lblProgress.Text = ps_Text
+        pf_Splash.pbLoad.Value = pi_Value
+        pf_Splash.Refresh()
+        System.Windows.Forms.Application.DoEvents()
+    End Sub
+
+    '*******************************************************************************
+    'Effect: opens the company named in the registry; the first time (or when that file
+    '        is gone) creates a new company file in the user's documents folder.
+    'Returns: True when a company is open
+    '*******************************************************************************
+    Private Function gf_OpenStartupCompany() As Boolean
+        Dim ls_Provider As String = GetRegistrySettings.gf_GetfromReg(gs_StartupRegPath, "DataProvider") & ""
+        Dim ls_File As String
+
+        If ls_Provider.ToUpper = "SQL" Then
+            If gf_OpenSQLCompany() Then Return True
+            MsgBox("The SQL Server database named in the settings could not be opened." & vbCrLf & _
+                   "The company file on this computer is opened instead.", MsgBoxStyle.Information, My.Resources.ApplicationName)
+        End If
+
+        ls_File = GetRegistrySettings.gf_GetfromReg(gs_StartupRegPath, "Database") & ""
+        If ls_File.Trim = "" OrElse Not File.Exists(ls_File) Then
+            ls_File = Path.Combine(gf_CompanyFolder(), "Company.mdb")
+            If Not File.Exists(ls_File) Then
+                If Not gf_CreateCompanyFile(ls_File) Then Return False
+            End If
+        End If
+
+        If gf_OpenCompanyFile(ls_File) <> 0 Then
+            MsgBox("Unable to open database " & ls_File & vbLf & "Not a " & My.Resources.ApplicationName & " Data file", MsgBoxStyle.Critical, My.Resources.ApplicationName)
+            Return False
+        End If
+        Return True
+    End Function
+
+    ''' <summary>The folder that holds the company files the program creates.</summary>
+    Friend Function gf_CompanyFolder() As String
+        Dim ls_Folder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), My.Resources.ApplicationName)
+        Directory.CreateDirectory(ls_Folder)
+        Return ls_Folder
+    End Function
+
+    ''' <summary>The connection string of a company file.</summary>
+    Friend Function gf_CompanyConnectString(ByVal ps_File As String) As String
+        Return "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & ps_File
+    End Function
+
+    '*******************************************************************************
+    'Effect: creates a new, empty company file from the schema script that ships with the
+    '        program (Schema\Company.sql: CREATE TABLE statements separated by ";").
+    'Returns: True when the file was created
+    '*******************************************************************************
+    Friend Function gf_CreateCompanyFile(ByVal ps_File As String) As Boolean
+        Dim ls_Script As String = Path.Combine(System.Windows.Forms.Application.StartupPath, "Schema" & Path.DirectorySeparatorChar & "Company.sql")
+        Dim lo_Conn As OleDbConnection = Nothing
+
+        Try
+            If Not File.Exists(ls_Script) Then
+                MsgBox("The company schema " & ls_Script & " is missing; no company file can be created.", MsgBoxStyle.Critical, My.Resources.ApplicationName)
+                Return False
+            End If
+            If File.Exists(ps_File) Then File.Delete(ps_File)
+            Directory.CreateDirectory(Path.GetDirectoryName(ps_File))
+
+            lo_Conn = New OleDbConnection(gf_CompanyConnectString(ps_File))
+            lo_Conn.Open()
+            For Each ls_Statement As String In File.ReadAllText(ls_Script).Split(";"c)
+                If ls_Statement.Trim <> "" Then
+                    Dim lo_Cmd As New OleDbCommand(ls_Statement, lo_Conn)
+                    lo_Cmd.ExecuteNonQuery()
+                End If
+            Next
+            Return True
+        Catch ex As Exception
+            MsgBox("Unable to create the company file " & ps_File & vbCrLf & ex.Message, MsgBoxStyle.Critical, My.Resources.ApplicationName)
+            Return False
+        Finally
+            If lo_Conn IsNot Nothing Then lo_Conn.Close()
+        End Try
+    End Function
+
+    '*******************************************************************************
+    'Effect: makes a company file the open company: checks that it is a data file of the
+    '        program, sets the connection globals and opens cnGlobal.
+    'Returns: 0 when open, -1 when the file is missing or not a data file
+    '*******************************************************************************
+    Friend Function gf_OpenCompanyFile(ByVal ps_File As String) As Integer
+        Dim ls_Connect As String = gf_CompanyConnectString(ps_File)
+        Dim ls_Date As String = ""
+
+        gs_TempDBDir = ps_File
+        If Not File.Exists(ps_File) OrElse frmMain.fp_checkValidDB(ls_Date, ls_Connect, ps_File) <> 0 Then
+            Return -1
+        End If
+
+        If cnGlobal IsNot Nothing AndAlso cnGlobal.State = ConnectionState.Open Then cnGlobal.Close()
+        gs_DataProvider = "JET"
+        gs_ConnectString = ls_Connect
+        gs_DBDir = ps_File
+        gs_directory = Path.GetDirectoryName(ps_File)
+        If cnGlobal Is Nothing Then cnGlobal = New OleDbConnection
+        cnGlobal.ConnectionString = gs_ConnectString
+        cnGlobal.Open()
+        Return 0
+    End Function
+
+    '*******************************************************************************
+    'Effect: opens the SQL Server company named in the registry (InitialCatalog at DataSource).
+    'Returns: True when open
+    '*******************************************************************************
+    Friend Function gf_OpenSQLCompany() As Boolean
+        Dim ls_Server As String = Space(255), ls_Login As String = Space(255)
+        Dim ls_Pswd As String = Space(255), ls_Database As String = Space(255)
+
+        Try
+            If frmMain.GetDBConnectString("BQ2013", System.Windows.Forms.Application.StartupPath, ls_Server, ls_Login, ls_Pswd, ls_Database) <> 0 Then
+                Return False
+            End If
+            If cnGlobal IsNot Nothing AndAlso cnGlobal.State = ConnectionState.Open Then cnGlobal.Close()
+            If cnGlobal Is Nothing Then cnGlobal = New OleDbConnection
+            cnGlobal.ConnectionString = ls_Server.Trim
+            cnGlobal.Open()
+            gs_DataProvider = "SQL"
+            gs_ConnectString = ls_Server.Trim
+            gs_InitialCatalog = GetRegistrySettings.gf_GetRegSetting("BQ2013", "", "InitialCatalog", "")
+            gs_DataSource = GetRegistrySettings.gf_GetRegSetting("BQ2013", "", "DataSource", "")
+            gs_DBDir = gs_InitialCatalog + " at " + gs_DataSource
+            Return True
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
+
+    '*******************************************************************************
+    'Effect: opens one of the sample companies (File > Open Sample). The key is the
+    '        upper-cased menu key; a sample that is not there yet is created empty from the
+    '        schema in the samples folder.
+    'Returns: 0 when the sample's file is ready (gs_ConnectString, gs_DBDir and
+    '         gs_TempDBDir name it), else 1
+    '*******************************************************************************
+    Public Function gf_OpenSampleCompanyFile(ByVal ps_Key As String) As Integer
+        Dim ls_Name As String
+
+        Select Case ps_Key
+            Case "MNUOPENACCSAMPLE"
+                ls_Name = "Sample Accounting Firm.mdb"
+            Case "MNUOPENARCSAMPLE"
+                ls_Name = "Sample Architecture Firm.mdb"
+            Case "MNUOPENLEGSAMPLE"
+                ls_Name = "Sample Law Firm.mdb"
+            Case "MNUOPENCONSAMPLE"
+                ls_Name = "Sample Consulting Firm.mdb"
+            Case Else
+                ls_Name = "Sample Company.mdb"
+        End Select
+
+        Dim ls_File As String = Path.Combine(Path.Combine(gf_CompanyFolder(), "Samples"), ls_Name)
+        If Not File.Exists(ls_File) Then
+            If Not gf_CreateCompanyFile(ls_File) Then Return 1
+        End If
+
+        gs_TempDBDir = ls_File
+        gs_DBDir = ls_File
+        gs_ConnectString = gf_CompanyConnectString(ls_File)
+        If cnGlobal Is Nothing Then cnGlobal = New OleDbConnection
+        If cnGlobal.State = ConnectionState.Open Then cnGlobal.Close()
+        cnGlobal.ConnectionString = gs_ConnectString
+        cnGlobal.Open()
+        Return 0
+    End Function
+
+End Module
