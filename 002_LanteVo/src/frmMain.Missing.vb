@@ -571,7 +571,7 @@ Partial Public Class frmMain
             If ls_File <> "" AndAlso Not la_List.Exists(Function(s) String.Equals(s, ls_File, StringComparison.OrdinalIgnoreCase)) Then la_List.Add(ls_File)
         Next
         For li_I As Integer = 1 To fi_HotListSize
-            GetRegistrySettings.gf_SaveRegSetting("BQ2013", "HOTLIST", "File" & li_I, IIf(li_I <= la_List.Count, la_List(li_I - 1), ""))
+            GetRegistrySettings.gf_SaveRegSetting("BQ2013", "HOTLIST", "File" & li_I, If(li_I <= la_List.Count, la_List(li_I - 1), ""))
         Next
         If m_vb6FormDefInstance IsNot Nothing AndAlso Not m_vb6FormDefInstance.IsDisposed Then m_vb6FormDefInstance.fp_LoadHotList()
     End Sub
