@@ -23,7 +23,7 @@ Partial Public Class frmMain
         "mnuView|&View|mnuViewNavigator=&Navigator;mnuViewDashboard=&Dashboard;-mnuSettingsCompany=1. Company;mnuViewEmployee=2. Employees;mnuViewClient=3. Clients;mnuViewActivity=4. Activity Codes;mnuViewExpense=5. Expense Codes;mnuViewFee=6. Service Fee Schedules;mnuViewFeeExp=7. Expense Fee Schedules;mnuVendors=8. &Vendors;mnuViewClientContact=9. Client Contacts;-kTerms=Payment Terms;kLinkedDocuments=Linked Documents;mnuViewReminders=Reminders;kMessages=Messages;kWorkflow=Workflow;kToDoTasks=To-Do Tasks;-mnuViewUsers=Logged-in Users;mnuHelpVelroVioWeb=VelroVio on the &Web", _
         "mnuProjects|&Project|kNavBM=Management Navigator;-mnuProjectsReview=Project Information;mnuProjectsCenter=Project Center;mnuProjectControl=Project Control;mnuProjectsBudget=Budgets;mnuProjectsEstimate=Estimates;mnuDocManagement=Document Management;-kJournal;kProjectAssign;kAllocateUnits=Allocate Hours and Units", _
         "kJournal|Project &Journal|mnuProjectJournal=Project Journal;kJrnlCategory=Journal Categories", _
-        "kProjectAssign|&Assign to Projects|kAssign=Employees to Projects;kProjectSFS=Service Fee Schedules to Projects;KProjectEFS=Expense Fee Schedules to Projects;kProjectBudget=Budget;kProjectEstimate=Estimate;-kReAssignEmployee=Reassign Employee", _
+        "kProjectAssign|&Assign to Projects|kAssign=Employees to Projects;kProjectSFS=Service Fee Schedules to Projects;KProjectEFS=Expense Fee Schedules to Projects;kProjectBudget=Budget;kProjectEstimate=Estimate", _
         "mnuTimeExpense|&Time && Expense|kNavTE=Time and Expense Navigator;-kEnterTime;kEnterExpense;kReviewTimeExpense;kPTOMnu", _
         "kEnterTime|Enter &Time|mnuSheetView=Time Card;mnuCalendarView=Calendar View;kSimpleTC=Simple &Time Card;-mnuViewTimer=Timer;kOpenUnsavedTimers=Open Unsaved Timers", _
         "kEnterExpense|Enter &Expenses|mnuProjectsExpense=Expense Log;kSimpleEL=Simple Expense Log", _
@@ -48,9 +48,8 @@ Partial Public Class frmMain
         "mnuAPReports|Accounts Payable and Ledger|mnuap1=Payables Aging (Summary);mnuap11=Payables Aging (Detail);mnuap12=Paid Vendor Bills;mnuap16=Unpaid Vendor Bills;mnuap2=Vendor Balance (Summary);mnuap10=Vendor Balance (Detail);mnuap8=Expenses by Vendor (Detail);mnuap9=Expenses by Vendor (Summary);-mnuap3=Check Details;mnuap4=Deposit Details;mnuap5=Transaction Details by Account;mnuap14=Journal;mnuap15=General Ledger;mnuap17=Trial Balance;-mnuap6=Profit and Loss (Accrual Basis);mnuap7=Profit and Loss (Cash Basis);mnuap13=Balance Sheet (Accrual, Detail);mnuap18=Balance Sheet (Summary);mnuap19=Balance Sheet (Comparison)", _
         "mnuQBRpt|QuickBooks Sync Status|MnuQbClient=Clients Synced;MnuQbEmployee=Employees Synced;MnuQbVendor=Vendors Synced;MnuQbProject=Projects Synced;MnuQbService=Service Items Synced;MnuQbExpense=Expense Items Synced;MnuQbExpenses=Expenses Synced;MnuQbTE=Time Entries Synced;MnuQbInvoice=Invoices Synced;MnuQbPayment=Payments Synced;mnuQBVB=Vendor Bills Synced", _
         "mnuIntegration|E&xchange|menuQB;mnuPT;mnuMYOB;-mnuExportInvToLedes;-Wizards", _
-        "menuQB|&QuickBooks|mnuQBSendAll=Send All Data to QuickBooks;mnuQBSend;mnuQBGet;mnuQBSync", _
-        "mnuQBSend|&Send to QuickBooks|mnuQBSendEmployee=Employee;mnuQBSendClients=Client;mnuQBSendProjects=Project;mnuQBSendActivity=Activity;mnuQBSendExpense=Expense;mnuQBSendTimeEntries=Time Entries", _
-        "mnuQBGet|&Get from QuickBooks|mnuQBGetFEmployee=Employee;mnuQBGetFCustomers=Client;mnuQBGetFJobs=Project;mnuQBGetFActivity=Activity;mnuQBGetFExpCodes=Expense;mnuQBGetFJobExp=Expense Log;mnuQBGetFTimeEntries=Time Entries", _
+        "menuQB|&QuickBooks|mnuQBGet;mnuQBSync", _
+        "mnuQBGet|&Get from QuickBooks|mnuQBGetFEmployee=Employee;mnuQBGetFCustomers=Client;mnuQBGetFJobs=Project;mnuQBGetFActivity=Activity;mnuQBGetFExpCodes=Expense", _
         "mnuQBSync|Sync &Options|!mnuSingleMode=Single-User Company File;!MnuQbDelete=Delete Records Deleted in QuickBooks;!MnuSubscribe=Real-Tim&e Sync With QuickBooks", _
         "mnuPT|&Sage 50|mnuPTSyncSettings=Sync Settings...;mnuSendToPT;mnuGetFromPT;mnuSyncWithPT;-mnuPTAbout=About Sage 50 Accounting", _
         "mnuSendToPT|&Send to Sage 50|mnuSendToPTAll=All;-mnuSendToPTEmployees=Employees;mnuSendToPTVendors=Vendors;mnuSendToPTClients=Clients;mnuSendToPTProjects=Projects;mnuSendToPTActivities=Activity Codes;mnuSendToPTExpenseItems=Expense Items;mnuSendToPTTimeEntries=Time Entries;mnuSendToPTEL=Expense Log;mnuSendToPTInvoices=Invoices;mnuSendToPTPayments=Payments;mnuSendToPTCOA=Chart of Accounts;mnuSendToPTVB=Vendor Bills;mnuSendToPTPO=Purchase Orders", _
@@ -69,7 +68,7 @@ Partial Public Class frmMain
         "kAddOns|Add-&Ons|keTools=Email Tools;kAgent=Billing Agent;kAssistant=Assistant;kOutlook=Calendar Link;kPalm=Handheld Time Entry;kCE=Pocket Time Entry;kHR=Human Resources;kWebSuite=Web Time Entry;kMobile=Mobile Time Entry", _
         "mnuHelp|&Help|mnuHelpContents=&Contents...;mnuHelpSearch=&Search...;mnuHelpFAQ=Frequently Asked Questions;kSupport=Support;kDownload=Downloads;mnuGetUpdates=Check for &Updates...;-open1;-mnuHelpAbout=&About VelroVio...", _
         "open1|&Registration and Users|mnuHelpRegister=&Register VelroVio...;kLicUserMgt=Users and Licences...;kLogViewer=View Activity Logs...", _
-        "|(not in a menu)|menuEmployee=Employee;menuClient=Client;menuProject=Project;mnuEmpControl=Employee Control;mnuImportAC=Import Activity Codes;mnuSendToSBAEmployees=Employees;mnuSendToSBAClients=Clients;mnuSendToSBAProjects=Projects;mnuSendToSBAActivities=Activity;mnuSendToSBAExpenseItems=Expense Items;mnuSendToSBATimeEntries=Time Entries;mnuSendToSBAVendors=Vendors;mnuGetFromSBAEmployees=Employees;mnuGetFromSBAClients=Clients;mnuGetFromSBAExpenses=Expense Log;mnuGetFromSBATimeEntries=Time Entries;mnuGetFromSBAVendors=Vendors"}
+        "|(not in a menu)|kReAssignEmployee=Reassign Employee;mnuQBSendAll=Send All Data to QuickBooks;mnuQBSendEmployee=Employee;mnuQBSendClients=Client;mnuQBSendProjects=Project;mnuQBSendActivity=Activity;mnuQBSendExpense=Expense;mnuQBSendTimeEntries=Time Entries;mnuQBGetFJobExp=Expense Log;mnuQBGetFTimeEntries=Time Entries;menuEmployee=Employee;menuClient=Client;menuProject=Project;mnuEmpControl=Employee Control;mnuImportAC=Import Activity Codes;mnuSendToSBAEmployees=Employees;mnuSendToSBAClients=Clients;mnuSendToSBAProjects=Projects;mnuSendToSBAActivities=Activity;mnuSendToSBAExpenseItems=Expense Items;mnuSendToSBATimeEntries=Time Entries;mnuSendToSBAVendors=Vendors;mnuGetFromSBAEmployees=Employees;mnuGetFromSBAClients=Clients;mnuGetFromSBAExpenses=Expense Log;mnuGetFromSBATimeEntries=Time Entries;mnuGetFromSBAVendors=Vendors"}
 
     ' The menu bar (Toolbars(0)).
     Private Shared ReadOnly fa_MenuBar() As String = {"mnuFile", "mnuEdit", "mnuView", "mnuProjects", "mnuTimeExpense", "mnuBilling", "keyAccounts", "mnuReports", "mnuIntegration", "mnuSettings", "kAddOns", "mnuHelp"}
@@ -105,7 +104,7 @@ Partial Public Class frmMain
         Me.Panel0 = New System.Windows.Forms.ToolStripStatusLabel
         Me.Panel1 = New System.Windows.Forms.ToolStripStatusLabel
         Me.Panel2 = New System.Windows.Forms.ToolStripStatusLabel
-        Me.DockfrmMain = New Infragistics.Win.UltraWinDock.UltraDockManager
+        Me.DockfrmMain = New Infragistics.Win.UltraWinDock.UltraDockManager(Me.components)
         Me._frmMainAutoHideControl = New Infragistics.Win.UltraWinDock.AutoHideControl
         Me._frmMainUnpinnedTabAreaTop = New Infragistics.Win.UltraWinDock.UnpinnedTabArea
         Me._frmMainUnpinnedTabAreaBottom = New Infragistics.Win.UltraWinDock.UnpinnedTabArea
@@ -114,7 +113,7 @@ Partial Public Class frmMain
         Me.WindowDockingArea1 = New Infragistics.Win.UltraWinDock.WindowDockingArea
         Me.DockableWindow1 = New Infragistics.Win.UltraWinDock.DockableWindow
         Me.MainExpBar = New Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar
-        Me.MainTabbedCtr = New Infragistics.Win.UltraWinTabbedMdi.UltraTabbedMdiManager
+        Me.MainTabbedCtr = New Infragistics.Win.UltraWinTabbedMdi.UltraTabbedMdiManager(Me.components)
         Me.TmrMain = New System.Windows.Forms.Timer(Me.components)
         Me.tmrRecurring = New System.Windows.Forms.Timer(Me.components)
         Me.BGWorkerMain = New System.ComponentModel.BackgroundWorker
@@ -196,6 +195,7 @@ Partial Public Class frmMain
         Me.DockableWindow1.Owner = Me.DockfrmMain
         Me.DockableWindow1.Size = New System.Drawing.Size(200, 500)
         Me.DockableWindow1.TabIndex = 0
+        Me.DockableWindow1.Text = "Explorer"
         Me.WindowDockingArea1.Controls.Add(Me.DockableWindow1)
         Me.WindowDockingArea1.Dock = System.Windows.Forms.DockStyle.Left
         Me.WindowDockingArea1.Location = New System.Drawing.Point(0, 0)
@@ -207,19 +207,24 @@ Partial Public Class frmMain
         'DockfrmMain and its unpinned-tab and auto-hide areas
         '
         Me._frmMainAutoHideControl.Name = "_frmMainAutoHideControl"
+        Me._frmMainAutoHideControl.Owner = Me.DockfrmMain
         Me._frmMainAutoHideControl.Size = New System.Drawing.Size(0, 0)
         Me._frmMainAutoHideControl.Visible = False
         Me._frmMainUnpinnedTabAreaTop.Dock = System.Windows.Forms.DockStyle.Top
         Me._frmMainUnpinnedTabAreaTop.Name = "_frmMainUnpinnedTabAreaTop"
+        Me._frmMainUnpinnedTabAreaTop.Owner = Me.DockfrmMain
         Me._frmMainUnpinnedTabAreaTop.Size = New System.Drawing.Size(0, 0)
         Me._frmMainUnpinnedTabAreaBottom.Dock = System.Windows.Forms.DockStyle.Bottom
         Me._frmMainUnpinnedTabAreaBottom.Name = "_frmMainUnpinnedTabAreaBottom"
+        Me._frmMainUnpinnedTabAreaBottom.Owner = Me.DockfrmMain
         Me._frmMainUnpinnedTabAreaBottom.Size = New System.Drawing.Size(0, 0)
         Me._frmMainUnpinnedTabAreaLeft.Dock = System.Windows.Forms.DockStyle.Left
         Me._frmMainUnpinnedTabAreaLeft.Name = "_frmMainUnpinnedTabAreaLeft"
+        Me._frmMainUnpinnedTabAreaLeft.Owner = Me.DockfrmMain
         Me._frmMainUnpinnedTabAreaLeft.Size = New System.Drawing.Size(0, 0)
         Me._frmMainUnpinnedTabAreaRight.Dock = System.Windows.Forms.DockStyle.Right
         Me._frmMainUnpinnedTabAreaRight.Name = "_frmMainUnpinnedTabAreaRight"
+        Me._frmMainUnpinnedTabAreaRight.Owner = Me.DockfrmMain
         Me._frmMainUnpinnedTabAreaRight.Size = New System.Drawing.Size(0, 0)
         '
         'splMain: splitter beside the side pane; the handler caps the pane's width
@@ -230,6 +235,10 @@ Partial Public Class frmMain
         Me.splMain.TabIndex = 2
         Me.splMain.TabStop = False
         AddHandler Me.splMain.SplitterMoving, AddressOf Me.splMain_SplitterMoving
+        '
+        'MainTabbedCtr: shows the child windows as tabs while tabbed MDI is on
+        '
+        Me.MainTabbedCtr.MdiParent = Me
         '
         'TmrMain drives the refresh of open screens and the notices; tmrRecurring the recurring
         'schedule prompt
