@@ -69,6 +69,7 @@ Partial Module mdlMain
         gp_GetLastInvNum(-1)
 
         'STEP 6: the main window; the rest of the start-up runs once it is shown
+        lp_FirstRunDefaults()
         lp_Progress(lf_Splash, "Loading " & My.Resources.ApplicationName & "...", 95)
         Dim lf_Main As frmMain = frmMain.DefInstance
         lf_Main.fp_LoadHotList()
@@ -103,6 +104,19 @@ Partial Module mdlMain
         Catch ex As Exception
             gp_ExceptionHandler(ex, False, False)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' The first time the program runs on a computer the main toolbar is shown and the explorer
+    ''' bar pinned open; afterwards the window keeps what the user left.
+    ''' </summary>
+    Private Sub lp_FirstRunDefaults()
+        If GetRegistrySettings.gf_GetRegistryPrefs("GENERAL", "SHOW_MAIN_TOOLBAR") & "" = "" Then
+            GetRegistrySettings.gf_SaveRegSetting("BQ2013", "GENERAL", "SHOW_MAIN_TOOLBAR", "-1")
+        End If
+        If GetRegistrySettings.gf_GetRegSetting("BQ2013", "frmMain", "ExplorerBarPinned", "") = "" Then
+            GetRegistrySettings.gf_SaveRegSetting("BQ2013", "frmMain", "ExplorerBarPinned", "True")
+        End If
     End Sub
 
     Private Sub lp_Progress(ByVal pf_Splash As frmSplash, ByVal ps_Text As String, ByVal pi_Value As Integer)
