@@ -1,0 +1,21 @@
+Option Strict Off
+Option Explicit On
+
+Partial Public Class frmReviewer
+    Inherits System.Windows.Forms.Form
+
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+    End Sub
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    Friend myConn As System.Data.OleDb.OleDbConnection
+
+End Class
