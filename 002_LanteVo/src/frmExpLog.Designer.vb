@@ -95,7 +95,6 @@ Partial Class frmExpLog
         Me.cmbViewBy.Name = "cmbViewBy"
         Me.cmbViewBy.Size = New System.Drawing.Size(120, 21)
         Me.cmbViewBy.TabIndex = 0
-        Me.cmbViewBy.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         '
         'lblEmp
         '
@@ -126,7 +125,6 @@ Partial Class frmExpLog
         Me.cmbTimeFrame1.Name = "cmbTimeFrame1"
         Me.cmbTimeFrame1.Size = New System.Drawing.Size(120, 21)
         Me.cmbTimeFrame1.TabIndex = 2
-        Me.cmbTimeFrame1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         '
         'lblFrom
         '

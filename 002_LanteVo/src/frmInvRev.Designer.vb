@@ -74,7 +74,6 @@ Partial Class frmInvRev
         Me.cmbTimeFrame.Name = "cmbTimeFrame"
         Me.cmbTimeFrame.Size = New System.Drawing.Size(120, 21)
         Me.cmbTimeFrame.TabIndex = 0
-        Me.cmbTimeFrame.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         '
         'lblFrom
         '

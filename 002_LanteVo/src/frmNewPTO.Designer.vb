@@ -11,6 +11,8 @@ Partial Class frmNewPTO
     Friend WithEvents cmbEmp As Infragistics.Win.UltraWinGrid.UltraCombo
     Friend WithEvents lblType As System.Windows.Forms.Label
     Friend WithEvents cmbType As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents lblProj As System.Windows.Forms.Label
+    Friend WithEvents cmbProj As Infragistics.Win.UltraWinGrid.UltraCombo
     Friend WithEvents lblFrom As System.Windows.Forms.Label
     Friend WithEvents dateFrom As System.Windows.Forms.DateTimePicker
     Friend WithEvents lblTo As System.Windows.Forms.Label
@@ -38,6 +40,8 @@ Partial Class frmNewPTO
         Me.cmbEmp = New Infragistics.Win.UltraWinGrid.UltraCombo
         Me.lblType = New System.Windows.Forms.Label
         Me.cmbType = New Infragistics.Win.UltraWinGrid.UltraCombo
+        Me.lblProj = New System.Windows.Forms.Label
+        Me.cmbProj = New Infragistics.Win.UltraWinGrid.UltraCombo
         Me.lblFrom = New System.Windows.Forms.Label
         Me.dateFrom = New System.Windows.Forms.DateTimePicker
         Me.lblTo = New System.Windows.Forms.Label
@@ -50,6 +54,7 @@ Partial Class frmNewPTO
         CType(Me.TB, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.cmbEmp, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.cmbType, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.cmbProj, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.gridPTO, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.pnlTop.SuspendLayout()
         Me.SuspendLayout()
@@ -101,9 +106,24 @@ Partial Class frmNewPTO
         Me.cmbType.Size = New System.Drawing.Size(200, 22)
         Me.cmbType.TabIndex = 1
         '
+        'lblProj
+        '
+        Me.lblProj.Location = New System.Drawing.Point(8, 68)
+        Me.lblProj.Name = "lblProj"
+        Me.lblProj.Size = New System.Drawing.Size(60, 13)
+        Me.lblProj.Text = "Project:"
+        Me.lblProj.AutoSize = True
+        '
+        'cmbProj
+        '
+        Me.cmbProj.Location = New System.Drawing.Point(100, 64)
+        Me.cmbProj.Name = "cmbProj"
+        Me.cmbProj.Size = New System.Drawing.Size(200, 22)
+        Me.cmbProj.TabIndex = 2
+        '
         'lblFrom
         '
-        Me.lblFrom.Location = New System.Drawing.Point(8, 68)
+        Me.lblFrom.Location = New System.Drawing.Point(8, 96)
         Me.lblFrom.Name = "lblFrom"
         Me.lblFrom.Size = New System.Drawing.Size(60, 13)
         Me.lblFrom.Text = "From:"
@@ -111,15 +131,15 @@ Partial Class frmNewPTO
         '
         'dateFrom
         '
-        Me.dateFrom.Location = New System.Drawing.Point(100, 64)
+        Me.dateFrom.Location = New System.Drawing.Point(100, 92)
         Me.dateFrom.Name = "dateFrom"
         Me.dateFrom.Size = New System.Drawing.Size(100, 20)
-        Me.dateFrom.TabIndex = 2
+        Me.dateFrom.TabIndex = 3
         Me.dateFrom.Format = System.Windows.Forms.DateTimePickerFormat.Short
         '
         'lblTo
         '
-        Me.lblTo.Location = New System.Drawing.Point(220, 68)
+        Me.lblTo.Location = New System.Drawing.Point(220, 96)
         Me.lblTo.Name = "lblTo"
         Me.lblTo.Size = New System.Drawing.Size(60, 13)
         Me.lblTo.Text = "To:"
@@ -127,15 +147,15 @@ Partial Class frmNewPTO
         '
         'dateTo
         '
-        Me.dateTo.Location = New System.Drawing.Point(250, 64)
+        Me.dateTo.Location = New System.Drawing.Point(250, 92)
         Me.dateTo.Name = "dateTo"
         Me.dateTo.Size = New System.Drawing.Size(100, 20)
-        Me.dateTo.TabIndex = 3
+        Me.dateTo.TabIndex = 4
         Me.dateTo.Format = System.Windows.Forms.DateTimePickerFormat.Short
         '
         'lblHours
         '
-        Me.lblHours.Location = New System.Drawing.Point(360, 68)
+        Me.lblHours.Location = New System.Drawing.Point(360, 96)
         Me.lblHours.Name = "lblHours"
         Me.lblHours.Size = New System.Drawing.Size(60, 13)
         Me.lblHours.Text = "Hours/day:"
@@ -143,15 +163,15 @@ Partial Class frmNewPTO
         '
         'txtHours
         '
-        Me.txtHours.Location = New System.Drawing.Point(430, 64)
+        Me.txtHours.Location = New System.Drawing.Point(430, 92)
         Me.txtHours.Name = "txtHours"
         Me.txtHours.Size = New System.Drawing.Size(60, 20)
-        Me.txtHours.TabIndex = 4
+        Me.txtHours.TabIndex = 5
         Me.txtHours.Text = "8"
         '
         'lblDesc
         '
-        Me.lblDesc.Location = New System.Drawing.Point(8, 96)
+        Me.lblDesc.Location = New System.Drawing.Point(8, 124)
         Me.lblDesc.Name = "lblDesc"
         Me.lblDesc.Size = New System.Drawing.Size(60, 13)
         Me.lblDesc.Text = "Description:"
@@ -159,18 +179,18 @@ Partial Class frmNewPTO
         '
         'txtDesc
         '
-        Me.txtDesc.Location = New System.Drawing.Point(100, 92)
+        Me.txtDesc.Location = New System.Drawing.Point(100, 120)
         Me.txtDesc.Name = "txtDesc"
         Me.txtDesc.Size = New System.Drawing.Size(390, 20)
-        Me.txtDesc.TabIndex = 5
+        Me.txtDesc.TabIndex = 6
         Me.txtDesc.MaxLength = 100
         '
         'gridPTO
         '
         Me.gridPTO.Dock = System.Windows.Forms.DockStyle.Fill
         Me.gridPTO.Name = "gridPTO"
-        Me.gridPTO.Size = New System.Drawing.Size(560, 244)
-        Me.gridPTO.TabIndex = 6
+        Me.gridPTO.Size = New System.Drawing.Size(560, 240)
+        Me.gridPTO.TabIndex = 7
         '
         'pnlTop
         '
@@ -178,6 +198,8 @@ Partial Class frmNewPTO
         Me.pnlTop.Controls.Add(Me.cmbEmp)
         Me.pnlTop.Controls.Add(Me.lblType)
         Me.pnlTop.Controls.Add(Me.cmbType)
+        Me.pnlTop.Controls.Add(Me.lblProj)
+        Me.pnlTop.Controls.Add(Me.cmbProj)
         Me.pnlTop.Controls.Add(Me.lblFrom)
         Me.pnlTop.Controls.Add(Me.dateFrom)
         Me.pnlTop.Controls.Add(Me.lblTo)
@@ -188,22 +210,23 @@ Partial Class frmNewPTO
         Me.pnlTop.Controls.Add(Me.txtDesc)
         Me.pnlTop.Dock = System.Windows.Forms.DockStyle.Top
         Me.pnlTop.Name = "pnlTop"
-        Me.pnlTop.Size = New System.Drawing.Size(560, 128)
+        Me.pnlTop.Size = New System.Drawing.Size(560, 152)
         '
         'frmNewPTO
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(560, 400)
+        Me.ClientSize = New System.Drawing.Size(560, 420)
         Me.Controls.Add(Me.gridPTO)
         Me.Controls.Add(Me.pnlTop)
         Me.Controls.Add(Me._frmNewPTO_Toolbars_Dock_Area_Top)
-        Me.MinimumSize = New System.Drawing.Size(520, 300)
+        Me.MinimumSize = New System.Drawing.Size(520, 320)
         Me.Name = "frmNewPTO"
         Me.Text = "Request Time Off"
         CType(Me.TB, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.cmbEmp, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.cmbType, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.cmbProj, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.gridPTO, System.ComponentModel.ISupportInitialize).EndInit()
         Me.pnlTop.ResumeLayout(False)
         Me.pnlTop.PerformLayout()

@@ -69,7 +69,6 @@ Partial Class frmPTO
         Me.cmbStatus.Name = "cmbStatus"
         Me.cmbStatus.Size = New System.Drawing.Size(120, 21)
         Me.cmbStatus.TabIndex = 0
-        Me.cmbStatus.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         '
         'gridPTO
         '

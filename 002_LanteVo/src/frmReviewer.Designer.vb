@@ -74,7 +74,6 @@ Partial Class frmReviewer
         Me.cmbType.Name = "cmbType"
         Me.cmbType.Size = New System.Drawing.Size(120, 21)
         Me.cmbType.TabIndex = 0
-        Me.cmbType.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         '
         'lblEmp
         '

@@ -95,7 +95,6 @@ Partial Class frmTimeCard
         Me.cmbViewBy.Name = "cmbViewBy"
         Me.cmbViewBy.Size = New System.Drawing.Size(120, 21)
         Me.cmbViewBy.TabIndex = 0
-        Me.cmbViewBy.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         '
         'lblEmp
         '
@@ -126,7 +125,6 @@ Partial Class frmTimeCard
         Me.cmbTimeFrame.Name = "cmbTimeFrame"
         Me.cmbTimeFrame.Size = New System.Drawing.Size(120, 21)
         Me.cmbTimeFrame.TabIndex = 2
-        Me.cmbTimeFrame.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         '
         'lblFrom
         '

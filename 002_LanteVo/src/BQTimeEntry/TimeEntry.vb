@@ -309,6 +309,9 @@ Namespace BQTimeEntry
             End Select
         End Sub
 
+        ''' <summary>The leave activities whose time entries are time off (PTO) requests.</summary>
+        Friend Const PTOActivitySql As String = "'COMP','VAC','SICK','HOL'"
+
         Friend ReadOnly TimeFrames As String() = {"Today", "This Week", "Last Week", "This Month", "Last Month", "This Year", "All", "Custom"}
 
         ''' <summary>Active employees; only the user when pSelfOnly.</summary>
@@ -339,6 +342,91 @@ Namespace BQTimeEntry
             pCombo.ValueMember = pKey
             pCombo.DisplayMember = pKey
         End Sub
+
+        ''' <summary>
+        ''' Shows only the listed columns ("Key|Caption"), in that order, and hides the rest;
+        ''' columns the data lacks are skipped.
+        ''' </summary>
+        Friend Sub ShowColumns(ByVal pBand As Infragistics.Win.UltraWinGrid.UltraGridBand, ByVal ParamArray pCols() As String)
+            For li As Integer = 0 To pBand.Columns.Count - 1
+                pBand.Columns(li).Hidden = True
+            Next
+            For li As Integer = 0 To pCols.Length - 1
+                Dim ls_Part() As String = pCols(li).Split("|"c)
+                If pBand.Columns.Exists(ls_Part(0)) Then
+                    With pBand.Columns(ls_Part(0))
+                        .Hidden = False
+                        .Header.Caption = ls_Part(ls_Part.Length - 1)
+                        .Header.VisiblePosition = li
+                    End With
+                End If
+            Next
+        End Sub
+
+        ''' <summary>Shows ApprovalStatus as text: blank, Submitted (1), Approved (2), Rejected (4).</summary>
+        Friend Sub ApprovalValueList(ByVal pLayout As Infragistics.Win.UltraWinGrid.UltraGridLayout, ByVal pBand As Infragistics.Win.UltraWinGrid.UltraGridBand)
+            If Not pBand.Columns.Exists("ApprovalStatus") Then Exit Sub
+            If Not pLayout.ValueLists.Exists("Approval") Then
+                Dim lo_List As Infragistics.Win.ValueList = pLayout.ValueLists.Add("Approval")
+                lo_List.ValueListItems.Add(0).DisplayText = ""
+                lo_List.ValueListItems.Add(1).DisplayText = "Submitted"
+                lo_List.ValueListItems.Add(2).DisplayText = "Approved"
+                lo_List.ValueListItems.Add(4).DisplayText = "Rejected"
+            End If
+            pBand.Columns("ApprovalStatus").ValueList = pLayout.ValueLists("Approval")
+            pBand.Columns("ApprovalStatus").CellActivation = Infragistics.Win.UltraWinGrid.Activation.NoEdit
+        End Sub
+
+        ''' <summary>Makes a column a drop-down of the keys of a list.</summary>
+        Friend Sub KeyValueList(ByVal pLayout As Infragistics.Win.UltraWinGrid.UltraGridLayout, ByVal pBand As Infragistics.Win.UltraWinGrid.UltraGridBand,
+                                ByVal pColumn As String, ByVal pList As DataTable, ByVal pKey As String)
+            If Not pBand.Columns.Exists(pColumn) OrElse pList Is Nothing Then Exit Sub
+            Dim ls_Name As String = "lst" & pColumn
+            If pLayout.ValueLists.Exists(ls_Name) Then pLayout.ValueLists.Remove(ls_Name)
+            Dim lo_List As Infragistics.Win.ValueList = pLayout.ValueLists.Add(ls_Name)
+            For Each lo_Row As DataRow In pList.Rows
+                lo_List.ValueListItems.Add(lo_Row(pKey) & "").DisplayText = lo_Row(pKey) & ""
+            Next
+            pBand.Columns(pColumn).ValueList = lo_List
+        End Sub
+
+        ''' <summary>Sends a grid to a spreadsheet and opens it, as the main window's export does.</summary>
+        Friend Sub ExportGrid(ByVal pGrid As Infragistics.Win.UltraWinGrid.UltraGrid)
+            Dim ls_Sheet As String = gp_SendToExcel(pGrid)
+            If ls_Sheet <> "" Then gp_Navigate(frmMain.DefInstance, ls_Sheet)
+        End Sub
+
+        ''' <summary>The selected rows, or the active row when none is selected.</summary>
+        Friend Function SelectedRows(ByVal pGrid As Infragistics.Win.UltraWinGrid.UltraGrid) As List(Of Infragistics.Win.UltraWinGrid.UltraGridRow)
+            Dim lo_Rows As New List(Of Infragistics.Win.UltraWinGrid.UltraGridRow)
+            For li As Integer = 0 To pGrid.Selected.Rows.Count - 1
+                lo_Rows.Add(pGrid.Selected.Rows(li))
+            Next
+            If lo_Rows.Count = 0 AndAlso pGrid.ActiveRow IsNot Nothing Then lo_Rows.Add(pGrid.ActiveRow)
+            Return lo_Rows
+        End Function
+
+        ''' <summary>Sets ApprovalStatus (and IsApproved) of the given entries of TimeEntry or ExpenseLog.</summary>
+        Friend Function SetApproval(ByVal cn As OleDbConnection, ByVal pTable As String, ByVal pKeyColumn As String, ByVal pIDs As IEnumerable(Of Object), ByVal pStatus As Integer) As Integer
+            Dim li_Count As Integer = 0
+            Dim lb_HasIsApproved As Boolean = Table(cn, "SELECT * FROM " & pTable & " WHERE 1=2").Columns.Contains("IsApproved")
+            For Each lo_ID As Object In pIDs
+                If lb_HasIsApproved Then
+                    li_Count += Exec(cn, "UPDATE " & pTable & " SET ApprovalStatus = ?, IsApproved = ? WHERE " & pKeyColumn & " = ?", pStatus, If(pStatus = 2, -1, 0), lo_ID)
+                Else
+                    li_Count += Exec(cn, "UPDATE " & pTable & " SET ApprovalStatus = ? WHERE " & pKeyColumn & " = ?", pStatus, lo_ID)
+                End If
+            Next
+            Return li_Count
+        End Function
+
+        ''' <summary>The charge of an expense: units times cost, plus the markup percent.</summary>
+        Friend Function ExpenseCharge(ByVal pUnits As Object, ByVal pCost As Object, ByVal pMarkup As Object) As Decimal
+            Dim ld_Units As Decimal = If(IsNumeric(pUnits), CDec(pUnits), 0D)
+            Dim ld_Cost As Decimal = If(IsNumeric(pCost), CDec(pCost), 0D)
+            Dim ld_Markup As Decimal = If(IsNumeric(pMarkup), CDec(pMarkup), 0D)
+            Return Math.Round(ld_Units * ld_Cost * (1D + ld_Markup / 100D), 2)
+        End Function
 
         ''' <summary>True when pValue is a key of the list.</summary>
         Friend Function InList(ByVal pList As DataTable, ByVal pKey As String, ByVal pValue As Object) As Boolean
