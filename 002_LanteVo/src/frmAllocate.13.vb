@@ -203,7 +203,7 @@ Partial Public Class frmAllocate
 				gp_PrintReport("PV", SelectiaRptName, SelectiaRecFor, 2, lParamFields, lParamValues, "", True, "", False, Nothing, False, False, "", Nothing, "")
 			Else
 				' The preview needs an installed printer, so it stops here when there is none.
-				If Printing.PrinterSettings.InstalledPrinters.Count = 0 Then
+				If System.Drawing.Printing.PrinterSettings.InstalledPrinters.Count = 0 Then
 					MessageBox.Show("No printers are installed.", My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
 					Exit Sub
 				End If
