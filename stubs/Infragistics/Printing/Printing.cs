@@ -9,6 +9,22 @@ using System.Windows.Forms;
 
 namespace Infragistics.Win.Printing
 {
+    internal static class TextDrawing
+    {
+        /// <summary>Draws one line of text aligned in <paramref name="bounds"/> and centred vertically, cut short
+        /// with an ellipsis to fit. It is neither clipped nor laid out in a rectangle: Mono prints no such text.</summary>
+        internal static void Draw(Graphics g, string text, Font font, Brush brush, RectangleF bounds, StringAlignment align)
+        {
+            if (string.IsNullOrEmpty(text) || bounds.Width <= 0) return;
+            SizeF size = g.MeasureString(text, font);
+            for (int n = text.Length - 1; size.Width > bounds.Width && n > 0; n--)
+                size = g.MeasureString(text = text.Substring(0, n) + "\u2026", font);
+            if (size.Width > bounds.Width) return;
+            float x = align == StringAlignment.Center ? bounds.X + (bounds.Width - size.Width) / 2 : align == StringAlignment.Far ? bounds.Right - size.Width : bounds.X;
+            g.DrawString(text, font, brush, x, bounds.Y + (bounds.Height - size.Height) / 2);
+        }
+    }
+
     public class HeaderFooterSection
     {
         public string TextLeft { get; set; }
@@ -18,10 +34,8 @@ namespace Infragistics.Win.Printing
 
         internal void Draw(Graphics g, Font font, Rectangle bounds, int page, int pages)
         {
-            var format = new StringFormat { LineAlignment = StringAlignment.Center, FormatFlags = StringFormatFlags.NoWrap };
-            g.DrawString(Fill(TextLeft, page, pages), font, Brushes.Black, bounds, format);
-            format.Alignment = StringAlignment.Far;
-            g.DrawString(Fill(TextRight, page, pages), font, Brushes.Black, bounds, format);
+            TextDrawing.Draw(g, Fill(TextLeft, page, pages), font, Brushes.Black, bounds, StringAlignment.Near);
+            TextDrawing.Draw(g, Fill(TextRight, page, pages), font, Brushes.Black, bounds, StringAlignment.Far);
         }
 
         private static string Fill(string text, int page, int pages) =>
@@ -42,6 +56,7 @@ namespace Infragistics.Win.Printing
         public const string TotalPagesToken = "[TotalPages]";
 
         private int page, pages;
+        private static readonly Font HeaderFooterFont = new Font(FontFamily.GenericSansSerif, 8f);
 
         public UltraPrintDocument() { Page = new PageSection(this); }
         public UltraPrintDocument(IContainer container) : this() { container?.Add(this); }
@@ -57,20 +72,42 @@ namespace Infragistics.Win.Printing
             pages = -1;
         }
 
+        /// <summary>Mono's preview draws each page on a bitmap of the paper's portrait size, so a landscape
+        /// page is previewed on paper of swapped sides.</summary>
+        protected override void OnQueryPageSettings(QueryPageSettingsEventArgs e)
+        {
+            base.OnQueryPageSettings(e);
+            if (Type.GetType("Mono.Runtime") == null || !(PrintController?.IsPreview ?? false) || !e.PageSettings.Landscape) return;
+            PaperSize paper = e.PageSettings.PaperSize;
+            e.PageSettings = (PageSettings)e.PageSettings.Clone();
+            e.PageSettings.Landscape = false;
+            e.PageSettings.PaperSize = new PaperSize(paper.PaperName, paper.Height, paper.Width);
+        }
+
+        /// <summary>Each page is drawn on a picture of its margin bounds, then printed: Mono's printing places
+        /// text and clipping regions in units other than the shapes'.</summary>
         protected override void OnPrintPage(PrintPageEventArgs e)
         {
             base.OnPrintPage(e);
-            using (var font = new Font(FontFamily.GenericSansSerif, 8f))
+            const int scale = 2;
+            Rectangle m = e.MarginBounds;
+            using (var picture = new Bitmap(m.Width * scale, m.Height * scale))
             {
-                int lineHeight = font.Height + 6;
-                Rectangle m = e.MarginBounds;
-                int top = Header.IsEmpty ? m.Top : m.Top + lineHeight, bottom = Footer.IsEmpty ? m.Bottom : m.Bottom - lineHeight;
-                Rectangle content = Rectangle.FromLTRB(m.Left, top, m.Right, bottom);
-                if (pages < 0) pages = Math.Max(1, CountPages(e.Graphics, content));
-                page++;
-                if (!Header.IsEmpty) Header.Draw(e.Graphics, font, new Rectangle(m.Left, m.Top, m.Width, lineHeight), page, pages);
-                if (!Footer.IsEmpty) Footer.Draw(e.Graphics, font, new Rectangle(m.Left, bottom, m.Width, lineHeight), page, pages);
-                PrintPageContent(e.Graphics, content, page);
+                using (Graphics g = Graphics.FromImage(picture))
+                {
+                    g.Clear(Color.White);
+                    g.ScaleTransform(scale, scale);
+                    Font font = HeaderFooterFont;
+                    int lineHeight = font.Height + 6;
+                    int top = Header.IsEmpty ? 0 : lineHeight, bottom = Footer.IsEmpty ? m.Height : m.Height - lineHeight;
+                    var content = new Rectangle(0, top, m.Width, bottom - top);
+                    if (pages < 0) pages = Math.Max(1, CountPages(g, content));
+                    page++;
+                    if (!Header.IsEmpty) Header.Draw(g, font, new Rectangle(0, 0, m.Width, lineHeight), page, pages);
+                    if (!Footer.IsEmpty) Footer.Draw(g, font, new Rectangle(0, bottom, m.Width, lineHeight), page, pages);
+                    PrintPageContent(g, content, page);
+                }
+                e.Graphics.DrawImage(picture, m);
             }
             e.HasMorePages = page < pages;
         }
@@ -128,6 +165,8 @@ namespace Infragistics.Win.Printing
             Printing?.Invoke(this, e);
             if (!e.Cancel && Document != null)
             {
+                // The preview leaves its own controller on the document; printing goes to the printer.
+                Document.PrintController = new StandardPrintController();
                 Document.Print();
                 preview.InvalidatePreview();
             }

@@ -7,6 +7,7 @@ using System.Drawing;
 using System.Drawing.Drawing2D;
 using System.Globalization;
 using System.Windows.Forms;
+using Infragistics.Win.Printing;
 using Infragistics.Win.UltraWinSchedule;
 
 namespace Infragistics.Win.UltraWinGanttView
@@ -30,6 +31,15 @@ namespace Infragistics.Win.UltraWinGanttView
         private Task dragTask;
         private BarDragActions dragAction;
         private int dragX, dragDays;
+        private Font boldFont;
+
+        private Font BoldFont => boldFont ?? (boldFont = new Font(Font, FontStyle.Bold));
+
+        protected override void OnFontChanged(EventArgs e)
+        {
+            base.OnFontChanged(e);
+            boldFont = null;
+        }
 
         private void InitializeView()
         {
@@ -261,7 +271,6 @@ namespace Infragistics.Win.UltraWinGanttView
         internal void Render(Graphics g, Rectangle area, List<Column> columns, int firstRow, int rowCount, DateTime from, bool screen)
         {
             Font font = Font;
-            var format = new StringFormat { LineAlignment = StringAlignment.Center, Trimming = StringTrimming.EllipsisCharacter, FormatFlags = StringFormatFlags.NoWrap };
             int gridWidth = 0;
             foreach (Column c in columns) gridWidth += c.Width;
             if (screen) gridWidth = GridWidth(columns);
@@ -287,7 +296,7 @@ namespace Infragistics.Win.UltraWinGanttView
                 int left = area.Left;
                 foreach (Column c in columns)
                 {
-                    g.DrawString(c.Text, font, SystemBrushes.ControlText, new RectangleF(left + 3, area.Top, c.Width - 6, headerHeight), format);
+                    TextDrawing.Draw(g, c.Text, font, SystemBrushes.ControlText, new RectangleF(left + 3, area.Top, c.Width - 6, headerHeight), StringAlignment.Near);
                     g.DrawLine(SystemPens.ControlDark, left + c.Width - 1, area.Top, left + c.Width - 1, area.Bottom);
                     left += c.Width;
                 }
@@ -295,17 +304,18 @@ namespace Infragistics.Win.UltraWinGanttView
                 {
                     Task task = rows[i];
                     int top = rowTop(i);
-                    if (screen && task == activeTask) g.FillRectangle(SystemBrushes.Highlight, area.Left, top, area.Width, RowHeight);
-                    Brush text = screen && task == activeTask ? SystemBrushes.HighlightText : SystemBrushes.WindowText;
-                    using (var bold = task.IsSummary ? new Font(font, FontStyle.Bold) : null)
+                    if (screen && task == activeTask)
                     {
-                        left = area.Left;
-                        foreach (Column c in columns)
-                        {
-                            int indent = c.Field == TaskField.Name && task.Parent != null ? 14 : 3;
-                            g.DrawString(CellText(task, c.Field), bold ?? font, text, new RectangleF(left + indent, top, c.Width - indent - 3, RowHeight), format);
-                            left += c.Width;
-                        }
+                        g.FillRectangle(SystemBrushes.Highlight, area.Left, top, gridWidth, RowHeight);
+                        using (var tint = new SolidBrush(Color.FromArgb(40, SystemColors.Highlight))) g.FillRectangle(tint, timeLeft, top, area.Right - timeLeft, RowHeight);
+                    }
+                    Brush text = screen && task == activeTask ? SystemBrushes.HighlightText : SystemBrushes.WindowText;
+                    left = area.Left;
+                    foreach (Column c in columns)
+                    {
+                        int indent = c.Field == TaskField.Name && task.Parent != null ? 14 : 3;
+                        TextDrawing.Draw(g, CellText(task, c.Field), task.IsSummary ? BoldFont : font, text, new RectangleF(left + indent, top, c.Width - indent - 3, RowHeight), StringAlignment.Near);
+                        left += c.Width;
                     }
                     g.DrawLine(gridPen, area.Left, top + RowHeight - 1, area.Right, top + RowHeight - 1);
                 }
@@ -313,7 +323,6 @@ namespace Infragistics.Win.UltraWinGanttView
                 // Timeline headers, one row per interval, and the primary interval's column lines.
                 g.SetClip(Rectangle.FromLTRB(timeLeft, area.Top, area.Right, area.Bottom));
                 g.FillRectangle(timeHeaderBrush, timeLeft, area.Top, area.Right - timeLeft, headerHeight);
-                var centre = new StringFormat(format) { Alignment = StringAlignment.Center };
                 for (int h = 0; h < headers.Count; h++)
                 {
                     DateInterval interval = headers[h];
@@ -324,7 +333,7 @@ namespace Infragistics.Win.UltraWinGanttView
                     {
                         float x1 = x(d), x2 = x(Step(d, interval.IntervalUnits, n));
                         g.DrawLine(SystemPens.ControlDark, x1, top, x1, primary ? area.Bottom : top + HeaderRowHeight);
-                        g.DrawString(Label(d, interval.IntervalUnits), font, SystemBrushes.ControlText, new RectangleF(x1, top, x2 - x1, HeaderRowHeight), centre);
+                        TextDrawing.Draw(g, Label(d, interval.IntervalUnits), font, SystemBrushes.ControlText, new RectangleF(x1, top, x2 - x1, HeaderRowHeight), StringAlignment.Center);
                     }
                     g.DrawLine(SystemPens.ControlDark, timeLeft, top + HeaderRowHeight - 1, area.Right, top + HeaderRowHeight - 1);
                 }
@@ -357,7 +366,7 @@ namespace Infragistics.Win.UltraWinGanttView
                     g.DrawRectangle(Pens.DimGray, x1, barTop, x2 - x1, barHeight);
                     string inside = bars.BarTextInside == UltraWinSchedule.TaskUI.BarTextField.PercentComplete ? task.PercentComplete.ToString("0.##") + "%"
                         : bars.BarTextInside == UltraWinSchedule.TaskUI.BarTextField.Name ? task.Name : null;
-                    if (inside != null) g.DrawString(inside, font, Brushes.White, new RectangleF(x1, barTop, x2 - x1, barHeight), centre);
+                    if (inside != null) TextDrawing.Draw(g, inside, font, Brushes.White, new RectangleF(x1, barTop, x2 - x1, barHeight), StringAlignment.Center);
                     if (screen && task == dragTask && dragDays != 0)
                     {
                         DragResult(out DateTime s, out TimeSpan dur);
@@ -465,6 +474,7 @@ namespace Infragistics.Win.UltraWinGanttView
             Task task = dragTask;
             if (task == null) return;
             bool moved = false;
+            dragDays = (int)Math.Round((e.X - dragX) / PixelsPerDay);
             if (dragDays != 0)
             {
                 DragResult(out DateTime start, out TimeSpan duration);
