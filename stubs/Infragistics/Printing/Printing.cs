@@ -6,6 +6,7 @@ using System.ComponentModel;
 using System.Drawing;
 using System.Drawing.Printing;
 using System.Windows.Forms;
+using Infragistics.Win.UltraWinToolbars;
 
 namespace Infragistics.Win.Printing
 {
@@ -121,7 +122,8 @@ namespace Infragistics.Win.Printing
 
     public class PrintingEventArgs : CancelEventArgs { }
 
-    /// <summary>A print preview window; its Print button raises Printing, and prints unless cancelled.</summary>
+    /// <summary>A print preview window: its "MenuBar" toolbar prints (raising Printing first, which may cancel)
+    /// and closes, its "View" toolbar zooms and turns pages.</summary>
     public class UltraPrintPreviewDialog : Form
     {
         private readonly PrintPreviewControl preview = new PrintPreviewControl { Dock = DockStyle.Fill, AutoZoom = true };
@@ -130,27 +132,51 @@ namespace Infragistics.Win.Printing
         {
             Text = "Print Preview";
             ShowInTaskbar = false;
-            var tools = new ToolStrip { Dock = DockStyle.Top };
-            tools.Items.Add("Print...", null, (s, e) => PrintDocument());
-            tools.Items.Add("Zoom In", null, (s, e) => { preview.AutoZoom = false; preview.Zoom *= 1.25; });
-            tools.Items.Add("Zoom Out", null, (s, e) => { preview.AutoZoom = false; preview.Zoom /= 1.25; });
-            tools.Items.Add("Whole Page", null, (s, e) => preview.AutoZoom = true);
-            tools.Items.Add("Previous Page", null, (s, e) => preview.StartPage = Math.Max(0, preview.StartPage - 1));
-            tools.Items.Add("Next Page", null, (s, e) => preview.StartPage++);
-            tools.Items.Add("Close", null, (s, e) => Close());
             Controls.Add(preview);
-            Controls.Add(tools);
+            var menuBar = new UltraToolbar("MenuBar") { IsMainMenuBar = true };
+            var view = new UltraToolbar("View");
+            AddTools(menuBar, "Print", "Print...", "Close", "Close");
+            AddTools(view, "ZoomIn", "Zoom In", "ZoomOut", "Zoom Out", "WholePage", "Whole Page", "PreviousPage", "Previous Page", "NextPage", "Next Page");
+            ToolbarsManager.Toolbars.AddRange(new[] { menuBar, view });
+            ToolbarsManager.ToolClick += (s, e) => OnToolClick(e.Tool.Key);
+            ToolbarsManager.DockWithinContainer = this;
         }
 
         public UltraPrintPreviewDialog(IContainer container) : this() { container?.Add(this); }
 
         public PrintDocument Document { get => preview.Document; set => preview.Document = value; }
-        public object Style { get; set; }
+        public ToolbarStyle Style { get => ToolbarsManager.Style; set => ToolbarsManager.Style = value; }
         public bool ThumbnailAreaVisible { get; set; }
         public bool StatusBarVisible { get; set; }
-        public object ToolbarsManager { get; set; }
+        public UltraToolbarsManager ToolbarsManager { get; } = new UltraToolbarsManager();
 
         public event EventHandler<PrintingEventArgs> Printing;
+
+        /// <summary>Adds button tools given as key, caption, key, caption, … to the toolbar.</summary>
+        private void AddTools(UltraToolbar toolbar, params string[] keysAndCaptions)
+        {
+            for (int i = 0; i < keysAndCaptions.Length; i += 2)
+            {
+                var tool = new ButtonTool(keysAndCaptions[i]);
+                tool.SharedProps.Caption = keysAndCaptions[i + 1];
+                ToolbarsManager.Tools.AddRange(new ToolBase[] { tool });
+                toolbar.Tools.AddRange(new ToolBase[] { tool });
+            }
+        }
+
+        private void OnToolClick(string key)
+        {
+            switch (key)
+            {
+                case "Print": PrintDocument(); break;
+                case "Close": Close(); break;
+                case "ZoomIn": preview.AutoZoom = false; preview.Zoom *= 1.25; break;
+                case "ZoomOut": preview.AutoZoom = false; preview.Zoom /= 1.25; break;
+                case "WholePage": preview.AutoZoom = true; break;
+                case "PreviousPage": preview.StartPage = Math.Max(0, preview.StartPage - 1); break;
+                case "NextPage": preview.StartPage++; break;
+            }
+        }
 
         /// <summary>The preview is made when the window shows, after the caller has set up the document.</summary>
         protected override void OnShown(EventArgs e)
@@ -170,6 +196,12 @@ namespace Infragistics.Win.Printing
                 Document.Print();
                 preview.InvalidatePreview();
             }
+        }
+
+        protected override void Dispose(bool disposing)
+        {
+            if (disposing) ToolbarsManager.Dispose();
+            base.Dispose(disposing);
         }
     }
 }

@@ -41,7 +41,7 @@ namespace Infragistics.Win.UltraWinGanttView
     public class GridSettings
     {
         public GanttViewColumnSettingsCollection ColumnSettings { get; } = new GanttViewColumnSettingsCollection();
-        public object RowSelectorHeaderStyle { get; set; }
+        public UltraWinGrid.RowSelectorHeaderStyle RowSelectorHeaderStyle { get; set; }
         public bool AllowChangeIndentation { get; set; } = true;
         public Appearance ColumnHeaderAppearance { get; set; } = new Appearance();
     }
