@@ -111,7 +111,7 @@ namespace Infragistics.Win.UltraWinGanttView
                 if (t.StartDateTime < first) first = t.StartDateTime;
                 if (t.EndDateTimeResolved > last) last = t.EndDateTimeResolved;
             }
-            scrollOrigin = first.Date.AddDays(-30);
+            scrollOrigin = first > DateTime.MinValue.AddDays(30) ? first.Date.AddDays(-30) : DateTime.MinValue;
             int visibleDays = Math.Max(1, (int)(VisibleEnd - viewStart).TotalDays);
             hScroll.LargeChange = visibleDays;
             hScroll.SmallChange = Math.Max(1, visibleDays / 10);
@@ -245,12 +245,13 @@ namespace Infragistics.Win.UltraWinGanttView
             }
         }
 
-        private static string Label(DateTime d, DateIntervalUnits units)
+        /// <summary>A header cell's text: months show their year only in an upper header row.</summary>
+        private static string Label(DateTime d, DateIntervalUnits units, bool primary)
         {
             switch (units)
             {
                 case DateIntervalUnits.Weeks: return d.ToString("MMM d");
-                case DateIntervalUnits.Months: return d.ToString("MMM yyyy");
+                case DateIntervalUnits.Months: return d.ToString(primary ? "MMM" : "MMM yyyy");
                 case DateIntervalUnits.Years: return d.ToString("yyyy");
                 default: return d.ToString("ddd d");
             }
@@ -333,7 +334,7 @@ namespace Infragistics.Win.UltraWinGanttView
                     {
                         float x1 = x(d), x2 = x(Step(d, interval.IntervalUnits, n));
                         g.DrawLine(SystemPens.ControlDark, x1, top, x1, primary ? area.Bottom : top + HeaderRowHeight);
-                        TextDrawing.Draw(g, Label(d, interval.IntervalUnits), font, SystemBrushes.ControlText, new RectangleF(x1, top, x2 - x1, HeaderRowHeight), StringAlignment.Center);
+                        TextDrawing.Draw(g, Label(d, interval.IntervalUnits, primary), font, SystemBrushes.ControlText, new RectangleF(x1, top, x2 - x1, HeaderRowHeight), StringAlignment.Center);
                     }
                     g.DrawLine(SystemPens.ControlDark, timeLeft, top + HeaderRowHeight - 1, area.Right, top + HeaderRowHeight - 1);
                 }
