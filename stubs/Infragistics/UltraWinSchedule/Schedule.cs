@@ -30,9 +30,8 @@ namespace Infragistics.Win.UltraWinSchedule
 
     public class TaskConstraintViolationEventArgs : CancelEventArgs
     {
-        public TaskConstraintViolationEventArgs(Task task, TaskConstraint constraint) { Task = task; Constraint = constraint; }
+        public TaskConstraintViolationEventArgs(Task task) { Task = task; }
         public Task Task { get; }
-        public TaskConstraint Constraint { get; }
         /// <summary>Whether the user is asked before the change overrides the constraint.</summary>
         public bool PromptUser { get; set; } = true;
     }
@@ -72,7 +71,7 @@ namespace Infragistics.Win.UltraWinSchedule
         /// With no answer the change wins and the constraint is dropped; asked, the user decides.</summary>
         internal bool ConfirmConstraintViolation(Task task)
         {
-            var e = new TaskConstraintViolationEventArgs(task, task.Constraint);
+            var e = new TaskConstraintViolationEventArgs(task);
             TaskConstraintViolation?.Invoke(this, e);
             if (!e.Cancel && e.PromptUser)
                 e.Cancel = System.Windows.Forms.MessageBox.Show(
