@@ -6,9 +6,26 @@ using System.ComponentModel;
 using System.Drawing;
 using System.Drawing.Printing;
 using System.Windows.Forms;
+using Infragistics.Win.UltraWinToolbars;
 
 namespace Infragistics.Win.Printing
 {
+    internal static class TextDrawing
+    {
+        /// <summary>Draws one line of text aligned in <paramref name="bounds"/> and centred vertically, cut short
+        /// with an ellipsis to fit. It is neither clipped nor laid out in a rectangle: Mono prints no such text.</summary>
+        internal static void Draw(Graphics g, string text, Font font, Brush brush, RectangleF bounds, StringAlignment align)
+        {
+            if (string.IsNullOrEmpty(text) || bounds.Width <= 0) return;
+            SizeF size = g.MeasureString(text, font);
+            for (int n = text.Length - 1; size.Width > bounds.Width && n > 0; n--)
+                size = g.MeasureString(text = text.Substring(0, n) + "\u2026", font);
+            if (size.Width > bounds.Width) return;
+            float x = align == StringAlignment.Center ? bounds.X + (bounds.Width - size.Width) / 2 : align == StringAlignment.Far ? bounds.Right - size.Width : bounds.X;
+            g.DrawString(text, font, brush, x, bounds.Y + (bounds.Height - size.Height) / 2);
+        }
+    }
+
     public class HeaderFooterSection
     {
         public string TextLeft { get; set; }
@@ -18,10 +35,8 @@ namespace Infragistics.Win.Printing
 
         internal void Draw(Graphics g, Font font, Rectangle bounds, int page, int pages)
         {
-            var format = new StringFormat { LineAlignment = StringAlignment.Center, FormatFlags = StringFormatFlags.NoWrap };
-            g.DrawString(Fill(TextLeft, page, pages), font, Brushes.Black, bounds, format);
-            format.Alignment = StringAlignment.Far;
-            g.DrawString(Fill(TextRight, page, pages), font, Brushes.Black, bounds, format);
+            TextDrawing.Draw(g, Fill(TextLeft, page, pages), font, Brushes.Black, bounds, StringAlignment.Near);
+            TextDrawing.Draw(g, Fill(TextRight, page, pages), font, Brushes.Black, bounds, StringAlignment.Far);
         }
 
         private static string Fill(string text, int page, int pages) =>
@@ -42,6 +57,7 @@ namespace Infragistics.Win.Printing
         public const string TotalPagesToken = "[TotalPages]";
 
         private int page, pages;
+        private static readonly Font HeaderFooterFont = new Font(FontFamily.GenericSansSerif, 8f);
 
         public UltraPrintDocument() { Page = new PageSection(this); }
         public UltraPrintDocument(IContainer container) : this() { container?.Add(this); }
@@ -57,20 +73,42 @@ namespace Infragistics.Win.Printing
             pages = -1;
         }
 
+        /// <summary>Mono's preview draws each page on a bitmap of the paper's portrait size, so a landscape
+        /// page is previewed on paper of swapped sides.</summary>
+        protected override void OnQueryPageSettings(QueryPageSettingsEventArgs e)
+        {
+            base.OnQueryPageSettings(e);
+            if (Type.GetType("Mono.Runtime") == null || !(PrintController?.IsPreview ?? false) || !e.PageSettings.Landscape) return;
+            PaperSize paper = e.PageSettings.PaperSize;
+            e.PageSettings = (PageSettings)e.PageSettings.Clone();
+            e.PageSettings.Landscape = false;
+            e.PageSettings.PaperSize = new PaperSize(paper.PaperName, paper.Height, paper.Width);
+        }
+
+        /// <summary>Each page is drawn on a picture of its margin bounds, then printed: Mono's printing places
+        /// text and clipping regions in units other than the shapes'.</summary>
         protected override void OnPrintPage(PrintPageEventArgs e)
         {
             base.OnPrintPage(e);
-            using (var font = new Font(FontFamily.GenericSansSerif, 8f))
+            const int scale = 2;
+            Rectangle m = e.MarginBounds;
+            using (var picture = new Bitmap(m.Width * scale, m.Height * scale))
             {
-                int lineHeight = font.Height + 6;
-                Rectangle m = e.MarginBounds;
-                int top = Header.IsEmpty ? m.Top : m.Top + lineHeight, bottom = Footer.IsEmpty ? m.Bottom : m.Bottom - lineHeight;
-                Rectangle content = Rectangle.FromLTRB(m.Left, top, m.Right, bottom);
-                if (pages < 0) pages = Math.Max(1, CountPages(e.Graphics, content));
-                page++;
-                if (!Header.IsEmpty) Header.Draw(e.Graphics, font, new Rectangle(m.Left, m.Top, m.Width, lineHeight), page, pages);
-                if (!Footer.IsEmpty) Footer.Draw(e.Graphics, font, new Rectangle(m.Left, bottom, m.Width, lineHeight), page, pages);
-                PrintPageContent(e.Graphics, content, page);
+                using (Graphics g = Graphics.FromImage(picture))
+                {
+                    g.Clear(Color.White);
+                    g.ScaleTransform(scale, scale);
+                    Font font = HeaderFooterFont;
+                    int lineHeight = font.Height + 6;
+                    int top = Header.IsEmpty ? 0 : lineHeight, bottom = Footer.IsEmpty ? m.Height : m.Height - lineHeight;
+                    var content = new Rectangle(0, top, m.Width, bottom - top);
+                    if (pages < 0) pages = Math.Max(1, CountPages(g, content));
+                    page++;
+                    if (!Header.IsEmpty) Header.Draw(g, font, new Rectangle(0, 0, m.Width, lineHeight), page, pages);
+                    if (!Footer.IsEmpty) Footer.Draw(g, font, new Rectangle(0, bottom, m.Width, lineHeight), page, pages);
+                    PrintPageContent(g, content, page);
+                }
+                e.Graphics.DrawImage(picture, m);
             }
             e.HasMorePages = page < pages;
         }
@@ -84,7 +122,8 @@ namespace Infragistics.Win.Printing
 
     public class PrintingEventArgs : CancelEventArgs { }
 
-    /// <summary>A print preview window; its Print button raises Printing, and prints unless cancelled.</summary>
+    /// <summary>A print preview window: its "MenuBar" toolbar prints (raising Printing first, which may cancel)
+    /// and closes, its "View" toolbar zooms and turns pages.</summary>
     public class UltraPrintPreviewDialog : Form
     {
         private readonly PrintPreviewControl preview = new PrintPreviewControl { Dock = DockStyle.Fill, AutoZoom = true };
@@ -93,27 +132,51 @@ namespace Infragistics.Win.Printing
         {
             Text = "Print Preview";
             ShowInTaskbar = false;
-            var tools = new ToolStrip { Dock = DockStyle.Top };
-            tools.Items.Add("Print...", null, (s, e) => PrintDocument());
-            tools.Items.Add("Zoom In", null, (s, e) => { preview.AutoZoom = false; preview.Zoom *= 1.25; });
-            tools.Items.Add("Zoom Out", null, (s, e) => { preview.AutoZoom = false; preview.Zoom /= 1.25; });
-            tools.Items.Add("Whole Page", null, (s, e) => preview.AutoZoom = true);
-            tools.Items.Add("Previous Page", null, (s, e) => preview.StartPage = Math.Max(0, preview.StartPage - 1));
-            tools.Items.Add("Next Page", null, (s, e) => preview.StartPage++);
-            tools.Items.Add("Close", null, (s, e) => Close());
             Controls.Add(preview);
-            Controls.Add(tools);
+            var menuBar = new UltraToolbar("MenuBar") { IsMainMenuBar = true };
+            var view = new UltraToolbar("View");
+            AddTools(menuBar, "Print", "Print...", "Close", "Close");
+            AddTools(view, "ZoomIn", "Zoom In", "ZoomOut", "Zoom Out", "WholePage", "Whole Page", "PreviousPage", "Previous Page", "NextPage", "Next Page");
+            ToolbarsManager.Toolbars.AddRange(new[] { menuBar, view });
+            ToolbarsManager.ToolClick += (s, e) => OnToolClick(e.Tool.Key);
+            ToolbarsManager.DockWithinContainer = this;
         }
 
         public UltraPrintPreviewDialog(IContainer container) : this() { container?.Add(this); }
 
         public PrintDocument Document { get => preview.Document; set => preview.Document = value; }
-        public object Style { get; set; }
+        public ToolbarStyle Style { get => ToolbarsManager.Style; set => ToolbarsManager.Style = value; }
         public bool ThumbnailAreaVisible { get; set; }
         public bool StatusBarVisible { get; set; }
-        public object ToolbarsManager { get; set; }
+        public UltraToolbarsManager ToolbarsManager { get; } = new UltraToolbarsManager();
 
         public event EventHandler<PrintingEventArgs> Printing;
+
+        /// <summary>Adds button tools given as key, caption, key, caption, … to the toolbar.</summary>
+        private void AddTools(UltraToolbar toolbar, params string[] keysAndCaptions)
+        {
+            for (int i = 0; i < keysAndCaptions.Length; i += 2)
+            {
+                var tool = new ButtonTool(keysAndCaptions[i]);
+                tool.SharedProps.Caption = keysAndCaptions[i + 1];
+                ToolbarsManager.Tools.AddRange(new ToolBase[] { tool });
+                toolbar.Tools.AddRange(new ToolBase[] { tool });
+            }
+        }
+
+        private void OnToolClick(string key)
+        {
+            switch (key)
+            {
+                case "Print": PrintDocument(); break;
+                case "Close": Close(); break;
+                case "ZoomIn": preview.AutoZoom = false; preview.Zoom *= 1.25; break;
+                case "ZoomOut": preview.AutoZoom = false; preview.Zoom /= 1.25; break;
+                case "WholePage": preview.AutoZoom = true; break;
+                case "PreviousPage": preview.StartPage = Math.Max(0, preview.StartPage - 1); break;
+                case "NextPage": preview.StartPage++; break;
+            }
+        }
 
         /// <summary>The preview is made when the window shows, after the caller has set up the document.</summary>
         protected override void OnShown(EventArgs e)
@@ -128,9 +191,17 @@ namespace Infragistics.Win.Printing
             Printing?.Invoke(this, e);
             if (!e.Cancel && Document != null)
             {
+                // The preview leaves its own controller on the document; printing goes to the printer.
+                Document.PrintController = new StandardPrintController();
                 Document.Print();
                 preview.InvalidatePreview();
             }
+        }
+
+        protected override void Dispose(bool disposing)
+        {
+            if (disposing) ToolbarsManager.Dispose();
+            base.Dispose(disposing);
         }
     }
 }
