@@ -657,6 +657,12 @@ namespace Infragistics.Win.UltraWinGrid
             if (quiet || e.Button != MouseButtons.Left || e.RowIndex < 0) return;
             var row = RowAt(e.RowIndex);
             if (row == null || row.IsTemplate) return;
+            if (e.ColumnIndex < 0 && row != activeRow && FirstVisibleColumn() >= 0)
+            {
+                // A click on a row selector activates the row as well as selecting it.
+                try { View.CurrentCell = View[FirstVisibleColumn(), e.RowIndex]; } catch (InvalidOperationException) { }
+                if (row != activeRow) return;
+            }
             var type = row.Band.RowSelectType;
             if (type == SelectType.None) return;
             var list = Selected.Rows.List;
