@@ -29,7 +29,7 @@ namespace Infragistics.Win.Misc
 
         public UltraGroupBox()
         {
-            SetStyle(ControlStyles.ResizeRedraw | ControlStyles.OptimizedDoubleBuffer | ControlStyles.ContainerControl, true);
+            SetStyle(ControlStyles.ResizeRedraw | ControlStyles.ContainerControl, true);
             ContentPadding = new GroupBoxContentPadding(this);
         }
 

@@ -12,25 +12,32 @@ using System.Windows.Forms;
 
 namespace Infragistics.Win.UltraWinGrid
 {
-    /// <summary>Shows a control in a pop-up under its owner.</summary>
-    internal static class Popup
+    /// <summary>A pop-up that shows one control under its owner, again each time it is opened.</summary>
+    internal sealed class Popup : IDisposable
     {
-        public static ToolStripDropDown Show(Control owner, Control content, Size size, Action closed)
+        private readonly ToolStripDropDown dropDown = new ToolStripDropDown { Padding = Padding.Empty, AutoClose = true, DropShadowEnabled = false };
+        private readonly ToolStripControlHost host;
+
+        public Popup(Control content, Action closed)
         {
-            var popup = new ToolStripDropDown { Padding = Padding.Empty, AutoClose = true, DropShadowEnabled = false };
             content.Dock = DockStyle.None;
-            content.Size = size;
-            var host = new ToolStripControlHost(content) { Padding = Padding.Empty, Margin = Padding.Empty, AutoSize = false, Size = size };
-            popup.Items.Add(host);
-            popup.Closed += (s, e) =>
-            {
-                popup.Items.Remove(host);
-                host.Control.Parent?.Controls.Remove(content);
-                closed?.Invoke();
-            };
-            popup.Show(owner, new Point(0, owner.Height));
-            return popup;
+            host = new ToolStripControlHost(content) { Padding = Padding.Empty, Margin = Padding.Empty, AutoSize = false };
+            dropDown.Items.Add(host);
+            dropDown.Closed += (s, e) => { IsOpen = false; closed?.Invoke(); };
         }
+
+        public bool IsOpen { get; private set; }
+
+        public void Show(Control owner, Size size)
+        {
+            host.Control.Size = size;
+            host.Size = size;
+            IsOpen = true;
+            dropDown.Show(owner, new Point(0, owner.Height));
+        }
+
+        public void Close() { if (IsOpen) dropDown.Close(); }
+        public void Dispose() => dropDown.Dispose();
     }
 
     /// <summary>A text box with a button that drops down a list: the face of UltraCombo and of a list cell being edited.</summary>
@@ -69,7 +76,7 @@ namespace Infragistics.Win.UltraWinGrid
     public class UltraDropDownBase : UltraGridBase, IValueList
     {
         private UltraGridRow selectedRow;
-        private ToolStripDropDown popup;
+        private Popup popup;
         private Action<UltraGridRow> closedWith;
         private bool picked;
 
@@ -78,10 +85,17 @@ namespace Infragistics.Win.UltraWinGrid
             View.MultiSelect = false;
             View.RowHeadersVisible = false;
             View.BorderStyle = BorderStyle.FixedSingle;
-            View.CellClick += (s, e) => { if (e.RowIndex >= 0 && popup != null) PickHighlighted(); };
+            View.CellClick += (s, e) => { if (e.RowIndex >= 0 && IsListDroppedDown) PickHighlighted(); };
         }
 
         internal override bool FollowsPosition => false;
+
+        protected override void Dispose(bool disposing)
+        {
+            // The list lives in its pop-up, not among the controls, so it goes here.
+            if (disposing) { popup?.Dispose(); View.Dispose(); }
+            base.Dispose(disposing);
+        }
 
         public string DisplayMember { get; set; }
         public string ValueMember { get; set; }
@@ -158,12 +172,12 @@ namespace Infragistics.Win.UltraWinGrid
 
         IEnumerable<ValueListItem> IValueList.Items => Rows.Items.Select(r => new ValueListItem(ValueOf(r), TextOf(r)));
 
-        internal bool IsListDroppedDown => popup != null;
+        internal bool IsListDroppedDown => popup != null && popup.IsOpen;
 
         /// <summary>Drops the list down under <paramref name="owner"/>; when it closes, <paramref name="closed"/> gets the picked row (null when none).</summary>
         internal bool ShowDropDown(Control owner, object currentValue, Action<UltraGridRow> closed)
         {
-            if (popup != null) return true;
+            if (IsListDroppedDown) return true;
             var e = new CancelEventArgs();
             BeforeDropDown?.Invoke(this, e);
             if (e.Cancel) return false;
@@ -177,7 +191,8 @@ namespace Infragistics.Win.UltraWinGrid
             int width = DropDownWidth > 0 ? DropDownWidth
                 : Math.Max(owner.Width, View.Columns.Cast<DataGridViewColumn>().Sum(c => c.Width) + SystemInformation.VerticalScrollBarWidth + 4);
             int height = (View.ColumnHeadersVisible ? View.ColumnHeadersHeight : 0) + shown * View.RowTemplate.Height + 4;
-            popup = Popup.Show(owner, View, new Size(width, height), OnPopupClosed);
+            if (popup == null) popup = new Popup(View, OnPopupClosed);
+            popup.Show(owner, new Size(width, height));
             Highlight(selectedRow);
             AfterDropDown?.Invoke(this, new DropDownEventArgs());
             return true;
@@ -185,7 +200,6 @@ namespace Infragistics.Win.UltraWinGrid
 
         private void OnPopupClosed()
         {
-            popup = null;
             AfterCloseUp?.Invoke(this, new DropDownEventArgs());
             var done = closedWith;
             closedWith = null;
@@ -369,8 +383,10 @@ namespace Infragistics.Win.UltraWinGrid
 
         private void OnBoxKeyDown(object sender, KeyEventArgs e)
         {
+            bool wasOpen = IsListDroppedDown;
             OnKeyDown(e);
-            if (e.Handled) return;
+            // A handler that opened or closed the list has dealt with the key.
+            if (e.Handled || wasOpen != IsListDroppedDown) return;
             if (IsListDroppedDown)
             {
                 switch (e.KeyCode)
@@ -443,8 +459,9 @@ namespace Infragistics.Win.UltraWinGrid
     {
         private UltraGridBase grid;
         private UltraGridCell cell;
-        private ToolStripDropDown listPopup;
-        private ListBox listBox;
+        private Popup listPopup;
+        private readonly ListBox listBox = new ListBox { BorderStyle = BorderStyle.FixedSingle, IntegralHeight = false };
+        private UltraGridCell listCell;
         private bool hasPicked, settingText;
         private object pickedValue;
         private string pickedText;
@@ -457,8 +474,15 @@ namespace Infragistics.Win.UltraWinGrid
                 EditingControlValueChanged = true;
                 EditingControlDataGridView?.NotifyCurrentCellDirty(true);
             };
-            Box.KeyDown += OnBoxKeyDown;
+            Box.KeyDown += (s, e) => { if (!e.Handled && HandleListKey(e.KeyData)) e.Handled = true; };
             DropRequested += (s, e) => DroppedDown = !DroppedDown;
+            listBox.Click += (s, e) => PickFromList();
+        }
+
+        protected override void Dispose(bool disposing)
+        {
+            if (disposing) { listPopup?.Dispose(); listBox.Dispose(); }
+            base.Dispose(disposing);
         }
 
         public void Setup(UltraGridBase owner, UltraGridCell editing)
@@ -497,11 +521,12 @@ namespace Infragistics.Win.UltraWinGrid
 
         public bool DroppedDown
         {
-            get => listPopup != null || (DropDownGrid?.IsListDroppedDown ?? false);
+            get => (listPopup?.IsOpen ?? false) || (DropDownGrid?.IsListDroppedDown ?? false);
             set
             {
                 if (value == DroppedDown || cell == null) return;
                 if (!value) { listPopup?.Close(); DropDownGrid?.CloseDropDown(); return; }
+                Box.Focus();
                 if (!grid.FireBeforeCellListDropDown(cell)) return;
                 var target = cell;
                 if (DropDownGrid is UltraDropDownBase dd)
@@ -514,52 +539,52 @@ namespace Infragistics.Win.UltraWinGrid
                     return;
                 }
                 var items = cell.Column.ValueList?.Items.ToList() ?? new List<ValueListItem>();
-                listBox = new ListBox { BorderStyle = BorderStyle.FixedSingle, IntegralHeight = false };
+                listBox.Items.Clear();
                 foreach (var item in items) listBox.Items.Add(item);
                 var current = (cell.Column.ValueList as ValueList)?.FindByDataValue(cell.Value);
                 if (current != null) listBox.SelectedItem = current;
-                listBox.Click += (s, e) => PickFromList();
+                listCell = cell;
+                if (listPopup == null) listPopup = new Popup(listBox, () => grid.FireAfterCellListCloseUp(listCell));
                 int height = Math.Max(1, Math.Min(items.Count, 8)) * listBox.ItemHeight + 4;
-                listPopup = Popup.Show(this, listBox, new Size(Math.Max(Width, 80), height), () =>
-                {
-                    listPopup = null;
-                    grid.FireAfterCellListCloseUp(target);
-                });
+                listPopup.Show(this, new Size(Math.Max(Width, 80), height));
             }
         }
 
         private void PickFromList()
         {
-            if (listBox?.SelectedItem is ValueListItem item) Pick(item.DataValue, item.DisplayText);
+            if (listBox.SelectedItem is ValueListItem item) Pick(item.DataValue, item.DisplayText);
             listPopup?.Close();
         }
 
-        private void OnBoxKeyDown(object sender, KeyEventArgs e)
+        /// <summary>The keys of an open list: arrows move in it, Enter picks, Escape closes; F4 or Alt+Down opens it.</summary>
+        internal bool HandleListKey(Keys keyData)
         {
-            if (e.Handled) return;
             var dd = DropDownGrid;
-            bool open = DroppedDown;
-            if (!open && (e.KeyCode == Keys.F4 || (e.Alt && e.KeyCode == Keys.Down))) { DroppedDown = true; e.Handled = true; return; }
-            if (!open) return;
-            switch (e.KeyCode)
+            Keys key = keyData & Keys.KeyCode;
+            if (!DroppedDown)
+            {
+                if (key != Keys.F4 && !(key == Keys.Down && (keyData & Keys.Alt) != 0)) return false;
+                DroppedDown = true;
+                return true;
+            }
+            switch (key)
             {
                 case Keys.Down:
                 case Keys.Up:
-                    int delta = e.KeyCode == Keys.Down ? 1 : -1;
+                    int delta = key == Keys.Down ? 1 : -1;
                     if (dd != null) dd.MoveHighlight(delta);
-                    else if (listBox != null && listBox.Items.Count > 0)
+                    else if (listBox.Items.Count > 0)
                         listBox.SelectedIndex = Math.Max(0, Math.Min(listBox.Items.Count - 1, listBox.SelectedIndex + delta));
-                    e.Handled = true;
-                    break;
+                    return true;
                 case Keys.Enter:
                     if (dd != null) dd.PickHighlighted(); else PickFromList();
-                    e.Handled = true;
-                    break;
+                    return true;
                 case Keys.Escape:
+                case Keys.F4:
                     DroppedDown = false;
-                    e.Handled = true;
-                    break;
+                    return true;
             }
+            return false;
         }
 
         public DataGridView EditingControlDataGridView { get; set; }

@@ -16,8 +16,6 @@ namespace Infragistics.Win.UltraWinGrid
     /// <summary>The DataGridView a grid draws with.</summary>
     internal class GridView : DataGridView
     {
-        public GridView() { DoubleBuffered = true; }
-
         /// <summary>Keys the grid's own KeyDown handlers take before the view moves the current cell.</summary>
         public Func<KeyEventArgs, bool> PreviewKey;
         /// <summary>Asked before the current cell moves (row, column); false keeps it where it is.</summary>
@@ -79,7 +77,12 @@ namespace Infragistics.Win.UltraWinGrid
             View.DataError += (s, e) => { e.ThrowException = false; ReportError("Unable to update the data value: " + e.Exception?.Message, e.Exception); };
             View.CellPainting += OnCellPainting;
             View.PreviewKey = OnPreviewKey;
-            View.KeyDown += (s, e) => { if (!e.Handled) OnViewKeyDown(e); };
+            View.KeyDown += (s, e) =>
+            {
+                raisedKey = e;
+                OnKeyDown(e);
+                if (!e.Handled) OnViewKeyDown(e);
+            };
             View.KeyPress += (s, e) => OnKeyPress(e);
             View.KeyUp += (s, e) => OnKeyUp(e);
             View.MouseDown += (s, e) => OnMouseDown(Translate(e));
@@ -392,7 +395,7 @@ namespace Infragistics.Win.UltraWinGrid
                 bool negative = old != null && !(old is DBNull) && !(old is bool) && Convert.ToDouble(old, CultureInfo.InvariantCulture) < 0;
                 value = b ? (negative ? -1 : 1) : 0;
             }
-            if (!Equals(value, cell.Value) || cell.Row.IsTemplate) SetCellValue(cell, value);
+            if (!Equals(value, cell.Value) || cell.Row.IsTemplate) SetCellValue(cell, value, true);
         }
 
         /// <summary>Whether the user may change a cell: the band allows updates and the column's activation allows editing.</summary>
@@ -513,11 +516,27 @@ namespace Infragistics.Win.UltraWinGrid
         private void OnEditorTextChanged(object sender, EventArgs e) { if (!quiet && View.IsCurrentCellInEditMode && CellAt(View.CurrentCell) is UltraGridCell c) FireCellChange(c); }
         private void OnEditorKeyPress(object sender, KeyPressEventArgs e) => OnKeyPress(e);
 
+        /// <summary>The last key the grid's KeyDown handlers saw, so that no key reaches them twice.</summary>
+        private KeyEventArgs raisedKey;
+
         private bool OnPreviewKey(KeyEventArgs e)
         {
             if (quiet) return false;
-            OnKeyDown(e);
-            return e.Handled;
+            var editor = View.EditingControl;
+            // A key the editor takes reaches the handlers through the editor's own KeyDown.
+            if (editor != null && editor.ContainsFocus && ((IDataGridViewEditingControl)editor).EditingControlWantsInputKey(e.KeyData, true)) return false;
+            var list = editor as ListEditingControl;
+            if (e != raisedKey)
+            {
+                raisedKey = e;
+                bool wasOpen = list != null && list.DroppedDown;
+                OnKeyDown(e);
+                // A handler that opened or closed the list has dealt with the key.
+                if (list != null && wasOpen != list.DroppedDown) return true;
+            }
+            if (e.Handled) return true;
+            // The keys of an open value list go to it even when the view, not its editor, has the focus.
+            return list != null && list.HandleListKey(e.KeyData);
         }
 
         private void OnViewKeyDown(KeyEventArgs e)
@@ -705,9 +724,9 @@ namespace Infragistics.Win.UltraWinGrid
             foreach (var c in columns) box.Items.Add(c.ColumnChooserCaption ?? c.Header.Caption, !c.Hidden);
             box.ItemCheck += (s, e) => columns[e.Index].Hidden = e.NewValue != CheckState.Checked;
             box.Size = new Size(180, Math.Min(300, 4 + columns.Count * box.ItemHeight));
-            var popup = new ToolStripDropDown { Padding = Padding.Empty };
-            popup.Items.Add(new ToolStripControlHost(box) { Padding = Padding.Empty, AutoSize = false, Size = box.Size });
-            popup.Show(View, new Point(0, View.ColumnHeadersHeight));
+            Popup popup = null;
+            popup = new Popup(box, () => BeginInvoke(new Action(() => popup.Dispose())));
+            popup.Show(View, box.Size);
         }
 
         #endregion

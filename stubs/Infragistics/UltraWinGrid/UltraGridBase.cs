@@ -357,11 +357,22 @@ namespace Infragistics.Win.UltraWinGrid
         }
 
         /// <summary>Sets a cell's value as code or the user does: BeforeCellUpdate may refuse it, AfterCellUpdate follows.</summary>
-        internal bool SetCellValue(UltraGridCell cell, object value)
+        internal bool SetCellValue(UltraGridCell cell, object value, bool byUser = false)
         {
             var row = cell.Row;
-            if (row.IsTemplate) StartAdding(row);
             if (value == null) value = DBNull.Value;
+            if (row.IsTemplate)
+            {
+                // Code fills the template with the values a new row starts with; the user's
+                // first value turns it into a row being added.
+                if (!byUser)
+                {
+                    row.StoreValue(cell.Column, value, false);
+                    InvalidateRow(row);
+                    return true;
+                }
+                StartAdding(row);
+            }
             if (On(GridEventIds.BeforeCellUpdate))
             {
                 var e = new BeforeCellUpdateEventArgs(cell, value);
