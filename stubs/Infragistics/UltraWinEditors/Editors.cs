@@ -113,8 +113,16 @@ namespace Infragistics.Win.UltraWinEditors
         {
             if (!(button is SpinEditorButton)) return;
             var panel = new Panel { Dock = DockStyle.Right, Width = 15 };
-            var up = new Button { Dock = DockStyle.Top, Text = "▲", FlatStyle = FlatStyle.Flat, TabStop = false, Font = new Font(Font.FontFamily, 5f) };
-            var down = new Button { Dock = DockStyle.Fill, Text = "▼", FlatStyle = FlatStyle.Flat, TabStop = false, Font = up.Font };
+            var up = new Button { Dock = DockStyle.Top, FlatStyle = FlatStyle.Flat, TabStop = false };
+            var down = new Button { Dock = DockStyle.Fill, FlatStyle = FlatStyle.Flat, TabStop = false };
+            PaintEventHandler arrow = (s, e) =>
+            {
+                var b = (Button)s;
+                int x = b.Width / 2, y = b.Height / 2, d = b == up ? -1 : 1;
+                e.Graphics.FillPolygon(SystemBrushes.ControlText, new[] { new Point(x - 3, y - d), new Point(x + 3, y - d), new Point(x, y + 2 * d) });
+            };
+            up.Paint += arrow;
+            down.Paint += arrow;
             panel.Resize += (s, e) => up.Height = panel.Height / 2;
             up.Click += (s, e) => EditorSpinButtonClick?.Invoke(this, new SpinButtonClickEventArgs(SpinButtonItem.NextItem));
             down.Click += (s, e) => EditorSpinButtonClick?.Invoke(this, new SpinButtonClickEventArgs(SpinButtonItem.PreviousItem));
