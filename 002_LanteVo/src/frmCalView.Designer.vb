@@ -1,122 +1,102 @@
+Imports Infragistics.Win.UltraWinGrid
+Imports Infragistics.Win.UltraWinToolbars
+
 Partial Class frmCalView
-    Inherits System.Windows.Forms.Form
+    Inherits Form
 
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents TB As Infragistics.Win.UltraWinToolbars.UltraToolbarsManager
-    Friend WithEvents _frmCalView_Toolbars_Dock_Area_Top As Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea
-    Friend WithEvents pnlTop As System.Windows.Forms.Panel
-    Friend WithEvents lblEmp As System.Windows.Forms.Label
-    Friend WithEvents cmbEmp As Infragistics.Win.UltraWinGrid.UltraCombo
-    Friend WithEvents lblWeek As System.Windows.Forms.Label
-    Friend WithEvents dateWeek As System.Windows.Forms.DateTimePicker
-    Friend WithEvents gridWV As Infragistics.Win.UltraWinGrid.UltraGrid
+    Friend WithEvents TB As UltraToolbarsManager
+    Friend WithEvents _frmCalView_Toolbars_Dock_Area_Top As UltraToolbarsDockArea
+    Friend WithEvents pnlTop As Panel
+    Friend WithEvents lblEmp As Label
+    Friend WithEvents cmbEmp As UltraCombo
+    Friend WithEvents lblWeek As Label
+    Friend WithEvents dateWeek As DateTimePicker
+    Friend WithEvents gridWV As UltraGrid
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
-        Dim UltraToolbar1 As Infragistics.Win.UltraWinToolbars.UltraToolbar = New Infragistics.Win.UltraWinToolbars.UltraToolbar("UltraToolbar1")
-        Dim Tool1 As Infragistics.Win.UltraWinToolbars.ButtonTool = New Infragistics.Win.UltraWinToolbars.ButtonTool("kRefresh")
-        Dim Tool2 As Infragistics.Win.UltraWinToolbars.ButtonTool = New Infragistics.Win.UltraWinToolbars.ButtonTool("kRefresh")
-        Dim Tool3 As Infragistics.Win.UltraWinToolbars.ButtonTool = New Infragistics.Win.UltraWinToolbars.ButtonTool("kPrev")
-        Dim Tool4 As Infragistics.Win.UltraWinToolbars.ButtonTool = New Infragistics.Win.UltraWinToolbars.ButtonTool("kPrev")
-        Dim Tool5 As Infragistics.Win.UltraWinToolbars.ButtonTool = New Infragistics.Win.UltraWinToolbars.ButtonTool("kNext")
-        Dim Tool6 As Infragistics.Win.UltraWinToolbars.ButtonTool = New Infragistics.Win.UltraWinToolbars.ButtonTool("kNext")
-        Dim Tool7 As Infragistics.Win.UltraWinToolbars.ButtonTool = New Infragistics.Win.UltraWinToolbars.ButtonTool("Excel")
-        Dim Tool8 As Infragistics.Win.UltraWinToolbars.ButtonTool = New Infragistics.Win.UltraWinToolbars.ButtonTool("Excel")
-        Dim Tool9 As Infragistics.Win.UltraWinToolbars.ButtonTool = New Infragistics.Win.UltraWinToolbars.ButtonTool("kClose")
-        Dim Tool10 As Infragistics.Win.UltraWinToolbars.ButtonTool = New Infragistics.Win.UltraWinToolbars.ButtonTool("kClose")
-        Me._frmCalView_Toolbars_Dock_Area_Top = New Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea
-        Me.TB = New Infragistics.Win.UltraWinToolbars.UltraToolbarsManager(Me.components)
-        Me.pnlTop = New System.Windows.Forms.Panel
-        Me.lblEmp = New System.Windows.Forms.Label
-        Me.cmbEmp = New Infragistics.Win.UltraWinGrid.UltraCombo
-        Me.lblWeek = New System.Windows.Forms.Label
-        Me.dateWeek = New System.Windows.Forms.DateTimePicker
-        Me.gridWV = New Infragistics.Win.UltraWinGrid.UltraGrid
+        Dim UltraToolbar1 As New UltraToolbar("UltraToolbar1")
+        Dim Tool1 As New ButtonTool("kRefresh")
+        Dim Tool2 As New ButtonTool("kRefresh")
+        Dim Tool3 As New ButtonTool("kPrev")
+        Dim Tool4 As New ButtonTool("kPrev")
+        Dim Tool5 As New ButtonTool("kNext")
+        Dim Tool6 As New ButtonTool("kNext")
+        Dim Tool7 As New ButtonTool("Excel")
+        Dim Tool8 As New ButtonTool("Excel")
+        Dim Tool9 As New ButtonTool("kClose")
+        Dim Tool10 As New ButtonTool("kClose")
+        Me._frmCalView_Toolbars_Dock_Area_Top = New UltraToolbarsDockArea
+        Me.TB = New UltraToolbarsManager(Me.components)
+        Me.pnlTop = New Panel
+        Me.lblEmp = New Label
+        Me.cmbEmp = New UltraCombo
+        Me.lblWeek = New Label
+        Me.dateWeek = New DateTimePicker
+        Me.gridWV = New UltraGrid
         CType(Me.TB, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.cmbEmp, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.gridWV, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.pnlTop.SuspendLayout()
         Me.SuspendLayout()
-        '
-        Me._frmCalView_Toolbars_Dock_Area_Top.DockedPosition = Infragistics.Win.UltraWinToolbars.DockedPosition.Top
+        Me._frmCalView_Toolbars_Dock_Area_Top.DockedPosition = DockedPosition.Top
         Me._frmCalView_Toolbars_Dock_Area_Top.Name = "_frmCalView_Toolbars_Dock_Area_Top"
-        Me._frmCalView_Toolbars_Dock_Area_Top.Size = New System.Drawing.Size(760, 28)
+        Me._frmCalView_Toolbars_Dock_Area_Top.Size = New Size(760, 28)
         Me._frmCalView_Toolbars_Dock_Area_Top.ToolbarsManager = Me.TB
-        '
         Me.TB.DockWithinContainer = Me
-        Me.TB.Style = Infragistics.Win.UltraWinToolbars.ToolbarStyle.Office2007
+        Me.TB.Style = ToolbarStyle.Office2007
         UltraToolbar1.DockedColumn = 0
         UltraToolbar1.DockedRow = 0
-        UltraToolbar1.NonInheritedTools.AddRange(New Infragistics.Win.UltraWinToolbars.ToolBase() {Tool1, Tool3, Tool5, Tool7, Tool9})
+        UltraToolbar1.NonInheritedTools.AddRange(New ToolBase() {Tool1, Tool3, Tool5, Tool7, Tool9})
         UltraToolbar1.Text = "TB"
-        Me.TB.Toolbars.AddRange(New Infragistics.Win.UltraWinToolbars.UltraToolbar() {UltraToolbar1})
+        Me.TB.Toolbars.AddRange(New UltraToolbar() {UltraToolbar1})
         Tool2.SharedPropsInternal.Caption = "&Refresh"
         Tool4.SharedPropsInternal.Caption = "&Previous Week"
         Tool6.SharedPropsInternal.Caption = "&Next Week"
         Tool8.SharedPropsInternal.Caption = "&Export"
         Tool10.SharedPropsInternal.Caption = "&Close"
-        Me.TB.Tools.AddRange(New Infragistics.Win.UltraWinToolbars.ToolBase() {Tool2, Tool4, Tool6, Tool8, Tool10})
-        '
-        'lblEmp
-        '
-        Me.lblEmp.Location = New System.Drawing.Point(8, 12)
+        Me.TB.Tools.AddRange(New ToolBase() {Tool2, Tool4, Tool6, Tool8, Tool10})
+        Me.lblEmp.Location = New Point(8, 12)
         Me.lblEmp.Name = "lblEmp"
-        Me.lblEmp.Size = New System.Drawing.Size(60, 13)
+        Me.lblEmp.Size = New Size(60, 13)
         Me.lblEmp.Text = "Employee:"
         Me.lblEmp.AutoSize = True
-        '
-        'cmbEmp
-        '
-        Me.cmbEmp.Location = New System.Drawing.Point(80, 8)
+        Me.cmbEmp.Location = New Point(80, 8)
         Me.cmbEmp.Name = "cmbEmp"
-        Me.cmbEmp.Size = New System.Drawing.Size(160, 22)
+        Me.cmbEmp.Size = New Size(160, 22)
         Me.cmbEmp.TabIndex = 0
-        '
-        'lblWeek
-        '
-        Me.lblWeek.Location = New System.Drawing.Point(260, 12)
+        Me.lblWeek.Location = New Point(260, 12)
         Me.lblWeek.Name = "lblWeek"
-        Me.lblWeek.Size = New System.Drawing.Size(60, 13)
+        Me.lblWeek.Size = New Size(60, 13)
         Me.lblWeek.Text = "Week of:"
         Me.lblWeek.AutoSize = True
-        '
-        'dateWeek
-        '
-        Me.dateWeek.Location = New System.Drawing.Point(320, 8)
+        Me.dateWeek.Location = New Point(320, 8)
         Me.dateWeek.Name = "dateWeek"
-        Me.dateWeek.Size = New System.Drawing.Size(100, 20)
+        Me.dateWeek.Size = New Size(100, 20)
         Me.dateWeek.TabIndex = 1
-        Me.dateWeek.Format = System.Windows.Forms.DateTimePickerFormat.Short
-        '
-        'gridWV
-        '
-        Me.gridWV.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.dateWeek.Format = DateTimePickerFormat.Short
+        Me.gridWV.Dock = DockStyle.Fill
         Me.gridWV.Name = "gridWV"
-        Me.gridWV.Size = New System.Drawing.Size(760, 356)
+        Me.gridWV.Size = New Size(760, 356)
         Me.gridWV.TabIndex = 2
-        '
-        'pnlTop
-        '
         Me.pnlTop.Controls.Add(Me.lblEmp)
         Me.pnlTop.Controls.Add(Me.cmbEmp)
         Me.pnlTop.Controls.Add(Me.lblWeek)
         Me.pnlTop.Controls.Add(Me.dateWeek)
-        Me.pnlTop.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlTop.Dock = DockStyle.Top
         Me.pnlTop.Name = "pnlTop"
-        Me.pnlTop.Size = New System.Drawing.Size(760, 36)
-        '
-        'frmCalView
-        '
+        Me.pnlTop.Size = New Size(760, 36)
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(760, 420)
+        Me.AutoScaleMode = AutoScaleMode.Font
+        Me.ClientSize = New Size(760, 420)
         Me.Controls.Add(Me.gridWV)
         Me.Controls.Add(Me.pnlTop)
         Me.Controls.Add(Me._frmCalView_Toolbars_Dock_Area_Top)
-        Me.MinimumSize = New System.Drawing.Size(500, 250)
+        Me.MinimumSize = New Size(500, 250)
         Me.Name = "frmCalView"
         Me.Text = "Calendar View"
         CType(Me.TB, System.ComponentModel.ISupportInitialize).EndInit()

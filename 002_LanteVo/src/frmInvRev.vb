@@ -1,6 +1,13 @@
 Option Strict Off
 Option Explicit On
 
+Imports Infragistics.Win.UltraWinGrid
+Imports LanteVo.BQTimeEntry
+
+''' <summary>
+''' Invoice review: the invoices (TransactionTable) dated in a time frame with their amounts,
+''' payments received with them and the balance.
+''' </summary>
 Partial Public Class frmInvRev
     Inherits System.Windows.Forms.Form
 
@@ -22,9 +29,14 @@ Partial Public Class frmInvRev
         End Set
     End Property
 
+    Private fs_Loaded As String = ""
+
     Public Sub New()
         MyBase.New()
         InitializeComponent()
+        cmbTimeFrame.Items.AddRange(TEData.TimeFrames)
+        cmbTimeFrame.Text = "This Year"
+        fp_ShowFrameDates()
     End Sub
 
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
@@ -34,7 +46,76 @@ Partial Public Class frmInvRev
         MyBase.Dispose(disposing)
     End Sub
 
+    Private Sub fp_Dates(ByRef pFrom As Date, ByRef pTo As Date)
+        pFrom = dateFrom.Value.Date
+        pTo = dateTo.Value.Date
+        TEData.FrameDates(cmbTimeFrame.Text, pFrom, pTo)
+    End Sub
+
+    Private Sub fp_ShowFrameDates()
+        Dim ld_From, ld_To As Date
+        fp_Dates(ld_From, ld_To)
+        If ld_From.Year > 1900 Then dateFrom.Value = ld_From
+        If ld_To.Year < 2999 Then dateTo.Value = ld_To
+    End Sub
+
+    Private Sub fp_Fill()
+        Try
+            Dim ld_From, ld_To As Date
+            fp_Dates(ld_From, ld_To)
+            Dim ldt_Inv As DataTable = TEData.Table(cnGlobal, "SELECT TransactionID, TransactionInvNum, InvoiceDate, ProjectID, ClientID, TransactionInvBillAmt, TransactionManInvPaidToday FROM TransactionTable " &
+                "WHERE InvoiceDate >= ? AND InvoiceDate < ? AND (IsDraft = 0 OR IsDraft IS NULL) ORDER BY InvoiceDate, TransactionInvNum", ld_From, ld_To.AddDays(1))
+            ldt_Inv.Columns.Add("Balance", GetType(Decimal))
+            For Each lo_Row As DataRow In ldt_Inv.Rows
+                lo_Row("Balance") = If(IsNumeric(lo_Row("TransactionInvBillAmt")), CDec(lo_Row("TransactionInvBillAmt")), 0D) - If(IsNumeric(lo_Row("TransactionManInvPaidToday")), CDec(lo_Row("TransactionManInvPaidToday")), 0D)
+            Next
+            gridIR.DataSource = ldt_Inv
+            fs_Loaded = ldt_Inv.Rows.Count & "|" & ld_From & "|" & ld_To
+        Catch ex As Exception
+            gp_ExceptionHandler(ex, False, False)
+        End Try
+    End Sub
+
+    ''' <summary>Also run by the main window's background refresh: shows invoices added meanwhile.</summary>
     Public Sub frmInvRev_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+        Try
+            Dim ld_From, ld_To As Date
+            fp_Dates(ld_From, ld_To)
+            Dim ls_Now As String = TEData.Scalar(cnGlobal, "SELECT COUNT(*) FROM TransactionTable WHERE InvoiceDate >= ? AND InvoiceDate < ? AND (IsDraft = 0 OR IsDraft IS NULL)", ld_From, ld_To.AddDays(1)) & "|" & ld_From & "|" & ld_To
+            If ls_Now <> fs_Loaded Then fp_Fill()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub gridIR_InitializeLayout(ByVal sender As Object, ByVal e As InitializeLayoutEventArgs) Handles gridIR.InitializeLayout
+        TEData.ShowColumns(e.Layout.Bands(0), "TransactionInvNum|Invoice #", "InvoiceDate|Date", "ClientID|" & gs_Client_CusLabels(0), "ProjectID|" & gs_Project_CusLabels(0),
+            "TransactionInvBillAmt|Amount", "TransactionManInvPaidToday|Paid", "Balance|Balance")
+        For li As Integer = 0 To e.Layout.Bands(0).Columns.Count - 1
+            e.Layout.Bands(0).Columns(li).CellActivation = Activation.NoEdit
+        Next
+        e.Layout.AutoFitStyle = AutoFitStyle.ResizeAllColumns
+    End Sub
+
+    Private Sub TB_ToolClick(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs) Handles TB.ToolClick
+        Select Case e.Tool.Key
+            Case "kRefresh"
+                fp_Fill()
+            Case "Export"
+                TEData.ExportGrid(gridIR)
+            Case "kClose"
+                Me.Close()
+        End Select
+    End Sub
+
+    Private Sub cmbTimeFrame_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbTimeFrame.SelectionChangeCommitted
+        cmbTimeFrame.Text = cmbTimeFrame.SelectedItem & ""
+        fp_ShowFrameDates()
+        fp_Fill()
+    End Sub
+
+    Private Sub dateFrom_CloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles dateFrom.CloseUp, dateTo.CloseUp
+        cmbTimeFrame.Text = "Custom"
+        fp_Fill()
     End Sub
 
 End Class

@@ -1,6 +1,14 @@
 Option Strict Off
 Option Explicit On
 
+Imports System.Data.OleDb
+Imports Infragistics.Win.UltraWinGrid
+Imports LanteVo.BQTimeEntry
+
+''' <summary>
+''' Retainers: the amounts clients paid in advance (RetainerHistory), for all clients or one,
+''' entered and changed in gridRetainer.
+''' </summary>
 Partial Public Class frmRetainerBilling
     Inherits System.Windows.Forms.Form
 
@@ -22,9 +30,15 @@ Partial Public Class frmRetainerBilling
         End Set
     End Property
 
+    Private fdt_Client As DataTable
+    Private fda_R As OleDbDataAdapter
+    Private fdt_R As DataTable
+    Private fd_ListsLoaded As Date
+
     Public Sub New()
         MyBase.New()
         InitializeComponent()
+        lblClient.Text = gs_Client_CusLabels(0) & ":"
     End Sub
 
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
@@ -34,7 +48,88 @@ Partial Public Class frmRetainerBilling
         MyBase.Dispose(disposing)
     End Sub
 
+    ''' <summary>Also run by the main window's background refresh: picks up new clients.</summary>
     Public Sub frmRetainerBilling_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+        Try
+            If fdt_Client Is Nothing OrElse fd_ListsLoaded < g_dtClient Then
+                Dim lo_Value As Object = cmbClient.Value
+                fdt_Client = TEData.Table(cnGlobal, "SELECT ClientID, ClientLName, ClientFName, ClientCompany FROM Client ORDER BY ClientID")
+                TEData.BindCombo(cmbClient, fdt_Client, "ClientID")
+                cmbClient.Value = If(TEData.InList(fdt_Client, "ClientID", lo_Value), lo_Value, Nothing)
+                fd_ListsLoaded = Now
+                If fdt_R Is Nothing Then fp_Fill()
+            End If
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub fp_Fill()
+        Try
+            If cmbClient.Value & "" = "" Then
+                fda_R = TEData.Adapter(cnGlobal, "SELECT * FROM RetainerHistory ORDER BY ClientID, RetainerDate")
+            Else
+                fda_R = TEData.Adapter(cnGlobal, "SELECT * FROM RetainerHistory WHERE ClientID = ? ORDER BY RetainerDate", cmbClient.Value & "")
+            End If
+            fdt_R = New DataTable("RetainerHistory")
+            fda_R.Fill(fdt_R)
+            fdt_R.Columns("RetainerDate").DefaultValue = Date.Today
+            If cmbClient.Value & "" <> "" Then fdt_R.Columns("ClientID").DefaultValue = cmbClient.Value & ""
+            gridRetainer.DataSource = fdt_R
+        Catch ex As Exception
+            gp_ExceptionHandler(ex, False, False)
+        End Try
+    End Sub
+
+    Private Function fp_Save() As Boolean
+        gridRetainer.UpdateData()
+        If fdt_R Is Nothing Then Return True
+        Try
+            For Each lo_Row As DataRow In fdt_R.Rows
+                If lo_Row.RowState = DataRowState.Added Then
+                    If lo_Row("ClientID") & "" = "" Then
+                        MessageBox.Show("Please select " & gs_Client_CusLabels(0) & " first.", My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        Return False
+                    End If
+                    lo_Row("RetainerID") = Guid.NewGuid
+                End If
+            Next
+            fda_R.Update(fdt_R)
+            fdt_R.AcceptChanges()
+            Return True
+        Catch ex As Exception
+            gp_ExceptionHandler(ex, False, False)
+            Return False
+        End Try
+    End Function
+
+    Private Sub gridRetainer_InitializeLayout(ByVal sender As Object, ByVal e As InitializeLayoutEventArgs) Handles gridRetainer.InitializeLayout
+        TEData.ShowColumns(e.Layout.Bands(0), "RetainerDate|Date", "ClientID|" & gs_Client_CusLabels(0), "ProjectID|" & gs_Project_CusLabels(0),
+            "RetainerAmt|Amount", "RetainerMemo|Memo")
+        TEData.KeyValueList(e.Layout, e.Layout.Bands(0), "ClientID", fdt_Client, "ClientID")
+        TEData.KeyValueList(e.Layout, e.Layout.Bands(0), "ProjectID", TEData.ProjectList(cnGlobal), "ProjectID")
+        e.Layout.Bands(0).Columns("RetainerAmt").Format = "0.00"
+        e.Layout.Override.AllowAddNew = AllowAddNew.TemplateOnBottom
+        e.Layout.AutoFitStyle = AutoFitStyle.ResizeAllColumns
+    End Sub
+
+    Private Sub TB_ToolClick(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs) Handles TB.ToolClick
+        Select Case e.Tool.Key
+            Case "kSave"
+                fp_Save()
+            Case "kRefresh"
+                fp_Fill()
+            Case "kDelete"
+                For Each lo_Row As UltraGridRow In TEData.SelectedRows(gridRetainer)
+                    lo_Row.Delete()
+                Next
+                fp_Save()
+            Case "kClose"
+                Me.Close()
+        End Select
+    End Sub
+
+    Private Sub cmbClient_AfterCloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbClient.AfterCloseUp
+        If fp_Save() Then fp_Fill()
     End Sub
 
 End Class

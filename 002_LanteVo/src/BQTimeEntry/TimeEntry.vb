@@ -428,6 +428,32 @@ Namespace BQTimeEntry
             Return Math.Round(ld_Units * ld_Cost * (1D + ld_Markup / 100D), 2)
         End Function
 
+        ''' <summary>One more than the largest numeric value of a text key column (1 when none).</summary>
+        Friend Function NextNumber(ByVal cn As OleDbConnection, ByVal pTable As String, ByVal pColumn As String) As String
+            Dim ld_Max As Decimal = 0D
+            For Each lo_Row As DataRow In Table(cn, "SELECT " & pColumn & " FROM " & pTable).Rows
+                Dim ls_Value As String = lo_Row(0) & ""
+                If ls_Value <> "" AndAlso ls_Value.Trim.All(AddressOf Char.IsDigit) AndAlso CDec(ls_Value) > ld_Max Then ld_Max = CDec(ls_Value)
+            Next
+            Return (ld_Max + 1D).ToString("0")
+        End Function
+
+        ''' <summary>Payment method code of Payment.PayMethod for a method name of the payment dialog.</summary>
+        Friend Function PayMethodCode(ByVal pMethod As String) As String
+            Dim ls_Check As String = gs_Company_CusLabels(21) & ""
+            Select Case pMethod
+                Case ls_Check, "Check" : Return "1"
+                Case "Cash" : Return "2"
+                Case "Credit Card" : Return "7"
+                Case "EFT" : Return "8"
+                Case "Money Order" : Return "9"
+                Case "PayPal" : Return "12"
+                Case "E-" & ls_Check.ToUpper : Return "13"
+                Case "Wire Transfer" : Return "14"
+            End Select
+            Return "5"
+        End Function
+
         ''' <summary>True when pValue is a key of the list.</summary>
         Friend Function InList(ByVal pList As DataTable, ByVal pKey As String, ByVal pValue As Object) As Boolean
             If pList Is Nothing OrElse pValue Is Nothing OrElse IsDBNull(pValue) Then Return False
