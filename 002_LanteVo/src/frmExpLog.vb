@@ -212,6 +212,7 @@ Partial Public Class frmExpLog
                         If fdt_EL.Columns.Contains("ApprovalStatus") Then lo_Row("ApprovalStatus") = 0
                         If IsDBNull(lo_Row("ELBillable")) Then lo_Row("ELBillable") = -1
                     End If
+                    If lo_Row.RowState = DataRowState.Modified AndAlso Val(lo_Row("ApprovalStatus") & "") = 4 Then lo_Row("ApprovalStatus") = 0
                     lo_Row("ELChgAmt") = TEData.ExpenseCharge(lo_Row("ElUnits"), lo_Row("ELCost"), lo_Row("ELMarkup"))
                 End If
             Next
@@ -231,13 +232,13 @@ Partial Public Class frmExpLog
         Next
     End Sub
 
-    ''' <summary>Submits the selected entries that are not yet submitted or approved.</summary>
+    ''' <summary>Submits the selected entries not yet submitted (a rejected entry is submitted again once changed).</summary>
     Friend Sub cmdSubmit_Click()
         If Not fp_AskSave() Then Exit Sub
         Dim lo_IDs As New List(Of Object)
         For Each lo_Row As UltraGridRow In TEData.SelectedRows(gridEl)
             Dim li_Status As Integer = CInt(Val(lo_Row.Cells("ApprovalStatus").Value & ""))
-            If li_Status = 0 OrElse li_Status = 4 Then lo_IDs.Add(lo_Row.Cells("ELID").Value)
+            If li_Status = 0 Then lo_IDs.Add(lo_Row.Cells("ELID").Value)
         Next
         If lo_IDs.Count = 0 Then
             MessageBox.Show(My.Resources.MsgNothingSelected, My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)

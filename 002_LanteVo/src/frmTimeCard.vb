@@ -206,6 +206,9 @@ Partial Public Class frmTimeCard
         For Each lo_Row As DataRow In fdt_TE.Rows
             If lo_Row.RowState = DataRowState.Added Then lo_New.Add(lo_Row)
         Next
+        For Each lo_Row As DataRow In fdt_TE.Rows
+            If lo_Row.RowState = DataRowState.Modified AndAlso Val(lo_Row("ApprovalStatus") & "") = 4 Then lo_Row("ApprovalStatus") = 0
+        Next
         Try
             For Each lo_Row As DataRow In lo_New
                 Dim te As TimeEntry = TEData.NewTimeEntry(cnGlobal, lo_Row("EmployeeID") & "", lo_Row("ProjectID") & "", lo_Row("ActivityID") & "")
@@ -244,13 +247,13 @@ Partial Public Class frmTimeCard
         Next
     End Sub
 
-    ''' <summary>Submits the selected entries that are not yet submitted or approved.</summary>
+    ''' <summary>Submits the selected entries not yet submitted (a rejected entry is submitted again once changed).</summary>
     Friend Sub cmdSubmit_Click()
         If Not fp_AskSave() Then Exit Sub
         Dim lo_IDs As New List(Of Object)
         For Each lo_Row As UltraGridRow In TEData.SelectedRows(gridTE)
             Dim li_Status As Integer = CInt(Val(lo_Row.Cells("ApprovalStatus").Value & ""))
-            If li_Status = 0 OrElse li_Status = 4 Then lo_IDs.Add(lo_Row.Cells("TEID").Value)
+            If li_Status = 0 Then lo_IDs.Add(lo_Row.Cells("TEID").Value)
         Next
         If lo_IDs.Count = 0 Then
             MessageBox.Show(My.Resources.MsgNothingSelected, My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
