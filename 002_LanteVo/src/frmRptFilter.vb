@@ -79,6 +79,7 @@ Partial Public Class frmRptFilter
     Public Sub New()
         MyBase.New()
         InitializeComponent()
+        fb_Setting = True
         For Each lo_Combo As ComboBox In New ComboBox() {cmbDate1, cmbDate2}
             lo_Combo.Items.AddRange(fa_DateOps)
             lo_Combo.SelectedIndex = 0
@@ -87,7 +88,6 @@ Partial Public Class frmRptFilter
             lo_Combo.Items.AddRange(fa_Shortcuts)
             lo_Combo.SelectedIndex = 0
         Next
-        fb_Setting = True
         cmbDate1a.Value = New Date(Today.Year, Today.Month, 1)
         cmbDate1b.Value = Today
         cmbDate2a.Value = New Date(Today.Year, Today.Month, 1)

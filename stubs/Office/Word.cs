@@ -68,12 +68,14 @@ namespace OfficeStandIn.Word
         {
             if (window != null && !window.IsDisposed) { window.Text = Name; ((TextBox)window.Controls[0]).Text = Content.Text; return; }
             window = new Form { Text = Name, ClientSize = new Size(600, 500), Name = "WordDocument" };
-            window.Controls.Add(new TextBox
+            var body = new TextBox
             {
                 Multiline = true, ReadOnly = true, ScrollBars = ScrollBars.Vertical, Dock = DockStyle.Fill,
                 BackColor = SystemColors.Window, Font = new Font(FontFamily.GenericSerif, 11f),
                 Text = Content.Text.Replace("\r\n", "\n").Replace("\n", "\r\n")
-            });
+            };
+            window.Controls.Add(body);
+            window.Shown += (s, e) => body.Select(0, 0);
             window.Show();
         }
 

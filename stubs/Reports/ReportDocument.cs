@@ -117,6 +117,7 @@ namespace ReportEngine
             Controls.Add(body);
             Controls.Add(buttons);
             CancelButton = close;
+            Shown += (s, e) => { body.Select(0, 0); print.Focus(); };
         }
 
         private void PrintWithDialog()
