@@ -145,6 +145,12 @@ Partial Public Class frmRptFilter
     ''' option pairs; then offers again the choices last made for this report.
     ''' </summary>
     Public Sub fp_formActivate()
+        ' A menu that set no report (a key no case matched, or one that stopped early) leaves
+        ' nothing to print, so the dialog is not left open empty.
+        If Trim(fs_ReportName) = "" Then
+            Me.Hide()
+            Exit Sub
+        End If
         lblReportName.Text = ff_ReportTitle(fs_ReportName)
 
         lp_LayoutDate(grpDate1, dateVisible1, dateCaption1, dateField1 = "APASOF", Panel2, Opt1AllDate, Opt1FromDate, cmbDate1, cmbDate1a, Label4, cmbDate1b, chkNOT1, cmbDateSC1)
@@ -177,6 +183,7 @@ Partial Public Class frmRptFilter
             ByVal pTo As Infragistics.Win.UltraWinEditors.UltraDateTimeEditor, ByVal pNot As CheckBox, ByVal pShortcut As ComboBox)
         pGroup.Visible = pbVisible
         If Not pbVisible Then Exit Sub
+        psCaption = psCaption & ""
         If pbAsOf Then
             ' One date, as the balance sheet menus set it: "As of:" ticked and fixed, the range hidden.
             pGroup.Text = If(psCaption = "", "As Of", psCaption)
@@ -214,6 +221,7 @@ Partial Public Class frmRptFilter
     Private Sub lp_LayoutFilter(ByVal pGroup As GroupBox, ByVal pAll As CheckBox, ByVal pCombo As UltraCombo, _
             ByVal pbVisible As Boolean, ByVal psCaption As String, ByVal psComboField As String, ByVal psSQL As String)
         pGroup.Visible = pbVisible
+        psCaption = psCaption & ""
         pAll.Text = psCaption
         pGroup.Text = If(psCaption.StartsWith("All ", StringComparison.OrdinalIgnoreCase), psCaption.Substring(4), psCaption)
         fb_Setting = True
