@@ -21,7 +21,7 @@ namespace Infragistics.Win.UltraWinGrid
         public Popup(Control content, Action closed)
         {
             content.Dock = DockStyle.None;
-            host = new ToolStripControlHost(content) { Padding = Padding.Empty, Margin = Padding.Empty, AutoSize = false };
+            host = new ToolStripControlHost(content) { Padding = Padding.Empty, Margin = Padding.Empty, AutoSize = false, ControlAlign = ContentAlignment.TopLeft };
             dropDown.Items.Add(host);
             dropDown.Closed += (s, e) => { IsOpen = false; closed?.Invoke(); };
         }
@@ -30,10 +30,11 @@ namespace Infragistics.Win.UltraWinGrid
 
         public void Show(Control owner, Size size)
         {
-            host.Control.Size = size;
             host.Size = size;
+            host.Control.Bounds = new Rectangle(Point.Empty, size);
             IsOpen = true;
             dropDown.Show(owner, new Point(0, owner.Height));
+            host.Control.Bounds = new Rectangle(Point.Empty, size);
         }
 
         public void Close() { if (IsOpen) dropDown.Close(); }
@@ -97,8 +98,9 @@ namespace Infragistics.Win.UltraWinGrid
             base.Dispose(disposing);
         }
 
-        public string DisplayMember { get; set; }
-        public string ValueMember { get; set; }
+        private string displayMember, valueMember;
+        public string DisplayMember { get => displayMember; set { displayMember = value; OnBound(); } }
+        public string ValueMember { get => valueMember; set { valueMember = value; OnBound(); } }
         public int DropDownWidth { get; set; }
         public int MaxDropDownItems { get; set; } = 8;
 
@@ -329,6 +331,15 @@ namespace Infragistics.Win.UltraWinGrid
         }
 
         public bool IsDroppedDown => IsListDroppedDown;
+
+        /// <summary>New data or members: the value kept shows the row that now has it.</summary>
+        internal override void OnBound()
+        {
+            if (face == null) return;
+            var row = FindRowByValue(value);
+            if (row != null) SetSelectedRow(row, false);
+            else if (SelectedRow != null) base.SetSelectedRow(null, false);
+        }
 
         public bool IsItemInList() => FindRowByText(Text) != null || (value != null && FindRowByValue(value) != null);
 

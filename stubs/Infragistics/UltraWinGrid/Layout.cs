@@ -374,6 +374,8 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 try { return f.ToString(format, formatInfo ?? CultureInfo.CurrentCulture); } catch (FormatException) { }
             }
+            if (value is DateTime date && string.IsNullOrEmpty(format))
+                return date.TimeOfDay == TimeSpan.Zero ? date.ToString("d", formatInfo ?? CultureInfo.CurrentCulture) : date.ToString("g", formatInfo ?? CultureInfo.CurrentCulture);
             return Convert.ToString(value, CultureInfo.CurrentCulture);
         }
     }

@@ -120,7 +120,11 @@ namespace Infragistics.Win.UltraWinGrid
             RefreshDisplay();
             if (FollowsPosition && manager != null && manager.Count > 0 && manager.Position >= 0)
                 SetActiveRow(RowAtListIndex(manager.Position), false);
+            OnBound();
         }
+
+        /// <summary>Called when the grid has bound its data source.</summary>
+        internal virtual void OnBound() { }
 
         protected override void OnBindingContextChanged(EventArgs e)
         {
