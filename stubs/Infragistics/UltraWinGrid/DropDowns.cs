@@ -28,12 +28,14 @@ namespace Infragistics.Win.UltraWinGrid
 
         public bool IsOpen { get; private set; }
 
-        public void Show(Control owner, Size size)
+        public void Show(Control owner, Size size) => Show(owner, size, new Point(0, owner.Height));
+
+        public void Show(Control owner, Size size, Point location)
         {
             host.Size = size;
             host.Control.Bounds = new Rectangle(Point.Empty, size);
             IsOpen = true;
-            dropDown.Show(owner, new Point(0, owner.Height));
+            dropDown.Show(owner, location);
             host.Control.Bounds = new Rectangle(Point.Empty, size);
         }
 

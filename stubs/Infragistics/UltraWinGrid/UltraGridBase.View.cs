@@ -86,7 +86,15 @@ namespace Infragistics.Win.UltraWinGrid
             View.KeyPress += (s, e) => OnKeyPress(e);
             View.KeyUp += (s, e) => OnKeyUp(e);
             View.MouseDown += (s, e) => OnMouseDown(Translate(e));
-            View.MouseUp += (s, e) => OnMouseUp(Translate(e));
+            View.MouseUp += (s, e) =>
+            {
+                OnMouseUp(Translate(e));
+                var band = rows.Band;
+                // The row selectors' header is the column chooser button when the band says so.
+                if (e.Button == MouseButtons.Left && band != null && View.HitTest(e.X, e.Y).Type == DataGridViewHitTestType.TopLeftHeader
+                    && (RowSelectorHeaderStyle)band.Resolve(o => (int)o.RowSelectorHeaderStyle, 0) == RowSelectorHeaderStyle.ColumnChooserButton)
+                    ShowColumnChooser(band);
+            };
             View.Click += (s, e) => OnClick(e);
             View.DoubleClick += (s, e) => OnDoubleClick(e);
             View.GotFocus += (s, e) => OnGotFocus(e);
@@ -615,13 +623,6 @@ namespace Infragistics.Win.UltraWinGrid
         private void OnCellClick(object sender, DataGridViewCellEventArgs e)
         {
             if (quiet) return;
-            if (e.RowIndex < 0 && e.ColumnIndex < 0)
-            {
-                var band = rows.Band;
-                if (band != null && (RowSelectorHeaderStyle)band.Resolve(o => (int)o.RowSelectorHeaderStyle, 0) == RowSelectorHeaderStyle.ColumnChooserButton)
-                    ShowColumnChooser(band);
-                return;
-            }
             var cell = CellAt(e.RowIndex, e.ColumnIndex);
             if (cell == null) return;
             if (e.ColumnIndex == 0 && ToggleArea(cell.Row, e.RowIndex)) return;
@@ -726,7 +727,7 @@ namespace Infragistics.Win.UltraWinGrid
             box.Size = new Size(180, Math.Min(300, 4 + columns.Count * box.ItemHeight));
             Popup popup = null;
             popup = new Popup(box, () => BeginInvoke(new Action(() => popup.Dispose())));
-            popup.Show(View, box.Size);
+            popup.Show(View, box.Size, new Point(0, View.ColumnHeadersHeight));
         }
 
         #endregion
