@@ -12,7 +12,7 @@ namespace Infragistics.Win.UltraWinGrid
     public enum ChildRow { First, Last }
     public enum ColumnStyle { Default, Edit, CheckBox, DropDown, DropDownList, DropDownValidate }
     public enum ExcludeFromColumnChooser { Default, True, False }
-    public enum FilterComparisionOperator { Equals, NotEquals, Match, DoesNotContain }
+    public enum FilterComparisionOperator { Equals, NotEquals, Match, DoesNotContain, StartsWith }
     public enum FilterLogicalOperator { And, Or }
     public enum FilterUIType { Default, HeaderIcons, FilterRow }
     public enum FixedHeaderIndicator { Default, Button, None }

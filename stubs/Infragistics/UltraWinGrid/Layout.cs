@@ -468,7 +468,7 @@ namespace Infragistics.Win.UltraWinGrid
         public FilterComparisionOperator ComparisionOperator { get; }
         public object CompareValue { get; }
 
-        internal bool Matches(object value)
+        internal bool Matches(object value, UltraGridColumn column)
         {
             bool blank = value == null || value is DBNull || (value is string s && s.Length == 0);
             string text = blank ? "" : Convert.ToString(value, CultureInfo.CurrentCulture);
@@ -479,6 +479,7 @@ namespace Infragistics.Win.UltraWinGrid
                 case FilterComparisionOperator.NotEquals: return !AreEqual(value, blank);
                 case FilterComparisionOperator.Match: return Regex.IsMatch(text, compareText, RegexOptions.IgnoreCase);
                 case FilterComparisionOperator.DoesNotContain: return text.IndexOf(compareText, StringComparison.CurrentCultureIgnoreCase) < 0;
+                case FilterComparisionOperator.StartsWith: return column.FormatValue(value).StartsWith(compareText, StringComparison.CurrentCultureIgnoreCase);
             }
             return true;
         }
@@ -522,7 +523,7 @@ namespace Infragistics.Win.UltraWinGrid
             object value = row.Cells[Column].Value;
             foreach (var condition in FilterConditions)
             {
-                bool m = condition.Matches(value);
+                bool m = condition.Matches(value, Column);
                 if (logicalOperator == FilterLogicalOperator.Or && m) return true;
                 if (logicalOperator == FilterLogicalOperator.And && !m) return false;
             }

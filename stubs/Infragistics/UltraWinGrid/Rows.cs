@@ -33,6 +33,9 @@ namespace Infragistics.Win.UltraWinGrid
         internal int ListIndex { get; set; }
         internal bool IsFilteredOut { get; set; }
         internal bool IsTemplate { get; set; }
+        /// <summary>The row at the top where the user types what the rows must start with.</summary>
+        internal bool IsFilter { get; set; }
+        internal bool IsSpecial => IsTemplate || IsFilter;
         internal bool Expanded { get; set; }
         internal bool Initialized { get; set; }
         /// <summary>True while the row holds edits that are not yet written to its data.</summary>
@@ -48,7 +51,7 @@ namespace Infragistics.Win.UltraWinGrid
         public bool HasParent() => ParentRow != null;
         /// <summary>True for a row the user or code is adding that is not yet in the data.</summary>
         public bool IsAddRow { get; internal set; }
-        public bool IsDataRow => !IsTemplate;
+        public bool IsDataRow => !IsSpecial;
         public bool Hidden { get => hidden; set { hidden = value; Grid.OnRowsShownChanged(); } }
 
         public bool Selected

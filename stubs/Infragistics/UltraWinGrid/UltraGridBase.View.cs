@@ -34,6 +34,7 @@ namespace Infragistics.Win.UltraWinGrid
     {
         internal GridView View { get; private set; }
         internal UltraGridRow TemplateRow;
+        private UltraGridRow filterRow;
         private readonly List<UltraGridRow> display = new List<UltraGridRow>();
         private List<UltraGridColumn> shownColumns = new List<UltraGridColumn>();
         private readonly Dictionary<UltraGridBand, List<UltraGridColumn>> bandColumns = new Dictionary<UltraGridBand, List<UltraGridColumn>>();
@@ -247,6 +248,12 @@ namespace Infragistics.Win.UltraWinGrid
             if (layoutDirty) ApplyLayout();
             displayDirty = false;
             display.Clear();
+            var band = rows.Band;
+            if (band != null && (FilterUIType)band.Resolve(o => (int)o.FilterUIType, 0) == FilterUIType.FilterRow)
+            {
+                if (filterRow == null || filterRow.Band != band) filterRow = new UltraGridRow(this, band, null, null) { IsFilter = true };
+                display.Add(filterRow);
+            }
             bool top = TemplateRow != null && IsOnTop(TemplateRow.Band.AddNewStyle);
             if (top) display.Add(TemplateRow);
             AddShown(rows.Items, 0);
@@ -369,6 +376,7 @@ namespace Infragistics.Win.UltraWinGrid
         {
             var cell = CellAt(e.RowIndex, e.ColumnIndex);
             if (cell == null) return;
+            if (cell.Row.IsFilter) { e.Value = View.Columns[e.ColumnIndex] is DataGridViewCheckBoxColumn ? (object)false : FilterText(cell.Column); return; }
             object value;
             try { value = cell.Value; }
             catch (Exception ex) when (ex is DataException || ex is ArgumentException) { return; }
@@ -387,6 +395,7 @@ namespace Infragistics.Win.UltraWinGrid
         {
             var cell = CellAt(e.RowIndex, e.ColumnIndex);
             if (cell == null || !CanEdit(cell)) return;
+            if (cell.Row.IsFilter) { SetFilterText(cell.Column, Convert.ToString(e.Value, CultureInfo.CurrentCulture)); return; }
             object value = e.Value;
             if (View.EditingControl is ListEditingControl list && list.TryGetPickedValue(out object picked)) value = picked;
             else if (value is string text && !(View.Columns[e.ColumnIndex] is DataGridViewCheckBoxColumn))
@@ -407,8 +416,26 @@ namespace Infragistics.Win.UltraWinGrid
         }
 
         /// <summary>Whether the user may change a cell: the band allows updates and the column's activation allows editing.</summary>
-        internal bool CanEdit(UltraGridCell cell) =>
-            cell.Row.Band.AllowsUpdate && cell.Column.CellActivation == Activation.AllowEdit && cell.Row.Band.CellClick != CellClickAction.RowSelect;
+        internal bool CanEdit(UltraGridCell cell) => cell.Row.IsFilter
+            ? cell.Column.AllowRowFiltering != DefaultableBoolean.False && !IsCheckBox(cell.Column)
+            : cell.Row.Band.AllowsUpdate && cell.Column.CellActivation == Activation.AllowEdit && cell.Row.Band.CellClick != CellClickAction.RowSelect;
+
+        /// <summary>What the filter row shows for a column: the text its rows must start with.</summary>
+        private static string FilterText(UltraGridColumn column)
+        {
+            foreach (var c in column.Band.ColumnFilters[column].FilterConditions)
+                if (c.ComparisionOperator == FilterComparisionOperator.StartsWith) return Convert.ToString(c.CompareValue, CultureInfo.CurrentCulture);
+            return "";
+        }
+
+        /// <summary>Text typed in the filter row: the column's rows must start with it.</summary>
+        private void SetFilterText(UltraGridColumn column, string text)
+        {
+            var filter = column.Band.ColumnFilters[column];
+            filter.ClearFilterConditions();
+            if (!string.IsNullOrEmpty(text)) filter.FilterConditions.Add(FilterComparisionOperator.StartsWith, text);
+            OnFilterChangedByUser(column);
+        }
 
         private void OnCellFormatting(object sender, DataGridViewCellFormattingEventArgs e)
         {
@@ -419,6 +446,12 @@ namespace Infragistics.Win.UltraWinGrid
             var o = band.Override;
             var lo = DisplayLayout.Override;
             var style = e.CellStyle;
+            if (row.IsFilter)
+            {
+                style.BackColor = SystemColors.Info;
+                if (!(View.Columns[e.ColumnIndex] is DataGridViewCheckBoxColumn)) { e.Value = Convert.ToString(e.Value, CultureInfo.CurrentCulture); e.FormattingApplied = true; }
+                return;
+            }
             Apply(style, lo.RowAppearanceOrNull, o.RowAppearanceOrNull);
             if (e.RowIndex % 2 == 1) Apply(style, lo.RowAlternateAppearanceOrNull, o.RowAlternateAppearanceOrNull);
             Apply(style, lo.CellAppearanceOrNull, o.CellAppearanceOrNull, cell.Column.CellAppearanceOrNull);
@@ -520,7 +553,41 @@ namespace Infragistics.Win.UltraWinGrid
             if (control is ListEditingControl list) list.Setup(this, cell);
         }
 
-        private void OnEditorKeyDown(object sender, KeyEventArgs e) => OnKeyDown(e);
+        /// <summary>Keys typed in a cell's editor: the grid's handlers see them first; Tab, Enter and Escape
+        /// then end the edit (Mono's view leaves them to the editor).</summary>
+        private void OnEditorKeyDown(object sender, KeyEventArgs e)
+        {
+            if (e.Handled) return;
+            OnKeyDown(e);
+            if (e.Handled || !View.IsCurrentCellInEditMode) return;
+            switch (e.KeyCode)
+            {
+                case Keys.Tab: MoveFromEditor(e.Shift ? -1 : 1, 0); break;
+                case Keys.Enter: MoveFromEditor(0, 1); break;
+                case Keys.Escape: View.CancelEdit(); View.EndEdit(); break;
+                default: return;
+            }
+            e.Handled = true;
+        }
+
+        private void MoveFromEditor(int columnStep, int rowStep)
+        {
+            var current = View.CurrentCell;
+            if (current == null || !View.EndEdit()) return;
+            int r = current.RowIndex, c = current.ColumnIndex;
+            if (columnStep != 0)
+            {
+                do
+                {
+                    c += columnStep;
+                    if (c >= View.ColumnCount) { c = 0; r++; }
+                    else if (c < 0) { c = View.ColumnCount - 1; r--; }
+                } while (r >= 0 && r < View.RowCount && !View.Columns[c].Visible);
+            }
+            else r += rowStep;
+            if (r < 0 || r >= View.RowCount) return;
+            try { View.CurrentCell = View[c, r]; } catch (InvalidOperationException) { }
+        }
         private void OnEditorTextChanged(object sender, EventArgs e) { if (!quiet && View.IsCurrentCellInEditMode && CellAt(View.CurrentCell) is UltraGridCell c) FireCellChange(c); }
         private void OnEditorKeyPress(object sender, KeyPressEventArgs e) => OnKeyPress(e);
 
@@ -607,6 +674,7 @@ namespace Infragistics.Win.UltraWinGrid
             var current = View.CurrentCell;
             if (current == null) return;
             var row = RowAt(current.RowIndex);
+            if (row != null && row.IsFilter) return;
             if (row != activeRow)
             {
                 if (row != null && row.IsTemplate) { activeRow = row; activeCell = null; }
@@ -650,7 +718,7 @@ namespace Infragistics.Win.UltraWinGrid
         {
             if (quiet) return;
             var row = RowAt(e.RowIndex);
-            if (row == null || row.IsTemplate) return;
+            if (row == null || row.IsSpecial) return;
             var cell = CellAt(e.RowIndex, e.ColumnIndex);
             if (cell != null) FireDoubleClickCell(cell);
             FireDoubleClickRow(row);
@@ -676,7 +744,7 @@ namespace Infragistics.Win.UltraWinGrid
         {
             if (quiet || e.Button != MouseButtons.Left || e.RowIndex < 0) return;
             var row = RowAt(e.RowIndex);
-            if (row == null || row.IsTemplate) return;
+            if (row == null || row.IsSpecial) return;
             if (e.ColumnIndex < 0 && row != activeRow && FirstVisibleColumn() >= 0)
             {
                 // A click on a row selector activates the row as well as selecting it.
@@ -709,7 +777,7 @@ namespace Infragistics.Win.UltraWinGrid
                 int a = selectionAnchor == null ? e.RowIndex : Math.Max(0, display.IndexOf(selectionAnchor));
                 list.Clear();
                 for (int i = Math.Min(a, e.RowIndex); i <= Math.Max(a, e.RowIndex); i++)
-                    if (!display[i].IsTemplate) list.Add(display[i]);
+                    if (!display[i].IsSpecial) list.Add(display[i]);
             }
             View.Invalidate();
             FireAfterSelectChange();

@@ -345,7 +345,7 @@ namespace Infragistics.Win.UltraWinGrid
                 for (var p = row.ParentRow; p != null; p = p.ParentRow)
                     if (!p.Expanded) { p.Expanded = true; displayDirty = true; }
                 if (displayDirty) RefreshDisplay();
-                if (manager != null && row.ParentRow == null && !row.IsAddRow && !row.IsTemplate && list != null)
+                if (manager != null && row.ParentRow == null && !row.IsAddRow && !row.IsSpecial && list != null)
                 {
                     int i = list.IndexOf(row.Item);
                     if (i >= 0 && i != manager.Position)
@@ -462,7 +462,7 @@ namespace Infragistics.Win.UltraWinGrid
         /// <summary>Deletes rows from their data: BeforeRowsDeleted may refuse or take over the prompt.</summary>
         internal bool DeleteRows(UltraGridRow[] toDelete, bool prompt)
         {
-            toDelete = toDelete.Where(r => r != null && !r.IsTemplate).ToArray();
+            toDelete = toDelete.Where(r => r != null && !r.IsSpecial).ToArray();
             if (toDelete.Length == 0) return false;
             if (View.IsCurrentCellInEditMode) View.CancelEdit();
             var e = new BeforeRowsDeletedEventArgs(toDelete, prompt);
