@@ -247,7 +247,7 @@ namespace Infragistics.Win.UltraWinGrid
 
     public class UltraCombo : UltraDropDownBase
     {
-        private readonly ComboFace face = new ComboFace { Dock = DockStyle.Fill };
+        private readonly ComboFace face = new ComboFace { Dock = DockStyle.Fill, BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle };
         private object value;
         private bool settingText;
         private UltraComboStyle dropDownStyle;
