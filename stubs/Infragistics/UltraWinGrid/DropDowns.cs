@@ -446,6 +446,12 @@ namespace Infragistics.Win.UltraWinGrid
             }
         }
 
+        protected override void OnGotFocus(EventArgs e)
+        {
+            base.OnGotFocus(e);
+            if (!face.Box.Focused) face.Box.Focus();
+        }
+
         protected override void OnEnabledChanged(EventArgs e)
         {
             base.OnEnabledChanged(e);

@@ -41,6 +41,9 @@ namespace Infragistics.Win.UltraWinGrid
             Grid = grid;
             Override = new UltraGridOverride(this);
             Bands = new BandsCollection(this);
+            // Like the real grid, the layout has its first band before any data is bound.
+            Bands.Add(new UltraGridBand("", -1));
+            Bands.FirstIsPlaceholder = true;
         }
 
         internal UltraGridBase Grid { get; }
@@ -165,10 +168,14 @@ namespace Infragistics.Win.UltraWinGrid
             ?? throw new ArgumentException("Key not found: " + key, nameof(key));
         public UltraGridBand this[object keyOrIndex] => keyOrIndex is string s ? this[s] : this[Convert.ToInt32(keyOrIndex)];
 
+        internal bool FirstIsPlaceholder;
+
         /// <summary>Takes a band laid out in a designer; binding later fills it with the bound columns.</summary>
         public void Add(UltraGridBand band)
         {
             band.Layout = Layout;
+            if (FirstIsPlaceholder && bands.Count == 1 && bands[0].Columns.Count == 0) bands.Clear();
+            FirstIsPlaceholder = false;
             bands.Add(band);
         }
 
@@ -200,7 +207,7 @@ namespace Infragistics.Win.UltraWinGrid
         internal System.Data.DataRelation Relation { get; set; }
         internal PropertyDescriptor ChildListProperty { get; set; }
 
-        public int Index => Layout == null ? -1 : IndexIn(Layout.Bands);
+        internal int Index => Layout == null ? -1 : IndexIn(Layout.Bands);
         private int IndexIn(BandsCollection bands) { for (int i = 0; i < bands.Count; i++) if (bands[i] == this) return i; return -1; }
 
         public ColumnsCollection Columns { get; }
@@ -311,7 +318,6 @@ namespace Infragistics.Win.UltraWinGrid
         internal void Changed() => Band.Layout?.Changed();
 
         public UltraGridBand Band { get; }
-        public int Index => Band.Columns.IndexOf(this);
         public ColumnHeader Header { get; }
         public bool Hidden { get => hidden; set { hidden = value; Changed(); } }
         /// <summary>The width set by code; 0 until set, when the grid sizes the column itself.</summary>

@@ -259,7 +259,7 @@ namespace Infragistics.Win.UltraWinGrid
 
         public int Count => Items.Count;
         public UltraGridRow this[int index] => Items[index];
-        public int IndexOf(UltraGridRow row) => Items.IndexOf(row);
+        internal int IndexOf(UltraGridRow row) => Items.IndexOf(row);
 
         public ColumnFiltersCollection ColumnFilters => Band.ColumnFilters;
         public SummaryValuesCollection SummaryValues => new SummaryValuesCollection(this);

@@ -12,5 +12,11 @@ namespace Infragistics.Win.UltraWinGrid
             AddFooter();
             Size = new Size(200, 150);
         }
+
+        protected override void OnGotFocus(System.EventArgs e)
+        {
+            base.OnGotFocus(e);
+            if (!View.Focused) View.Focus();
+        }
     }
 }

@@ -376,6 +376,8 @@ namespace Infragistics.Win.UltraWinGrid
                     return true;
                 }
                 StartAdding(row);
+                // InitializeRow may have dropped the new row again (CancelUpdate).
+                if (!rows.Items.Contains(row)) return false;
             }
             if (On(GridEventIds.BeforeCellUpdate))
             {
@@ -527,6 +529,7 @@ namespace Infragistics.Win.UltraWinGrid
             MakeTemplateRow();
             displayDirty = true;
             if (activeRow == null || activeRow.IsTemplate) activeRow = template;
+            FireInitializeRow(template, false);
         }
 
         /// <summary>Adds a row to a band's data (kept out of the table until it is updated) and activates it.</summary>
