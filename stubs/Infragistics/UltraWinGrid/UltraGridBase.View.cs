@@ -804,6 +804,7 @@ namespace Infragistics.Win.UltraWinGrid
 
         private void OnCellPainting(object sender, DataGridViewCellPaintingEventArgs e)
         {
+            if (e.RowIndex == -1 && e.ColumnIndex >= 0) { PaintHeader(e); return; }
             var cell = CellAt(e.RowIndex, e.ColumnIndex);
             if (cell == null) return;
             var filter = DrawFilter;
@@ -830,6 +831,28 @@ namespace Infragistics.Win.UltraWinGrid
             if (e.ColumnIndex == 0) PaintExpansion(e, cell.Row);
             if ((phases & DrawPhase.AfterDrawFocus) != 0) filter.DrawElement(DrawPhase.AfterDrawFocus, ref p);
             if ((phases & DrawPhase.AfterDrawElement) != 0) filter.DrawElement(DrawPhase.AfterDrawElement, ref p);
+            e.Handled = true;
+        }
+
+        /// <summary>Draws a column header whose caption has an alignment (Mono's view draws every caption at the left).</summary>
+        private void PaintHeader(DataGridViewCellPaintingEventArgs e)
+        {
+            var header = View.Columns[e.ColumnIndex].HeaderCell;
+            var align = header.Style.Alignment;
+            if (align == DataGridViewContentAlignment.NotSet) return;
+            e.Paint(e.ClipBounds, e.PaintParts & ~DataGridViewPaintParts.ContentForeground);
+            Rectangle r = Rectangle.Inflate(e.CellBounds, -3, 0);
+            var glyph = header.SortGlyphDirection;
+            if (glyph != SortOrder.None) r.Width -= 12;
+            var flags = TextFormatFlags.VerticalCenter | TextFormatFlags.WordBreak | TextFormatFlags.EndEllipsis
+                | (align == DataGridViewContentAlignment.MiddleRight ? TextFormatFlags.Right
+                : align == DataGridViewContentAlignment.MiddleCenter ? TextFormatFlags.HorizontalCenter : TextFormatFlags.Left);
+            TextRenderer.DrawText(e.Graphics, Convert.ToString(e.FormattedValue, CultureInfo.CurrentCulture), e.CellStyle.Font, r, e.CellStyle.ForeColor, flags);
+            if (glyph != SortOrder.None)
+            {
+                int x = r.Right + 6, y = e.CellBounds.Y + e.CellBounds.Height / 2, d = glyph == SortOrder.Ascending ? -1 : 1;
+                e.Graphics.FillPolygon(SystemBrushes.ControlText, new[] { new Point(x - 4, y - 2 * d), new Point(x + 4, y - 2 * d), new Point(x, y + 2 * d) });
+            }
             e.Handled = true;
         }
 
