@@ -8,7 +8,7 @@ using System.Windows.Forms;
 
 namespace Infragistics.Win.Misc
 {
-    public enum GroupBoxHeaderPosition { Default, TopInsideBorder, TopOutsideBorder, TopOnBorder }
+    public enum GroupBoxHeaderPosition { Default, TopOutsideBorder }
 
     /// <summary>Space between a group box's frame and its content.</summary>
     public class GroupBoxContentPadding

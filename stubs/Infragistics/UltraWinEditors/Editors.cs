@@ -12,7 +12,7 @@ using Infragistics.Win.UltraWinMaskedEdit;
 
 namespace Infragistics.Win.UltraWinEditors
 {
-    public enum NumericType { Integer, Double, Decimal }
+    public enum NumericType { Integer, Double }
     public enum SpinButtonItem { NextItem, PreviousItem }
 
     public class SpinButtonClickEventArgs : EventArgs

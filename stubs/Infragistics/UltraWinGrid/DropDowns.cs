@@ -509,8 +509,6 @@ namespace Infragistics.Win.UltraWinGrid
             grid = owner;
             cell = editing;
             hasPicked = false;
-            var style = editing.Column.Style;
-            Box.ReadOnly = style == ColumnStyle.DropDownList;
             SetText(editing.Column.FormatValue(editing.Value));
         }
 

@@ -3,37 +3,37 @@
 namespace Infragistics.Win.UltraWinGrid
 {
     public enum Activation { AllowEdit, ActivateOnly, NoEdit, Disabled }
-    public enum AllowAddNew { Default, No, Yes, TemplateOnBottom, TemplateOnTop, TemplateOnTopWithTabRepeat, FixedAddRowOnTop, FixedAddRowOnBottom }
-    public enum AllowColMoving { Default, NotAllowed, WithinBand, WithinGroup }
-    public enum AllowColSizing { Default, None, Free, Synchronized }
-    public enum AllowGroupMoving { Default, NotAllowed, WithinBand }
+    public enum AllowAddNew { Default, No, TemplateOnBottom, TemplateOnTop, TemplateOnTopWithTabRepeat, FixedAddRowOnTop }
+    public enum AllowColMoving { Default, NotAllowed, WithinGroup }
+    public enum AllowColSizing { Default, None, Free }
+    public enum AllowGroupMoving { Default, NotAllowed }
     public enum AutoFitStyle { None, ResizeAllColumns, ExtendLastColumn }
-    public enum CellClickAction { Default, Edit, RowSelect, CellSelect, EditAndSelectText }
+    public enum CellClickAction { Default, Edit, RowSelect, EditAndSelectText }
     public enum ChildRow { First, Last }
-    public enum ColumnStyle { Default, Edit, CheckBox, DropDown, DropDownList, DropDownValidate }
+    public enum ColumnStyle { Default, CheckBox, DropDownValidate }
     public enum ExcludeFromColumnChooser { Default, True, False }
     public enum FilterComparisionOperator { Equals, NotEquals, Match, DoesNotContain, StartsWith }
     public enum FilterLogicalOperator { And, Or }
     public enum FilterUIType { Default, HeaderIcons, FilterRow }
-    public enum FixedHeaderIndicator { Default, Button, None }
-    public enum HeaderClickAction { Default, Select, SortSingle, SortMulti }
-    public enum HeaderPlacement { Default, RepeatOnBreak, FixedOnTop, OncePerGroupedRowIsland, OncePerRowIsland }
-    public enum RowFilterMode { Default, AllRowsInBand, SiblingRowsOnly }
-    public enum RowSelectorHeaderStyle { Default, None, SeparateElement, ExtendFirstColumn, ColumnChooserButton }
+    public enum FixedHeaderIndicator { Default, Button }
+    public enum HeaderClickAction { Default, SortSingle, SortMulti }
+    public enum HeaderPlacement { Default, FixedOnTop }
+    public enum RowFilterMode { Default, AllRowsInBand }
+    public enum RowSelectorHeaderStyle { Default, SeparateElement, ColumnChooserButton }
     public enum ScrollBounds { ScrollToLastItem, ScrollToFill }
-    public enum ScrollStyle { Default, Deferred, Immediate }
+    public enum ScrollStyle { Default, Immediate }
     public enum SelectType { Default, None, Single, Extended }
-    public enum ShowExpansionIndicator { Default, Always, Never, CheckOnExpand, CheckOnDisplay }
-    public enum SortIndicator { None, Ascending, Descending, Disabled }
-    public enum SummaryPosition { Default, Left, Right, Center, UseSummaryPositionColumn }
-    public enum SummaryType { Sum, Count, Average, Minimum, Maximum, Custom }
-    public enum TabNavigation { NextCell, NextControl, NextControlOnLastCell }
+    public enum ShowExpansionIndicator { Default, CheckOnExpand }
+    public enum SortIndicator { None, Ascending, Descending }
+    public enum SummaryPosition { Default, Right, UseSummaryPositionColumn }
+    public enum SummaryType { Sum, Custom }
+    public enum TabNavigation { NextCell, NextControl }
     public enum UltraComboAction { Dropdown, CloseDropdown }
     public enum UltraComboStyle { Default, DropDown, DropDownList }
     public enum UltraGridAction { ExitEditMode, EnterEditMode, ToggleCellSel, CommitRowIfChanged }
-    public enum UpdateMode { OnRowChange, OnCellChange, OnUpdate, OnRowChangeOrLostFocus, OnCellChangeOrLostFocus }
+    public enum UpdateMode { OnRowChange, OnUpdate, OnRowChangeOrLostFocus, OnCellChangeOrLostFocus }
     public enum ViewStyle { SingleBand, MultiBand }
-    public enum ViewStyleBand { Vertical, Horizontal, OutlookGroupBy }
+    public enum ViewStyleBand { Vertical, OutlookGroupBy }
 
     /// <summary>The grid's events, as the event manager switches them on and off one by one.</summary>
     public enum GridEventIds

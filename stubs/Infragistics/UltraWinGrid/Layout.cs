@@ -623,25 +623,15 @@ namespace Infragistics.Win.UltraWinGrid
                 foreach (var row in shown) CustomSummaryCalculator.AggregateCustomSummary(this, row);
                 return CustomSummaryCalculator.EndCustomSummary(this, rows);
             }
-            if (SummaryType == SummaryType.Count) return shown.Count;
-            decimal total = 0; int count = 0; decimal? min = null, max = null;
+            decimal total = 0;
             foreach (var row in shown)
             {
                 object v = row.Cells[SourceColumn].Value;
                 if (v == null || v is DBNull) continue;
-                decimal d;
-                try { d = Convert.ToDecimal(v, CultureInfo.CurrentCulture); } catch (FormatException) { continue; } catch (InvalidCastException) { continue; }
-                total += d; count++;
-                if (min == null || d < min) min = d;
-                if (max == null || d > max) max = d;
+                try { total += Convert.ToDecimal(v, CultureInfo.CurrentCulture); }
+                catch (Exception ex) when (ex is FormatException || ex is InvalidCastException) { }
             }
-            switch (SummaryType)
-            {
-                case SummaryType.Average: return count == 0 ? 0m : total / count;
-                case SummaryType.Minimum: return min;
-                case SummaryType.Maximum: return max;
-                default: return total;
-            }
+            return total;
         }
 
         internal string FormatText(object value)
@@ -663,9 +653,6 @@ namespace Infragistics.Win.UltraWinGrid
         {
             return InternalAdd(new SummarySettings(band, key, summaryType, customSummaryCalculator, sourceColumn, summaryPosition, summaryPositionColumn));
         }
-
-        public SummarySettings Add(string key, SummaryType summaryType, UltraGridColumn sourceColumn)
-            => Add(key, summaryType, null, sourceColumn, SummaryPosition.UseSummaryPositionColumn, sourceColumn);
 
         protected override void OnChanged() { base.OnChanged(); band.Layout?.Grid?.OnSummariesChanged(); }
     }

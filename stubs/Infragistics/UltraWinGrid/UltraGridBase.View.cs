@@ -200,11 +200,13 @@ namespace Infragistics.Win.UltraWinGrid
                     var back = layout.Appearance.BackColor;
                     if (!back.IsEmpty) View.BackgroundColor = back;
                     var headerAppearance = layout.Override.HeaderAppearanceOrNull;
-                    if (headerAppearance != null && !headerAppearance.BackColor.IsEmpty)
+                    if (headerAppearance != null)
                     {
-                        View.EnableHeadersVisualStyles = false;
-                        View.ColumnHeadersDefaultCellStyle.BackColor = headerAppearance.BackColor;
-                        if (!headerAppearance.ForeColor.IsEmpty) View.ColumnHeadersDefaultCellStyle.ForeColor = headerAppearance.ForeColor;
+                        var headerStyle = View.ColumnHeadersDefaultCellStyle;
+                        if (!headerAppearance.BackColor.IsEmpty) { View.EnableHeadersVisualStyles = false; headerStyle.BackColor = headerAppearance.BackColor; }
+                        if (!headerAppearance.ForeColor.IsEmpty) headerStyle.ForeColor = headerAppearance.ForeColor;
+                        var headerFont = headerAppearance.FontData.ToFont(headerStyle.Font ?? Font);
+                        if (headerFont != null) headerStyle.Font = headerFont;
                     }
                 }
             }
@@ -406,6 +408,11 @@ namespace Infragistics.Win.UltraWinGrid
                     return;
                 }
             }
+            if (cell.Column.Style == ColumnStyle.DropDownValidate && !(value is DBNull) && !InList(cell.Column.ValueList, value))
+            {
+                ReportError("Unable to update the data value: it is not in the list.", null);
+                return;
+            }
             if (value is bool b && cell.Column.DataType != typeof(bool))
             {
                 object old = cell.Value;
@@ -414,6 +421,9 @@ namespace Infragistics.Win.UltraWinGrid
             }
             if (!Equals(value, cell.Value) || cell.Row.IsTemplate) SetCellValue(cell, value, true);
         }
+
+        private static bool InList(IValueList list, object value) =>
+            list is ValueList values ? values.FindByDataValue(value) != null : !(list is UltraDropDownBase rows) || rows.FindRowByValue(value) != null;
 
         /// <summary>Whether the user may change a cell: the band allows updates and the column's activation allows editing.</summary>
         internal bool CanEdit(UltraGridCell cell) => cell.Row.IsFilter
@@ -729,7 +739,6 @@ namespace Infragistics.Win.UltraWinGrid
             var band = rows.Band;
             if (band == null || e.Button != MouseButtons.Left || e.ColumnIndex < 0 || e.ColumnIndex >= shownColumns.Count) return;
             var action = band.HeaderClick;
-            if (action == HeaderClickAction.Select) return;
             var column = shownColumns[e.ColumnIndex];
             var next = column.SortIndicator == SortIndicator.Ascending ? SortIndicator.Descending : SortIndicator.Ascending;
             if (action != HeaderClickAction.SortMulti || (ModifierKeys & Keys.Control) == 0)
@@ -916,9 +925,7 @@ namespace Infragistics.Win.UltraWinGrid
                 Rectangle cellRect = i >= 0 ? View.GetColumnDisplayRectangle(i, false) : Rectangle.Empty;
                 if (cellRect.Width == 0) cellRect = new Rectangle(footer.Width - 160, 0, 156, footer.Height);
                 var r = new Rectangle(cellRect.X, 0, cellRect.Width, footer.Height);
-                var flags = TextFormatFlags.VerticalCenter | TextFormatFlags.EndEllipsis |
-                    (v.SummarySettings.SummaryPosition == SummaryPosition.Left ? TextFormatFlags.Left
-                    : v.SummarySettings.SummaryPosition == SummaryPosition.Center ? TextFormatFlags.HorizontalCenter : TextFormatFlags.Right);
+                var flags = TextFormatFlags.VerticalCenter | TextFormatFlags.EndEllipsis | TextFormatFlags.Right;
                 TextRenderer.DrawText(e.Graphics, v.SummaryText, Font, r, color, flags);
             }
         }

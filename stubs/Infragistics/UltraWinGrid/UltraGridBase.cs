@@ -399,7 +399,7 @@ namespace Infragistics.Win.UltraWinGrid
             }
             if (hold && cell.Column.Descriptor != null) row.Dirty = true;
             if (On(GridEventIds.AfterCellUpdate)) AfterCellUpdate?.Invoke(this, new CellEventArgs(cell));
-            if (row.Dirty && !row.IsAddRow && (UpdateMode == UpdateMode.OnCellChange || UpdateMode == UpdateMode.OnCellChangeOrLostFocus))
+            if (row.Dirty && !row.IsAddRow && UpdateMode == UpdateMode.OnCellChangeOrLostFocus)
                 CommitRow(row);
             InvalidateRow(row);
             if (row.Band.Summaries.Count > 0) OnSummariesChanged();
@@ -511,7 +511,7 @@ namespace Infragistics.Win.UltraWinGrid
             var band = rows.Band;
             if (band == null || AddTable(band) == null || !band.AllowsUpdate) return;
             var style = band.AddNewStyle;
-            if (style == AllowAddNew.Default || style == AllowAddNew.No || style == AllowAddNew.Yes) return;
+            if (style == AllowAddNew.Default || style == AllowAddNew.No) return;
             TemplateRow = new UltraGridRow(this, band, AddTable(band).NewRow(), null) { IsTemplate = true };
             if (On(GridEventIds.InitializeTemplateAddRow))
                 InitializeTemplateAddRow?.Invoke(this, new InitializeTemplateAddRowEventArgs(TemplateRow));
