@@ -200,6 +200,8 @@ namespace Infragistics.Win.UltraWinEditors
             value = picker.Value.Date;
             picker.ValueChanged += (s, e) => { if (!setting) SetValue(picker.Value.Date); };
             picker.CloseUp += (s, e) => AfterCloseUp?.Invoke(this, EventArgs.Empty);
+            // A nullable editor is emptied with Delete or Backspace.
+            picker.KeyDown += (s, e) => { if (Nullable && (e.KeyCode == Keys.Delete || e.KeyCode == Keys.Back)) { Value = null; e.Handled = true; } };
         }
 
         public event EventHandler AfterCloseUp;
