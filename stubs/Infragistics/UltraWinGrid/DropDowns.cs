@@ -135,6 +135,8 @@ namespace Infragistics.Win.UltraWinGrid
 
         internal override void OnSelectionChanged() { }
 
+        internal override bool IsSelected(UltraGridRow row) => row == selectedRow;
+
         private UltraGridColumn Column(string key)
         {
             var band = Rows.Band;

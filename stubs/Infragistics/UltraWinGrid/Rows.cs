@@ -56,7 +56,7 @@ namespace Infragistics.Win.UltraWinGrid
 
         public bool Selected
         {
-            get => Grid.Selected.Rows.Contains(this);
+            get => Grid.IsSelected(this);
             set => Grid.SelectRow(this, value);
         }
 

@@ -668,7 +668,8 @@ namespace Infragistics.Win.UltraWinGrid
             if (activeRow == null || row == activeRow) return true;
             if (View.IsCurrentCellInEditMode && !View.EndEdit()) return false;
             if (!FireBeforeCellDeactivate()) return false;
-            return !(activeRow.Dirty || activeRow.IsAddRow) || CommitRow(activeRow);
+            // With OnUpdate, edits wait for UpdateData.
+            return UpdateMode == UpdateMode.OnUpdate || !(activeRow.Dirty || activeRow.IsAddRow) || CommitRow(activeRow);
         }
 
         private void UpdateActiveRow()

@@ -555,6 +555,8 @@ namespace Infragistics.Win.UltraWinGrid
             return child == ChildRow.First ? items[0] : items[items.Count - 1];
         }
 
+        internal virtual bool IsSelected(UltraGridRow row) => Selected.Rows.Contains(row);
+
         internal virtual void SelectRow(UltraGridRow row, bool select)
         {
             var list = Selected.Rows.List;
