@@ -38,7 +38,7 @@ namespace Infragistics.Win.UltraWinGrid
         private readonly List<UltraGridRow> display = new List<UltraGridRow>();
         private List<UltraGridColumn> shownColumns = new List<UltraGridColumn>();
         private readonly Dictionary<UltraGridBand, List<UltraGridColumn>> bandColumns = new Dictionary<UltraGridBand, List<UltraGridColumn>>();
-        private bool layoutDirty, displayDirty, scheduled, quiet;
+        private bool layoutDirty, displayDirty, scheduled, quiet, pushing;
         private const int IndentStep = 16;
 
         private void CreateView()
@@ -419,7 +419,11 @@ namespace Infragistics.Win.UltraWinGrid
                 bool negative = old != null && !(old is DBNull) && !(old is bool) && Convert.ToDouble(old, CultureInfo.InvariantCulture) < 0;
                 value = b ? (negative ? -1 : 1) : 0;
             }
-            if (!Equals(value, cell.Value) || cell.Row.IsTemplate) SetCellValue(cell, value, true);
+            if (!Equals(value, cell.Value) || cell.Row.IsTemplate)
+            {
+                pushing = true;
+                try { SetCellValue(cell, value, true); } finally { pushing = false; }
+            }
         }
 
         private static bool InList(IValueList list, object value) =>

@@ -410,7 +410,7 @@ namespace Infragistics.Win.UltraWinGrid
         internal bool CommitRow(UltraGridRow row)
         {
             if (row == null) return true;
-            if (row == activeRow && View.IsCurrentCellInEditMode && !View.EndEdit()) return false;
+            if (row == activeRow && !pushing && View.IsCurrentCellInEditMode && !View.EndEdit()) return false;
             if (!row.Dirty && !row.IsAddRow) return true;
             if (On(GridEventIds.BeforeRowUpdate))
             {
