@@ -153,35 +153,16 @@ Partial Public Class frmMain
             Case "mnuSettingsPreferences", "mnuSettingsSystem", "mnuCustomLabel"
                 lp_ShowChild(frmSettings.DefInstance)
             Case "mnuCustomLabelsOff"
-                If CType(MainMenu.Tools("mnuCustomLabelsOff"), StateButtonTool).Checked Then
-                    lp_DefaultLabels()
-                    fp_DisplayCustomLabels()
-                Else
-                    gp_FloodCustomLabels("ALL")
-                End If
+                ' The labels are filled with the state just chosen (gp_FloodCustomLabels reads it
+                ' from the registry), then shown in the menus.
+                GetRegistrySettings.gf_SaveRegSetting("BQ2013", "GENERAL", "CustomLabelsOff", CInt(CType(MainMenu.Tools("mnuCustomLabelsOff"), StateButtonTool).Checked))
+                gp_FloodCustomLabels("ALL")
+                fp_DisplayCustomLabels()
             Case "kSetSecurity"
                 lp_ShowChild(frmSecurity.DefInstance)
             Case "mnuSecurityOnOff"
                 fp_TurnSecurityOnOff(False)
         End Select
-    End Sub
-
-    ''' <summary>Puts the program's own words back in place of the company's custom labels.</summary>
-    Private Sub lp_DefaultLabels()
-        gs_Employee_CusLabels(0) = "Employee"
-        gs_Client_CusLabels(0) = "Client"
-        gs_Project_CusLabels(0) = "Project"
-        gs_Vendor_CusLabels(0) = "Vendor"
-        gs_Company_CusLabels(0) = "Company"
-        gs_Company_CusLabels(21) = "Check"
-        gs_ActivityCode_CusLabels(0) = "Activity"
-        gs_ExpenseCode_CusLabels(0) = "Expense"
-        gs_Budget_Cuslabels(0) = "Budget"
-        gs_TimeEntry_CusLabels(0) = "Time Entry"
-        gs_ExpenseLog_CusLabels(0) = "Expense Log"
-        gs_Estimate_Cuslabels(0) = "Estimate"
-        gs_PO_Cuslabels(0) = "Purchase Order"
-        gs_ClientContact_CusLabels(0) = "Client Contact"
     End Sub
 
     '*******************************************************************************
