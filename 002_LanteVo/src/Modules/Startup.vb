@@ -7,6 +7,8 @@ Partial Module mdlMain
 
     ' Registry key (under the program's own root) that names the last company and its provider.
     Friend Const gs_StartupRegPath As String = "SOFTWARE\BQE\BQ2013\"
+    ' Set when the start-up made a new company file; its details are then asked for.
+    Private fb_NewCompany As Boolean = False
 
     '*******************************************************************************
     'Effect: program start. Opens the last company (or creates one the first time), reads
@@ -98,6 +100,9 @@ Partial Module mdlMain
                 lf_Main.fp_LoadNavigator(lf_Main.fp_GetDefaultNavigator(), "")
             End If
             System.Windows.Forms.Application.DoEvents()
+            If fb_NewCompany Then
+                lf_Main.mnuView(lf_Main.MainMenu, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(lf_Main.MainMenu.Tools("mnuSettingsCompany"), Nothing))
+            End If
             If GetRegistrySettings.gf_GetRegSetting("BQ2013", "GENERAL", "START_REMINDER", "0") <> "0" Then
                 lf_Main.fp_viewReminders()
             End If
@@ -142,13 +147,18 @@ Partial Module mdlMain
         End If
 
         ls_File = GetRegistrySettings.gf_GetfromReg(gs_StartupRegPath, "Database") & ""
-        If ls_File.Trim = "" OrElse Not File.Exists(ls_File) Then
-            ls_File = Path.Combine(gf_CompanyFolder(), "Company.mdb")
-            If Not File.Exists(ls_File) Then
-                If Not gf_CreateCompanyFile(ls_File) Then Return False
-            End If
+        If ls_File.Trim <> "" AndAlso File.Exists(ls_File) Then
+            If gf_OpenCompanyFile(ls_File) = 0 Then Return True
+            MsgBox("Unable to open database " & ls_File & vbLf & "Not a " & My.Resources.ApplicationName & " Data file", MsgBoxStyle.Exclamation, My.Resources.ApplicationName)
         End If
 
+        ' The first time (or when the last company is gone) the company file in the user's
+        ' documents folder is opened, and created when it is not there.
+        ls_File = Path.Combine(gf_CompanyFolder(), "Company.mdb")
+        If Not File.Exists(ls_File) Then
+            If Not gf_CreateCompanyFile(ls_File) Then Return False
+            fb_NewCompany = True
+        End If
         If gf_OpenCompanyFile(ls_File) <> 0 Then
             MsgBox("Unable to open database " & ls_File & vbLf & "Not a " & My.Resources.ApplicationName & " Data file", MsgBoxStyle.Critical, My.Resources.ApplicationName)
             Return False
