@@ -1,0 +1,138 @@
+Option Strict Off
+Option Explicit On
+
+''' <summary>
+''' Purchase orders: the order chosen in cmbPO (PurchaseOrder) and its lines
+''' (PurchaseOrderDetail). In the CREATE role the lines are written (gridPODetail); in the
+''' RECEIVE role what arrived is recorded on them (gridReciveItems).
+''' </summary>
+Partial Public Class frmPO
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>What the screen is used for: writing orders or receiving their items.</summary>
+    Public Enum FormRole
+        CREATE = 0
+        RECEIVE = 1
+    End Enum
+
+    Private fe_Role As FormRole = FormRole.CREATE
+    Private fo_PO As clsScreenData
+    Private fo_Lines As clsScreenData
+    Private fs_ID As String = ""
+    Private fd_Loaded As Date
+    Private fb_Loading As Boolean
+
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+    End Sub
+
+    ''' <summary>The role; it shows the grid of that role (the main menu's export takes that grid).</summary>
+    Public Property frmRole() As FormRole
+        Get
+            Return fe_Role
+        End Get
+        Set(ByVal value As FormRole)
+            fe_Role = value
+            gridPODetail.Visible = (value = FormRole.CREATE)
+            gridReciveItems.Visible = (value = FormRole.RECEIVE)
+            CType(TB.Tools("kReceive"), Infragistics.Win.UltraWinToolbars.StateButtonTool).Checked = (value = FormRole.RECEIVE)
+            Me.Text = gs_PO_Cuslabels(0) & If(value = FormRole.RECEIVE, " - Receive Items", "s")
+        End Set
+    End Property
+
+    Private Sub frmPO_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Try
+            fb_Loading = True
+            Me.BackColor = gc_FormColor
+            lblID.Text = gs_PO_Cuslabels(0) & ":"
+            fo_PO = New clsScreenData("PurchaseOrder", "SELECT * FROM PurchaseOrder ORDER BY POID")
+            fo_PO.gp_PrepareGrid(gridPO)
+            clsScreenData.gp_SetLookup(gridPO, "VendorID", "SELECT EmployeeID, EmpCompany FROM Employee WHERE isSub=-1 ORDER BY EmployeeID")
+            clsScreenData.gp_SetLookup(gridPO, "ClientID", "SELECT ClientID, ClientCompany FROM Client ORDER BY ClientID")
+            fo_Lines = New clsScreenData("PurchaseOrderDetail", "SELECT * FROM PurchaseOrderDetail WHERE POID=?", "")
+            fo_Lines.gp_PrepareGrid(gridPODetail, "POID")
+            fo_Lines.gp_PrepareGrid(gridReciveItems, "POID")
+            clsScreenData.gp_ApplyRights(TB, gridPODetail, gi_VendorSec)
+            fd_Loaded = Now
+            frmRole = fe_Role
+            fb_Loading = False
+            lp_Show()
+        Catch ex As Exception
+            gp_ExceptionHandler(ex, False, False)
+        Finally
+            fb_Loading = False
+        End Try
+    End Sub
+
+    ''' <summary>Shows the lines of the order active in the list (after asking to save the lines shown).</summary>
+    Private Sub lp_Show()
+        Dim ls As String = If(gridPO.ActiveRow Is Nothing, "", gridPO.ActiveRow.Cells("POID").Value & "")
+        If ls = fs_ID AndAlso fo_Lines.Table.Rows.Count > 0 Then Exit Sub
+        If Not fo_Lines.ConfirmClose(ff_Grid) Then Exit Sub
+        fs_ID = ls
+        fo_Lines.Defaults("POID") = ls
+        fo_Lines.Fill(ls)
+    End Sub
+
+    Private Sub gridPO_AfterRowActivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles gridPO.AfterRowActivate
+        If Not fb_Loading Then lp_Show()
+    End Sub
+
+    Private Function ff_Grid() As Infragistics.Win.UltraWinGrid.UltraGrid
+        Return If(fe_Role = FormRole.RECEIVE, gridReciveItems, gridPODetail)
+    End Function
+
+    ''' <summary>Reads the orders again when they changed elsewhere (g_dtVendorBills); the timer calls it on the default instance.</summary>
+    Public Sub frmPO_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+        If Not Me.Visible Then
+            ' The screen the menu opened was made with New; the timer reaches it through the default instance.
+            Dim lf As frmPO = TryCast(Application.OpenForms("frmPO"), frmPO)
+            If lf IsNot Nothing AndAlso lf IsNot Me Then lf.frmPO_Activated(lf, e)
+            Exit Sub
+        End If
+        If fo_PO Is Nothing OrElse fd_Loaded >= g_dtVendorBills OrElse fo_PO.HasChanges OrElse fo_Lines.HasChanges Then Exit Sub
+        fo_PO.Fill()
+        fd_Loaded = Now
+        fs_ID = Nothing
+        lp_Show()
+    End Sub
+
+    Private Sub TB_ToolClick(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs) Handles TB.ToolClick
+        Select Case e.Tool.Key
+            Case "kNew"
+                fo_PO.AddRecord(gridPO, gs_PO_Cuslabels(0) & " Number")
+            Case "kNewLine"
+                If fs_ID <> "" Then fo_Lines.Table.Rows.Add(fo_Lines.Table.NewRow)
+            Case "kSave"
+                If fo_PO.Save(gridPO) AndAlso fo_Lines.Save(ff_Grid) Then lp_Stamp()
+            Case "kDelete"
+                If ff_Grid.ContainsFocus Then
+                    If fo_Lines.DeleteSelected(ff_Grid, "lines") Then lp_Stamp()
+                ElseIf fo_PO.DeleteSelected(gridPO, gs_PO_Cuslabels(0) & "s") Then
+                    gf_ExecuteQuery("DELETE FROM PurchaseOrderDetail WHERE POID NOT IN (SELECT POID FROM PurchaseOrder)", cnGlobal)
+                    lp_Stamp()
+                    fs_ID = Nothing
+                    lp_Show()
+                End If
+            Case "kReceive"
+                frmRole = If(CType(TB.Tools("kReceive"), Infragistics.Win.UltraWinToolbars.StateButtonTool).Checked, FormRole.RECEIVE, FormRole.CREATE)
+            Case "kExporttoExcel"
+                clsScreenData.gp_Export(Me, ff_Grid)
+            Case "kClose"
+                Me.Close()
+        End Select
+    End Sub
+
+    Private Sub lp_Stamp()
+        g_dtVendorBills = Now
+        fd_Loaded = g_dtVendorBills
+        ff_WriteSettings("GENERAL", "G_DTVENDORBILLS", Now.ToUniversalTime)
+    End Sub
+
+    Private Sub frmPO_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        If fo_PO Is Nothing Then Exit Sub
+        If Not fo_PO.ConfirmClose(gridPO) OrElse Not fo_Lines.ConfirmClose(ff_Grid) Then e.Cancel = True
+    End Sub
+
+End Class

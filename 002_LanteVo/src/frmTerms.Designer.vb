@@ -1,0 +1,49 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmTerms
+    Inherits System.Windows.Forms.Form
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then components.Dispose()
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents TB As Infragistics.Win.UltraWinToolbars.UltraToolbarsManager
+    Friend WithEvents gridTerms As Infragistics.Win.UltraWinGrid.UltraGrid
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container
+        Me.TB = New Infragistics.Win.UltraWinToolbars.UltraToolbarsManager(Me.components)
+        Me.gridTerms = New Infragistics.Win.UltraWinGrid.UltraGrid
+        CType(Me.TB, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.gridTerms, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'TB
+        '
+        Me.TB.DockWithinContainer = Me
+        clsScreenData.gp_AddToolbar(Me.TB, "kNew", "&New", "kSave", "&Save", "kDelete", "&Delete", "kRefresh", "&Refresh", "Export", "E&xport", "kClose", "&Close")
+        '
+        'gridTerms
+        '
+        Me.gridTerms.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.gridTerms.Name = "gridTerms"
+        Me.gridTerms.TabIndex = 0
+        '
+        'frmTerms
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(700, 420)
+        Me.Controls.Add(Me.gridTerms)
+        Me.Name = "frmTerms"
+        Me.Text = "Terms"
+        CType(Me.TB, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.gridTerms, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+    End Sub
+
+End Class
