@@ -41,7 +41,7 @@ Partial Class frmEmp
         'TB
         '
         Me.TB.DockWithinContainer = Me
-        clsScreenData.gp_AddToolbar(Me.TB, "kNew", "&New", "kSave", "&Save", "kDelete", "&Delete", "kRefresh", "&Refresh", "Excel", "E&xport", "kMemo", "Floating &Memo", ""kClose", "&Close")
+        clsScreenData.gp_AddToolbar(Me.TB, "kNew", "&New", "kSave", "&Save", "kDelete", "&Delete", "kRefresh", "&Refresh", "Excel", "E&xport", "kMemo", "Floating &Memo", "kClose", "&Close")
         '
         'gridEmp
         '
@@ -102,7 +102,7 @@ Partial Class frmEmp
         Me.Controls.Add(Me.gridEmp)
         Me.Controls.Add(Me.ExpandableGroupBoxMemo)
         Me.Name = "frmEmp"
-        Me.Text = "Employee"
+        Me.Text = "Employees"
         CType(Me.TB, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.gridEmp, System.ComponentModel.ISupportInitialize).EndInit()
         Me.pnlID.ResumeLayout(False)

@@ -41,7 +41,7 @@ Partial Class frmVendor
         'TB
         '
         Me.TB.DockWithinContainer = Me
-        clsScreenData.gp_AddToolbar(Me.TB, "kNew", "&New", "kSave", "&Save", "kDelete", "&Delete", "kRefresh", "&Refresh", "Excel", "E&xport", "kMemo", "Floating &Memo", ""kClose", "&Close")
+        clsScreenData.gp_AddToolbar(Me.TB, "kNew", "&New", "kSave", "&Save", "kDelete", "&Delete", "kRefresh", "&Refresh", "Excel", "E&xport", "kMemo", "Floating &Memo", "kClose", "&Close")
         '
         'gridVendor
         '
@@ -102,7 +102,7 @@ Partial Class frmVendor
         Me.Controls.Add(Me.gridVendor)
         Me.Controls.Add(Me.ExpandableGroupBoxMemo)
         Me.Name = "frmVendor"
-        Me.Text = "Vendor"
+        Me.Text = "Vendors"
         CType(Me.TB, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.gridVendor, System.ComponentModel.ISupportInitialize).EndInit()
         Me.pnlID.ResumeLayout(False)

@@ -10,7 +10,7 @@ Partial Public Class frmViewProjectJournal
 
     Private fo_Data As clsScreenData
     Private fb_Loading As Boolean
-    Private Const cAll As String = "(All)"
+    Private Const cs_All As String = "(All)"
 
     Private Sub frmViewProjectJournal_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
@@ -20,14 +20,14 @@ Partial Public Class frmViewProjectJournal
             lblProject.Text = gs_Project_CusLabels(0) & ":"
             Dim ldt As DataTable = gf_GetDataTable("SELECT ProjectID, ProjectName FROM Project ORDER BY ProjectID", cnGlobal)
             Dim lAll As DataRow = ldt.NewRow
-            lAll("ProjectID") = cAll
+            lAll("ProjectID") = cs_All
             ldt.Rows.InsertAt(lAll, 0)
             cmbProject.DataSource = ldt
             cmbProject.ValueMember = "ProjectID"
             cmbProject.DisplayMember = "ProjectID"
-            cmbProject.Value = cAll
+            cmbProject.Value = cs_All
             ' The second value is 1 when every project's entries are listed.
-            fo_Data = New clsScreenData("ProjectJournal", "SELECT * FROM ProjectJournal WHERE ProjectID=? OR ?=1 ORDER BY JournalDate DESC", cAll, 1)
+            fo_Data = New clsScreenData("ProjectJournal", "SELECT * FROM ProjectJournal WHERE ProjectID=? OR ?=1 ORDER BY JournalDate DESC", cs_All, 1)
             fo_Data.gp_PrepareGrid(gridJournal)
             gridJournal.DisplayLayout.Override.AllowUpdate = Infragistics.Win.DefaultableBoolean.False
             clsScreenData.gp_SetLookup(gridJournal, "JournalType", "SELECT * FROM ProjectJournalType ORDER BY JournalType")
@@ -44,8 +44,8 @@ Partial Public Class frmViewProjectJournal
     End Sub
 
     Private Sub lp_Fill()
-        Dim ls As String = If(cmbProject.Value Is Nothing, cAll, cmbProject.Value & "")
-        fo_Data.Fill(ls, If(ls = cAll, 1, 0))
+        Dim ls As String = If(cmbProject.Value Is Nothing, cs_All, cmbProject.Value & "")
+        fo_Data.Fill(ls, If(ls = cs_All, 1, 0))
     End Sub
 
     ''' <summary>Opens the entry of the active row, or a new entry for the chosen project; the list is read again after.</summary>
@@ -53,7 +53,7 @@ Partial Public Class frmViewProjectJournal
         Dim lf As New frmProjectJournal(Not clsScreenData.gf_Allowed(gi_ProjectJournalSec, 1))
         If pbNew Then
             lf.bInsertMode = True
-            lf.ls_ProjectID = If(cmbProject.Value Is Nothing OrElse cmbProject.Value & "" = cAll, "", cmbProject.Value & "")
+            lf.ls_ProjectID = If(cmbProject.Value Is Nothing OrElse cmbProject.Value & "" = cs_All, "", cmbProject.Value & "")
             lf.ls_EmployeeID = gs_UserID
         Else
             Dim lRow As DataRow = fo_Data.ff_DataRow(gridJournal.ActiveRow)
