@@ -17,8 +17,8 @@ Partial Class frmEstimate
     Friend WithEvents tabBudget As Infragistics.Win.UltraWinTabControl.UltraTabControl
     Friend WithEvents pageService As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
     Friend WithEvents pageExpense As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
-    Friend WithEvents gridEstimateActivity As Infragistics.Win.UltraWinGrid.UltraGrid
-    Friend WithEvents gridEstimateExpense As Infragistics.Win.UltraWinGrid.UltraGrid
+    Friend WithEvents gridBudgetActivity As Infragistics.Win.UltraWinGrid.UltraGrid
+    Friend WithEvents gridBudgetExpense As Infragistics.Win.UltraWinGrid.UltraGrid
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
@@ -32,13 +32,13 @@ Partial Class frmEstimate
         Me.tabBudget = New Infragistics.Win.UltraWinTabControl.UltraTabControl
         Me.pageService = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl
         Me.pageExpense = New Infragistics.Win.UltraWinTabControl.UltraTabPageControl
-        Me.gridEstimateActivity = New Infragistics.Win.UltraWinGrid.UltraGrid
-        Me.gridEstimateExpense = New Infragistics.Win.UltraWinGrid.UltraGrid
+        Me.gridBudgetActivity = New Infragistics.Win.UltraWinGrid.UltraGrid
+        Me.gridBudgetExpense = New Infragistics.Win.UltraWinGrid.UltraGrid
         CType(Me.TB, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.cmbID, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.tabBudget, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.gridEstimateActivity, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.gridEstimateExpense, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.gridBudgetActivity, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.gridBudgetExpense, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.pnlTop.SuspendLayout()
         Me.tabBudget.SuspendLayout()
         Me.SuspendLayout()
@@ -70,24 +70,24 @@ Partial Class frmEstimate
         Me.pnlTop.Name = "pnlTop"
         Me.pnlTop.Size = New System.Drawing.Size(720, 34)
         '
-        'gridEstimateActivity
+        'gridBudgetActivity
         '
-        Me.gridEstimateActivity.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.gridEstimateActivity.Name = "gridEstimateActivity"
+        Me.gridBudgetActivity.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.gridBudgetActivity.Name = "gridBudgetActivity"
         '
-        'gridEstimateExpense
+        'gridBudgetExpense
         '
-        Me.gridEstimateExpense.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.gridEstimateExpense.Name = "gridEstimateExpense"
+        Me.gridBudgetExpense.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.gridBudgetExpense.Name = "gridBudgetExpense"
         '
         'pageService
         '
-        Me.pageService.Controls.Add(Me.gridEstimateActivity)
+        Me.pageService.Controls.Add(Me.gridBudgetActivity)
         Me.pageService.Name = "pageService"
         '
         'pageExpense
         '
-        Me.pageExpense.Controls.Add(Me.gridEstimateExpense)
+        Me.pageExpense.Controls.Add(Me.gridBudgetExpense)
         Me.pageExpense.Name = "pageExpense"
         '
         'tabBudget
@@ -115,8 +115,8 @@ Partial Class frmEstimate
         Me.Text = "Estimates"
         CType(Me.TB, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.cmbID, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.gridEstimateActivity, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.gridEstimateExpense, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.gridBudgetActivity, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.gridBudgetExpense, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.tabBudget, System.ComponentModel.ISupportInitialize).EndInit()
         Me.tabBudget.ResumeLayout(False)
         Me.pnlTop.ResumeLayout(False)

@@ -48,14 +48,14 @@ Partial Public Class frmEstimate
             fo_Estimate = New clsScreenData("Estimate", "SELECT * FROM Estimate ORDER BY EstimateID")
             fo_Service = New clsScreenData("EstimateActivity", "SELECT * FROM EstimateActivity WHERE EstimateID=?", "")
             fo_Expense = New clsScreenData("EstimateExpense", "SELECT * FROM EstimateExpense WHERE EstimateID=?", "")
-            fo_Service.gp_PrepareGrid(gridEstimateActivity, "EstimateID")
-            fo_Expense.gp_PrepareGrid(gridEstimateExpense, "EstimateID")
-            clsScreenData.gp_SetLookup(gridEstimateActivity, "ActivityID", "SELECT ActivityID, ActivityDescription FROM Activity ORDER BY ActivityID")
-            clsScreenData.gp_SetLookup(gridEstimateActivity, "EmployeeID", "SELECT EmployeeID, EmpLName FROM Employee ORDER BY EmployeeID")
-            clsScreenData.gp_SetLookup(gridEstimateExpense, "ExpID", "SELECT ExpID, ExpDescription FROM Expense ORDER BY ExpID")
-            clsScreenData.gp_SetLookup(gridEstimateExpense, "EmployeeID", "SELECT EmployeeID, EmpLName FROM Employee ORDER BY EmployeeID")
-            clsScreenData.gp_ApplyRights(TB, gridEstimateActivity, gi_EstimateSec)
-            clsScreenData.gp_ApplyRights(TB, gridEstimateExpense, gi_EstimateSec)
+            fo_Service.gp_PrepareGrid(gridBudgetActivity, "EstimateID")
+            fo_Expense.gp_PrepareGrid(gridBudgetExpense, "EstimateID")
+            clsScreenData.gp_SetLookup(gridBudgetActivity, "ActivityID", "SELECT ActivityID, ActivityDescription FROM Activity ORDER BY ActivityID")
+            clsScreenData.gp_SetLookup(gridBudgetActivity, "EmployeeID", "SELECT EmployeeID, EmpLName FROM Employee ORDER BY EmployeeID")
+            clsScreenData.gp_SetLookup(gridBudgetExpense, "ExpID", "SELECT ExpID, ExpDescription FROM Expense ORDER BY ExpID")
+            clsScreenData.gp_SetLookup(gridBudgetExpense, "EmployeeID", "SELECT EmployeeID, EmpLName FROM Employee ORDER BY EmployeeID")
+            clsScreenData.gp_ApplyRights(TB, gridBudgetActivity, gi_EstimateSec)
+            clsScreenData.gp_ApplyRights(TB, gridBudgetExpense, gi_EstimateSec)
             cmbID.DataSource = fo_Estimate.Table
             cmbID.ValueMember = "EstimateID"
             cmbID.DisplayMember = "EstimateID"
@@ -71,7 +71,7 @@ Partial Public Class frmEstimate
 
     ''' <summary>Shows the lines of the estimate (after asking to save the lines shown).</summary>
     Private Sub lp_Show(ByVal psID As String)
-        If Not fo_Service.ConfirmClose(gridEstimateActivity) OrElse Not fo_Expense.ConfirmClose(gridEstimateExpense) Then
+        If Not fo_Service.ConfirmClose(gridBudgetActivity) OrElse Not fo_Expense.ConfirmClose(gridBudgetExpense) Then
             fb_Loading = True
             cmbID.Value = fs_ID
             fb_Loading = False
@@ -106,8 +106,8 @@ Partial Public Class frmEstimate
     End Sub
 
     Private Function ff_Grid() As Infragistics.Win.UltraWinGrid.UltraGrid
-        If tabBudget.SelectedTab.Key.Trim = "Service" Then Return gridEstimateActivity
-        Return gridEstimateExpense
+        If tabBudget.SelectedTab.Key.Trim = "Service" Then Return gridBudgetActivity
+        Return gridBudgetExpense
     End Function
 
     Private Function ff_Lines() As clsScreenData
@@ -126,7 +126,7 @@ Partial Public Class frmEstimate
             Case "kNewLine"
                 If fs_ID <> "" Then ff_Lines().Table.Rows.Add(ff_Lines().Table.NewRow)
             Case "kSave"
-                If fo_Service.Save(gridEstimateActivity) AndAlso fo_Expense.Save(gridEstimateExpense) Then lp_Stamp()
+                If fo_Service.Save(gridBudgetActivity) AndAlso fo_Expense.Save(gridBudgetExpense) Then lp_Stamp()
             Case "kDeleteLine"
                 If ff_Lines().DeleteSelected(ff_Grid(), "lines") Then lp_Stamp()
             Case "kDelete"
@@ -155,7 +155,7 @@ Partial Public Class frmEstimate
 
     Private Sub frmEstimate_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If fo_Estimate Is Nothing Then Exit Sub
-        If Not fo_Service.ConfirmClose(gridEstimateActivity) OrElse Not fo_Expense.ConfirmClose(gridEstimateExpense) Then e.Cancel = True
+        If Not fo_Service.ConfirmClose(gridBudgetActivity) OrElse Not fo_Expense.ConfirmClose(gridBudgetExpense) Then e.Cancel = True
     End Sub
 
 End Class
