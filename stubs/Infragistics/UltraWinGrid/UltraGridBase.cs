@@ -352,16 +352,27 @@ namespace Infragistics.Win.UltraWinGrid
                 }
             }
             ShowActiveCell();
-            if (On(GridEventIds.AfterRowActivate)) AfterRowActivate?.Invoke(this, EventArgs.Empty);
+            if (row != null && On(GridEventIds.AfterRowActivate)) AfterRowActivate?.Invoke(this, EventArgs.Empty);
             return true;
         }
 
         /// <summary>Sets a cell's value as code or the user does: BeforeCellUpdate may refuse it, AfterCellUpdate follows.</summary>
-        internal bool SetCellValue(UltraGridCell cell, object value)
+        internal bool SetCellValue(UltraGridCell cell, object value, bool byUser = false)
         {
             var row = cell.Row;
-            if (row.IsTemplate) StartAdding(row);
             if (value == null) value = DBNull.Value;
+            if (row.IsTemplate)
+            {
+                // Code fills the template with the values a new row starts with; the user's
+                // first value turns it into a row being added.
+                if (!byUser)
+                {
+                    row.StoreValue(cell.Column, value, false);
+                    InvalidateRow(row);
+                    return true;
+                }
+                StartAdding(row);
+            }
             if (On(GridEventIds.BeforeCellUpdate))
             {
                 var e = new BeforeCellUpdateEventArgs(cell, value);
@@ -484,7 +495,6 @@ namespace Infragistics.Win.UltraWinGrid
         /// <summary>Deletes the selected rows, asking the user first unless BeforeRowsDeleted turns that off.</summary>
         public void DeleteSelectedRows()
         {
-            if (Selected.Rows.Count == 0 && activeRow != null && View.SelectedRows.Count > 0) SelectRow(activeRow, true);
             DeleteRows(Selected.Rows.List.ToArray(), true);
         }
 
