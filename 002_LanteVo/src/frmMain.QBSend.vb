@@ -1,0 +1,53 @@
+Option Strict Off
+Option Explicit On
+
+Partial Public Class frmMain
+
+    ''' <summary>
+    ''' Sends the company's records of the list a QuickBooks "Send" tool names (mnuQBSendEmployee,
+    ''' …Clients, …Projects, …Activity, …Expense; mnuQBSendAll for all of them) to QuickBooks, as
+    ''' GetDataFromQB brings them in: through the shared bridge when real-time sync holds one,
+    ''' else through a bridge connected for this send only. False when nothing was sent.
+    ''' </summary>
+    Private Function SendDataToQB(ByVal psKey As String) As Boolean
+        Dim lo_QB As BQQBClient2013.CBQQBBridge
+        Dim li_Table As enTables
+        Dim lb_Ret As Boolean
+
+        If gvi_NumOfPaidUsers = 1 Then
+            MsgBox(My.Resources.LiteMessage, MsgBoxStyle.Information, My.Resources.ApplicationName)
+            Return False
+        End If
+        Select Case psKey
+            Case "mnuQBSendEmployee" : li_Table = enTables.Employee
+            Case "mnuQBSendClients" : li_Table = enTables.CustomerSold
+            Case "mnuQBSendProjects" : li_Table = enTables.Job
+            Case "mnuQBSendActivity" : li_Table = enTables.Activity
+            Case "mnuQBSendExpense" : li_Table = enTables.Expense
+            Case Else : li_Table = enTables.GetAllList
+        End Select
+
+        If g_objBQQB Is Nothing Then
+            lo_QB = New BQQBClient2013.CBQQBBridge
+            lo_QB.IsQBSingleMode = CBool(GetRegistrySettings.gf_GetRegSetting("BQ2013", "GENERAL", "QBFileModeSingle", "0"))
+            lo_QB.ConnectString = gs_ConnectString
+            lo_QB.HelpFilePath = gsHelpFilePath
+            lo_QB.HelpID = 119
+            If Not lo_QB.ConnectToQB(True) Then Return False
+        Else
+            lo_QB = g_objBQQB
+        End If
+        Try
+            System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
+            lb_Ret = lo_QB.SendDataToQB(li_Table)
+            If lb_Ret AndAlso Not fb_QBMsgOff Then
+                MessageBox.Show("Send to QB task completed!", My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            End If
+            Return lb_Ret
+        Finally
+            If g_objBQQB Is Nothing Then lo_QB.ConnectToQB(False)
+            System.Windows.Forms.Cursor.Current = Cursors.Default
+        End Try
+    End Function
+
+End Class
