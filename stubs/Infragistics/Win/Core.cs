@@ -239,7 +239,7 @@ namespace Infragistics.Win
         protected virtual void OnEndInit() { }
 
         public bool UseAppStyling { get; set; }
-        public bool UseOsThemes { get; set; }
+        public DefaultableBoolean UseOsThemes { get; set; }
         public DefaultableBoolean SupportThemes { get; set; }
         public IUIElementDrawFilter DrawFilter { get; set; }
     }
@@ -256,6 +256,6 @@ namespace Infragistics.Win
         protected virtual void OnEndInit() { }
 
         public bool UseAppStyling { get; set; }
-        public bool UseOsThemes { get; set; }
+        public DefaultableBoolean UseOsThemes { get; set; }
     }
 }
