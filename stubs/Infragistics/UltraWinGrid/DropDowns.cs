@@ -21,19 +21,22 @@ namespace Infragistics.Win.UltraWinGrid
         public Popup(Control content, Action closed)
         {
             content.Dock = DockStyle.None;
-            host = new ToolStripControlHost(content) { Padding = Padding.Empty, Margin = Padding.Empty, AutoSize = false };
+            host = new ToolStripControlHost(content) { Padding = Padding.Empty, Margin = Padding.Empty, AutoSize = false, ControlAlign = ContentAlignment.TopLeft };
             dropDown.Items.Add(host);
             dropDown.Closed += (s, e) => { IsOpen = false; closed?.Invoke(); };
         }
 
         public bool IsOpen { get; private set; }
 
-        public void Show(Control owner, Size size)
+        public void Show(Control owner, Size size) => Show(owner, size, new Point(0, owner.Height));
+
+        public void Show(Control owner, Size size, Point location)
         {
-            host.Control.Size = size;
             host.Size = size;
+            host.Control.Bounds = new Rectangle(Point.Empty, size);
             IsOpen = true;
-            dropDown.Show(owner, new Point(0, owner.Height));
+            dropDown.Show(owner, location);
+            host.Control.Bounds = new Rectangle(Point.Empty, size);
         }
 
         public void Close() { if (IsOpen) dropDown.Close(); }
@@ -97,8 +100,9 @@ namespace Infragistics.Win.UltraWinGrid
             base.Dispose(disposing);
         }
 
-        public string DisplayMember { get; set; }
-        public string ValueMember { get; set; }
+        private string displayMember, valueMember;
+        public string DisplayMember { get => displayMember; set { displayMember = value; OnBound(); } }
+        public string ValueMember { get => valueMember; set { valueMember = value; OnBound(); } }
         public int DropDownWidth { get; set; }
         public int MaxDropDownItems { get; set; } = 8;
 
@@ -130,6 +134,8 @@ namespace Infragistics.Win.UltraWinGrid
         }
 
         internal override void OnSelectionChanged() { }
+
+        internal override bool IsSelected(UltraGridRow row) => row == selectedRow;
 
         private UltraGridColumn Column(string key)
         {
@@ -243,7 +249,7 @@ namespace Infragistics.Win.UltraWinGrid
 
     public class UltraCombo : UltraDropDownBase
     {
-        private readonly ComboFace face = new ComboFace { Dock = DockStyle.Fill };
+        private readonly ComboFace face = new ComboFace { Dock = DockStyle.Fill, BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle };
         private object value;
         private bool settingText;
         private UltraComboStyle dropDownStyle;
@@ -329,6 +335,15 @@ namespace Infragistics.Win.UltraWinGrid
         }
 
         public bool IsDroppedDown => IsListDroppedDown;
+
+        /// <summary>New data or members: the value kept shows the row that now has it.</summary>
+        internal override void OnBound()
+        {
+            if (face == null) return;
+            var row = FindRowByValue(value);
+            if (row != null) SetSelectedRow(row, false);
+            else if (SelectedRow != null) base.SetSelectedRow(null, false);
+        }
 
         public bool IsItemInList() => FindRowByText(Text) != null || (value != null && FindRowByValue(value) != null);
 
@@ -433,6 +448,12 @@ namespace Infragistics.Win.UltraWinGrid
             }
         }
 
+        protected override void OnGotFocus(EventArgs e)
+        {
+            base.OnGotFocus(e);
+            if (!face.Box.Focused) face.Box.Focus();
+        }
+
         protected override void OnEnabledChanged(EventArgs e)
         {
             base.OnEnabledChanged(e);
@@ -490,8 +511,6 @@ namespace Infragistics.Win.UltraWinGrid
             grid = owner;
             cell = editing;
             hasPicked = false;
-            var style = editing.Column.Style;
-            Box.ReadOnly = style == ColumnStyle.DropDownList;
             SetText(editing.Column.FormatValue(editing.Value));
         }
 

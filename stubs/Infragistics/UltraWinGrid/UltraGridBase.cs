@@ -120,7 +120,11 @@ namespace Infragistics.Win.UltraWinGrid
             RefreshDisplay();
             if (FollowsPosition && manager != null && manager.Count > 0 && manager.Position >= 0)
                 SetActiveRow(RowAtListIndex(manager.Position), false);
+            OnBound();
         }
+
+        /// <summary>Called when the grid has bound its data source.</summary>
+        internal virtual void OnBound() { }
 
         protected override void OnBindingContextChanged(EventArgs e)
         {
@@ -341,7 +345,7 @@ namespace Infragistics.Win.UltraWinGrid
                 for (var p = row.ParentRow; p != null; p = p.ParentRow)
                     if (!p.Expanded) { p.Expanded = true; displayDirty = true; }
                 if (displayDirty) RefreshDisplay();
-                if (manager != null && row.ParentRow == null && !row.IsAddRow && !row.IsTemplate && list != null)
+                if (manager != null && row.ParentRow == null && !row.IsAddRow && !row.IsSpecial && list != null)
                 {
                     int i = list.IndexOf(row.Item);
                     if (i >= 0 && i != manager.Position)
@@ -372,6 +376,8 @@ namespace Infragistics.Win.UltraWinGrid
                     return true;
                 }
                 StartAdding(row);
+                // InitializeRow may have dropped the new row again (CancelUpdate).
+                if (!rows.Items.Contains(row)) return false;
             }
             if (On(GridEventIds.BeforeCellUpdate))
             {
@@ -393,7 +399,7 @@ namespace Infragistics.Win.UltraWinGrid
             }
             if (hold && cell.Column.Descriptor != null) row.Dirty = true;
             if (On(GridEventIds.AfterCellUpdate)) AfterCellUpdate?.Invoke(this, new CellEventArgs(cell));
-            if (row.Dirty && !row.IsAddRow && (UpdateMode == UpdateMode.OnCellChange || UpdateMode == UpdateMode.OnCellChangeOrLostFocus))
+            if (row.Dirty && !row.IsAddRow && UpdateMode == UpdateMode.OnCellChangeOrLostFocus)
                 CommitRow(row);
             InvalidateRow(row);
             if (row.Band.Summaries.Count > 0) OnSummariesChanged();
@@ -404,7 +410,7 @@ namespace Infragistics.Win.UltraWinGrid
         internal bool CommitRow(UltraGridRow row)
         {
             if (row == null) return true;
-            if (row == activeRow && View.IsCurrentCellInEditMode && !View.EndEdit()) return false;
+            if (row == activeRow && !pushing && View.IsCurrentCellInEditMode && !View.EndEdit()) return false;
             if (!row.Dirty && !row.IsAddRow) return true;
             if (On(GridEventIds.BeforeRowUpdate))
             {
@@ -458,7 +464,7 @@ namespace Infragistics.Win.UltraWinGrid
         /// <summary>Deletes rows from their data: BeforeRowsDeleted may refuse or take over the prompt.</summary>
         internal bool DeleteRows(UltraGridRow[] toDelete, bool prompt)
         {
-            toDelete = toDelete.Where(r => r != null && !r.IsTemplate).ToArray();
+            toDelete = toDelete.Where(r => r != null && !r.IsSpecial).ToArray();
             if (toDelete.Length == 0) return false;
             if (View.IsCurrentCellInEditMode) View.CancelEdit();
             var e = new BeforeRowsDeletedEventArgs(toDelete, prompt);
@@ -505,7 +511,7 @@ namespace Infragistics.Win.UltraWinGrid
             var band = rows.Band;
             if (band == null || AddTable(band) == null || !band.AllowsUpdate) return;
             var style = band.AddNewStyle;
-            if (style == AllowAddNew.Default || style == AllowAddNew.No || style == AllowAddNew.Yes) return;
+            if (style == AllowAddNew.Default || style == AllowAddNew.No) return;
             TemplateRow = new UltraGridRow(this, band, AddTable(band).NewRow(), null) { IsTemplate = true };
             if (On(GridEventIds.InitializeTemplateAddRow))
                 InitializeTemplateAddRow?.Invoke(this, new InitializeTemplateAddRowEventArgs(TemplateRow));
@@ -523,6 +529,7 @@ namespace Infragistics.Win.UltraWinGrid
             MakeTemplateRow();
             displayDirty = true;
             if (activeRow == null || activeRow.IsTemplate) activeRow = template;
+            FireInitializeRow(template, false);
         }
 
         /// <summary>Adds a row to a band's data (kept out of the table until it is updated) and activates it.</summary>
@@ -547,6 +554,8 @@ namespace Infragistics.Win.UltraWinGrid
             if (items.Count == 0) return null;
             return child == ChildRow.First ? items[0] : items[items.Count - 1];
         }
+
+        internal virtual bool IsSelected(UltraGridRow row) => Selected.Rows.Contains(row);
 
         internal virtual void SelectRow(UltraGridRow row, bool select)
         {
