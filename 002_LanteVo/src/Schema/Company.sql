@@ -1,0 +1,522 @@
+-- The company database: one SQLite file per company, reached through the OLE DB stand-in
+-- (stubs/OleDb) as a Jet database. Each statement ends with a semicolon, and no other semicolon
+-- appears, so the script can be run piece by piece split on semicolons.
+-- Types: TEXT (text, compared without regard to case), LONGTEXT (memo), GUID, DATETIME (Jet day
+-- numbers), CURRENCY, DOUBLE, SHORT (Jet Integer, -1/0 for yes/no flags), LONG (Jet Long).
+
+CREATE TABLE BQSTABLE (
+  ParamName TEXT COLLATE NOCASE PRIMARY KEY,
+  ParamValue LONGTEXT COLLATE NOCASE
+);
+
+CREATE TABLE BQLicense (
+  ProductCode TEXT COLLATE NOCASE PRIMARY KEY,
+  LicKey TEXT COLLATE NOCASE,
+  NumofUsers TEXT COLLATE NOCASE,
+  LastUpdated DATETIME
+);
+
+CREATE TABLE BQUsers (
+  EmployeeID TEXT COLLATE NOCASE,
+  Misc1 TEXT COLLATE NOCASE,
+  Misc2 TEXT COLLATE NOCASE,
+  LoginTime DATETIME
+);
+
+CREATE TABLE WebUsers (
+  EmployeeID TEXT COLLATE NOCASE,
+  ProductID TEXT COLLATE NOCASE,
+  PRIMARY KEY (EmployeeID, ProductID)
+);
+
+CREATE TABLE SecurityTable (
+  EmployeeID TEXT COLLATE NOCASE,
+  ModuleID LONG,
+  Settings LONGTEXT COLLATE NOCASE,
+  PRIMARY KEY (EmployeeID, ModuleID)
+);
+
+CREATE TABLE Employee (
+  EmployeeID TEXT COLLATE NOCASE PRIMARY KEY,
+  EmpFName TEXT COLLATE NOCASE,
+  EmpMI TEXT COLLATE NOCASE,
+  EmpLName TEXT COLLATE NOCASE,
+  EmpTitle TEXT COLLATE NOCASE,
+  EmpCompany TEXT COLLATE NOCASE,
+  EmpDepartment TEXT COLLATE NOCASE,
+  EmpManager TEXT COLLATE NOCASE,
+  EmpEmail TEXT COLLATE NOCASE,
+  EmpBillRate CURRENCY,
+  StandardHours DOUBLE,
+  Status TEXT COLLATE NOCASE,
+  IsSub SHORT DEFAULT 0,
+  BQUser SHORT DEFAULT 0,
+  EmpMemo LONGTEXT COLLATE NOCASE
+);
+
+CREATE TABLE EmployeeGroup (
+  EGID TEXT COLLATE NOCASE PRIMARY KEY,
+  EGName TEXT COLLATE NOCASE,
+  IsInActive SHORT DEFAULT 0,
+  IsVendorGroup SHORT DEFAULT 0
+);
+
+CREATE TABLE EmployeeGroupDetail (
+  EGID TEXT COLLATE NOCASE,
+  EmployeeID TEXT COLLATE NOCASE
+);
+
+CREATE TABLE EmployeeControl (
+  EmployeeID TEXT COLLATE NOCASE,
+  ControlType LONG,
+  ControlID TEXT COLLATE NOCASE,
+  Billable SHORT
+);
+
+CREATE TABLE Client (
+  ClientID TEXT COLLATE NOCASE PRIMARY KEY,
+  ClientCompany TEXT COLLATE NOCASE,
+  ClientFName TEXT COLLATE NOCASE,
+  ClientLName TEXT COLLATE NOCASE,
+  Status TEXT COLLATE NOCASE,
+  QBLinkID TEXT COLLATE NOCASE,
+  MYOBLinkID LONG,
+  PTLinkID GUID COLLATE JETGUID,
+  ClientMemo LONGTEXT COLLATE NOCASE
+);
+
+CREATE TABLE ClientContact (
+  ClientID TEXT COLLATE NOCASE
+);
+
+CREATE TABLE ClientGroupDetail (
+  ClientID TEXT COLLATE NOCASE
+);
+
+CREATE TABLE Project (
+  ProjectID TEXT COLLATE NOCASE PRIMARY KEY,
+  ProjectName TEXT COLLATE NOCASE,
+  ProjectCode TEXT COLLATE NOCASE,
+  ParentProjectID TEXT COLLATE NOCASE,
+  ClientID TEXT COLLATE NOCASE,
+  EmployeeID TEXT COLLATE NOCASE,
+  ProjectStatus TEXT COLLATE NOCASE,
+  ProjectConType LONG,
+  DueDate DATETIME,
+  BudgetID TEXT COLLATE NOCASE,
+  ProjectControlOff SHORT DEFAULT 0,
+  TEMemoRequired SHORT DEFAULT 0,
+  Use_ACfromBudgetOnly SHORT DEFAULT 0,
+  Use_EmpfromBudgetOnly SHORT DEFAULT 0,
+  IsPeachtreeProject SHORT DEFAULT 0,
+  PTLinkID GUID COLLATE JETGUID,
+  ProjectMemo LONGTEXT COLLATE NOCASE
+);
+
+CREATE TABLE ProjectControl (
+  ProjectID TEXT COLLATE NOCASE,
+  ControlType LONG,
+  ControlID TEXT COLLATE NOCASE,
+  Billable SHORT
+);
+
+CREATE TABLE Activity (
+  ActivityID TEXT COLLATE NOCASE PRIMARY KEY,
+  ActivityDescription TEXT COLLATE NOCASE,
+  ActivityBillable SHORT,
+  AC_MinHours DOUBLE,
+  IncomeAccountID TEXT COLLATE NOCASE,
+  ExpenseAccountID TEXT COLLATE NOCASE,
+  IsInActive SHORT DEFAULT 0,
+  PTLinkID GUID COLLATE JETGUID
+);
+
+CREATE TABLE ActivityGroup (
+  AGID TEXT COLLATE NOCASE PRIMARY KEY,
+  AGDesc TEXT COLLATE NOCASE,
+  IsInActive SHORT DEFAULT 0
+);
+
+CREATE TABLE ActivityGroupDetail (
+  AGID TEXT COLLATE NOCASE,
+  ActivityID TEXT COLLATE NOCASE
+);
+
+CREATE TABLE Expense (
+  ExpID TEXT COLLATE NOCASE PRIMARY KEY,
+  ExpDescription TEXT COLLATE NOCASE,
+  IsInActive SHORT DEFAULT 0,
+  PTLinkID GUID COLLATE JETGUID
+);
+
+CREATE TABLE ExpenseGroup (
+  XGID TEXT COLLATE NOCASE PRIMARY KEY,
+  XGName TEXT COLLATE NOCASE,
+  IsInActive SHORT DEFAULT 0
+);
+
+CREATE TABLE ExpenseGroupDetail (
+  XGID TEXT COLLATE NOCASE,
+  ExpID TEXT COLLATE NOCASE
+);
+
+CREATE TABLE Budget (
+  BudgetID TEXT COLLATE NOCASE PRIMARY KEY
+);
+
+CREATE TABLE BudgetActivity (
+  BudgetID TEXT COLLATE NOCASE,
+  EmployeeID TEXT COLLATE NOCASE,
+  EGID TEXT COLLATE NOCASE,
+  ActivityID TEXT COLLATE NOCASE,
+  AGID TEXT COLLATE NOCASE,
+  BADescription TEXT COLLATE NOCASE,
+  BAHours DOUBLE
+);
+
+CREATE TABLE BudgetExpense (
+  BudgetID TEXT COLLATE NOCASE,
+  EmployeeID TEXT COLLATE NOCASE,
+  EGID TEXT COLLATE NOCASE,
+  ExpID TEXT COLLATE NOCASE,
+  XGID TEXT COLLATE NOCASE,
+  BEDescription TEXT COLLATE NOCASE,
+  BEUnits DOUBLE
+);
+
+CREATE TABLE FeeSchedule (
+  FSID TEXT COLLATE NOCASE PRIMARY KEY,
+  FSName TEXT COLLATE NOCASE,
+  Status TEXT COLLATE NOCASE
+);
+
+CREATE TABLE FeeScheduleExp (
+  FSExpID TEXT COLLATE NOCASE PRIMARY KEY,
+  FSName TEXT COLLATE NOCASE,
+  Status TEXT COLLATE NOCASE
+);
+
+CREATE TABLE EmployeeProjectData (
+  LineID GUID COLLATE JETGUID PRIMARY KEY,
+  EmployeeID TEXT COLLATE NOCASE,
+  ProjectID TEXT COLLATE NOCASE,
+  ID TEXT COLLATE NOCASE,
+  Units DOUBLE,
+  IsExpense SHORT DEFAULT 0,
+  LastUpdated DATETIME,
+  IsItemGroup SHORT DEFAULT 0,
+  IsEmployeeGroup SHORT DEFAULT 0,
+  StartDate DATETIME,
+  EndDate DATETIME,
+  Description TEXT COLLATE NOCASE,
+  PercentComplete DOUBLE,
+  TextMemo LONGTEXT COLLATE NOCASE,
+  Priority SHORT,
+  PredecessorTask GUID COLLATE JETGUID,
+  Delay DOUBLE,
+  CreatedOn DATETIME,
+  HasNotification SHORT DEFAULT 0
+);
+
+CREATE TABLE TimeEntry (
+  TEID GUID COLLATE JETGUID PRIMARY KEY,
+  EmployeeID TEXT COLLATE NOCASE,
+  ProjectID TEXT COLLATE NOCASE,
+  ProjectName TEXT COLLATE NOCASE,
+  ActivityID TEXT COLLATE NOCASE,
+  TEDate DATETIME,
+  TEHours DOUBLE,
+  aHours DOUBLE,
+  TEBillRate CURRENCY,
+  WUD CURRENCY,
+  TEDescription LONGTEXT COLLATE NOCASE,
+  TEBill SHORT,
+  TETax1 SHORT DEFAULT 0,
+  TETax2 SHORT DEFAULT 0,
+  TETax3 SHORT DEFAULT 0,
+  ApprovalStatus LONG,
+  TransactionID GUID COLLATE JETGUID
+);
+
+CREATE TABLE ExpenseLog (
+  ELID GUID COLLATE JETGUID PRIMARY KEY,
+  EmployeeID TEXT COLLATE NOCASE,
+  ProjectID TEXT COLLATE NOCASE,
+  ExpID TEXT COLLATE NOCASE,
+  ELDate DATETIME,
+  ELDescription LONGTEXT COLLATE NOCASE,
+  ElUnits DOUBLE,
+  ELCost CURRENCY,
+  ELMarkup CURRENCY,
+  ELChgAmt CURRENCY,
+  ELBillable SHORT,
+  ELTax1 SHORT DEFAULT 0,
+  ELTax2 SHORT DEFAULT 0,
+  ELTax3 SHORT DEFAULT 0,
+  TransactionID GUID COLLATE JETGUID
+);
+
+CREATE TABLE WorkFlow (
+  LinkedRecordID TEXT COLLATE NOCASE,
+  EntryType LONG,
+  WorkFlowType TEXT COLLATE NOCASE,
+  WorkFlowAction LONG,
+  SentTo TEXT COLLATE NOCASE,
+  LastUpdated DATETIME
+);
+
+CREATE TABLE TransactionTable (
+  TransactionID GUID COLLATE JETGUID PRIMARY KEY,
+  TransactionInvNum TEXT COLLATE NOCASE,
+  ClientID TEXT COLLATE NOCASE,
+  ProjectID TEXT COLLATE NOCASE,
+  ProjectPO TEXT COLLATE NOCASE,
+  TransactionDate DATETIME,
+  InvoiceDate DATETIME,
+  PayID TEXT COLLATE NOCASE,
+  SubmittedBy TEXT COLLATE NOCASE,
+  TransactionInvBillAmt CURRENCY,
+  TransactionInvDiscount CURRENCY,
+  ServiceAmt CURRENCY,
+  ServiceTaxAmt CURRENCY,
+  ExpAmt CURRENCY,
+  ExpTaxAmt CURRENCY,
+  MainServiceTaxAmt CURRENCY,
+  MainExpenseTaxAmt CURRENCY,
+  InvRetainerAmtApplied CURRENCY,
+  TransactionManInv SHORT DEFAULT 0,
+  TransactionManInvMiscAmt CURRENCY,
+  TransactionManInvPaidToday CURRENCY,
+  TransactionJointInv SHORT DEFAULT 0,
+  FixedFee SHORT DEFAULT 0,
+  IsDraft SHORT DEFAULT 0,
+  isLateFeeInvoice SHORT DEFAULT 0,
+  PTLinkID GUID COLLATE JETGUID,
+  LastUpdated DATETIME
+);
+
+CREATE TABLE TransactionArchive (
+  ClientID TEXT COLLATE NOCASE
+);
+
+CREATE TABLE ManInvDetail (
+  TransactionID GUID COLLATE JETGUID,
+  ManInvLineNum LONG,
+  ManInvItemID TEXT COLLATE NOCASE,
+  ManInvDetailDesc LONGTEXT COLLATE NOCASE,
+  ManInvDetailAmt CURRENCY,
+  ManInvDetailTaxAmt CURRENCY,
+  ManInvDetailTot CURRENCY,
+  ExpFlag SHORT DEFAULT 0
+);
+
+CREATE TABLE RetainerHistory (
+  TransactionID GUID COLLATE JETGUID,
+  ClientID TEXT COLLATE NOCASE,
+  ProjectID TEXT COLLATE NOCASE
+);
+
+CREATE TABLE RecurringSchedules (
+  TransactionID GUID COLLATE JETGUID PRIMARY KEY,
+  EmployeeID TEXT COLLATE NOCASE,
+  ProjectID TEXT COLLATE NOCASE,
+  StartDate DATETIME,
+  ProcessCounter LONG DEFAULT 0,
+  RecurOption LONG,
+  RecurValue DOUBLE,
+  isInActive SHORT DEFAULT 0
+);
+
+CREATE TABLE Payment (
+  PayID TEXT COLLATE NOCASE PRIMARY KEY,
+  ClientID TEXT COLLATE NOCASE,
+  PayDate DATETIME,
+  PayAmt CURRENCY,
+  PayMethod TEXT COLLATE NOCASE,
+  PayRef TEXT COLLATE NOCASE,
+  PayMemo TEXT COLLATE NOCASE,
+  IsLegacy SHORT DEFAULT 0,
+  APTransactionID GUID COLLATE JETGUID
+);
+
+CREATE TABLE PaymentArchive (
+  ClientID TEXT COLLATE NOCASE
+);
+
+CREATE TABLE PurchaseOrder (
+  ClientID TEXT COLLATE NOCASE
+);
+
+CREATE TABLE PurchaseOrderDetail (
+  ClientID TEXT COLLATE NOCASE
+);
+
+CREATE TABLE ToDoTable (
+  TaskNumber LONG,
+  LinkedRecordID TEXT COLLATE NOCASE,
+  EntryType LONG
+);
+
+CREATE TABLE LinkedFiles (
+  LinkedRecordID TEXT COLLATE NOCASE,
+  EntryType LONG
+);
+
+CREATE TABLE NotificationMembers (
+  NotificationID GUID COLLATE JETGUID PRIMARY KEY,
+  LinkedRecordID TEXT COLLATE NOCASE,
+  EntryType LONG,
+  EmployeeID TEXT COLLATE NOCASE,
+  IsGroup SHORT DEFAULT 0,
+  NotifyUpon LONG,
+  NotificationMethod LONG,
+  LastUpdated DATETIME
+);
+
+CREATE TABLE CustomLabel (
+  ListID GUID COLLATE JETGUID,
+  UIType TEXT COLLATE NOCASE,
+  cFieldType TEXT COLLATE NOCASE,
+  FieldSize LONG
+);
+
+CREATE TABLE CustomddList (
+  ListID GUID COLLATE JETGUID PRIMARY KEY,
+  ListName TEXT COLLATE NOCASE UNIQUE,
+  LastUpdated DATETIME
+);
+
+CREATE TABLE CustomddListDetail (
+  ListDetailID GUID COLLATE JETGUID PRIMARY KEY,
+  ListID GUID COLLATE JETGUID,
+  Description TEXT COLLATE NOCASE,
+  LastUpdated DATETIME,
+  UNIQUE (ListID, Description)
+);
+
+CREATE TABLE AccountTypeList (
+  AccountTypeID SHORT PRIMARY KEY,
+  AccountTypeName TEXT COLLATE NOCASE,
+  ExcludeFromBalanceSheet SHORT DEFAULT 0
+);
+
+CREATE TABLE AccountList (
+  AccountID TEXT COLLATE NOCASE PRIMARY KEY,
+  AccountTypeID SHORT,
+  AccountName TEXT COLLATE NOCASE,
+  ParentAccountID TEXT COLLATE NOCASE,
+  AccountDesc TEXT COLLATE NOCASE,
+  OpenBalance CURRENCY,
+  OpenBalanceDate DATETIME,
+  IsInActive SHORT DEFAULT 0,
+  LastUpdated DATETIME,
+  QBLinkID TEXT COLLATE NOCASE,
+  SBALinkID GUID COLLATE JETGUID,
+  PTLinkID GUID COLLATE JETGUID,
+  MYOBLinkID LONG,
+  AccountLevel SHORT,
+  ExcludeFromBalanceSheet SHORT DEFAULT 0,
+  IsSystemType SHORT DEFAULT 0
+);
+
+CREATE TABLE APTransactionTable (
+  APTransactionID GUID COLLATE JETGUID PRIMARY KEY,
+  TransactionType LONG,
+  TransactionDate DATETIME,
+  ParentAccountID TEXT COLLATE NOCASE,
+  PayeeType LONG,
+  PayeeID TEXT COLLATE NOCASE,
+  Ref TEXT COLLATE NOCASE,
+  CheckID TEXT COLLATE NOCASE,
+  TransactionAmount CURRENCY,
+  TransactionMemo TEXT COLLATE NOCASE,
+  CreatedOn DATETIME,
+  LastUpdated DATETIME,
+  LastUpdatedBy TEXT COLLATE NOCASE
+);
+
+CREATE TABLE APTransactionDetails (
+  APTransDetailID GUID COLLATE JETGUID PRIMARY KEY,
+  APTransactionID GUID COLLATE JETGUID,
+  TransactionType LONG,
+  TransactionDate DATETIME,
+  DueDate DATETIME,
+  ThisAccountID TEXT COLLATE NOCASE,
+  DebitAccountID TEXT COLLATE NOCASE,
+  CreditAccountID TEXT COLLATE NOCASE,
+  DebitAmount CURRENCY,
+  CreditAmount CURRENCY,
+  PayeeType LONG,
+  PayeeID TEXT COLLATE NOCASE,
+  Ref TEXT COLLATE NOCASE,
+  TransactionMemo TEXT COLLATE NOCASE,
+  IsCleared SHORT DEFAULT 0,
+  ReconID GUID COLLATE JETGUID,
+  CreatedOn DATETIME,
+  LastUpdated DATETIME,
+  LastUpdatedBy TEXT COLLATE NOCASE
+);
+
+CREATE TABLE Deposit (
+  DepositTransactionID GUID COLLATE JETGUID PRIMARY KEY,
+  APTransactionID GUID COLLATE JETGUID,
+  TransactionDate DATETIME,
+  DepositToAccountID TEXT COLLATE NOCASE,
+  DepositTotal CURRENCY,
+  TransactionMemo TEXT COLLATE NOCASE,
+  CreatedOn DATETIME,
+  LastUpdated DATETIME,
+  LastUpdatedBy TEXT COLLATE NOCASE
+);
+
+CREATE TABLE DepositDetails (
+  DepositDetailTransactionID GUID COLLATE JETGUID PRIMARY KEY,
+  DepositTransactionID GUID COLLATE JETGUID,
+  APTransDetailID GUID COLLATE JETGUID,
+  TransactionDate DATETIME,
+  DepositFromAccountID TEXT COLLATE NOCASE,
+  DepositorType LONG,
+  DepositorID TEXT COLLATE NOCASE,
+  PayID TEXT COLLATE NOCASE,
+  PaymentMethod TEXT COLLATE NOCASE,
+  PayRef TEXT COLLATE NOCASE,
+  Amount CURRENCY,
+  TransactionMemo TEXT COLLATE NOCASE,
+  CreatedOn DATETIME,
+  LastUpdated DATETIME,
+  LastUpdatedBy TEXT COLLATE NOCASE
+);
+
+CREATE TABLE Reconciliation (
+  ReconID GUID COLLATE JETGUID PRIMARY KEY,
+  ReconSerial LONG,
+  AccountID TEXT COLLATE NOCASE,
+  StatementDate DATETIME,
+  TransactionDate DATETIME,
+  BeginningBalance CURRENCY,
+  EndingBalance CURRENCY,
+  Debits CURRENCY,
+  Credits CURRENCY,
+  ServiceAccountID TEXT COLLATE NOCASE,
+  ServiceAmount CURRENCY,
+  InterestAccountID TEXT COLLATE NOCASE,
+  InterestAmount CURRENCY,
+  FCAccountID TEXT COLLATE NOCASE,
+  FCAmount CURRENCY,
+  IsDraftRecon SHORT DEFAULT 0
+);
+
+CREATE TABLE TransactionDetail (
+  AccountID TEXT COLLATE NOCASE,
+  Date DATETIME
+);
+
+CREATE TABLE VendorBill (
+  BillNumber TEXT COLLATE NOCASE,
+  BillDate DATETIME
+);
+
+CREATE TABLE CheckDetails (
+  CheckNumber TEXT COLLATE NOCASE,
+  CheckDate DATETIME
+);
