@@ -92,11 +92,11 @@ Partial Public Class frmAllocate
             ' A short date pattern beginning with "d", such as "dd/MM/yyyy", marks a day-first
             ' culture.
             If DateTimeFormatInfo.CurrentInfo.ShortDatePattern.ToUpper().StartsWith("D") Then
-                la_StringArray(li_Cnt) = CStr(Year(CDate(la_FromDates(li_Cnt)))) & ControlChars.NewLine & Day(CDate(la_FromDates(li_Cnt))) & "/" & Month(CDate(la_FromDates(li_Cnt))) & " - "
-                la_StringArray(li_Cnt) = la_StringArray(li_Cnt) & Day(CDate(la_Toates(li_Cnt))) & "/" & Month(CDate(la_Toates(li_Cnt)))
+                la_StringArray(li_Cnt) = CStr(Year(CDate(la_FromDates(li_Cnt)))) & ControlChars.NewLine & DateAndTime.Day(CDate(la_FromDates(li_Cnt))) & "/" & Month(CDate(la_FromDates(li_Cnt))) & " - "
+                la_StringArray(li_Cnt) = la_StringArray(li_Cnt) & DateAndTime.Day(CDate(la_Toates(li_Cnt))) & "/" & Month(CDate(la_Toates(li_Cnt)))
             Else
-                la_StringArray(li_Cnt) = CStr(Year(CDate(la_FromDates(li_Cnt)))) & ControlChars.NewLine & Month(CDate(la_FromDates(li_Cnt))) & "/" & Day(CDate(la_FromDates(li_Cnt))) & " - "
-                la_StringArray(li_Cnt) = la_StringArray(li_Cnt) & Month(CDate(la_Toates(li_Cnt))) & "/" & Day(CDate(la_Toates(li_Cnt)))
+                la_StringArray(li_Cnt) = CStr(Year(CDate(la_FromDates(li_Cnt)))) & ControlChars.NewLine & Month(CDate(la_FromDates(li_Cnt))) & "/" & DateAndTime.Day(CDate(la_FromDates(li_Cnt))) & " - "
+                la_StringArray(li_Cnt) = la_StringArray(li_Cnt) & Month(CDate(la_Toates(li_Cnt))) & "/" & DateAndTime.Day(CDate(la_Toates(li_Cnt)))
             End If
 
         Next

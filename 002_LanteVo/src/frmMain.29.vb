@@ -315,14 +315,14 @@ Partial Public Class frmMain
                     ' A registry date equal to today means a notice was already sent today in an
                     ' earlier session, so the check is skipped.
                     gdNotified = GetRegistrySettings.gf_GetUserRegistry("NOTIFY_PROJECT", "gdNotified", "")
-                    If DateDiff(DateInterval.Day, gdNotified, Now.Date) = 0 Then
+                    If DateDiff(DateInterval.Day, gdNotified.Value, Now.Date) = 0 Then
                         GoTo Exit_Block
                     Else
                         gdNotified = Now.Date
                     End If
                 End If
             Else
-                If DateDiff(DateInterval.Day, gdNotified, Now.Date) = 0 Then
+                If DateDiff(DateInterval.Day, gdNotified.Value, Now.Date) = 0 Then
                     GoTo Exit_Block
                 Else
                     ' gdNotified moves to today before the query runs. A failure later in this
