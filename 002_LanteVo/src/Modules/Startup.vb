@@ -192,12 +192,17 @@ Partial Module mdlMain
                 MsgBox("The company schema " & ls_Script & " is missing; no company file can be created.", MsgBoxStyle.Critical, My.Resources.ApplicationName)
                 Return False
             End If
-            If File.Exists(ps_File) Then File.Delete(ps_File)
+            ' A new company file starts empty; the script's statements make its tables.
             Directory.CreateDirectory(Path.GetDirectoryName(ps_File))
+            File.WriteAllBytes(ps_File, New Byte() {})
 
+            Dim lo_Lines As New System.Text.StringBuilder
+            For Each ls_Line As String In File.ReadAllLines(ls_Script)
+                If Not ls_Line.TrimStart.StartsWith("--") Then lo_Lines.AppendLine(ls_Line)
+            Next
             lo_Conn = New OleDbConnection(gf_CompanyConnectString(ps_File))
             lo_Conn.Open()
-            For Each ls_Statement As String In File.ReadAllText(ls_Script).Split(";"c)
+            For Each ls_Statement As String In lo_Lines.ToString.Split(";"c)
                 If ls_Statement.Trim <> "" Then
                     Dim lo_Cmd As New OleDbCommand(ls_Statement, lo_Conn)
                     lo_Cmd.ExecuteNonQuery()
