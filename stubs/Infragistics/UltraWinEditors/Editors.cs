@@ -138,7 +138,7 @@ namespace Infragistics.Win.UltraWinEditors
             set { if (inner != null) inner.Text = value; else base.Text = value; }
         }
 
-        protected override void OnBackColorChanged(EventArgs e) { base.OnBackColorChanged(e); if (inner != null) inner.BackColor = BackColor; ApplyAppearance(); }
+        protected override void OnBackColorChanged(EventArgs e) { base.OnBackColorChanged(e); if (inner != null && BackColor.A == 255) inner.BackColor = BackColor; ApplyAppearance(); }
         protected override void OnForeColorChanged(EventArgs e) { base.OnForeColorChanged(e); if (inner != null) inner.ForeColor = ForeColor; }
         protected override void OnFontChanged(EventArgs e) { base.OnFontChanged(e); if (inner != null) inner.Font = Font; }
         protected override void OnGotFocus(EventArgs e) { base.OnGotFocus(e); if (inner != null && !inner.Focused) inner.Focus(); }

@@ -233,6 +233,7 @@ namespace Infragistics.Win
     /// <summary>Base of the controls: a plain Windows Forms control that designers can initialise.</summary>
     public class UltraControlBase : Control, ISupportInitialize
     {
+        public UltraControlBase() { SetStyle(ControlStyles.SupportsTransparentBackColor, true); }
         protected bool Initializing { get; private set; }
         public virtual void BeginInit() { Initializing = true; }
         public virtual void EndInit() { Initializing = false; OnEndInit(); }
