@@ -140,6 +140,9 @@ namespace Infragistics.Win.UltraWinTabControl
         internal void PlacePages()
         {
             if (Initializing) return;
+            // The tab pages take the control's size before the pages go on them, so that the pages'
+            // anchored controls are not squeezed to the default size first (their sizes would not come back).
+            if (!ClientSize.IsEmpty) tabControl.Size = ClientSize;
             selecting = true;
             try
             {
