@@ -195,12 +195,12 @@ Partial Public Class frmBilllQuickInvoicesToLedesExportMainWiz
         pInv.Adjustments.Add(lLine)
     End Sub
 
-    ''' <summary>The single line of a summarized project: the values set for it, else what its lines add up to.</summary>
+    ''' <summary>The single line of a summarized project: the values set for it, else one unit of what its lines add up to.</summary>
     Private Function ff_SummaryLine(ByVal po_Set As Dictionary(Of String, String), ByVal po_Lines As List(Of LedesLine), ByVal pInv As LedesInvoice,
                                     ByVal ps_Project As String, ByVal pPrj As DataRow) As LedesLine
         Dim lf_On As Func(Of String, Boolean) = Function(k) po_Set.ContainsKey(k & "On") AndAlso po_Set(k & "On") = "1" AndAlso po_Set.ContainsKey(k) AndAlso po_Set(k) <> ""
         Dim lf_Num As Func(Of String, Decimal, Decimal) = Function(k, d) If(lf_On(k) AndAlso IsNumeric(po_Set(k)), CDec(Val(po_Set(k))), d)
-        Dim ld_Units As Decimal = lf_Num("Units", CDec(po_Lines.Sum(Function(l) If(l.Units, 0.0))))
+        Dim ld_Units As Decimal = lf_Num("Units", 1D)
         Dim lLine As New LedesLine With {.Type = If(po_Set.ContainsKey("Type") AndAlso po_Set("Type") = "F", "F", "E"), .Units = CDbl(ld_Units)}
         lLine.Total = lf_Num("Total", po_Lines.Sum(Function(l) l.Total))
         lLine.Adjustment = lf_Num("Adjustment", po_Lines.Sum(Function(l) l.Adjustment))
