@@ -89,7 +89,8 @@ Public Class LedesExportTests
     End Function
 
     ''' <summary>Runs the wizard for the invoice numbers given, through every page to Finish; returns the Finish page's message.</summary>
-    Private Function Export(ByVal format As frmBilllQuickInvoicesToLedesExportMainWiz.ExportFormat, ByVal numbers As String, ByVal file As String) As String
+    Private Function Export(ByVal format As frmBilllQuickInvoicesToLedesExportMainWiz.ExportFormat, ByVal numbers As String, ByVal file As String,
+                            Optional ByVal choose As Action(Of Form) = Nothing) As String
         Dim message As String = Nothing
         Using wiz As New frmBilllQuickInvoicesToLedesExportMainWiz
             wiz.gs_ConnectString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & ms_Db
@@ -102,6 +103,7 @@ Public Class LedesExportTests
                     Find(Of TextBox)(wiz, "txtCoName").Text = "Firm LLP"
                     Find(Of TextBox)(wiz, "txtEmployerID").Text = "12-3456789"
                     Find(Of TextBox)(wiz, "txtInv").Text = numbers
+                    If choose IsNot Nothing Then choose(wiz)
                     Do While ClickTool(wiz, "kNext")
                     Loop
                     Assert.True(ClickTool(wiz, "kFinish"))
@@ -144,6 +146,19 @@ Public Class LedesExportTests
         Assert.Equal("2.5", matter.Element("fee").Element("units").Value)
         Assert.Equal("EXP01", matter.Element("expense").Element("acca_expense").Value)
         Assert.Equal("36.00", matter.Element("expense").Element("total_amount").Value)
+    End Sub
+
+    <Fact>
+    Public Sub DateRange_ExportsTheInvoicesDatedInIt()
+        Dim file As String = Path.Combine(ms_Dir, "jan.txt")
+        Dim message As String = Export(frmBilllQuickInvoicesToLedesExportMainWiz.ExportFormat.OriginalFormat, "", file,
+            Sub(wiz)
+                Find(Of Infragistics.Win.UltraWinEditors.UltraCheckEditor)(wiz, "chkInvDate").Checked = True
+                Find(Of Infragistics.Win.UltraWinEditors.UltraDateTimeEditor)(wiz, "ddtStartDate").Value = #1/1/2013#
+                Find(Of Infragistics.Win.UltraWinEditors.UltraDateTimeEditor)(wiz, "ddtEndDate").Value = #1/31/2013#
+            End Sub)
+        Assert.StartsWith("1 invoice(s) with 2 line item(s)", message)
+        Assert.All(IO.File.ReadAllLines(file).Skip(2), Sub(l) Assert.StartsWith("20130115|1001|", l))
     End Sub
 
     <Fact>
