@@ -160,7 +160,7 @@ namespace BQPTIntegration2013.BQInvoice
                 {
                     if (Operators.CompareString(bqDataProvider, "JET", false) == 0)
                     {
-                        SQL += "WHERE (LastUpdated IS NULL OR LastUpdated <>NULL) ";
+                        SQL += "WHERE (LastUpdated IS NULL OR LastUpdated IS NOT NULL) ";
                     }
                     else
                     {
@@ -1297,9 +1297,9 @@ namespace BQPTIntegration2013.BQInvoice
 
                         GlbProc.gf_ExecuteQuery(sUpdateTransaction, ref BQConn);
 
-                        // Inv.csv is deleted only when everything succeeds. After a failure it
-                        // stays until the next invoice overwrites it.
-                        FileSystem.Kill(Application.StartupPath + @"\Inv.csv");
+                        // Inv.csv is deleted only when everything succeeds (a manual invoice wrote
+                        // none). After a failure it stays until the next invoice overwrites it.
+                        if (!manualInvoiceSent) FileSystem.Kill(Application.StartupPath + @"\Inv.csv");
                     }
                     catch (Exception ex)
                     {
