@@ -41,10 +41,10 @@ namespace System.Data.OleDb
         internal static void Init() { }
 
         /// <summary>The SQLite text of a Jet statement.</summary>
-        internal static string Translate(string sql)
+        internal static string Translate(string sql, Func<string, string, string> declaredType)
         {
             var tree = Parse(sql);
-            Rewrite(tree, true);
+            Rewrite(tree, declaredType);
             return Emit(tree);
         }
 
@@ -153,14 +153,22 @@ namespace System.Data.OleDb
             return i;
         }
 
-        private static void Rewrite(List<Node> level, bool top)
+        private static void Rewrite(List<Node> level, Func<string, string, string> declaredType)
         {
             for (int i = 0; i < level.Count; i++)
             {
                 var t = level[i];
                 int next = NextSig(level, i), prev = PrevSig(level, i);
                 Node after = next < level.Count ? level[next] : null;
-                if (t.Kind == 'G') Rewrite(t.Items, false);
+                if (t.Kind == 'G') Rewrite(t.Items, declaredType);
+                else if (t.Kind == 'S' && prev > 0 && Regex.IsMatch(level[prev].Text ?? "", "^(=|<>|<|>|<=|>=)$") && IsDateColumn(level, PrevSig(level, prev), declaredType))
+                {
+                    // Jet turns text compared with or assigned to a date column into a date.
+                    DateTime d;
+                    string text = t.Text.Substring(1, t.Text.Length - 2).Replace("''", "'");
+                    if (DateTime.TryParse(text, CultureInfo.InvariantCulture, DateTimeStyles.AllowWhiteSpaces, out d))
+                        level[i] = new Node('N', d.ToOADate().ToString("R", CultureInfo.InvariantCulture));
+                }
                 else if (t.Kind == 'I' && (t.Is("True") || t.Is("False")) && !(prev >= 0 && level[prev].Is(".")) && !(after != null && after.Kind == 'G'))
                     level[i] = new Node('N', t.Is("True") ? "-1" : "0");
                 else if (t.Is("IsNull") && after != null && after.Kind == 'G' && !after.Items.Any(x => x.Is(",")))
@@ -185,6 +193,16 @@ namespace System.Data.OleDb
                 else if (t.Is("/")) level[i] = new Node('O', "*1.0/");   // Jet's / never truncates to an integer
             }
             RewritePlus(level);
+        }
+
+        private static bool IsDateColumn(List<Node> level, int i, Func<string, string, string> declaredType)
+        {
+            if (i < 0 || (level[i].Kind != 'I' && level[i].Kind != 'B')) return false;
+            int dot = PrevSig(level, i);
+            string table = dot > 0 && level[dot].Is(".") ? Unbracket(level[PrevSig(level, dot)].Text ?? "") : null;
+            OleDbType type;
+            TypeOf(declaredType(table, Unbracket(level[i].Text)), out type);
+            return type == OleDbType.Date;
         }
 
         private static bool IsOperand(Node t) =>
@@ -256,13 +274,24 @@ namespace System.Data.OleDb
             level.Insert(from, new Node('X', acc));
         }
 
-        /// <summary>The result columns of a statement's first SELECT, in order: name or alias, expression text.</summary>
-        internal static List<KeyValuePair<string, string>> SelectItems(string sqliteSql)
+        /// <summary>The column lists of every SELECT in a statement, outermost first: name or alias, expression text.</summary>
+        internal static List<List<KeyValuePair<string, string>>> SelectLists(string sqliteSql)
+        {
+            var lists = new List<List<KeyValuePair<string, string>>>();
+            Collect(Parse(sqliteSql), lists);
+            return lists;
+        }
+
+        private static void Collect(List<Node> level, List<List<KeyValuePair<string, string>>> lists)
+        {
+            for (int i = 0; i < level.Count; i++)
+                if (level[i].Kind == 'G') Collect(level[i].Items, lists);
+                else if (level[i].Is("SELECT")) lists.Add(SelectList(level, i));
+        }
+
+        private static List<KeyValuePair<string, string>> SelectList(List<Node> level, int i)
         {
             var items = new List<KeyValuePair<string, string>>();
-            var level = Parse(sqliteSql);
-            int i = level.FindIndex(x => x.Is("SELECT"));
-            if (i < 0) return items;
             var item = new List<Node>();
             for (i++; i <= level.Count; i++)
             {

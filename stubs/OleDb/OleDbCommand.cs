@@ -80,7 +80,7 @@ namespace System.Data.OleDb
             if (connection == null || connection.State != ConnectionState.Open)
                 throw new InvalidOperationException("The command requires an open and available Connection. The connection's current state is closed.");
             if (CommandType != CommandType.Text) throw new NotSupportedException("Only text commands are supported.");
-            sql = JetSql.Translate(CommandText);
+            sql = JetSql.Translate(CommandText, connection.DeclaredType);
             if (sql.Replace(";", "").Trim() == "") return null;
             string verb = sql.TrimStart().Split(' ', '\t', '\r', '\n')[0].ToUpperInvariant();
             if (verb == "CREATE" || verb == "DROP" || verb == "ALTER") connection.SchemaChanged();

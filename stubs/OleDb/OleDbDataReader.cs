@@ -50,10 +50,10 @@ namespace System.Data.OleDb
                     rows.Add(row);
                 }
             recordsAffected = r.RecordsAffected;
-            var items = n > 0 ? JetSql.SelectItems(sql) : null;
+            var lists = n > 0 ? JetSql.SelectLists(sql) : null;
             for (int i = 0; i < n; i++)
             {
-                types[i] = declared[i] ?? ExpressionType(items, i) ?? ValueType(i);
+                types[i] = declared[i] ?? ExpressionType(lists, i) ?? ValueType(i);
                 if (declared[i] == null) typeNames[i] = types[i].Name;
                 foreach (var row in rows) row[i] = JetSql.ToType(row[i], types[i]);
             }
@@ -75,19 +75,29 @@ namespace System.Data.OleDb
             return r.GetValue(i);
         }
 
-        /// <summary>The Jet type of a computed column: from its aggregate's column, or from its literal.</summary>
-        private Type ExpressionType(List<KeyValuePair<string, string>> items, int i)
+        /// <summary>The Jet type of a computed column: that of its (aggregate's) column, or of its literal.</summary>
+        private Type ExpressionType(List<List<KeyValuePair<string, string>>> lists, int i)
         {
+            var items = lists.Count > 0 ? lists[0] : new List<KeyValuePair<string, string>>();
             var item = items.FirstOrDefault(x => string.Equals(x.Key, names[i], StringComparison.OrdinalIgnoreCase));
             if (item.Value == null && items.Count == names.Length && !items.Any(x => x.Key == "*")) item = items[i];
-            string expr = item.Value ?? "";
-            OleDbType ignored;
-            var m = Regex.Match(expr, @"^(max|min|sum)\s*\(\s*(?:distinct\s+)?(?:([\w\[\] ]+)\s*\.\s*)?([\w\[\] ]+?)\s*\)$", RegexOptions.IgnoreCase);
-            if (m.Success)
+            return item.Value == null ? null : ExpressionType(lists, item.Value, 0);
+        }
+
+        private Type ExpressionType(List<List<KeyValuePair<string, string>>> lists, string expr, int depth)
+        {
+            var m = Regex.Match(expr, @"^(?:(max|min|sum)\s*\(\s*(?:distinct\s+)?)?(?:([\w\[\] ]+)\s*\.\s*)?([A-Za-z_\[][\w\[\] ]*?)\s*(\)?)$", RegexOptions.IgnoreCase);
+            if (m.Success && m.Groups[1].Success == (m.Groups[4].Value == ")"))
             {
-                string table = m.Groups[2].Success ? JetSql.Unbracket(m.Groups[2].Value) : null;
-                var type = JetSql.TypeOf(connection.DeclaredType(table, JetSql.Unbracket(m.Groups[3].Value)), out ignored);
-                return m.Groups[1].Value.ToLowerInvariant() != "sum" || type == null ? type
+                // A column: as the schema declares it, or as the derived table that names it computes it.
+                string column = JetSql.Unbracket(m.Groups[3].Value);
+                string declared = connection.DeclaredType(m.Groups[2].Success ? JetSql.Unbracket(m.Groups[2].Value) : null, column);
+                OleDbType ignored;
+                var type = declared != null ? JetSql.TypeOf(declared, out ignored) : null;
+                if (type == null && depth < 8)
+                    foreach (var inner in lists.Skip(1).SelectMany(x => x))
+                        if (string.Equals(inner.Key, column, StringComparison.OrdinalIgnoreCase) && inner.Value != expr && (type = ExpressionType(lists, inner.Value, depth + 1)) != null) break;
+                return !m.Groups[1].Success || m.Groups[1].Value.ToLowerInvariant() != "sum" || type == null ? type
                     : type == typeof(decimal) ? typeof(decimal) : typeof(double);
             }
             if (Regex.IsMatch(expr, @"^count\s*\(", RegexOptions.IgnoreCase)) return typeof(int);
