@@ -50,10 +50,10 @@ namespace System.Data.OleDb
                     rows.Add(row);
                 }
             recordsAffected = r.RecordsAffected;
-            var lists = n > 0 ? JetSql.SelectLists(sql) : null;
+            List<List<KeyValuePair<string, string>>> lists = null;
             for (int i = 0; i < n; i++)
             {
-                types[i] = declared[i] ?? ExpressionType(lists, i) ?? ValueType(i);
+                types[i] = declared[i] ?? ExpressionType(lists = lists ?? JetSql.SelectLists(sql), i) ?? ValueType(i);
                 if (declared[i] == null) typeNames[i] = types[i].Name;
                 foreach (var row in rows) row[i] = JetSql.ToType(row[i], types[i]);
             }
