@@ -29,7 +29,7 @@ namespace System.Data.OleDb
             this.connection = connection;
             this.behavior = behavior;
             if (r == null) return;
-            int n = r.FieldCount;
+            int n = r.VisibleFieldCount;
             names = new string[n];
             typeNames = new string[n];
             types = new Type[n];
@@ -41,7 +41,7 @@ namespace System.Data.OleDb
                 OleDbType ignored;
                 declared[i] = JetSql.TypeOf(typeNames[i], out ignored);
             }
-            if ((behavior & CommandBehavior.KeyInfo) != 0) schema = Schema(r.GetSchemaTable());
+            var keyInfo = (behavior & CommandBehavior.KeyInfo) != 0 ? r.GetSchemaTable() : null;
             if ((behavior & CommandBehavior.SchemaOnly) == 0)
                 while (r.Read())
                 {
@@ -57,6 +57,7 @@ namespace System.Data.OleDb
                 if (declared[i] == null) typeNames[i] = types[i].Name;
                 foreach (var row in rows) row[i] = JetSql.ToType(row[i], types[i]);
             }
+            if (keyInfo != null) schema = Schema(keyInfo);
         }
 
         /// <summary>The stored value: GUIDs as text, dates as their day numbers (or text, if so stored).</summary>
@@ -117,14 +118,16 @@ namespace System.Data.OleDb
             return typeof(string);
         }
 
-        /// <summary>SQLite's key and base-table information with Jet's types, for the command builder.</summary>
+        /// <summary>SQLite's key and base-table information with Jet's types, for the command builder and AddWithKey.</summary>
         private DataTable Schema(DataTable table)
         {
+            foreach (var hidden in table.Select("IsHidden = true")) table.Rows.Remove(hidden);
             foreach (DataRow row in table.Rows)
             {
                 OleDbType oleDbType;
                 int i = (int)row["ColumnOrdinal"];
-                row["DataType"] = JetSql.TypeOf(typeNames[i], out oleDbType) ?? typeof(object);
+                JetSql.TypeOf(typeNames[i], out oleDbType);
+                row["DataType"] = types[i];
                 row["ProviderType"] = (int)oleDbType;
                 row["IsLong"] = oleDbType == OleDbType.LongVarWChar;
                 row["BaseCatalogName"] = DBNull.Value;
