@@ -44,9 +44,23 @@ Friend Class clsScreenData
         fo_Adapter.Fill(Table)
     End Sub
 
+    ''' <summary>True when a record was added or deleted, or a value changed (a value written back unchanged does not count).</summary>
     Friend ReadOnly Property HasChanges() As Boolean
         Get
-            Return Table.GetChanges IsNot Nothing
+            For Each lRow As DataRow In Table.Rows
+                Select Case lRow.RowState
+                    Case DataRowState.Added, DataRowState.Deleted
+                        Return True
+                    Case DataRowState.Modified
+                        For Each lCol As DataColumn In Table.Columns
+                            Dim lo As Object = lRow(lCol, DataRowVersion.Original), ln As Object = lRow(lCol, DataRowVersion.Current)
+                            ' A bound box writes an empty field back as "".
+                            If IsDBNull(lo) AndAlso TypeOf ln Is String AndAlso CStr(ln) = "" Then Continue For
+                            If Not Object.Equals(lo, ln) Then Return True
+                        Next
+                End Select
+            Next
+            Return False
         End Get
     End Property
 
@@ -82,7 +96,12 @@ Friend Class clsScreenData
                 If lOther.RowState <> DataRowState.Deleted AndAlso Not IsDBNull(lOther(la_Key(0))) AndAlso CInt(lOther(la_Key(0))) >= CInt(lRow(la_Key(0))) Then lRow(la_Key(0)) = CInt(lOther(la_Key(0))) + 1
             Next
         End If
-        Table.Rows.Add(lRow)
+        Try
+            Table.Rows.Add(lRow)
+        Catch ex As Exception
+            gp_ExceptionHandler(ex, False, False)
+            Return Nothing
+        End Try
         If pGrid IsNot Nothing Then gp_ActivateRow(pGrid, lRow)
         Return lRow
     End Function
@@ -100,8 +119,7 @@ Friend Class clsScreenData
     Friend Function Save(ByVal pGrid As UltraGrid) As Boolean
         Try
             If pGrid IsNot Nothing Then
-                ' Bound boxes (an ID, a memo) write their edits into the row on validation.
-                If pGrid.FindForm IsNot Nothing Then pGrid.FindForm.Validate()
+                gp_WriteBoxes(pGrid.FindForm)
                 pGrid.UpdateData()
             End If
             gp_cnGlobal(True)
@@ -193,6 +211,7 @@ Friend Class clsScreenData
     Friend Function ConfirmClose(ByVal pGrid As UltraGrid) As Boolean
         If pGrid IsNot Nothing Then
             Try
+                gp_WriteBoxes(pGrid.FindForm)
                 pGrid.UpdateData()
             Catch ex As Exception
             End Try
@@ -232,6 +251,25 @@ Friend Class clsScreenData
             Return lcmd.ExecuteNonQuery()
         End Using
     End Function
+
+    ''' <summary>
+    ''' Writes what the user typed in the form's bound boxes into their rows (the boxes write on
+    ''' validation, which a toolbar click does not cause). A box filled by code, like the memo the
+    ''' floating memo writes back, is not modified and keeps the row's value.
+    ''' </summary>
+    Friend Shared Sub gp_WriteBoxes(ByVal pControl As Control)
+        If pControl Is Nothing Then Exit Sub
+        For Each lChild As Control In pControl.Controls
+            If TypeOf lChild Is TextBoxBase AndAlso CType(lChild, TextBoxBase).Modified Then
+                For Each lBinding As Binding In lChild.DataBindings
+                    lBinding.WriteValue()
+                    If lBinding.BindingManagerBase IsNot Nothing Then lBinding.BindingManagerBase.EndCurrentEdit()
+                Next
+                CType(lChild, TextBoxBase).Modified = False
+            End If
+            gp_WriteBoxes(lChild)
+        Next
+    End Sub
 
     ''' <summary>Makes the row whose column holds the value the active one; False when none does.</summary>
     Friend Shared Function gf_FindRow(ByVal pGrid As UltraGrid, ByVal psColumn As String, ByVal pValue As Object) As Boolean

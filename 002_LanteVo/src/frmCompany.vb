@@ -34,7 +34,7 @@ Partial Public Class frmCompany
             Me.BackColor = gc_FormColor
             Me.Text = gs_Company_CusLabels(0) & " Information"
             fo_Data = New clsScreenData("Company", "SELECT * FROM Company")
-            If fo_Data.Table.Rows.Count = 0 Then fo_Data.Table.Rows.Add(fo_Data.Table.NewRow)
+            If fo_Data.Table.Rows.Count = 0 Then fo_Data.AddRecord(Nothing, gs_Company_CusLabels(0) & " ID")
             fo_Data.gp_BuildFields(tblFields, Not clsScreenData.gf_Allowed(gi_CompanySec, 1))
             TB.Tools("kSave").SharedProps.Enabled = clsScreenData.gf_Allowed(gi_CompanySec, 1)
         Catch ex As Exception
@@ -45,7 +45,7 @@ Partial Public Class frmCompany
     Private Sub TB_ToolClick(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs) Handles TB.ToolClick
         Select Case e.Tool.Key
             Case "kSave"
-                Me.Validate()
+                clsScreenData.gp_WriteBoxes(Me)
                 Me.BindingContext(fo_Data.Table).EndCurrentEdit()
                 If fo_Data.Save(Nothing) Then
                     ' The name, address and closing date the program shows come from here.
@@ -59,7 +59,7 @@ Partial Public Class frmCompany
 
     Private Sub frmCompany_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If fo_Data Is Nothing Then Exit Sub
-        Me.Validate()
+        clsScreenData.gp_WriteBoxes(Me)
         Me.BindingContext(fo_Data.Table).EndCurrentEdit()
         If Not fo_Data.ConfirmClose(Nothing) Then e.Cancel = True
     End Sub

@@ -51,7 +51,7 @@ Partial Public Class frmProjectJournal
     Private Sub TB_ToolClick(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs) Handles TB.ToolClick
         Select Case e.Tool.Key
             Case "kSave"
-                Me.Validate()
+                clsScreenData.gp_WriteBoxes(Me)
                 Me.BindingContext(fo_Data.Table).EndCurrentEdit()
                 If fo_Data.Save(Nothing) Then
                     bInsertMode = False
@@ -65,7 +65,7 @@ Partial Public Class frmProjectJournal
 
     Private Sub frmProjectJournal_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If fo_Data Is Nothing OrElse fb_ReadOnly OrElse Me.DialogResult = DialogResult.OK Then Exit Sub
-        Me.Validate()
+        clsScreenData.gp_WriteBoxes(Me)
         Me.BindingContext(fo_Data.Table).EndCurrentEdit()
         If Not fo_Data.ConfirmClose(Nothing) Then e.Cancel = True
     End Sub
