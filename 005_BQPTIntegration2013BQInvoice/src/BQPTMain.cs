@@ -13,12 +13,11 @@ namespace BQPTIntegration2013
     /// What every transfer to Sage 50 shares: the company connection and provider, the importer
     /// in use, and Sage's lists (items, customers, jobs) as the transfers look them up.
     /// A list record's field 0 is its ID in Sage and field 1 its name or description; a job's
-    /// field 2 is its customer and an item's field 2 its GL sales account.
+    /// field 2 is its customer and an item's field 2 its GL sales account and field 3 its class
+    /// ("Service" or "Charge").
     /// </summary>
     public class BQPTMain
     {
-        public const short IDField = 0, NameField = 1, ThirdField = 2;
-
         /// <summary>"JET" (company file) or "SQL" (SQL Server).</summary>
         public static string bqDataProvider { get; set; } = "JET";
         /// <summary>The company database.</summary>
@@ -84,12 +83,12 @@ namespace BQPTIntegration2013
             return ff_SageList(pApplication, PeachwIEObj.peachwIEObjJobs, "Job ID", "Description", "Customer ID");
         }
 
-        /// <summary>Adds the item to Sage, with its GL sales account, unless Sage has it already.</summary>
-        protected void sendDefaultActivity(string pItemID, ref object pApplication, string pGLAccount, string pDescription)
+        /// <summary>Adds the item to Sage, with its GL sales account and class (field 3), unless Sage has it already.</summary>
+        protected void sendDefaultActivity(string pItemID, ref object pApplication, string pGLAccount, string pDescription, string pClass = "Service")
         {
             DataTable items = GetItemTable(ref pApplication).Tables[0];
             if (items.Rows.Cast<DataRow>().Any(r => string.Equals(r["Item ID"] + "", pItemID, StringComparison.OrdinalIgnoreCase))) return;
-            ff_ImportList(pApplication, PeachwIEObj.peachwIEObjItems, new[] { pItemID, pDescription == "" ? pItemID : pDescription, pGLAccount });
+            ff_ImportList(pApplication, PeachwIEObj.peachwIEObjItems, new[] { pItemID, pDescription == "" ? pItemID : pDescription, pGLAccount, pClass });
         }
 
         private static string ff_ByGUID(DataSet pList, string pGUID, string pColumn)

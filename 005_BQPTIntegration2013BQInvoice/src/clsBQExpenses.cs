@@ -8,7 +8,7 @@ namespace BQPTIntegration2013.BQExpenses
         /// <summary>Adds the expense item to Sage, with its GL sales account, unless Sage has it already.</summary>
         public void sendDefaultExpense(string pItemID, ref object pApplication, ref OleDbConnection pConn, string pGLAccount, string pDescription)
         {
-            sendDefaultActivity(pItemID, ref pApplication, pGLAccount, pDescription);
+            sendDefaultActivity(pItemID, ref pApplication, pGLAccount, pDescription, "Charge");
         }
     }
 }

@@ -23,9 +23,6 @@ namespace BQPTIntegration2013
             Caption = pCaption; Table = pTable; Key = pKey; Name = pName; Third = pThird; Kind = pKind; ItemClass = pItemClass;
         }
 
-        /// <summary>An item's field 3: "Service" for activities (and items that name no class), "Charge" for expense codes.</summary>
-        public const short ItemClassField = 3;
-
         public static readonly clsSageList[] All =
         {
             new clsSageList("Clients", "Client", "ClientID", "ClientCompany", null, PeachwIEObj.peachwIEObjCustomers),

@@ -49,7 +49,7 @@ namespace PeachtreeAccounting
     public class Company
     {
         /// <summary>On a transaction line: the number of lines the transaction has.</summary>
-        public const short LineCountField = 32;
+        private const short LineCountField = 32;
 
         private readonly DataSet company = new DataSet("Company");
 
