@@ -117,19 +117,19 @@ Partial Class frmChange
         Me.grpType.Controls.Add(Me.optClient)
         Me.grpType.Location = New System.Drawing.Point(12, 40)
         Me.grpType.Name = "grpType"
-        Me.grpType.Size = New System.Drawing.Size(400, 160)
+        Me.grpType.Size = New System.Drawing.Size(400, 185)
         Me.grpType.Text = "Change"
         '
         'lblOldID
         '
         Me.lblOldID.AutoSize = True
-        Me.lblOldID.Location = New System.Drawing.Point(12, 214)
+        Me.lblOldID.Location = New System.Drawing.Point(12, 238)
         Me.lblOldID.Name = "lblOldID"
         Me.lblOldID.Text = "Old ID:"
         '
         'cmbOldID
         '
-        Me.cmbOldID.Location = New System.Drawing.Point(90, 210)
+        Me.cmbOldID.Location = New System.Drawing.Point(90, 234)
         Me.cmbOldID.Name = "cmbOldID"
         Me.cmbOldID.Size = New System.Drawing.Size(220, 22)
         Me.cmbOldID.TabIndex = 1
@@ -137,13 +137,13 @@ Partial Class frmChange
         'lblNewID
         '
         Me.lblNewID.AutoSize = True
-        Me.lblNewID.Location = New System.Drawing.Point(12, 244)
+        Me.lblNewID.Location = New System.Drawing.Point(12, 268)
         Me.lblNewID.Name = "lblNewID"
         Me.lblNewID.Text = "New ID:"
         '
         'txtNewID
         '
-        Me.txtNewID.Location = New System.Drawing.Point(90, 240)
+        Me.txtNewID.Location = New System.Drawing.Point(90, 264)
         Me.txtNewID.Name = "txtNewID"
         Me.txtNewID.Size = New System.Drawing.Size(220, 20)
         Me.txtNewID.TabIndex = 2
@@ -152,7 +152,7 @@ Partial Class frmChange
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(426, 280)
+        Me.ClientSize = New System.Drawing.Size(426, 300)
         Me.Controls.Add(Me.grpType)
         Me.Controls.Add(Me.lblOldID)
         Me.Controls.Add(Me.cmbOldID)
