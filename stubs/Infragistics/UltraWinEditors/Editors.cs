@@ -12,7 +12,7 @@ using Infragistics.Win.UltraWinMaskedEdit;
 
 namespace Infragistics.Win.UltraWinEditors
 {
-    public enum NumericType { Integer, Double, Decimal }
+    public enum NumericType { Integer, Double }
     public enum SpinButtonItem { NextItem, PreviousItem }
 
     public class SpinButtonClickEventArgs : EventArgs
@@ -200,6 +200,8 @@ namespace Infragistics.Win.UltraWinEditors
             value = picker.Value.Date;
             picker.ValueChanged += (s, e) => { if (!setting) SetValue(picker.Value.Date); };
             picker.CloseUp += (s, e) => AfterCloseUp?.Invoke(this, EventArgs.Empty);
+            // A nullable editor is emptied with Delete or Backspace.
+            picker.KeyDown += (s, e) => { if (Nullable && (e.KeyCode == Keys.Delete || e.KeyCode == Keys.Back)) { Value = null; e.Handled = true; } };
         }
 
         public event EventHandler AfterCloseUp;

@@ -34,10 +34,11 @@ namespace Infragistics.Win.UltraWinGrid
     {
         internal GridView View { get; private set; }
         internal UltraGridRow TemplateRow;
+        private UltraGridRow filterRow;
         private readonly List<UltraGridRow> display = new List<UltraGridRow>();
         private List<UltraGridColumn> shownColumns = new List<UltraGridColumn>();
         private readonly Dictionary<UltraGridBand, List<UltraGridColumn>> bandColumns = new Dictionary<UltraGridBand, List<UltraGridColumn>>();
-        private bool layoutDirty, displayDirty, scheduled, quiet;
+        private bool layoutDirty, displayDirty, scheduled, quiet, pushing;
         private const int IndentStep = 16;
 
         private void CreateView()
@@ -86,7 +87,15 @@ namespace Infragistics.Win.UltraWinGrid
             View.KeyPress += (s, e) => OnKeyPress(e);
             View.KeyUp += (s, e) => OnKeyUp(e);
             View.MouseDown += (s, e) => OnMouseDown(Translate(e));
-            View.MouseUp += (s, e) => OnMouseUp(Translate(e));
+            View.MouseUp += (s, e) =>
+            {
+                OnMouseUp(Translate(e));
+                var band = rows.Band;
+                // The row selectors' header is the column chooser button when the band says so.
+                if (e.Button == MouseButtons.Left && band != null && View.HitTest(e.X, e.Y).Type == DataGridViewHitTestType.TopLeftHeader
+                    && (RowSelectorHeaderStyle)band.Resolve(o => (int)o.RowSelectorHeaderStyle, 0) == RowSelectorHeaderStyle.ColumnChooserButton)
+                    ShowColumnChooser(band);
+            };
             View.Click += (s, e) => OnClick(e);
             View.DoubleClick += (s, e) => OnDoubleClick(e);
             View.GotFocus += (s, e) => OnGotFocus(e);
@@ -191,11 +200,13 @@ namespace Infragistics.Win.UltraWinGrid
                     var back = layout.Appearance.BackColor;
                     if (!back.IsEmpty) View.BackgroundColor = back;
                     var headerAppearance = layout.Override.HeaderAppearanceOrNull;
-                    if (headerAppearance != null && !headerAppearance.BackColor.IsEmpty)
+                    if (headerAppearance != null)
                     {
-                        View.EnableHeadersVisualStyles = false;
-                        View.ColumnHeadersDefaultCellStyle.BackColor = headerAppearance.BackColor;
-                        if (!headerAppearance.ForeColor.IsEmpty) View.ColumnHeadersDefaultCellStyle.ForeColor = headerAppearance.ForeColor;
+                        var headerStyle = View.ColumnHeadersDefaultCellStyle;
+                        if (!headerAppearance.BackColor.IsEmpty) { View.EnableHeadersVisualStyles = false; headerStyle.BackColor = headerAppearance.BackColor; }
+                        if (!headerAppearance.ForeColor.IsEmpty) headerStyle.ForeColor = headerAppearance.ForeColor;
+                        var headerFont = headerAppearance.FontData.ToFont(headerStyle.Font ?? Font);
+                        if (headerFont != null) headerStyle.Font = headerFont;
                     }
                 }
             }
@@ -239,6 +250,12 @@ namespace Infragistics.Win.UltraWinGrid
             if (layoutDirty) ApplyLayout();
             displayDirty = false;
             display.Clear();
+            var band = rows.Band;
+            if (band != null && (FilterUIType)band.Resolve(o => (int)o.FilterUIType, 0) == FilterUIType.FilterRow)
+            {
+                if (filterRow == null || filterRow.Band != band) filterRow = new UltraGridRow(this, band, null, null) { IsFilter = true };
+                display.Add(filterRow);
+            }
             bool top = TemplateRow != null && IsOnTop(TemplateRow.Band.AddNewStyle);
             if (top) display.Add(TemplateRow);
             AddShown(rows.Items, 0);
@@ -361,6 +378,7 @@ namespace Infragistics.Win.UltraWinGrid
         {
             var cell = CellAt(e.RowIndex, e.ColumnIndex);
             if (cell == null) return;
+            if (cell.Row.IsFilter) { e.Value = View.Columns[e.ColumnIndex] is DataGridViewCheckBoxColumn ? (object)false : FilterText(cell.Column); return; }
             object value;
             try { value = cell.Value; }
             catch (Exception ex) when (ex is DataException || ex is ArgumentException) { return; }
@@ -379,6 +397,7 @@ namespace Infragistics.Win.UltraWinGrid
         {
             var cell = CellAt(e.RowIndex, e.ColumnIndex);
             if (cell == null || !CanEdit(cell)) return;
+            if (cell.Row.IsFilter) { SetFilterText(cell.Column, Convert.ToString(e.Value, CultureInfo.CurrentCulture)); return; }
             object value = e.Value;
             if (View.EditingControl is ListEditingControl list && list.TryGetPickedValue(out object picked)) value = picked;
             else if (value is string text && !(View.Columns[e.ColumnIndex] is DataGridViewCheckBoxColumn))
@@ -389,18 +408,48 @@ namespace Infragistics.Win.UltraWinGrid
                     return;
                 }
             }
+            if (cell.Column.Style == ColumnStyle.DropDownValidate && !(value is DBNull) && !InList(cell.Column.ValueList, value))
+            {
+                ReportError("Unable to update the data value: it is not in the list.", null);
+                return;
+            }
             if (value is bool b && cell.Column.DataType != typeof(bool))
             {
                 object old = cell.Value;
                 bool negative = old != null && !(old is DBNull) && !(old is bool) && Convert.ToDouble(old, CultureInfo.InvariantCulture) < 0;
                 value = b ? (negative ? -1 : 1) : 0;
             }
-            if (!Equals(value, cell.Value) || cell.Row.IsTemplate) SetCellValue(cell, value, true);
+            if (!Equals(value, cell.Value) || cell.Row.IsTemplate)
+            {
+                pushing = true;
+                try { SetCellValue(cell, value, true); } finally { pushing = false; }
+            }
         }
 
+        private static bool InList(IValueList list, object value) =>
+            list is ValueList values ? values.FindByDataValue(value) != null : !(list is UltraDropDownBase rows) || rows.FindRowByValue(value) != null;
+
         /// <summary>Whether the user may change a cell: the band allows updates and the column's activation allows editing.</summary>
-        internal bool CanEdit(UltraGridCell cell) =>
-            cell.Row.Band.AllowsUpdate && cell.Column.CellActivation == Activation.AllowEdit && cell.Row.Band.CellClick != CellClickAction.RowSelect;
+        internal bool CanEdit(UltraGridCell cell) => cell.Row.IsFilter
+            ? cell.Column.AllowRowFiltering != DefaultableBoolean.False && !IsCheckBox(cell.Column)
+            : cell.Row.Band.AllowsUpdate && cell.Column.CellActivation == Activation.AllowEdit && cell.Row.Band.CellClick != CellClickAction.RowSelect;
+
+        /// <summary>What the filter row shows for a column: the text its rows must start with.</summary>
+        private static string FilterText(UltraGridColumn column)
+        {
+            foreach (var c in column.Band.ColumnFilters[column].FilterConditions)
+                if (c.ComparisionOperator == FilterComparisionOperator.StartsWith) return Convert.ToString(c.CompareValue, CultureInfo.CurrentCulture);
+            return "";
+        }
+
+        /// <summary>Text typed in the filter row: the column's rows must start with it.</summary>
+        private void SetFilterText(UltraGridColumn column, string text)
+        {
+            var filter = column.Band.ColumnFilters[column];
+            filter.ClearFilterConditions();
+            if (!string.IsNullOrEmpty(text)) filter.FilterConditions.Add(FilterComparisionOperator.StartsWith, text);
+            OnFilterChangedByUser(column);
+        }
 
         private void OnCellFormatting(object sender, DataGridViewCellFormattingEventArgs e)
         {
@@ -411,6 +460,12 @@ namespace Infragistics.Win.UltraWinGrid
             var o = band.Override;
             var lo = DisplayLayout.Override;
             var style = e.CellStyle;
+            if (row.IsFilter)
+            {
+                style.BackColor = SystemColors.Info;
+                if (!(View.Columns[e.ColumnIndex] is DataGridViewCheckBoxColumn)) { e.Value = Convert.ToString(e.Value, CultureInfo.CurrentCulture); e.FormattingApplied = true; }
+                return;
+            }
             Apply(style, lo.RowAppearanceOrNull, o.RowAppearanceOrNull);
             if (e.RowIndex % 2 == 1) Apply(style, lo.RowAlternateAppearanceOrNull, o.RowAlternateAppearanceOrNull);
             Apply(style, lo.CellAppearanceOrNull, o.CellAppearanceOrNull, cell.Column.CellAppearanceOrNull);
@@ -512,7 +567,41 @@ namespace Infragistics.Win.UltraWinGrid
             if (control is ListEditingControl list) list.Setup(this, cell);
         }
 
-        private void OnEditorKeyDown(object sender, KeyEventArgs e) => OnKeyDown(e);
+        /// <summary>Keys typed in a cell's editor: the grid's handlers see them first; Tab, Enter and Escape
+        /// then end the edit (Mono's view leaves them to the editor).</summary>
+        private void OnEditorKeyDown(object sender, KeyEventArgs e)
+        {
+            if (e.Handled) return;
+            OnKeyDown(e);
+            if (e.Handled || !View.IsCurrentCellInEditMode) return;
+            switch (e.KeyCode)
+            {
+                case Keys.Tab: MoveFromEditor(e.Shift ? -1 : 1, 0); break;
+                case Keys.Enter: MoveFromEditor(0, 1); break;
+                case Keys.Escape: View.CancelEdit(); View.EndEdit(); break;
+                default: return;
+            }
+            e.Handled = true;
+        }
+
+        private void MoveFromEditor(int columnStep, int rowStep)
+        {
+            var current = View.CurrentCell;
+            if (current == null || !View.EndEdit()) return;
+            int r = current.RowIndex, c = current.ColumnIndex;
+            if (columnStep != 0)
+            {
+                do
+                {
+                    c += columnStep;
+                    if (c >= View.ColumnCount) { c = 0; r++; }
+                    else if (c < 0) { c = View.ColumnCount - 1; r--; }
+                } while (r >= 0 && r < View.RowCount && !View.Columns[c].Visible);
+            }
+            else r += rowStep;
+            if (r < 0 || r >= View.RowCount) return;
+            try { View.CurrentCell = View[c, r]; } catch (InvalidOperationException) { }
+        }
         private void OnEditorTextChanged(object sender, EventArgs e) { if (!quiet && View.IsCurrentCellInEditMode && CellAt(View.CurrentCell) is UltraGridCell c) FireCellChange(c); }
         private void OnEditorKeyPress(object sender, KeyPressEventArgs e) => OnKeyPress(e);
 
@@ -583,7 +672,8 @@ namespace Infragistics.Win.UltraWinGrid
             if (activeRow == null || row == activeRow) return true;
             if (View.IsCurrentCellInEditMode && !View.EndEdit()) return false;
             if (!FireBeforeCellDeactivate()) return false;
-            return !(activeRow.Dirty || activeRow.IsAddRow) || CommitRow(activeRow);
+            // With OnUpdate, edits wait for UpdateData.
+            return UpdateMode == UpdateMode.OnUpdate || !(activeRow.Dirty || activeRow.IsAddRow) || CommitRow(activeRow);
         }
 
         private void UpdateActiveRow()
@@ -599,6 +689,7 @@ namespace Infragistics.Win.UltraWinGrid
             var current = View.CurrentCell;
             if (current == null) return;
             var row = RowAt(current.RowIndex);
+            if (row != null && row.IsFilter) return;
             if (row != activeRow)
             {
                 if (row != null && row.IsTemplate) { activeRow = row; activeCell = null; }
@@ -615,13 +706,6 @@ namespace Infragistics.Win.UltraWinGrid
         private void OnCellClick(object sender, DataGridViewCellEventArgs e)
         {
             if (quiet) return;
-            if (e.RowIndex < 0 && e.ColumnIndex < 0)
-            {
-                var band = rows.Band;
-                if (band != null && (RowSelectorHeaderStyle)band.Resolve(o => (int)o.RowSelectorHeaderStyle, 0) == RowSelectorHeaderStyle.ColumnChooserButton)
-                    ShowColumnChooser(band);
-                return;
-            }
             var cell = CellAt(e.RowIndex, e.ColumnIndex);
             if (cell == null) return;
             if (e.ColumnIndex == 0 && ToggleArea(cell.Row, e.RowIndex)) return;
@@ -649,7 +733,7 @@ namespace Infragistics.Win.UltraWinGrid
         {
             if (quiet) return;
             var row = RowAt(e.RowIndex);
-            if (row == null || row.IsTemplate) return;
+            if (row == null || row.IsSpecial) return;
             var cell = CellAt(e.RowIndex, e.ColumnIndex);
             if (cell != null) FireDoubleClickCell(cell);
             FireDoubleClickRow(row);
@@ -660,7 +744,6 @@ namespace Infragistics.Win.UltraWinGrid
             var band = rows.Band;
             if (band == null || e.Button != MouseButtons.Left || e.ColumnIndex < 0 || e.ColumnIndex >= shownColumns.Count) return;
             var action = band.HeaderClick;
-            if (action == HeaderClickAction.Select) return;
             var column = shownColumns[e.ColumnIndex];
             var next = column.SortIndicator == SortIndicator.Ascending ? SortIndicator.Descending : SortIndicator.Ascending;
             if (action != HeaderClickAction.SortMulti || (ModifierKeys & Keys.Control) == 0)
@@ -675,7 +758,7 @@ namespace Infragistics.Win.UltraWinGrid
         {
             if (quiet || e.Button != MouseButtons.Left || e.RowIndex < 0) return;
             var row = RowAt(e.RowIndex);
-            if (row == null || row.IsTemplate) return;
+            if (row == null || row.IsSpecial) return;
             if (e.ColumnIndex < 0 && row != activeRow && FirstVisibleColumn() >= 0)
             {
                 // A click on a row selector activates the row as well as selecting it.
@@ -708,7 +791,7 @@ namespace Infragistics.Win.UltraWinGrid
                 int a = selectionAnchor == null ? e.RowIndex : Math.Max(0, display.IndexOf(selectionAnchor));
                 list.Clear();
                 for (int i = Math.Min(a, e.RowIndex); i <= Math.Max(a, e.RowIndex); i++)
-                    if (!display[i].IsTemplate) list.Add(display[i]);
+                    if (!display[i].IsSpecial) list.Add(display[i]);
             }
             View.Invalidate();
             FireAfterSelectChange();
@@ -726,7 +809,7 @@ namespace Infragistics.Win.UltraWinGrid
             box.Size = new Size(180, Math.Min(300, 4 + columns.Count * box.ItemHeight));
             Popup popup = null;
             popup = new Popup(box, () => BeginInvoke(new Action(() => popup.Dispose())));
-            popup.Show(View, box.Size);
+            popup.Show(View, box.Size, new Point(0, View.ColumnHeadersHeight));
         }
 
         #endregion
@@ -735,6 +818,7 @@ namespace Infragistics.Win.UltraWinGrid
 
         private void OnCellPainting(object sender, DataGridViewCellPaintingEventArgs e)
         {
+            if (e.RowIndex == -1 && e.ColumnIndex >= 0) { PaintHeader(e); return; }
             var cell = CellAt(e.RowIndex, e.ColumnIndex);
             if (cell == null) return;
             var filter = DrawFilter;
@@ -761,6 +845,28 @@ namespace Infragistics.Win.UltraWinGrid
             if (e.ColumnIndex == 0) PaintExpansion(e, cell.Row);
             if ((phases & DrawPhase.AfterDrawFocus) != 0) filter.DrawElement(DrawPhase.AfterDrawFocus, ref p);
             if ((phases & DrawPhase.AfterDrawElement) != 0) filter.DrawElement(DrawPhase.AfterDrawElement, ref p);
+            e.Handled = true;
+        }
+
+        /// <summary>Draws a column header whose caption has an alignment (Mono's view draws every caption at the left).</summary>
+        private void PaintHeader(DataGridViewCellPaintingEventArgs e)
+        {
+            var header = View.Columns[e.ColumnIndex].HeaderCell;
+            var align = header.Style.Alignment;
+            if (align == DataGridViewContentAlignment.NotSet) return;
+            e.Paint(e.ClipBounds, e.PaintParts & ~DataGridViewPaintParts.ContentForeground);
+            Rectangle r = Rectangle.Inflate(e.CellBounds, -3, 0);
+            var glyph = header.SortGlyphDirection;
+            if (glyph != SortOrder.None) r.Width -= 12;
+            var flags = TextFormatFlags.VerticalCenter | TextFormatFlags.WordBreak | TextFormatFlags.EndEllipsis
+                | (align == DataGridViewContentAlignment.MiddleRight ? TextFormatFlags.Right
+                : align == DataGridViewContentAlignment.MiddleCenter ? TextFormatFlags.HorizontalCenter : TextFormatFlags.Left);
+            TextRenderer.DrawText(e.Graphics, Convert.ToString(e.FormattedValue, CultureInfo.CurrentCulture), e.CellStyle.Font, r, e.CellStyle.ForeColor, flags);
+            if (glyph != SortOrder.None)
+            {
+                int x = r.Right + 6, y = e.CellBounds.Y + e.CellBounds.Height / 2, d = glyph == SortOrder.Ascending ? -1 : 1;
+                e.Graphics.FillPolygon(SystemBrushes.ControlText, new[] { new Point(x - 4, y - 2 * d), new Point(x + 4, y - 2 * d), new Point(x, y + 2 * d) });
+            }
             e.Handled = true;
         }
 
@@ -824,9 +930,7 @@ namespace Infragistics.Win.UltraWinGrid
                 Rectangle cellRect = i >= 0 ? View.GetColumnDisplayRectangle(i, false) : Rectangle.Empty;
                 if (cellRect.Width == 0) cellRect = new Rectangle(footer.Width - 160, 0, 156, footer.Height);
                 var r = new Rectangle(cellRect.X, 0, cellRect.Width, footer.Height);
-                var flags = TextFormatFlags.VerticalCenter | TextFormatFlags.EndEllipsis |
-                    (v.SummarySettings.SummaryPosition == SummaryPosition.Left ? TextFormatFlags.Left
-                    : v.SummarySettings.SummaryPosition == SummaryPosition.Center ? TextFormatFlags.HorizontalCenter : TextFormatFlags.Right);
+                var flags = TextFormatFlags.VerticalCenter | TextFormatFlags.EndEllipsis | TextFormatFlags.Right;
                 TextRenderer.DrawText(e.Graphics, v.SummaryText, Font, r, color, flags);
             }
         }
