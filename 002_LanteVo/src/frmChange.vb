@@ -198,7 +198,7 @@ Partial Public Class frmChange
             For Each ls_Table As String In fa_Tables
                 Dim la_Cols As DataColumnCollection
                 Try
-                    Using lda As New OleDbDataAdapter(New OleDbCommand("SELECT * FROM " & ls_Table & " WHERE 1=2", cnGlobal, lTrans))
+                    Using lda As New OleDbDataAdapter(New OleDbCommand("SELECT * FROM " & ls_Table & " WHERE 1=2", cnGlobal) With {.Transaction = lTrans})
                         Dim ldt As New DataTable
                         lda.Fill(ldt)
                         la_Cols = ldt.Columns
@@ -234,7 +234,7 @@ Partial Public Class frmChange
     End Function
 
     Private Shared Function ff_Run(ByVal psSQL As String, ByVal pTrans As OleDbTransaction, ByVal ParamArray pa_Values() As Object) As Integer
-        Using lcmd As New OleDbCommand(psSQL, cnGlobal, pTrans)
+        Using lcmd As New OleDbCommand(psSQL, cnGlobal) With {.Transaction = pTrans}
             For Each lo As Object In pa_Values
                 lcmd.Parameters.AddWithValue("?", lo)
             Next
