@@ -135,4 +135,8 @@ Partial Public Class frmAssign
         If Not fp_AskSave() Then e.Cancel = True
     End Sub
 
+    Private Sub frmAssign_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        frmAssign_Activated(Nothing, Nothing)
+    End Sub
+
 End Class

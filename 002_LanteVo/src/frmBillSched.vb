@@ -140,4 +140,8 @@ Partial Public Class frmBillSched
         If Not fp_AskSave() Then e.Cancel = True
     End Sub
 
+    Private Sub frmBillSched_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        frmBillSched_Activated(Nothing, Nothing)
+    End Sub
+
 End Class

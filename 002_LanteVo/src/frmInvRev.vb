@@ -118,4 +118,8 @@ Partial Public Class frmInvRev
         fp_Fill()
     End Sub
 
+    Private Sub frmInvRev_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        frmInvRev_Activated(Nothing, Nothing)
+    End Sub
+
 End Class

@@ -95,4 +95,8 @@ Partial Public Class frmPTO
         fp_Fill()
     End Sub
 
+    Private Sub frmPTO_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        frmPTO_Activated(Nothing, Nothing)
+    End Sub
+
 End Class

@@ -103,4 +103,8 @@ Partial Public Class frmProjectChg
         fp_Fill()
     End Sub
 
+    Private Sub frmProjectChg_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        frmProjectChg_Activated(Nothing, Nothing)
+    End Sub
+
 End Class

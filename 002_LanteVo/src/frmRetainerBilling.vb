@@ -132,4 +132,8 @@ Partial Public Class frmRetainerBilling
         If fp_Save() Then fp_Fill()
     End Sub
 
+    Private Sub frmRetainerBilling_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        frmRetainerBilling_Activated(Nothing, Nothing)
+    End Sub
+
 End Class

@@ -235,7 +235,7 @@ Partial Public Class frmTimer
         pnlTime.Text = fp_TimeText()
         fp_UpdateControl(True)
         fi_Ticks += 1
-        If fi_Ticks Mod 10 = 0 Then fp_KeepState()
+        If fi_Ticks Mod 10 = 1 Then fp_KeepState()
     End Sub
 
     Private Sub fp_Changed()

@@ -321,11 +321,17 @@ Namespace BQTimeEntry
             Return Table(cn, ls_Sql & " ORDER BY EmployeeID")
         End Function
 
-        ''' <summary>Projects open for time and expense, with their client.</summary>
+        ''' <summary>
+        ''' Projects open for time and expense, with their fee schedule, budget and client (the
+        ''' timer control lays out these columns).
+        ''' </summary>
         Friend Function ProjectList(ByVal cn As OleDbConnection) As DataTable
-            Return Table(cn, "SELECT Project.ProjectID, Project.ProjectName, Project.FSID, Project.BudgetID, Project.ClientID, Client.ClientLName " &
+            Dim lb_FSID As Boolean = Table(cn, "SELECT * FROM Project WHERE 1=2").Columns.Contains("FSID")
+            Dim lo_List As DataTable = Table(cn, "SELECT Project.ProjectID, Project.ProjectName, " & If(lb_FSID, "Project.FSID, ", "") & "Project.BudgetID, Project.ClientID, Client.ClientLName " &
                 "FROM Project LEFT JOIN Client ON Project.ClientID = Client.ClientID " &
                 "WHERE Project.ProjectStatus IS NULL OR Project.ProjectStatus NOT IN ('Canceled','Completed','Inactive','Hold','Main') ORDER BY Project.ProjectID")
+            If Not lb_FSID Then lo_List.Columns.Add("FSID", GetType(String)).SetOrdinal(2)
+            Return lo_List
         End Function
 
         Friend Function ActivityList(ByVal cn As OleDbConnection) As DataTable
