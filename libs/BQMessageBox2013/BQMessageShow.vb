@@ -63,7 +63,7 @@ Public NotInheritable Class BQMessageShow
         End Select
         Dim la_Texts As String() = {pButton1Text, pButton2Text, pButton3Text}
 
-        Using lo_Form As New Form, lo_Buttons As New FlowLayoutPanel, lo_Label As New Label, lo_Icon As New PictureBox
+        Using lo_Form As New Form, lo_Label As New Label, lo_Icon As New PictureBox
             Dim lo_Result As BQDialogResult = la_Results(la_Results.Length - 1)
             If Array.IndexOf(la_Results, BQDialogResult.Cancel) >= 0 Then lo_Result = BQDialogResult.Cancel
 
@@ -73,9 +73,6 @@ Public NotInheritable Class BQMessageShow
             lo_Form.MinimizeBox = False
             lo_Form.ShowInTaskbar = False
             lo_Form.StartPosition = FormStartPosition.CenterScreen
-            lo_Form.AutoSize = True
-            lo_Form.AutoSizeMode = AutoSizeMode.GrowAndShrink
-            lo_Form.Padding = New Padding(12)
 
             Dim lo_SysIcon As Icon = Nothing
             Select Case pIcon
@@ -100,26 +97,23 @@ Public NotInheritable Class BQMessageShow
             lo_Label.Location = New Point(li_Left, 16)
             lo_Form.Controls.Add(lo_Label)
 
-            lo_Buttons.FlowDirection = FlowDirection.LeftToRight
-            lo_Buttons.AutoSize = True
-            lo_Buttons.WrapContents = False
+            Dim li_X As Integer = li_Left
+            Dim li_Top As Integer = Math.Max(lo_Label.Bottom, li_Bottom) + 16
             For li As Integer = 0 To la_Results.Length - 1
                 Dim lo_Button As New Button
                 lo_Button.Text = If(la_Texts(li) = "", la_Words(li), la_Texts(li))
-                lo_Button.AutoSize = True
-                lo_Button.MinimumSize = New Size(80, 0)
+                lo_Button.SetBounds(li_X, li_Top, Math.Max(80, TextRenderer.MeasureText(lo_Button.Text, lo_Button.Font).Width + 16), 25)
+                li_X = lo_Button.Right + 6
                 lo_Button.Tag = la_Results(li)
                 AddHandler lo_Button.Click, Sub(sender As Object, e As EventArgs)
                                                 lo_Result = CType(CType(sender, Button).Tag, BQDialogResult)
                                                 lo_Form.DialogResult = DialogResult.OK
                                             End Sub
-                lo_Buttons.Controls.Add(lo_Button)
+                lo_Form.Controls.Add(lo_Button)
                 If li = CInt(pDefaultButton) Then lo_Form.AcceptButton = lo_Button
                 If la_Results(li) = BQDialogResult.Cancel Then lo_Form.CancelButton = lo_Button
             Next
-            If lo_Form.AcceptButton Is Nothing Then lo_Form.AcceptButton = CType(lo_Buttons.Controls(0), Button)
-            lo_Buttons.Location = New Point(li_Left, Math.Max(lo_Label.Bottom, li_Bottom) + 16)
-            lo_Form.Controls.Add(lo_Buttons)
+            lo_Form.ClientSize = New Size(Math.Max(lo_Label.Right, li_X - 6) + 12, li_Top + 25 + 12)
             AddHandler lo_Form.Shown, Sub() CType(lo_Form.AcceptButton, Button).Focus()
 
             lo_Form.ShowDialog()

@@ -357,12 +357,20 @@ Friend Class frmSetupWizard
         If fi_Page > 0 Then lp_ShowPage(fi_Page - 1)
     End Sub
 
+    ''' <summary>Commits a rate being typed in a rate page's grid.</summary>
+    Private Sub lp_EndEdits()
+        For Each lo As Panel In fa_Pages
+            If TypeOf lo.Controls(0) Is DataGridView Then CType(lo.Controls(0), DataGridView).EndEdit()
+        Next
+    End Sub
+
     Private Sub btnNext_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnNext.Click
+        lp_EndEdits()
         If fi_Page < fa_Pages.Count - 1 AndAlso ff_PageValid(fi_Page) Then lp_ShowPage(fi_Page + 1)
     End Sub
 
     Private Sub btnFinish_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnFinish.Click
-        Validate()
+        lp_EndEdits()
         For li As Integer = 0 To fa_Pages.Count - 1
             If Not ff_PageValid(li) Then Exit Sub
         Next
