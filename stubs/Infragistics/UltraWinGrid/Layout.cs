@@ -41,6 +41,9 @@ namespace Infragistics.Win.UltraWinGrid
             Grid = grid;
             Override = new UltraGridOverride(this);
             Bands = new BandsCollection(this);
+            // Like the real grid, the layout has its first band before any data is bound.
+            Bands.Add(new UltraGridBand("", -1));
+            Bands.FirstIsPlaceholder = true;
         }
 
         internal UltraGridBase Grid { get; }
@@ -165,10 +168,14 @@ namespace Infragistics.Win.UltraWinGrid
             ?? throw new ArgumentException("Key not found: " + key, nameof(key));
         public UltraGridBand this[object keyOrIndex] => keyOrIndex is string s ? this[s] : this[Convert.ToInt32(keyOrIndex)];
 
+        internal bool FirstIsPlaceholder;
+
         /// <summary>Takes a band laid out in a designer; binding later fills it with the bound columns.</summary>
         public void Add(UltraGridBand band)
         {
             band.Layout = Layout;
+            if (FirstIsPlaceholder && bands.Count == 1 && bands[0].Columns.Count == 0) bands.Clear();
+            FirstIsPlaceholder = false;
             bands.Add(band);
         }
 
@@ -200,7 +207,7 @@ namespace Infragistics.Win.UltraWinGrid
         internal System.Data.DataRelation Relation { get; set; }
         internal PropertyDescriptor ChildListProperty { get; set; }
 
-        public int Index => Layout == null ? -1 : IndexIn(Layout.Bands);
+        internal int Index => Layout == null ? -1 : IndexIn(Layout.Bands);
         private int IndexIn(BandsCollection bands) { for (int i = 0; i < bands.Count; i++) if (bands[i] == this) return i; return -1; }
 
         public ColumnsCollection Columns { get; }
@@ -311,7 +318,6 @@ namespace Infragistics.Win.UltraWinGrid
         internal void Changed() => Band.Layout?.Changed();
 
         public UltraGridBand Band { get; }
-        public int Index => Band.Columns.IndexOf(this);
         public ColumnHeader Header { get; }
         public bool Hidden { get => hidden; set { hidden = value; Changed(); } }
         /// <summary>The width set by code; 0 until set, when the grid sizes the column itself.</summary>
@@ -374,6 +380,8 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 try { return f.ToString(format, formatInfo ?? CultureInfo.CurrentCulture); } catch (FormatException) { }
             }
+            if (value is DateTime date && string.IsNullOrEmpty(format))
+                return date.TimeOfDay == TimeSpan.Zero ? date.ToString("d", formatInfo ?? CultureInfo.CurrentCulture) : date.ToString("g", formatInfo ?? CultureInfo.CurrentCulture);
             return Convert.ToString(value, CultureInfo.CurrentCulture);
         }
     }
@@ -466,7 +474,7 @@ namespace Infragistics.Win.UltraWinGrid
         public FilterComparisionOperator ComparisionOperator { get; }
         public object CompareValue { get; }
 
-        internal bool Matches(object value)
+        internal bool Matches(object value, UltraGridColumn column)
         {
             bool blank = value == null || value is DBNull || (value is string s && s.Length == 0);
             string text = blank ? "" : Convert.ToString(value, CultureInfo.CurrentCulture);
@@ -477,6 +485,7 @@ namespace Infragistics.Win.UltraWinGrid
                 case FilterComparisionOperator.NotEquals: return !AreEqual(value, blank);
                 case FilterComparisionOperator.Match: return Regex.IsMatch(text, compareText, RegexOptions.IgnoreCase);
                 case FilterComparisionOperator.DoesNotContain: return text.IndexOf(compareText, StringComparison.CurrentCultureIgnoreCase) < 0;
+                case FilterComparisionOperator.StartsWith: return column.FormatValue(value).StartsWith(compareText, StringComparison.CurrentCultureIgnoreCase);
             }
             return true;
         }
@@ -520,7 +529,7 @@ namespace Infragistics.Win.UltraWinGrid
             object value = row.Cells[Column].Value;
             foreach (var condition in FilterConditions)
             {
-                bool m = condition.Matches(value);
+                bool m = condition.Matches(value, Column);
                 if (logicalOperator == FilterLogicalOperator.Or && m) return true;
                 if (logicalOperator == FilterLogicalOperator.And && !m) return false;
             }
@@ -614,25 +623,15 @@ namespace Infragistics.Win.UltraWinGrid
                 foreach (var row in shown) CustomSummaryCalculator.AggregateCustomSummary(this, row);
                 return CustomSummaryCalculator.EndCustomSummary(this, rows);
             }
-            if (SummaryType == SummaryType.Count) return shown.Count;
-            decimal total = 0; int count = 0; decimal? min = null, max = null;
+            decimal total = 0;
             foreach (var row in shown)
             {
                 object v = row.Cells[SourceColumn].Value;
                 if (v == null || v is DBNull) continue;
-                decimal d;
-                try { d = Convert.ToDecimal(v, CultureInfo.CurrentCulture); } catch (FormatException) { continue; } catch (InvalidCastException) { continue; }
-                total += d; count++;
-                if (min == null || d < min) min = d;
-                if (max == null || d > max) max = d;
+                try { total += Convert.ToDecimal(v, CultureInfo.CurrentCulture); }
+                catch (Exception ex) when (ex is FormatException || ex is InvalidCastException) { }
             }
-            switch (SummaryType)
-            {
-                case SummaryType.Average: return count == 0 ? 0m : total / count;
-                case SummaryType.Minimum: return min;
-                case SummaryType.Maximum: return max;
-                default: return total;
-            }
+            return total;
         }
 
         internal string FormatText(object value)
@@ -654,9 +653,6 @@ namespace Infragistics.Win.UltraWinGrid
         {
             return InternalAdd(new SummarySettings(band, key, summaryType, customSummaryCalculator, sourceColumn, summaryPosition, summaryPositionColumn));
         }
-
-        public SummarySettings Add(string key, SummaryType summaryType, UltraGridColumn sourceColumn)
-            => Add(key, summaryType, null, sourceColumn, SummaryPosition.UseSummaryPositionColumn, sourceColumn);
 
         protected override void OnChanged() { base.OnChanged(); band.Layout?.Grid?.OnSummariesChanged(); }
     }
