@@ -255,7 +255,8 @@ Friend Class frmSetupWizard
 
     ''' <summary>Runs one statement with ? parameters inside the transaction; gives the rows changed.</summary>
     Public Shared Function ff_Execute(ByVal pCN As OleDbConnection, ByVal pTX As OleDbTransaction, ByVal psSQL As String, ByVal ParamArray pa_Values() As Object) As Integer
-        Using lCmd As New OleDbCommand(psSQL, pCN, pTX)
+        Using lCmd As New OleDbCommand(psSQL, pCN)
+            lCmd.Transaction = pTX
             For Each lo As Object In pa_Values
                 lCmd.Parameters.AddWithValue("?", If(lo, DBNull.Value))
             Next
