@@ -248,7 +248,7 @@ Partial Public Class frmMain
         If gs_DataProvider.ToUpper <> "JET" Then Exit Sub
         lo_Dialog.Title = "Restore Company File"
         lo_Dialog.Filter = "All files (*.*)|*.*"
-        lo_Dialog.InitialDirectory = Path.GetDirectoryName(ls_File)
+        lo_Dialog.InitialDirectory = Path.GetDirectoryName(gf_NativePath(ls_File))
         If lo_Dialog.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then Exit Sub
         If MessageBox.Show("Replace " & ls_File & vbCrLf & "with " & lo_Dialog.FileName & "?", My.Resources.ApplicationName, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> Windows.Forms.DialogResult.Yes Then Exit Sub
 
@@ -413,7 +413,7 @@ Partial Public Class frmMain
 
         If ps_Path.Trim = "" Then
             diaFileOpen.FileName = ""
-            If gs_DBDir.Trim <> "" AndAlso gs_DataProvider.ToUpper = "JET" Then diaFileOpen.InitialDirectory = Path.GetDirectoryName(gs_DBDir.Trim)
+            If gs_DBDir.Trim <> "" AndAlso gs_DataProvider.ToUpper = "JET" Then diaFileOpen.InitialDirectory = Path.GetDirectoryName(gf_NativePath(gs_DBDir.Trim))
             If diaFileOpen.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then
                 gs_TempDBDir = ""
                 Return 1
@@ -521,8 +521,9 @@ Partial Public Class frmMain
     Friend Shared Function fp_checkValidDB(ByRef pEffectiveDate As String, ByVal ps_ConnectString As String, ByVal ps_DBDir As String) As Integer
         Dim lo_Conn As System.Data.OleDb.OleDbConnection = Nothing
         Try
-            If ps_DBDir.Trim = "" OrElse Not File.Exists(ps_DBDir.Replace(Chr(0), "").Trim) Then Return -1
-            pEffectiveDate = File.GetLastWriteTime(ps_DBDir.Replace(Chr(0), "").Trim).ToShortDateString
+            Dim ls_File As String = gf_NativePath(ps_DBDir.Replace(Chr(0), "").Trim)
+            If ls_File = "" OrElse Not File.Exists(ls_File) Then Return -1
+            pEffectiveDate = File.GetLastWriteTime(ls_File).ToShortDateString
             lo_Conn = New System.Data.OleDb.OleDbConnection(ps_ConnectString)
             lo_Conn.Open()
             Dim lo_Cmd As New System.Data.OleDb.OleDbCommand("SELECT COUNT(*) FROM BQSTABLE", lo_Conn)
@@ -603,7 +604,7 @@ Partial Public Class frmMain
     ''' <summary>Copies a file (bFailIfExists non-zero keeps an existing target). Returns non-zero when copied.</summary>
     Friend Shared Function CopyFile(ByVal ps_Source As String, ByVal ps_Target As String, ByVal pi_FailIfExists As Integer) As Integer
         Try
-            File.Copy(ps_Source, ps_Target, pi_FailIfExists = 0)
+            File.Copy(gf_NativePath(ps_Source), gf_NativePath(ps_Target), pi_FailIfExists = 0)
             Return 1
         Catch ex As Exception
             Return 0

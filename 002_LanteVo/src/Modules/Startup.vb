@@ -75,20 +75,19 @@ Partial Module mdlMain
         lp_Progress(lf_Splash, "Loading " & My.Resources.ApplicationName & "...", 95)
         Dim lf_Main As frmMain = frmMain.DefInstance
         lf_Main.fp_LoadHotList()
-        AddHandler lf_Main.Shown, AddressOf lp_MainShown
         lf_Splash.Close()
         lf_Splash.Dispose()
+        ' Show runs frmMain_Load to its end; the rest of the start-up needs the loaded window.
+        lf_Main.Show()
+        lp_FinishStartup(lf_Main)
         System.Windows.Forms.Application.Run(lf_Main)
     End Sub
 
     '*******************************************************************************
-    'Effect: finishes the start-up once the main window is on screen: lets menu clicks
+    'Effect: finishes the start-up once the main window is loaded: lets menu clicks
     '        through, applies the user's menu rights, opens the navigator and reminders.
     '*******************************************************************************
-    Private Sub lp_MainShown(ByVal sender As Object, ByVal e As EventArgs)
-        Dim lf_Main As frmMain = CType(sender, frmMain)
-        RemoveHandler lf_Main.Shown, AddressOf lp_MainShown
-
+    Private Sub lp_FinishStartup(ByVal lf_Main As frmMain)
         ' frmMain_Load leaves the flag set after restoring the state buttons.
         lf_Main.fb_IgnoreToolClick = False
 
@@ -147,7 +146,7 @@ Partial Module mdlMain
         End If
 
         ls_File = GetRegistrySettings.gf_GetfromReg(gs_StartupRegPath, "Database") & ""
-        If ls_File.Trim <> "" AndAlso File.Exists(ls_File) Then
+        If ls_File.Trim <> "" AndAlso File.Exists(gf_NativePath(ls_File)) Then
             If gf_OpenCompanyFile(ls_File) = 0 Then Return True
             MsgBox("Unable to open database " & ls_File & vbLf & "Not a " & My.Resources.ApplicationName & " Data file", MsgBoxStyle.Exclamation, My.Resources.ApplicationName)
         End If
@@ -173,6 +172,19 @@ Partial Module mdlMain
         Return ls_Folder
     End Function
 
+    ''' <summary>
+    ''' A company file's path as the program keeps it (gs_DBDir and the registry): folders
+    ''' separated by "\", as the code that takes the path apart expects.
+    ''' </summary>
+    Friend Function gf_ProgramPath(ByVal ps_Path As String) As String
+        Return ps_Path.Replace(Path.DirectorySeparatorChar, "\"c)
+    End Function
+
+    ''' <summary>The same path as this computer's file system writes it.</summary>
+    Friend Function gf_NativePath(ByVal ps_Path As String) As String
+        Return ps_Path.Replace("\"c, Path.DirectorySeparatorChar)
+    End Function
+
     ''' <summary>The connection string of a company file.</summary>
     Friend Function gf_CompanyConnectString(ByVal ps_File As String) As String
         Return "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & ps_File
@@ -184,6 +196,7 @@ Partial Module mdlMain
     'Returns: True when the file was created
     '*******************************************************************************
     Friend Function gf_CreateCompanyFile(ByVal ps_File As String) As Boolean
+        ps_File = gf_NativePath(ps_File)
         Dim ls_Script As String = Path.Combine(System.Windows.Forms.Application.StartupPath, "Schema" & Path.DirectorySeparatorChar & "Company.sql")
         Dim lo_Conn As OleDbConnection = Nothing
 
@@ -223,19 +236,19 @@ Partial Module mdlMain
     'Returns: 0 when open, -1 when the file is missing or not a data file
     '*******************************************************************************
     Friend Function gf_OpenCompanyFile(ByVal ps_File As String) As Integer
-        Dim ls_Connect As String = gf_CompanyConnectString(ps_File)
         Dim ls_Date As String = ""
 
+        ps_File = gf_ProgramPath(ps_File)
         gs_TempDBDir = ps_File
-        If Not File.Exists(ps_File) OrElse frmMain.fp_checkValidDB(ls_Date, ls_Connect, ps_File) <> 0 Then
+        If frmMain.fp_checkValidDB(ls_Date, gf_CompanyConnectString(ps_File), ps_File) <> 0 Then
             Return -1
         End If
 
         If cnGlobal IsNot Nothing AndAlso cnGlobal.State = ConnectionState.Open Then cnGlobal.Close()
         gs_DataProvider = "JET"
-        gs_ConnectString = ls_Connect
+        gs_ConnectString = gf_CompanyConnectString(ps_File)
         gs_DBDir = ps_File
-        gs_directory = Path.GetDirectoryName(ps_File)
+        gs_directory = ps_File.Substring(0, ps_File.LastIndexOf("\"c) + 1).TrimEnd("\"c)
         If cnGlobal Is Nothing Then cnGlobal = New OleDbConnection
         cnGlobal.ConnectionString = gs_ConnectString
         cnGlobal.Open()
@@ -297,6 +310,7 @@ Partial Module mdlMain
             If Not gf_CreateCompanyFile(ls_File) Then Return 1
         End If
 
+        ls_File = gf_ProgramPath(ls_File)
         gs_TempDBDir = ls_File
         gs_DBDir = ls_File
         gs_ConnectString = gf_CompanyConnectString(ls_File)
