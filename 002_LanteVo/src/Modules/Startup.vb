@@ -197,7 +197,7 @@ Partial Module mdlMain
     '*******************************************************************************
     Friend Function gf_CreateCompanyFile(ByVal ps_File As String) As Boolean
         ps_File = gf_NativePath(ps_File)
-        Dim ls_Script As String = Path.Combine(System.Windows.Forms.Application.StartupPath, "Schema" & Path.DirectorySeparatorChar & "Company.sql")
+        Dim ls_Script As String = Path.Combine(Path.GetDirectoryName(New Uri(GetType(mdlMain).Assembly.CodeBase).LocalPath), "Schema" & Path.DirectorySeparatorChar & "Company.sql")
         Dim lo_Conn As OleDbConnection = Nothing
 
         Try
