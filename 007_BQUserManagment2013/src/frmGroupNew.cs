@@ -39,6 +39,9 @@ namespace BQUserManagment2013
 		private void frmGroupNew_VisibleChanged(object sender, EventArgs e)
 		{
 			if (!Visible) return;
+			// The screen shows this dialog before it shows it modally; Mono's modal loop then leaves
+			// it disabled with the forms it blocks.
+			if (Modal) Enabled = true;
 			txtGroupID.Text = "";
 			txtGroupName.Text = "";
 			chkVendorGroup.Checked = false;
