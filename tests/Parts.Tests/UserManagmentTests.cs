@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.Data.OleDb;
 using System.Drawing;
-using System.IO;
 using System.Linq;
 using System.Reflection;
 using System.Windows.Forms;
@@ -13,65 +12,51 @@ using Xunit;
 namespace Parts.Tests
 {
     /// <summary>
-    /// Part 007 opened as the program opens it (frmMain kLicUserMgt) on a company file made from the
-    /// schema script. Its message and input boxes are modal: a timer answers them and notes each message.
+    /// Part 007 opened as the program opens it (frmMain kLicUserMgt) on a new company file. Message
+    /// boxes are noted and closed; input boxes and the new group dialog get what the test types.
     /// </summary>
+    [Collection("Windows")]
     public class UserManagmentTests : IDisposable
     {
-        private readonly string file = Path.Combine(Path.GetTempPath(), "um" + Guid.NewGuid().ToString("N") + ".mdb");
-        private readonly OleDbConnection cn;
-        private readonly List<string> messages = new List<string>();
+        private readonly TestCompany co = new TestCompany();
+        private readonly Dialogs dialogs = new Dialogs(typeof(Form), Type.GetType("BQUserManagment2013.frmGroupNew, BQUserManagment2013", true));
         private readonly Timer answerer = new Timer { Interval = 50 };
         private frmUserManagment form;
-        /// <summary>What the next input box (or other dialog) gets typed into its text boxes before OK.</summary>
+        /// <summary>What the next input box or dialog gets typed into its text boxes, top down, before OK.</summary>
         private string[] typed = new string[0];
 
         public UserManagmentTests()
         {
-            File.WriteAllBytes(file, new byte[0]);
-            cn = new OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + file);
-            cn.Open();
-            string script = string.Join("\n", File.ReadAllLines(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Schema", "Company.sql")).Where(l => !l.TrimStart().StartsWith("--")));
-            foreach (string statement in script.Split(';').Where(s => s.Trim() != ""))
-                Exec(statement);
-            answerer.Tick += (s, e) => Answer();
+            answerer.Tick += (s, e) =>
+            {
+                foreach (Form dialog in Application.OpenForms.Cast<Form>().Where(f => f.Modal && f.Visible && f.AcceptButton != null).ToList())
+                {
+                    var boxes = All(dialog).OfType<TextBox>().OrderBy(t => t.Top).ToList();
+                    for (int i = 0; i < boxes.Count && i < typed.Length; i++) boxes[i].Text = typed[i];
+                    ((Button)dialog.AcceptButton).PerformClick();
+                }
+            };
             answerer.Start();
         }
 
         public void Dispose()
         {
             answerer.Dispose();
+            dialogs.Dispose();
+            foreach (Form open in Application.OpenForms.Cast<Form>().Where(f => f.Name == "frmGroupNew").ToList()) open.Dispose();
             form?.Dispose();
-            cn.Dispose();
-            File.Delete(file);
+            co.Dispose();
         }
 
-        private void Exec(string sql) { using (var cmd = new OleDbCommand(sql, cn)) cmd.ExecuteNonQuery(); }
-        private string Scalar(string sql) { using (var cmd = new OleDbCommand(sql, cn)) return Convert.ToString(cmd.ExecuteScalar()); }
-
-        private void Answer()
-        {
-            foreach (Form dialog in Application.OpenForms.Cast<Form>().Where(f => f.Modal).ToList())
-            {
-                FieldInfo text = dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic | BindingFlags.Instance);
-                if (text != null)
-                {
-                    messages.Add(Convert.ToString(text.GetValue(dialog)));
-                    dialog.Close();
-                    continue;
-                }
-                var boxes = dialog.Controls.OfType<TextBox>().OrderBy(t => t.Top).ToList();
-                for (int i = 0; i < boxes.Count && i < typed.Length; i++) boxes[i].Text = typed[i];
-                dialog.DialogResult = DialogResult.None;
-                ((Button)dialog.AcceptButton).PerformClick();
-            }
-        }
+        private void Exec(string sql) => co.Exec(sql);
+        private string Scalar(string sql) => Convert.ToString(co.Scalar(sql));
+        private List<string> messages => dialogs.Seen;
 
         /// <summary>Opens the screen as frmMain does.</summary>
         private void Open()
         {
             form = new frmUserManagment("BQ2013", @"SOFTWARE\BQE\BQ2013\", "", "LanteVo");
-            form.connectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + file;
+            form.connectionString = co.ConnectString;
             form.gc_formColor = SystemColors.Control;
             form.gs_prodVersion = "2013";
             form.Show();
@@ -111,7 +96,7 @@ namespace Parts.Tests
             bq.Cells["License Key"].Value = "ABCD-1234-EFGH-5678";
             Application.DoEvents();
 
-            Assert.Equal(new[] { "Invalid License Key" }, messages);
+            Assert.Equal(new[] { "VelroVio: Invalid License Key" }, messages);
             Assert.Equal("OLD-KEY", Scalar("SELECT LicKey FROM BQLicense WHERE ProductCode = 'BQ13E'"));
             Assert.Equal("10", Scalar("SELECT NumofUsers FROM BQLicense WHERE ProductCode = 'BQ13E'"));
         }
@@ -131,7 +116,7 @@ namespace Parts.Tests
             Assert.Equal(0, Row(Grid("grdSummary"), "codes", "BQ").Cells["Available"].Value);
 
             SetCell(Row(details, "ProductsEmployees", "E3"), "BQ", true);
-            Assert.StartsWith("Number of authorized users: 2\n", Assert.Single(messages));
+            Assert.StartsWith("Information: Number of authorized users: 2\n", Assert.Single(messages));
             Assert.Equal("0", Scalar("SELECT BQUser FROM Employee WHERE EmployeeID = 'E3'"));
             Assert.Equal(false, Row(details, "ProductsEmployees", "E3").Cells["BQ"].Value);
 
@@ -139,8 +124,25 @@ namespace Parts.Tests
             Assert.Equal("PM13E", Scalar("SELECT ProductID FROM WebUsers WHERE EmployeeID = 'E3'"));
         }
 
+        /// <summary>The program's own login check (LanteVo mdlSecurity.gf_CheckLogin) on the test's company file.</summary>
+        private string ProgramLogin(string user, string password)
+        {
+            Assembly program = Assembly.Load("LanteVo");
+            Type database = program.GetType("LanteVo.mdlGDatabase", true);
+            database.GetField("gs_ConnectString").SetValue(null, co.ConnectString);
+            try
+            {
+                return (string)program.GetType("LanteVo.mdlSecurity", true).GetMethod("gf_CheckLogin", BindingFlags.NonPublic | BindingFlags.Public | BindingFlags.Static).Invoke(null, new object[] { user, password });
+            }
+            finally
+            {
+                ((IDisposable)database.GetField("cnGlobal").GetValue(null))?.Dispose();
+                database.GetField("cnGlobal").SetValue(null, null);
+            }
+        }
+
         [Fact]
-        public void Password_StoredInTheProgramsEncoding_MismatchIsRefused()
+        public void Password_IsAcceptedByTheProgramsLogin_MismatchIsRefused()
         {
             Exec("INSERT INTO BQSTABLE (ParamName, ParamValue) VALUES ('GENERAL_MPCS', '-1')");
             Exec("INSERT INTO SecurityTable (EmployeeID, ModuleID, Settings) VALUES ('E1', 0, '|1|0')");
@@ -157,10 +159,11 @@ namespace Parts.Tests
                 view.EditingControl.Text = entry[0];
                 details.PerformAction(UltraGridAction.ExitEditMode);
                 Application.DoEvents();
-                // The program's DoEncrypt("abc") is "37070F" (002_LanteVo Modules/mdlGDatabase.vb); its login reads it back.
-                Assert.Equal("37070F|1|0", Scalar("SELECT Settings FROM SecurityTable WHERE EmployeeID = 'E1'"));
+                Assert.Equal("E1", ProgramLogin("E1", "abc"));
             }
-            Assert.Equal(new[] { "Passwords do not match." }, messages);
+            Assert.Equal(new[] { "VelroVio: Passwords do not match." }, messages);
+            Assert.Equal("", ProgramLogin("E1", "xyz"));
+            Assert.EndsWith("|1|0", Scalar("SELECT Settings FROM SecurityTable WHERE EmployeeID = 'E1'"));
         }
 
         [Fact]
