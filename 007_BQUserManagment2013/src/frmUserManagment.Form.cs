@@ -254,6 +254,7 @@ namespace BQUserManagment2013
 			e.Layout.Bands[0].Columns["ProductsEmployees"].Header.Caption = "ID";
 			e.Layout.Bands[0].Columns["ProductsEmployees"].CellActivation = Activation.NoEdit;
 			e.Layout.Bands[0].Columns["Name"].CellActivation = Activation.NoEdit;
+			if (e.Layout.Bands[0].Columns.Exists("BQ")) e.Layout.Bands[0].Columns["BQ"].Header.Caption = cBQName;
 		}
 
 		/// <summary>A licence key typed into the summary is checked and saved; the summary then shows what is stored.</summary>
