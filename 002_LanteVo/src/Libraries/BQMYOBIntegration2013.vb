@@ -61,7 +61,7 @@ Namespace Global
         ''' <summary>The MYOB company file the menu works with.</summary>
         Friend Function gf_MYOBFilePath() As String
             Dim ls As String = gf_GetSettings("MYOB", "COMPANYFILE", "String", "")
-            If ls <> "" Then Return ls
+            If ls <> "" OrElse gs_DBDir = "" Then Return ls
             Return IO.Path.Combine(IO.Path.GetDirectoryName(IO.Path.GetFullPath(gs_DBDir)), IO.Path.GetFileNameWithoutExtension(gs_DBDir) & ".MYOB.xml")
         End Function
 

@@ -98,6 +98,7 @@ Namespace Global.BQQBClient2013
             Dim lo As New System.Data.Common.DbConnectionStringBuilder
             lo.ConnectionString = ConnectString
             Dim ls_DB As String = If(lo.ContainsKey("Data Source"), CStr(lo("Data Source")), "")
+            If ls_DB = "" Then Return ""
             Return IO.Path.Combine(IO.Path.GetDirectoryName(IO.Path.GetFullPath(ls_DB)), IO.Path.GetFileNameWithoutExtension(ls_DB) & ".QuickBooks.xml")
         End Function
 
