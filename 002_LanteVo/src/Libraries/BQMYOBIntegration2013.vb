@@ -144,8 +144,11 @@ Namespace Global
                 lo_Lists.SetBounds(12, 86, 200, 190)
                 lo_Lists.CheckOnClick = True
                 Dim ls_Chosen As String = "," & gf_GetSettings("MYOB", "SYNCLISTS", "String", String.Join(",", ga_MYOBTypes)) & ","
+                Dim la_Types As New List(Of String)
                 For Each ls As String In ga_MYOBTypes
-                    If gf_MYOBList(ls) IsNot Nothing Then lo_Lists.Items.Add(ls, ls_Chosen.Contains("," & ls & ","))
+                    If gf_MYOBList(ls) Is Nothing Then Continue For
+                    la_Types.Add(ls)
+                    lo_Lists.Items.Add(gf_MYOBList(ls).Caption, ls_Chosen.Contains("," & ls & ","))
                 Next
 
                 Dim lo_Remind As New GroupBox With {.Text = "Remind me to sync when I leave", .Bounds = New Rectangle(228, 66, 260, 210)}
@@ -177,8 +180,8 @@ Namespace Global
                 Dim lp_Save As Action = Sub()
                                             ff_WriteSettings("MYOB", "COMPANYFILE", If(String.Equals(lo_File.Text.Trim, gf_MYOBFilePath(), StringComparison.OrdinalIgnoreCase) AndAlso gf_GetSettings("MYOB", "COMPANYFILE", "String", "") = "", "", lo_File.Text.Trim))
                                             Dim la_Checked As New List(Of String)
-                                            For Each lo As Object In lo_Lists.CheckedItems
-                                                la_Checked.Add(CStr(lo))
+                                            For Each li As Integer In lo_Lists.CheckedIndices
+                                                la_Checked.Add(la_Types(li))
                                             Next
                                             ff_WriteSettings("MYOB", "SYNCLISTS", String.Join(",", la_Checked))
                                             For li As Integer = 0 To la_When.Length - 1
@@ -194,9 +197,9 @@ Namespace Global
                 AddHandler lo_Sync.Click, Sub()
                                               lp_Save()
                                               Dim ls_Done As String = ""
-                                              For Each lo As Object In lo_Lists.CheckedItems
-                                                  If ff_Transfer(CStr(lo), True, True) OrElse ff_Transfer(CStr(lo), False, True) Then Exit Sub
-                                                  ls_Done &= gf_MYOBList(CStr(lo)).Caption & vbCrLf
+                                              For Each li As Integer In lo_Lists.CheckedIndices
+                                                  If ff_Transfer(la_Types(li), True, True) OrElse ff_Transfer(la_Types(li), False, True) Then Exit Sub
+                                                  ls_Done &= CStr(lo_Lists.Items(li)) & vbCrLf
                                               Next
                                               MessageBox.Show(If(ls_Done = "", "No list is chosen.", "In step with MYOB:" & vbCrLf & ls_Done), "MYOB", MessageBoxButtons.OK, MessageBoxIcon.Information)
                                           End Sub

@@ -43,8 +43,11 @@ Namespace Global.BQMYOBSmartMatch2013
                 lo_Form.BackColor = gc_FormColor
                 lo_Lists.DropDownStyle = ComboBoxStyle.DropDownList
                 lo_Lists.SetBounds(12, 12, 220, 21)
+                Dim la_Types As New List(Of String)
                 For Each ls As String In ga_MYOBTypes
-                    If gf_MYOBList(ls) IsNot Nothing Then lo_Lists.Items.Add(ls)
+                    If gf_MYOBList(ls) Is Nothing Then Continue For
+                    la_Types.Add(ls)
+                    lo_Lists.Items.Add(gf_MYOBList(ls).Caption)
                 Next
                 For Each lo As DataGridView In {fo_Ours, fo_Theirs}
                     lo.ReadOnly = True
@@ -66,7 +69,7 @@ Namespace Global.BQMYOBSmartMatch2013
                     New Label With {.Text = "MYOB", .Location = New Point(388, 44), .AutoSize = True}, fo_Ours, fo_Theirs, lo_Link, lo_Unlink, lo_Close})
 
                 AddHandler lo_Lists.SelectedIndexChanged, Sub()
-                                                              fo_List = gf_MYOBList(CStr(lo_Lists.SelectedItem))
+                                                              fo_List = gf_MYOBList(la_Types(lo_Lists.SelectedIndex))
                                                               lp_Fill()
                                                           End Sub
                 AddHandler lo_Link.Click, Sub()
