@@ -28,6 +28,7 @@ Namespace Global.BQCompanyWiz2013
             lo.HelpFile = pHelpFile & ""
             lo.StampKey = "G_DTSETTING"
             lo.SingleRow = True
+            lo.SetFixed("CompanyID", 1)
             lo.AddPage("Your company", "The company's name and address, as they appear on invoices and reports.")
             lo.AddText("CompanyName", "Company name", True)
             lo.AddText("Address1", "Address")

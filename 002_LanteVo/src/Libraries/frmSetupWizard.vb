@@ -102,7 +102,7 @@ Friend Class frmSetupWizard
         Return fo_Columns.Contains(psColumn)
     End Function
 
-    ''' <summary>A value the record gets without a field (e.g. Status = "Active"), when the table has the column.</summary>
+    ''' <summary>A value a new record gets without a field (e.g. Status = "Active"), when the table has the column.</summary>
     Public Sub SetFixed(ByVal psColumn As String, ByVal pValue As Object)
         fo_Fixed(psColumn) = pValue
     End Sub
@@ -383,15 +383,15 @@ Friend Class frmSetupWizard
             la_Columns.Add(lo.Column)
             la_Values.Add(ff_Value(lo))
         Next
+        Dim lb_Update As Boolean = SingleRow AndAlso GetTable("SELECT * FROM " & fs_Table).Rows.Count > 0
         For Each lKV As KeyValuePair(Of String, Object) In fo_Fixed
-            If HasColumn(lKV.Key) AndAlso Not la_Columns.Contains(lKV.Key) Then
+            If Not lb_Update AndAlso HasColumn(lKV.Key) AndAlso Not la_Columns.Contains(lKV.Key) Then
                 la_Columns.Add(lKV.Key)
                 la_Values.Add(lKV.Value)
             End If
         Next
 
         Try
-            Dim lb_Update As Boolean = SingleRow AndAlso GetTable("SELECT * FROM " & fs_Table).Rows.Count > 0
             Using lCN As New OleDbConnection(fs_ConnectString)
                 lCN.Open()
                 Dim lTX As OleDbTransaction = lCN.BeginTransaction
