@@ -53,10 +53,8 @@ Friend Class clsScreenData
                         Return True
                     Case DataRowState.Modified
                         For Each lCol As DataColumn In Table.Columns
-                            Dim lo As Object = lRow(lCol, DataRowVersion.Original), ln As Object = lRow(lCol, DataRowVersion.Current)
-                            ' A bound box writes an empty field back as "".
-                            If IsDBNull(lo) AndAlso TypeOf ln Is String AndAlso CStr(ln) = "" Then Continue For
-                            If Not Object.Equals(lo, ln) Then Return True
+                            ' Compared as text: a bound box writes an empty field back as "" and a number as its own type.
+                            If CStr(lRow(lCol, DataRowVersion.Original) & "") <> CStr(lRow(lCol, DataRowVersion.Current) & "") Then Return True
                         Next
                 End Select
             Next
@@ -201,10 +199,16 @@ Friend Class clsScreenData
                 lBox.Multiline = True
                 lBox.Height = 80
             End If
-            lBox.DataBindings.Add("Text", Table, lCol.ColumnName, True, DataSourceUpdateMode.OnValidation, "")
+            Dim lBinding As Binding = lBox.DataBindings.Add("Text", Table, lCol.ColumnName, True, DataSourceUpdateMode.OnValidation, "")
+            AddHandler lBinding.Parse, AddressOf lp_ParseEmpty
             pPanel.Controls.Add(New Label With {.Text = lCol.ColumnName & ":", .AutoSize = True, .Anchor = AnchorStyles.Left})
             pPanel.Controls.Add(lBox)
         Next
+    End Sub
+
+    ''' <summary>An emptied box leaves its field empty (not, for a date, the first day of year 1).</summary>
+    Private Shared Sub lp_ParseEmpty(ByVal sender As Object, ByVal e As ConvertEventArgs)
+        If TypeOf e.Value Is String AndAlso CStr(e.Value).Trim = "" Then e.Value = DBNull.Value
     End Sub
 
     ''' <summary>On closing: asks whether to save pending changes; False keeps the screen open.</summary>

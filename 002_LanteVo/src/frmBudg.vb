@@ -91,7 +91,7 @@ Partial Public Class frmBudg
 
     ''' <summary>Reads the budgets again when another screen or user changed them (g_dtBudget) and nothing here is pending.</summary>
     Public Sub frmBudg_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
-        If fo_Budget Is Nothing OrElse fd_Loaded >= g_dtBudget OrElse fo_Service.HasChanges OrElse fo_Expense.HasChanges Then Exit Sub
+        If fo_Expense Is Nothing OrElse fd_Loaded >= g_dtBudget OrElse fo_Service.HasChanges OrElse fo_Expense.HasChanges Then Exit Sub
         lp_Reload()
     End Sub
 
@@ -154,7 +154,7 @@ Partial Public Class frmBudg
     End Sub
 
     Private Sub frmBudg_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        If fo_Budget Is Nothing Then Exit Sub
+        If fo_Expense Is Nothing Then Exit Sub
         If Not fo_Service.ConfirmClose(gridBudgetActivity) OrElse Not fo_Expense.ConfirmClose(gridBudgetExpense) Then e.Cancel = True
     End Sub
 

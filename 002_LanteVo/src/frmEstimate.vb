@@ -91,7 +91,7 @@ Partial Public Class frmEstimate
 
     ''' <summary>Reads the estimates again when another screen or user changed them (g_dtEstimate) and nothing here is pending.</summary>
     Public Sub frmEstimate_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
-        If fo_Estimate Is Nothing OrElse fd_Loaded >= g_dtEstimate OrElse fo_Service.HasChanges OrElse fo_Expense.HasChanges Then Exit Sub
+        If fo_Expense Is Nothing OrElse fd_Loaded >= g_dtEstimate OrElse fo_Service.HasChanges OrElse fo_Expense.HasChanges Then Exit Sub
         lp_Reload()
     End Sub
 
@@ -154,7 +154,7 @@ Partial Public Class frmEstimate
     End Sub
 
     Private Sub frmEstimate_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        If fo_Estimate Is Nothing Then Exit Sub
+        If fo_Expense Is Nothing Then Exit Sub
         If Not fo_Service.ConfirmClose(gridBudgetActivity) OrElse Not fo_Expense.ConfirmClose(gridBudgetExpense) Then e.Cancel = True
     End Sub
 

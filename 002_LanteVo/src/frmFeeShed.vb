@@ -54,7 +54,7 @@ Partial Public Class frmFeeShed
 
     ''' <summary>Reads the schedules again when another screen or user changed them (the timer calls it).</summary>
     Public Sub fp_AutoRefreshData()
-        If fo_Data Is Nothing OrElse fd_Loaded >= g_dtFeeSchedule OrElse fo_Data.HasChanges OrElse fo_Detail.HasChanges Then Exit Sub
+        If fo_Detail Is Nothing OrElse fd_Loaded >= g_dtFeeSchedule OrElse fo_Data.HasChanges OrElse fo_Detail.HasChanges Then Exit Sub
         fo_Data.Fill()
         fd_Loaded = Now
         lp_ShowDetail()
@@ -113,7 +113,7 @@ Partial Public Class frmFeeShed
     End Sub
 
     Private Sub frmFeeShed_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        If fo_Data Is Nothing Then Exit Sub
+        If fo_Detail Is Nothing Then Exit Sub
         If Not fo_Data.ConfirmClose(gridFS) OrElse Not fo_Detail.ConfirmClose(gridFSDetail) Then e.Cancel = True
     End Sub
 

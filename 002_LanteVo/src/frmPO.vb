@@ -91,7 +91,7 @@ Partial Public Class frmPO
             If lf IsNot Nothing AndAlso lf IsNot Me Then lf.frmPO_Activated(lf, e)
             Exit Sub
         End If
-        If fo_PO Is Nothing OrElse fd_Loaded >= g_dtVendorBills OrElse fo_PO.HasChanges OrElse fo_Lines.HasChanges Then Exit Sub
+        If fo_Lines Is Nothing OrElse fd_Loaded >= g_dtVendorBills OrElse fo_PO.HasChanges OrElse fo_Lines.HasChanges Then Exit Sub
         fo_PO.Fill()
         fd_Loaded = Now
         fs_ID = Nothing
@@ -131,7 +131,7 @@ Partial Public Class frmPO
     End Sub
 
     Private Sub frmPO_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        If fo_PO Is Nothing Then Exit Sub
+        If fo_Lines Is Nothing Then Exit Sub
         If Not fo_PO.ConfirmClose(gridPO) OrElse Not fo_Lines.ConfirmClose(ff_Grid) Then e.Cancel = True
     End Sub
 
