@@ -104,6 +104,25 @@ Friend Class clsScreenData
         Return lRow
     End Function
 
+    ''' <summary>
+    ''' Adds a line the user fills in the grid (its defaults set, a GUID key made); key parts left
+    ''' empty start as "" or 0 so the line can be added. Returns Nothing when it can't be.
+    ''' </summary>
+    Friend Function AddLine(ByVal pGrid As UltraGrid) As DataRow
+        Dim lRow As DataRow = Table.NewRow
+        For Each lCol As DataColumn In Table.PrimaryKey
+            If IsDBNull(lRow(lCol)) Then lRow(lCol) = If(lCol.DataType Is GetType(String), CObj(""), CObj(0))
+        Next
+        Try
+            Table.Rows.Add(lRow)
+        Catch ex As Exception
+            gp_ExceptionHandler(ex, False, False)
+            Return Nothing
+        End Try
+        If pGrid IsNot Nothing Then gp_ActivateRow(pGrid, lRow)
+        Return lRow
+    End Function
+
     ''' <summary>The table the SELECT reads (the word after FROM).</summary>
     Private Function fo_TableOf() As String
         Dim la() As String = fo_Adapter.SelectCommand.CommandText.Split(New Char() {" "c, ";"c, ControlChars.Cr, ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
@@ -177,7 +196,8 @@ Friend Class clsScreenData
         With pGrid.DisplayLayout.Bands(0)
             For Each lCol As DataColumn In Table.PrimaryKey
                 If Not .Columns.Exists(lCol.ColumnName) Then Continue For
-                .Columns(lCol.ColumnName).CellActivation = Activation.NoEdit
+                ' A key of several columns is a link (e.g. a project's employee): its parts stay editable.
+                If Table.PrimaryKey.Length = 1 Then .Columns(lCol.ColumnName).CellActivation = Activation.NoEdit
                 If lCol.DataType Is GetType(Guid) Then .Columns(lCol.ColumnName).Hidden = True
             Next
             For Each ls As String In pa_Hidden

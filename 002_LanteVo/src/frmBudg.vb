@@ -124,7 +124,7 @@ Partial Public Class frmBudg
                     cmbID.Value = lRow("BudgetID")
                 End If
             Case "kNewLine"
-                If fs_ID <> "" Then ff_Lines().Table.Rows.Add(ff_Lines().Table.NewRow)
+                If fs_ID <> "" Then ff_Lines().AddLine(ff_Grid())
             Case "kSave"
                 If fo_Service.Save(gridBudgetActivity) AndAlso fo_Expense.Save(gridBudgetExpense) Then lp_Stamp()
             Case "kDeleteLine"

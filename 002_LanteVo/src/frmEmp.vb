@@ -93,7 +93,7 @@ Partial Public Class frmEmp
     ''' and, once the employee is saved, picks the ID up from gs_NewlyAddedRecord.
     ''' </summary>
     Public Sub cmdNew_Click()
-        If Not TB.Tools("kNew").SharedProps.Enabled Then Exit Sub
+        If fo_Data Is Nothing OrElse Not TB.Tools("kNew").SharedProps.Enabled Then Exit Sub
         Dim lRow As DataRow = fo_Data.AddRecord(gridEmp, gs_Employee_CusLabels(0) & " ID")
         If lRow IsNot Nothing Then fs_NewID = CStr(lRow("EmployeeID"))
     End Sub

@@ -82,7 +82,7 @@ Partial Public Class frmFeeSchedExp
             Case "kNew"
                 fo_Data.AddRecord(gridFSExp, "Expense Fee Schedule ID")
             Case "kNewRate"
-                If fs_Current() <> "" Then fo_Detail.Table.Rows.Add(fo_Detail.Table.NewRow)
+                If fs_Current() <> "" Then fo_Detail.AddLine(gridFSExpDetail)
             Case "kSave"
                 If fo_Data.Save(gridFSExp) AndAlso fo_Detail.Save(gridFSExpDetail) Then lp_Stamp()
             Case "kDelete"

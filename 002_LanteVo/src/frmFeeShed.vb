@@ -82,7 +82,7 @@ Partial Public Class frmFeeShed
             Case "kNew"
                 fo_Data.AddRecord(gridFS, "Fee Schedule ID")
             Case "kNewRate"
-                If fs_Current() <> "" Then fo_Detail.Table.Rows.Add(fo_Detail.Table.NewRow)
+                If fs_Current() <> "" Then fo_Detail.AddLine(gridFSDetail)
             Case "kSave"
                 If fo_Data.Save(gridFS) AndAlso fo_Detail.Save(gridFSDetail) Then lp_Stamp()
             Case "kDelete"

@@ -103,7 +103,7 @@ Partial Public Class frmPO
             Case "kNew"
                 fo_PO.AddRecord(gridPO, gs_PO_Cuslabels(0) & " Number")
             Case "kNewLine"
-                If fs_ID <> "" Then fo_Lines.Table.Rows.Add(fo_Lines.Table.NewRow)
+                If fs_ID <> "" Then fo_Lines.AddLine(ff_Grid)
             Case "kSave"
                 If fo_PO.Save(gridPO) AndAlso fo_Lines.Save(ff_Grid) Then lp_Stamp()
             Case "kDelete"

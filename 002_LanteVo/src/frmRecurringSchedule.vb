@@ -100,7 +100,7 @@ Partial Public Class frmRecurringSchedule
             Case "kProcess"
                 lp_Process()
             Case "kNew"
-                fo_Data.Table.Rows.Add(fo_Data.Table.NewRow)
+                fo_Data.AddLine(gridSchedules)
             Case "kSave"
                 fo_Data.Save(gridSchedules)
             Case "kDelete"

@@ -96,7 +96,7 @@ Partial Public Class frmSecurity
     Private Sub TB_ToolClick(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs) Handles TB.ToolClick
         Select Case e.Tool.Key
             Case "kNew"
-                If cmbEmployee.Value IsNot Nothing Then fo_Data.Table.Rows.Add(fo_Data.Table.NewRow)
+                If cmbEmployee.Value IsNot Nothing Then fo_Data.AddLine(gridSecurity)
             Case "kSave"
                 ' The user's own rights follow at once.
                 If fo_Data.Save(gridSecurity) Then gp_fillSecurityArrays()

@@ -135,7 +135,7 @@ Partial Public Class frmprojectCtrl
         Select Case e.Tool.Key
             Case "kNew"
                 If fo_Data Is Nothing OrElse cmbID.Value Is Nothing Then Exit Sub
-                fo_Data.Table.Rows.Add(fo_Data.Table.NewRow)
+                fo_Data.AddLine(gridControl)
             Case "kSave"
                 If fo_Data IsNot Nothing AndAlso fo_Data.Save(gridControl) Then lp_Stamp()
             Case "kDelete"
