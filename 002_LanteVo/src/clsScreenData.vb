@@ -215,7 +215,7 @@ Friend Class clsScreenData
         For Each lCol As DataColumn In Table.Columns
             If lCol.DataType Is GetType(Guid) OrElse Array.IndexOf(pa_Hidden, lCol.ColumnName) >= 0 Then Continue For
             Dim lBox As New TextBox With {.Name = "txt" & lCol.ColumnName, .Width = 320, .ReadOnly = pbReadOnly}
-            If lCol.DataType Is GetType(String) AndAlso lCol.MaxLength > 255 Then
+            If lCol.ColumnName.EndsWith("Memo", StringComparison.OrdinalIgnoreCase) Then
                 lBox.Multiline = True
                 lBox.Height = 80
             End If
