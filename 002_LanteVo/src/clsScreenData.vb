@@ -53,10 +53,8 @@ Friend Class clsScreenData
                         Return True
                     Case DataRowState.Modified
                         For Each lCol As DataColumn In Table.Columns
-                            Dim lo As Object = lRow(lCol, DataRowVersion.Original), ln As Object = lRow(lCol, DataRowVersion.Current)
-                            ' A bound box writes an empty field back as "".
-                            If IsDBNull(lo) AndAlso TypeOf ln Is String AndAlso CStr(ln) = "" Then Continue For
-                            If Not Object.Equals(lo, ln) Then Return True
+                            ' Compared as text: a bound box writes an empty field back as "" and a number as its own type.
+                            If CStr(lRow(lCol, DataRowVersion.Original) & "") <> CStr(lRow(lCol, DataRowVersion.Current) & "") Then Return True
                         Next
                 End Select
             Next
@@ -96,6 +94,25 @@ Friend Class clsScreenData
                 If lOther.RowState <> DataRowState.Deleted AndAlso Not IsDBNull(lOther(la_Key(0))) AndAlso CInt(lOther(la_Key(0))) >= CInt(lRow(la_Key(0))) Then lRow(la_Key(0)) = CInt(lOther(la_Key(0))) + 1
             Next
         End If
+        Try
+            Table.Rows.Add(lRow)
+        Catch ex As Exception
+            gp_ExceptionHandler(ex, False, False)
+            Return Nothing
+        End Try
+        If pGrid IsNot Nothing Then gp_ActivateRow(pGrid, lRow)
+        Return lRow
+    End Function
+
+    ''' <summary>
+    ''' Adds a line the user fills in the grid (its defaults set, a GUID key made); key parts left
+    ''' empty start as "" or 0 so the line can be added. Returns Nothing when it can't be.
+    ''' </summary>
+    Friend Function AddLine(ByVal pGrid As UltraGrid) As DataRow
+        Dim lRow As DataRow = Table.NewRow
+        For Each lCol As DataColumn In Table.PrimaryKey
+            If IsDBNull(lRow(lCol)) Then lRow(lCol) = If(lCol.DataType Is GetType(String), CObj(""), CObj(0))
+        Next
         Try
             Table.Rows.Add(lRow)
         Catch ex As Exception
@@ -179,7 +196,8 @@ Friend Class clsScreenData
         With pGrid.DisplayLayout.Bands(0)
             For Each lCol As DataColumn In Table.PrimaryKey
                 If Not .Columns.Exists(lCol.ColumnName) Then Continue For
-                .Columns(lCol.ColumnName).CellActivation = Activation.NoEdit
+                ' A key of several columns is a link (e.g. a project's employee): its parts stay editable.
+                If Table.PrimaryKey.Length = 1 Then .Columns(lCol.ColumnName).CellActivation = Activation.NoEdit
                 If lCol.DataType Is GetType(Guid) Then .Columns(lCol.ColumnName).Hidden = True
             Next
             For Each ls As String In pa_Hidden
@@ -197,14 +215,20 @@ Friend Class clsScreenData
         For Each lCol As DataColumn In Table.Columns
             If lCol.DataType Is GetType(Guid) OrElse Array.IndexOf(pa_Hidden, lCol.ColumnName) >= 0 Then Continue For
             Dim lBox As New TextBox With {.Name = "txt" & lCol.ColumnName, .Width = 320, .ReadOnly = pbReadOnly}
-            If lCol.DataType Is GetType(String) AndAlso lCol.MaxLength > 255 Then
+            If lCol.ColumnName.EndsWith("Memo", StringComparison.OrdinalIgnoreCase) Then
                 lBox.Multiline = True
                 lBox.Height = 80
             End If
-            lBox.DataBindings.Add("Text", Table, lCol.ColumnName, True, DataSourceUpdateMode.OnValidation, "")
+            Dim lBinding As Binding = lBox.DataBindings.Add("Text", Table, lCol.ColumnName, True, DataSourceUpdateMode.OnValidation, "")
+            AddHandler lBinding.Parse, AddressOf lp_ParseEmpty
             pPanel.Controls.Add(New Label With {.Text = lCol.ColumnName & ":", .AutoSize = True, .Anchor = AnchorStyles.Left})
             pPanel.Controls.Add(lBox)
         Next
+    End Sub
+
+    ''' <summary>An emptied box leaves its field empty (not, for a date, the first day of year 1).</summary>
+    Private Shared Sub lp_ParseEmpty(ByVal sender As Object, ByVal e As ConvertEventArgs)
+        If TypeOf e.Value Is String AndAlso CStr(e.Value).Trim = "" Then e.Value = DBNull.Value
     End Sub
 
     ''' <summary>On closing: asks whether to save pending changes; False keeps the screen open.</summary>

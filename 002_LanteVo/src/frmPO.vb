@@ -91,7 +91,7 @@ Partial Public Class frmPO
             If lf IsNot Nothing AndAlso lf IsNot Me Then lf.frmPO_Activated(lf, e)
             Exit Sub
         End If
-        If fo_PO Is Nothing OrElse fd_Loaded >= g_dtVendorBills OrElse fo_PO.HasChanges OrElse fo_Lines.HasChanges Then Exit Sub
+        If fo_Lines Is Nothing OrElse fd_Loaded >= g_dtVendorBills OrElse fo_PO.HasChanges OrElse fo_Lines.HasChanges Then Exit Sub
         fo_PO.Fill()
         fd_Loaded = Now
         fs_ID = Nothing
@@ -103,7 +103,7 @@ Partial Public Class frmPO
             Case "kNew"
                 fo_PO.AddRecord(gridPO, gs_PO_Cuslabels(0) & " Number")
             Case "kNewLine"
-                If fs_ID <> "" Then fo_Lines.Table.Rows.Add(fo_Lines.Table.NewRow)
+                If fs_ID <> "" Then fo_Lines.AddLine(ff_Grid)
             Case "kSave"
                 If fo_PO.Save(gridPO) AndAlso fo_Lines.Save(ff_Grid) Then lp_Stamp()
             Case "kDelete"
@@ -131,7 +131,7 @@ Partial Public Class frmPO
     End Sub
 
     Private Sub frmPO_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        If fo_PO Is Nothing Then Exit Sub
+        If fo_Lines Is Nothing Then Exit Sub
         If Not fo_PO.ConfirmClose(gridPO) OrElse Not fo_Lines.ConfirmClose(ff_Grid) Then e.Cancel = True
     End Sub
 
