@@ -22,6 +22,8 @@ Partial Module mdlMain
 
         System.Windows.Forms.Application.EnableVisualStyles()
         System.Windows.Forms.Application.SetCompatibleTextRenderingDefault(False)
+        ' An error a screen does not handle is reported, and the program goes on.
+        AddHandler System.Windows.Forms.Application.ThreadException, AddressOf lp_UnhandledException
 
         lf_Splash = New frmSplash
         lf_Splash.Show()
@@ -121,6 +123,10 @@ Partial Module mdlMain
         If GetRegistrySettings.gf_GetRegSetting("BQ2013", "frmMain", "ExplorerBarPinned", "") = "" Then
             GetRegistrySettings.gf_SaveRegSetting("BQ2013", "frmMain", "ExplorerBarPinned", "True")
         End If
+    End Sub
+
+    Private Sub lp_UnhandledException(ByVal sender As Object, ByVal e As System.Threading.ThreadExceptionEventArgs)
+        gp_ExceptionHandler(e.Exception, True, False)
     End Sub
 
     Private Sub lp_Progress(ByVal pf_Splash As frmSplash, ByVal ps_Text As String, ByVal pi_Value As Integer)
