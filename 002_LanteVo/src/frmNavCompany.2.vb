@@ -143,7 +143,7 @@ Partial Public Class frmNavCompany
         ImgPayment.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\payment_75x75.png")
         IMgProject.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\project_75x75.png")
         IMgRestore.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\restore_75x75.png")
-        ImgTutorial.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\tutorial_75x75.png")
+        ImgTutorial.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\Tutorial_75x75.png")
         ImgVendor.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\Vendor_75x75.png")
         ImgCompany.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\Company_75x75.png")
         pnlCompany.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\companyNavBG" & ls_Theme & ".jpg")
