@@ -11,6 +11,14 @@ Partial Public Class frmNavRole
 
     Protected Overrides Sub OnLoad(ByVal e As System.EventArgs)
         fs_LoadPath = gf_NavigatorPath()
+        ' Mono draws no text in a link label lower than its font: the links size to their text.
+        For Each lo_Link As LinkLabel In New LinkLabel() {lnk1, lnk2, lnk3, lnk4, lnk5, lnk6, lnk7, lnk8, lnk9, lnk10, lnk11, lnk12}
+            lo_Link.AutoSize = True
+        Next
+        ' The messages and reminders fill their groups when these open (the group box stand-in
+        ' leaves a panel where the designer parked it while folded).
+        UltraExpandableGroupBoxPanel2.Dock = DockStyle.Fill
+        UltraExpandableGroupBoxPanel3.Dock = DockStyle.Fill
         MyBase.OnLoad(e)
     End Sub
 

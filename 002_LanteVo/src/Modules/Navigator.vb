@@ -70,22 +70,35 @@ Module Navigator
     ''' open them.
     ''' </summary>
     Private Sub lp_OpenSubmitted(ByVal pbTime As Boolean, ByVal psEmployee As String, ByVal psProject As String, ByVal pdFrom As Date, ByVal pdTo As Date)
-        Dim lf As Object = If(pbTime, CObj(frmTimeCard.DefInstance), frmExpLog.DefInstance)
-        If Not frmMain.DefInstance.IsLoaded(lf.Name, False) Then
+        Dim lb_Loaded As Boolean = frmMain.DefInstance.IsLoaded(If(pbTime, "frmTimeCard", "frmExpLog"), False)
+        Dim lf As Form, lo_TB As UltraToolbarsManager, lo_ViewBy, lo_TimeFrame As ComboBox
+        Dim lo_From, lo_To As DateTimePicker, lo_Emp As UltraCombo, lo_Grid As UltraGrid, lp_Refresh As Action
+        If pbTime Then
+            lf = frmTimeCard.DefInstance
+            With frmTimeCard.DefInstance
+                lo_TB = .TB : lo_ViewBy = .cmbViewBy : lo_TimeFrame = .cmbTimeFrame : lo_From = .dateFrom : lo_To = .dateTo
+                lo_Emp = .cmbEmp : lo_Grid = .gridTE : lp_Refresh = AddressOf .cmdRefresh_Click
+            End With
+        Else
+            lf = frmExpLog.DefInstance
+            With frmExpLog.DefInstance
+                lo_TB = .TB : lo_ViewBy = .cmbViewBy : lo_TimeFrame = .cmbTimeFrame1 : lo_From = .dateFrom : lo_To = .dateTo
+                lo_Emp = .cmbEmp : lo_Grid = .gridEl : lp_Refresh = AddressOf .cmdRefresh_Click
+            End With
+        End If
+        If Not lb_Loaded Then
             lf.MdiParent = frmMain.DefInstance
-            DirectCast(lf.TB.Tools.Item("kAutoRefresh"), StateButtonTool).Checked = False
+            DirectCast(lo_TB.Tools.Item("kAutoRefresh"), StateButtonTool).Checked = False
         End If
         Application.DoEvents()
 
-        lf.cmbViewBy.Text = gs_Employee_CusLabels(0)
-        Dim lo_TimeFrame As Object = If(pbTime, lf.cmbTimeFrame, lf.cmbTimeFrame1)
+        lo_ViewBy.Text = gs_Employee_CusLabels(0)
         lo_TimeFrame.Text = "Custom"
-        lf.dateFrom.Value = pdFrom
-        lf.dateTo.Value = pdTo
-        lf.cmbEmp.Value = If(psEmployee = "", Nothing, psEmployee)
-        lf.cmdRefresh_Click()
+        lo_From.Value = pdFrom
+        lo_To.Value = pdTo
+        lo_Emp.Value = If(psEmployee = "", Nothing, psEmployee)
+        lp_Refresh()
 
-        Dim lo_Grid As UltraGrid = If(pbTime, lf.gridTE, lf.gridEl)
         lo_Grid.Rows.ColumnFilters.ClearAllFilters()
         With lo_Grid.Rows.ColumnFilters("ApprovalStatus")
             .FilterConditions.Add(FilterComparisionOperator.Equals, 1)
