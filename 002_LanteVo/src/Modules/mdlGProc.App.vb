@@ -112,7 +112,7 @@ Partial Module mdlGProc
             Case "ACTIVITY"
                 ls_SQL = "DELETE FROM ActivityGroupDetail WHERE ActivityID NOT IN (SELECT ActivityID FROM Activity)" : ls_Stamp = "G_DTAG"
             Case "EXPENSE"
-                ls_SQL = "DELETE FROM ExpenseGroupDetail WHERE ExpID NOT IN (SELECT ExpenseID FROM Expense)" : ls_Stamp = "G_DTEXG"
+                ls_SQL = "DELETE FROM ExpenseGroupDetail WHERE ExpID NOT IN (SELECT ExpID FROM Expense)" : ls_Stamp = "G_DTEXG"
             Case "PROJECT"
                 ls_Stamp = "G_DTPG"
         End Select
