@@ -363,6 +363,14 @@ namespace Infragistics.Win.UltraWinToolbars
 
         private void OnItemClick(ToolBase tool)
         {
+            // A click on a tool leaves the focus in the box being typed in, and Mono's
+            // CurrencyManager.EndCurrentEdit, unlike .NET's, does not take that box's text into its
+            // data; so the box's bindings write it first, as .NET's EndCurrentEdit would.
+            Control focused = Form?.ActiveControl;
+            while (focused is ContainerControl inner && inner.ActiveControl != null) focused = inner.ActiveControl;
+            if (focused != null)
+                foreach (Binding binding in focused.DataBindings)
+                    try { binding.WriteValue(); } catch (Exception) { }
             // A state button changes state when clicked, then the click is reported once.
             if (tool.RootTool is StateButtonTool stateButton) stateButton.SetChecked(!stateButton.Checked);
             OnToolClick(tool);
