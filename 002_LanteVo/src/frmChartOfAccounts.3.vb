@@ -117,10 +117,10 @@ Partial Public Class frmChartOfAccounts
             Dim i As Integer
             If Not (gridChartOfAccounts.DataSource Is Nothing) Then
                 For i = 0 To CType(gridChartOfAccounts.DataSource, DataSet).Tables.Count - 1
-                    ' The first table is used by reference, not copied, so the later tables are
-                    ' merged into the grid's own first table.
+                    ' The first table is copied, so the later tables are merged into Find's own
+                    ' list and not into the grid's first band.
                     If dtAccList Is Nothing Then
-                        dtAccList = CType(gridChartOfAccounts.DataSource, DataSet).Tables.Item(i)
+                        dtAccList = CType(gridChartOfAccounts.DataSource, DataSet).Tables.Item(i).Copy()
                     Else
                         dtAccList.Merge(CType(gridChartOfAccounts.DataSource, DataSet).Tables.Item(i))
                     End If
