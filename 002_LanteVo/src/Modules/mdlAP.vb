@@ -4,23 +4,49 @@ Option Explicit On
 Imports System.Data.OleDb
 
 ''' <summary>
-''' Accounting helpers: account balances from APTransactionDetails (each line books its Debit- or
-''' CreditAmount on ThisAccountID; a balance is debits less credits), the kind of an account,
+''' Accounting helpers: account balances from the ledger (each APTransactionDetails line books its
+''' Debit- or CreditAmount on ThisAccountID, and each payment received that a deposit can take is
+''' a debit of undeposited funds; a balance is debits less credits), the kind of an account,
 ''' deposit accounts, registers and the reconciliations a changed transaction touches.
 ''' </summary>
 Module mdlAP
 
 #Region "Balances"
+    ''' <summary>
+    ''' The ledger: AccountID, TransactionDate, TransactionType (the transaction's; 0 for a payment),
+    ''' Ref, PayeeID, Memo, DebitAmount, CreditAmount. A payment received (by a method a deposit
+    ''' takes, not legacy, not deposited straight to a bank) is a debit of undeposited funds, which
+    ''' its deposit credits again.
+    ''' </summary>
+    Private Function ff_LedgerSQL() As String
+        Return "SELECT APTransactionDetails.ThisAccountID AS AccountID, APTransactionDetails.TransactionDate AS TransactionDate, APTransactionTable.TransactionType AS TransactionType, " &
+               "APTransactionDetails.Ref AS Ref, APTransactionDetails.PayeeID AS PayeeID, IIF(APTransactionDetails.TransactionMemo IS NULL, APTransactionTable.TransactionMemo, APTransactionDetails.TransactionMemo) AS Memo, " &
+               "APTransactionDetails.DebitAmount AS DebitAmount, APTransactionDetails.CreditAmount AS CreditAmount FROM APTransactionDetails LEFT JOIN APTransactionTable ON APTransactionDetails.APTransactionID = APTransactionTable.APTransactionID " &
+               "WHERE APTransactionDetails.ThisAccountID IS NOT NULL UNION ALL " &
+               "SELECT '" & cUnDepositedFundAccount & "', PayDate, 0, PayRef, ClientID, PayMemo, PayAmt, NULL FROM Payment " &
+               "WHERE PayMethod IN ('1','2','7','8','9','5','12','13','14') AND (IsLegacy IS NULL OR IsLegacy=0) AND APTransactionID IS NULL"
+    End Function
+
+    ''' <summary>The lines booked on one account, oldest first.</summary>
+    Friend Function gf_AccountLedger(ByVal psAccountID As String) As DataTable
+        Dim ldt As New DataTable
+        Using lda As New OleDbDataAdapter("SELECT * FROM (" & ff_LedgerSQL() & ") WHERE AccountID = ? ORDER BY TransactionDate", gf_Connection(Nothing))
+            lda.SelectCommand.Parameters.AddWithValue("?", If(psAccountID, ""))
+            lda.Fill(ldt)
+        End Using
+        Return ldt
+    End Function
+
     ''' <summary>Every account's balance: columns AccountID and Balance (debits less credits).</summary>
     Public Function gf_AccountBalanceDataTable() As DataTable
-        Return gf_GetDataTable("SELECT ThisAccountID AS AccountID, SUM(IIF(DebitAmount IS NULL, 0, DebitAmount)) - SUM(IIF(CreditAmount IS NULL, 0, CreditAmount)) AS Balance " &
-                               "FROM APTransactionDetails WHERE ThisAccountID IS NOT NULL GROUP BY ThisAccountID", Nothing)
+        Return gf_GetDataTable("SELECT AccountID, SUM(IIF(DebitAmount IS NULL, 0, DebitAmount)) - SUM(IIF(CreditAmount IS NULL, 0, CreditAmount)) AS Balance " &
+                               "FROM (" & ff_LedgerSQL() & ") GROUP BY AccountID", Nothing)
     End Function
 
     ''' <summary>One account's balance (debits less credits).</summary>
     Public Function gf_AccountBalance(ByVal pAccountID As Object) As Double
         If pAccountID Is Nothing OrElse IsDBNull(pAccountID) OrElse CStr(pAccountID) = "" Then Return 0
-        Using lcmd As New OleDbCommand("SELECT SUM(IIF(DebitAmount IS NULL, 0, DebitAmount)) - SUM(IIF(CreditAmount IS NULL, 0, CreditAmount)) FROM APTransactionDetails WHERE ThisAccountID = ?", gf_Connection(Nothing))
+        Using lcmd As New OleDbCommand("SELECT SUM(IIF(DebitAmount IS NULL, 0, DebitAmount)) - SUM(IIF(CreditAmount IS NULL, 0, CreditAmount)) FROM (" & ff_LedgerSQL() & ") WHERE AccountID = ?", gf_Connection(Nothing))
             lcmd.Parameters.AddWithValue("?", CStr(pAccountID))
             Return Val(lcmd.ExecuteScalar() & "")
         End Using
@@ -122,11 +148,9 @@ Module mdlAP
 #Region "Registers and reconciliation"
     ''' <summary>Opens the account's register (as the Use Register menu does).</summary>
     Public Function gf_OpenJournal(ByVal psAccountTypeName As String, ByVal psAccountID As String) As Boolean
-        Dim lTool As New Infragistics.Win.UltraWinToolbars.ButtonTool(psAccountID)
-        lTool.SharedProps.Tag = psAccountTypeName
-        With frmMain.DefInstance
-            .fp_AccountRegister(.MainMenu, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(lTool, Nothing))
-        End With
+        Dim lf As New frmAccountRegister(psAccountID, psAccountTypeName)
+        frmMain.DefInstance.fp_AssignParent(lf)
+        lf.Show()
         Return True
     End Function
 
