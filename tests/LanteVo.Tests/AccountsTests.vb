@@ -35,7 +35,7 @@ Public Class AccountsTests
         gb_NonMdi = True
         gp_FloodCustomLabels("ALL")
         For Each t As Object() In New Object()() {New Object() {0, "Accounts Receivable", 0}, New Object() {1, "Accounts Payable", 0}, New Object() {2, "Bank", 0},
-                                                 New Object() {3, "Income", -1}, New Object() {5, "Equity", 0}, New Object() {8, "Expense", -1}, New Object() {12, "Other Current Asset", 0}}
+                                                 New Object() {3, "Income", -1}, New Object() {5, "Equity", 0}, New Object() {8, "Expense", -1}, New Object() {9, "Credit Card", 0}, New Object() {12, "Other Current Asset", 0}}
             If CInt(Scalar("SELECT COUNT(*) FROM AccountTypeList WHERE AccountTypeID = ?", t(0))) = 0 Then Exec("INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (?, ?, ?)", t)
         Next
         For Each a As Object() In New Object()() {New Object() {"11000", 0, "Accounts Receivable", -1}, New Object() {cUnDepositedFundAccount, 12, "Undeposited Funds", -1},
@@ -101,7 +101,10 @@ Public Class AccountsTests
         Return grid.Rows.FirstOrDefault(Function(r) CStr(r.Cells(key).Value & "") = value)
     End Function
 
-    ''' <summary>Fills in and confirms the first dialog of type T that shows (once, from its own timer).</summary>
+    ''' <summary>
+    ''' Fills in and confirms the first dialog of type T that shows (once, from its own timer). The
+    ''' dialogs are left without owner, as Mono's finalizer of an undisposed owned form lays its owner out.
+    ''' </summary>
     Private Shared Function Driving(Of T As Form)(ByVal action As Action(Of T)) As Timer
         Dim lt As New Timer With {.Interval = 50}
         AddHandler lt.Tick, Sub()
@@ -109,6 +112,7 @@ Public Class AccountsTests
                                 If lf Is Nothing Then Exit Sub
                                 lt.Stop()
                                 action(lf)
+                                lf.Owner = Nothing
                             End Sub
         lt.Start()
         Return lt
@@ -116,7 +120,10 @@ Public Class AccountsTests
 
     ''' <summary>An answer for the Dialogs watcher: the button so captioned, where the box has one.</summary>
     Private Shared Function Pressing(ByVal caption As String) As Action(Of Form)
-        Return Sub(box) box.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = caption)?.PerformClick()
+        Return Sub(box)
+                   box.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = caption)?.PerformClick()
+                   box.Owner = Nothing
+               End Sub
     End Function
 
     Private Shared Function Balance(ByVal id As String) As Double
@@ -130,20 +137,57 @@ Public Class AccountsTests
 
     ' ---- chart of accounts ----
 
+    ''' <summary>Adds an account through New, as the user fills it in, and saves it.</summary>
+    Private Shared Sub AddAccount(ByVal f As frmChartOfAccounts, ByVal kind As String, ByVal no As String, ByVal name As String, ByVal opening As String)
+        Click(f, "kTBNew")
+        f.cmbAccountType.SelectedRow = f.cmbAccountType.Rows.First(Function(r) r.Cells("AccountTypeName").Text = kind)
+        f.cmbAccountType.PerformAction(UltraComboAction.CloseDropdown)
+        Type(f, f.txtAccountName, name)
+        Type(f, f.txtOpeningBalance, opening)
+        Type(f, f.txtAccountNo, no)
+        Using d As New Dialogs()
+            Click(f, "kSave")
+            Assert.Empty(d.Seen)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub NewAccountWithOpeningBalanceShowsIt()
         Company()
         Dim f As frmChartOfAccounts = Shown(Of frmChartOfAccounts)()
-        Click(f, "kTBNew")
-        f.cmbAccountType.SelectedRow = f.cmbAccountType.Rows.Cast(Of UltraGridRow)().First(Function(r) r.Cells("AccountTypeName").Text = "Bank")
-        f.cmbAccountType.PerformAction(UltraComboAction.CloseDropdown)
-        Type(f, f.txtAccountName, "Savings")
-        Type(f, f.txtAccountNo, "1099")
-        Type(f, f.txtOpeningBalance, "500")
-        Click(f, "kSave")
+        AddAccount(f, "Bank", "1099", "Savings", "500")
         Assert.Equal(500.0, CDbl(Scalar("SELECT OpenBalance FROM AccountList WHERE AccountID = '1099'")))
         Assert.Equal(500.0, CDbl(Row(f.gridChartOfAccounts, "AccountID", "1099").Cells("ShowBalance").Value))
         Assert.Equal(500.0, CDbl(Row(f.gridChartOfAccounts, "AccountID", "30000").Cells("ShowBalance").Value))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub OpeningBalanceOfACreditAccountIsACreditBalance()
+        Company()
+        Dim f As frmChartOfAccounts = Shown(Of frmChartOfAccounts)()
+        AddAccount(f, "Credit Card", "2100", "Visa", "300")
+        Assert.Equal(-300.0, Balance("2100"))
+        Assert.Equal(300.0, Balance("30000"))
+        Assert.Equal(300.0, CDbl(Row(f.gridChartOfAccounts, "AccountID", "2100").Cells("ShowBalance").Value))
+        Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM Deposit")))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub FindGoesToTheAccount()
+        Company()
+        Dim f As frmChartOfAccounts = Shown(Of frmChartOfAccounts)()
+        Dim search As TextBoxTool = CType(f.TB.Tools("kSearch"), TextBoxTool)
+        search.Text = "Fees"
+        Click(f, "kGo")
+        Assert.Equal("40000", f.gridChartOfAccounts.ActiveRow.Cells("AccountID").Value & "")
+        Using d As New Dialogs()
+            search.Text = "9999"
+            Click(f, "kGo")
+            Assert.True(d.Saw("That Account doesn't appear listed in the currently viewable list"))
+        End Using
+        Assert.Equal("40000", f.gridChartOfAccounts.ActiveRow.Cells("AccountID").Value & "")
         f.Close()
     End Sub
 
@@ -165,21 +209,31 @@ Public Class AccountsTests
         Exec("INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, ParentAccountID, IsInActive, AccountLevel) VALUES ('1011', 2, 'Sub', '1010', 0, 1)")
         Exec("INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, IsInActive, AccountLevel) VALUES ('6000', 8, 'Rent', 0, 0), ('6100', 8, 'Postage', 0, 0)")
         Exec("INSERT INTO Company (CompanyID, ClosingDate) VALUES (1, ?)", #12/31/2025#)
-        Exec("INSERT INTO TransactionDetail (AccountID, [Date]) VALUES ('6000', ?)", #6/1/2025#)
+        Exec("INSERT INTO TransactionDetail (AccountID, [Date]) VALUES ('6000', ?), ('40000', ?)", #6/1/2025#, #2/1/2026#)
         gp_GetCompanyInfo(False)
         Dim f As frmChartOfAccounts = Shown(Of frmChartOfAccounts)()
+        Assert.Null(Row(f.gridChartOfAccounts, "AccountID", "1011"))
         Using d As New Dialogs()
-            d.Answer = Pressing("Yes")
-            For Each id As String In {"1010", "6000", "6100"}
+            d.Answer = Pressing("No")
+            For Each id As String In {cUnDepositedFundAccount, "40000"}
                 f.gridChartOfAccounts.ActiveRow = Row(f.gridChartOfAccounts, "AccountID", id)
                 f.gridChartOfAccounts.Selected.Rows.Clear()
                 Click(f, "kDelete")
             Next
+            Assert.Equal(2, d.Seen.Count)
+            d.Answer = Pressing("Yes")
+            For Each id As String In {cUnDepositedFundAccount, "40000", "1010", "6000", "6100"}
+                f.gridChartOfAccounts.ActiveRow = Row(f.gridChartOfAccounts, "AccountID", id)
+                f.gridChartOfAccounts.Selected.Rows.Clear()
+                Click(f, "kDelete")
+            Next
+            Assert.True(d.Saw("cannot be deleted as it is a System Account"))
+            Assert.True(d.Saw("Account number 40000 cannot be deleted as it has some transaction(s) associated with it."))
             Assert.True(d.Saw("not deleted because they had sub-accounts"))
             Assert.True(d.Saw("Account number 6000 cannot be deleted because one or more entry(s) falls within the closing date"))
         End Using
         Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM AccountList WHERE AccountID = '6100'")))
-        Assert.Equal(2, CInt(Scalar("SELECT COUNT(*) FROM AccountList WHERE AccountID IN ('1010', '6000')")))
+        Assert.Equal(4, CInt(Scalar("SELECT COUNT(*) FROM AccountList WHERE AccountID IN ('1010', '6000', '40000', ?)", cUnDepositedFundAccount)))
         Assert.Null(Row(f.gridChartOfAccounts, "AccountID", "6100"))
         f.Close()
     End Sub
@@ -316,6 +370,17 @@ Public Class AccountsTests
         Assert.Equal(150.0, Balance(cUnDepositedFundAccount))
         Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM DepositDetails")) + CInt(Scalar("SELECT COUNT(*) FROM APTransactionDetails")))
         Assert.Equal(0, g.Rows.Count)
+        Assert.Equal(2, f.gridUnDepositedPayments.Rows.Count)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub UndepositedFundsHoldJustThePaymentsADepositCanTake()
+        Company()
+        Exec("INSERT INTO Payment (PayID, ClientID, PayDate, PayAmt, PayMethod, IsLegacy) VALUES ('3', 'C1', ?, 7, '1', -1), ('4', 'C1', ?, 9, 'A', 0)", Today, Today)
+        Exec("INSERT INTO Payment (PayID, ClientID, PayDate, PayAmt, PayMethod, IsLegacy, APTransactionID) VALUES ('5', 'C1', ?, 11, '1', 0, ?)", Today, Guid.NewGuid())
+        Assert.Equal(150.0, Balance(cUnDepositedFundAccount))
+        Dim f As frmAPDeposits = Deposits()
         Assert.Equal(2, f.gridUnDepositedPayments.Rows.Count)
         f.Close()
     End Sub
