@@ -86,7 +86,15 @@ namespace Infragistics.Win.UltraWinGrid
             };
             View.KeyPress += (s, e) => OnKeyPress(e);
             View.KeyUp += (s, e) => OnKeyUp(e);
-            View.MouseDown += (s, e) => OnMouseDown(Translate(e));
+            View.MouseDown += (s, e) =>
+            {
+                OnMouseDown(Translate(e));
+                // Mono's DataGridView raises no CellMouseDown for a click on a row selector.
+                var hit = View.HitTest(e.X, e.Y);
+                if (hit.Type == DataGridViewHitTestType.RowHeader && !rowSelectorDown)
+                    OnCellMouseDown(View, new DataGridViewCellMouseEventArgs(-1, hit.RowIndex, e.X, e.Y, e));
+                rowSelectorDown = false;
+            };
             View.MouseUp += (s, e) =>
             {
                 OnMouseUp(Translate(e));
@@ -754,8 +762,11 @@ namespace Infragistics.Win.UltraWinGrid
         }
 
         /// <summary>Clicks on a row selector (or anywhere, when clicks select rows) select rows; Ctrl adds, Shift extends.</summary>
+        private bool rowSelectorDown;
+
         private void OnCellMouseDown(object sender, DataGridViewCellMouseEventArgs e)
         {
+            rowSelectorDown = e.ColumnIndex < 0;
             if (quiet || e.Button != MouseButtons.Left || e.RowIndex < 0) return;
             var row = RowAt(e.RowIndex);
             if (row == null || row.IsSpecial) return;
