@@ -57,10 +57,10 @@ Module mdlAP
         Return gf_AccountBalance(pAccountID)
     End Function
 
-    ''' <summary>Fills a combo with the accounts money can be deposited to (bank and other current asset: types 2 and 12).</summary>
+    ''' <summary>Fills a combo with the accounts money can be deposited to (bank and other current asset: types 2 and 12, but not the undeposited funds a deposit empties).</summary>
     Public Sub gp_fillDepositAccountCombo(ByVal pCombo As Infragistics.Win.UltraWinGrid.UltraCombo)
         pCombo.DataSource = gf_GetDataTable("SELECT AccountID, AccountID + ' . ' + AccountName AS Account, AccountTypeID FROM AccountList " &
-                                            "WHERE (AccountTypeID = 2 OR AccountTypeID = 12) AND IsInActive = 0 ORDER BY AccountID", Nothing)
+                                            "WHERE (AccountTypeID = 2 OR AccountTypeID = 12) AND IsInActive = 0 AND AccountID <> '" & cUnDepositedFundAccount & "' ORDER BY AccountID", Nothing)
         pCombo.ValueMember = "AccountID"
         pCombo.DisplayMember = "Account"
     End Sub
@@ -135,13 +135,14 @@ Module mdlAP
     End Function
 
     ''' <summary>
-    ''' The ORDER BY of account lists: by type, then by the first column selected (the account
-    ''' number; the type for AccountTypeList, whose queries use the clause with "AccountList"
-    ''' replaced), or by the second (the name) when pbByName.
+    ''' The ORDER BY of account lists: by type, then by the first and second columns selected (the
+    ''' account number and name; the chart of accounts' list selects the type's name first, then the
+    ''' account; AccountTypeList's queries use the clause with "AccountList" replaced), the second
+    ''' first when pbByName.
     ''' </summary>
     Public Function gf_SetAccountOrderBy(ByVal pbByName As Boolean, ByVal pbDescending As Boolean) As String
         Dim ls_Dir As String = If(pbDescending, " DESC", "")
-        Return "AccountList.AccountTypeID" & ls_Dir & ", " & If(pbByName, "2", "1") & ls_Dir
+        Return "AccountList.AccountTypeID" & ls_Dir & ", " & If(pbByName, "2", "1") & ls_Dir & ", " & If(pbByName, "1", "2") & ls_Dir
     End Function
 #End Region
 
