@@ -175,9 +175,11 @@ Public Class AccountsTests
     End Sub
 
     <Fact>
-    Public Sub FindGoesToTheAccount()
+    Public Sub ChartListsByTypeAndNumberAndFindGoesToTheAccount()
         Company()
+        Exec("INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, IsInActive, AccountLevel) VALUES ('1005', 2, 'Petty Cash', 0, 0)")
         Dim f As frmChartOfAccounts = Shown(Of frmChartOfAccounts)()
+        Assert.Equal({"11000", "1005", "1010", "40000", "30000", cUnDepositedFundAccount}, f.gridChartOfAccounts.Rows.Select(Function(r) CStr(r.Cells("AccountID").Value)).ToArray())
         Dim search As TextBoxTool = CType(f.TB.Tools("kSearch"), TextBoxTool)
         search.Text = "Fees"
         Click(f, "kGo")
