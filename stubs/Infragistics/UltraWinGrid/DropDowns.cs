@@ -123,8 +123,10 @@ namespace Infragistics.Win.UltraWinGrid
             if (row == selectedRow) return;
             selectedRow = row;
             ShowSelection();
-            if (fire) RowSelected?.Invoke(this, new RowSelectedEventArgs(row));
+            if (fire) OnRowSelected(row);
         }
+
+        internal void OnRowSelected(UltraGridRow row) => RowSelected?.Invoke(this, new RowSelectedEventArgs(row));
 
         /// <summary>Selecting a row of a drop-down picks it.</summary>
         internal override void SelectRow(UltraGridRow row, bool select)
@@ -357,9 +359,11 @@ namespace Infragistics.Win.UltraWinGrid
         internal override void SetSelectedRow(UltraGridRow row, bool fire)
         {
             bool changed = row != SelectedRow;
-            base.SetSelectedRow(row, fire);
+            base.SetSelectedRow(row, false);
+            // The combo already holds the picked row's value when RowSelected is raised.
             if (changed && row != null) SetValueAndText(ValueOf(row), TextOf(row));
             else if (changed) SetValueAndText(null, "");
+            if (changed && fire) OnRowSelected(row);
         }
 
         private void SetValueAndText(object newValue, string text)
@@ -382,7 +386,13 @@ namespace Infragistics.Win.UltraWinGrid
             // Typed text picks the row it names; text in no row is the value itself.
             string text = face.Box.Text;
             var row = FindRowByText(text);
-            if (row != null) { base.SetSelectedRow(row, true); SetValueAndText(ValueOf(row), text); }
+            if (row != null)
+            {
+                bool changed = row != SelectedRow;
+                base.SetSelectedRow(row, false);
+                SetValueAndText(ValueOf(row), text);
+                if (changed) OnRowSelected(row);
+            }
             else
             {
                 if (SelectedRow != null) base.SetSelectedRow(null, true);

@@ -83,7 +83,12 @@ namespace Infragistics.Win.UltraWinGrid
         public object DataSource
         {
             get => dataSource;
-            set { dataSource = value; SetDataBinding(); }
+            set
+            {
+                // Setting the source the grid already shows does not bind it again (DataBind does).
+                if (value != null && ReferenceEquals(value, dataSource)) return;
+                dataSource = value; SetDataBinding();
+            }
         }
 
         private void SetDataBinding()
