@@ -105,8 +105,12 @@ Partial Public Class frmAllocate
                         gridEmployeeProjectData.EndUpdate()
                         Exit Sub
                     End If
+                    ' Written with the grid's events off, so BeforeCellUpdate does not refuse a value
+                    ' that was not picked from the cell's own drop-down.
+                    gridEmployeeProjectData.EventManager.AllEventsEnabled = False
                     gridEmployeeProjectData.ActiveRow.Cells("EmployeeID").Value = cmbEmpPrj.SelectedRow.Cells("ID").Value
                     gridEmployeeProjectData.ActiveRow.Cells("IsEmployeeGroup").Value = cmbEmpPrj.SelectedRow.Cells("IsGroup").Value
+                    gridEmployeeProjectData.EventManager.AllEventsEnabled = True
                 Else
                     If gridEmployeeProjectData.ActiveRow.Cells("EmployeeID").Value & "" = "" Then
                         MessageBox.Show(gs_Employee_CusLabels(0) & " ID is a required field.", My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -114,7 +118,9 @@ Partial Public Class frmAllocate
                         gridEmployeeProjectData.EndUpdate()
                         Exit Sub
                     End If
+                    gridEmployeeProjectData.EventManager.AllEventsEnabled = False
                     gridEmployeeProjectData.ActiveRow.Cells("ProjectID").Value = cmbEmpPrj.SelectedRow.Cells("ID").Value
+                    gridEmployeeProjectData.EventManager.AllEventsEnabled = True
                 End If
                 ' An empty LineID marks a row that has never been saved. The new GUID gives it the
                 ' identity used as a key and as a predecessor reference.

@@ -329,8 +329,12 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 if (value != null && value.Row != activeRow) SetActiveRow(value.Row, true);
                 if (value != null && activeRow != value.Row) return;
+                // Code activating a cell raises the activation events as the user moving there does.
+                bool moved = value != null && value != activeCell;
+                if (moved && !FireBeforeCellActivate(value)) return;
                 activeCell = value;
                 ShowActiveCell();
+                if (moved) FireAfterCellActivate();
             }
         }
 
