@@ -116,7 +116,7 @@ Partial Public Class frmAllocate
             End If
         End If
         If gridEmployeeProjectData.ActiveRow.Cells("TextMemo").Value Is DBNull.Value = True Then
-            txtMemo.Rtf = Nothing
+            txtMemo.Rtf = ""
             fs_Memo = String.Empty
         Else
             Dim ls_MemoText As String = gridEmployeeProjectData.ActiveRow.Cells("TextMemo").Text
@@ -127,7 +127,7 @@ Partial Public Class frmAllocate
                 ' fs_Memo keeps the trimmed memo as loaded, for comparison with later edits.
                 fs_Memo = txtMemo.Rtf.Trim()
             Else
-                txtMemo.Rtf = Nothing
+                txtMemo.Rtf = ""
                 fs_Memo = String.Empty
                 txtMemo.Text = gridEmployeeProjectData.ActiveRow.Cells("TextMemo").Text.ToString()
                 fs_Memo = txtMemo.Text.Trim()

@@ -1,0 +1,113 @@
+Imports System.Data.OleDb
+Imports System.Reflection
+Imports Infragistics.Win.UltraWinGrid
+Imports Infragistics.Win.UltraWinToolbars
+
+''' <summary>
+''' Resource allocation (frmAllocate) as Projects > Allocate Hours/Units opens it, on a new company
+''' with employees E1 and E2, activity A1 and projects P1 and P2 (P1 with budget B1).
+''' </summary>
+Public Class AllocateTests
+
+    Private Shared ReadOnly Monday As Date = #12/14/2026#
+
+    Private Shared Sub Exec(ByVal sql As String, ByVal ParamArray values() As Object)
+        Using cmd As New OleDbCommand(sql, cnGlobal)
+            For Each v As Object In values
+                cmd.Parameters.AddWithValue("?", v)
+            Next
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Private Shared Function Scalar(ByVal sql As String, ByVal ParamArray values() As Object) As Object
+        Using cmd As New OleDbCommand(sql, cnGlobal)
+            For Each v As Object In values
+                cmd.Parameters.AddWithValue("?", v)
+            Next
+            Return cmd.ExecuteScalar()
+        End Using
+    End Function
+
+    ''' <summary>An allocation line of project P1 (or another) saved beforehand.</summary>
+    Private Shared Function AddLine(ByVal emp As String, ByVal start As Date, ByVal finish As Date, Optional ByVal project As String = "P1", Optional ByVal predecessor As Object = Nothing) As Guid
+        Dim id As Guid = Guid.NewGuid()
+        Exec("INSERT INTO EmployeeProjectData (LineID, EmployeeID, ProjectID, ID, Units, IsExpense, IsItemGroup, IsEmployeeGroup, StartDate, EndDate, PercentComplete, PredecessorTask, Delay, HasNotification) VALUES (?, ?, ?, 'A1', 8, 0, 0, 0, ?, ?, 0, ?, 0, 0)",
+             id, emp, project, start, finish, If(predecessor, DBNull.Value))
+        Return id
+    End Function
+
+    ''' <summary>The company, and the screen opened on project P1 in project view.</summary>
+    Private Shared Function Open() As frmAllocate
+        TestCompany.Open()
+        gp_FloodCustomLabels("ALL")
+        Exec("INSERT INTO Employee (EmployeeID, EmpFName, EmpLName, EmpEmail, Status, IsSub) VALUES ('E1', 'Eve', 'One', 'e1@example.com', 'Active', 0)")
+        Exec("INSERT INTO Employee (EmployeeID, EmpFName, EmpLName, EmpEmail, Status, IsSub) VALUES ('E2', 'Ed', 'Two', 'e2@example.com', 'Active', 0)")
+        Exec("INSERT INTO Activity (ActivityID, ActivityDescription, IsInActive) VALUES ('A1', 'Design', 0)")
+        Exec("INSERT INTO Project (ProjectID, ProjectName, EmployeeID, ProjectStatus, BudgetID) VALUES ('P1', 'One', 'E1', 'Active', 'B1')")
+        Exec("INSERT INTO Project (ProjectID, ProjectName, EmployeeID, ProjectStatus) VALUES ('P2', 'Two', 'E2', 'Active')")
+        Dim f As New frmAllocate
+        f.Show()
+        Application.DoEvents()
+        f.cmbViewBy.Value = gs_Project_CusLabels(0)
+        Return f
+    End Function
+
+    Private Shared Sub Pick(ByVal f As frmAllocate, ByVal id As String)
+        f.cmbEmpPrj.Value = id
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Runs one of the form's own event handlers, as the control would raise it.</summary>
+    Private Shared Sub Raise(ByVal f As frmAllocate, ByVal handler As String, ByVal sender As Object, ByVal e As Object)
+        f.GetType().GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(f, {sender, e})
+    End Sub
+
+    Private Shared Sub Tool(ByVal f As frmAllocate, ByVal key As String)
+        Raise(f, "TB_ToolClick", f.TB, New ToolClickEventArgs(f.TB.Tools(key), Nothing))
+    End Sub
+
+    ''' <summary>Picks a value from a cell's drop-down list, as the user does.</summary>
+    Private Shared Sub PickCell(ByVal f As frmAllocate, ByVal combo As UltraCombo, ByVal key As String, ByVal value As String)
+        Dim grid As UltraGrid = f.gridEmployeeProjectData
+        grid.ActiveCell = grid.ActiveRow.Cells(key)
+        grid.PerformAction(UltraGridAction.ExitEditMode)
+        combo.SelectedRow = combo.Rows.Cast(Of UltraGridRow)().First(Function(r) CStr(r.Cells(0).Value) = value)
+        grid.ActiveCell.Value = value
+        Raise(f, "gridEmployeeProjectData_CellChange", grid, New CellEventArgs(grid.ActiveCell))
+        Raise(f, "gridEmployeeProjectData_BeforeExitEditMode", grid, Nothing)
+    End Sub
+
+    Private Shared Function Lines(ByVal f As frmAllocate) As DataTable
+        Return CType(f.gridEmployeeProjectData.DataSource, DataTable)
+    End Function
+
+    <Fact>
+    Public Sub J1_ProjectViewShowsExactlyThatProjectsLines()
+        Using f As frmAllocate = Open()
+            AddLine("E1", Monday, Monday) : AddLine("E2", Monday, Monday) : AddLine("E1", Monday, Monday, "P2")
+            Pick(f, "P1")
+            Assert.Equal(2, f.gridEmployeeProjectData.Rows.Count)
+            Assert.True(Lines(f).Rows.Cast(Of DataRow)().All(Function(r) CStr(r("ProjectID")) = "P1"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J2_NewLineGetsItsEndDateFromUnitsAndIsSaved()
+        Using f As frmAllocate = Open(), d As New Dialogs()
+            Pick(f, "P1")
+            Tool(f, "kAddNew")
+            Dim grid As UltraGrid = f.gridEmployeeProjectData
+            PickCell(f, f.cmbEmployeeIDForGrid, "EmployeeID", "E1")
+            PickCell(f, f.cmbItemIDForGrid, "ID", "A1")
+            grid.ActiveRow.Cells("Units").Value = 16
+            grid.ActiveRow.Cells("StartDate").Value = Monday
+            grid.ActiveCell = grid.ActiveRow.Cells("EndDate")
+            Assert.Equal(Monday.AddDays(2), CDate(grid.ActiveRow.Cells("EndDate").Value))
+            grid.ActiveRow.Update()
+            Console.WriteLine(String.Join(" | ", d.Seen))
+            Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM EmployeeProjectData WHERE ProjectID = 'P1' AND EmployeeID = 'E1' AND IsExpense = 0 AND EndDate = ?", Monday.AddDays(2))))
+        End Using
+    End Sub
+
+End Class
