@@ -277,19 +277,6 @@ Partial Public Class frmAllocate
             End If
 
             fp_UpdateDependencies()
-            ' A predecessor change reloads the grid and its combos, then rebuilds the chart and
-            ' links.
-            If fb_ChangePredecessorTask = True Then
-                fp_ChangePredecessorTask()
-                fb_ChangePredecessorTask = False
-                fp_FillGrid(cmbEmpPrj.Value, cmbViewBy.Value = gs_Employee_CusLabels(0))
-                If cmbEmpPrj.Value IsNot Nothing Then
-                    fp_fillGridCombos(cmbEmpPrj.Value, cmbViewBy.Value = gs_Employee_CusLabels(0), cmbEmpPrj.SelectedRow.Cells("IsGroup").Value)
-                End If
-
-                fp_UpdateGANTTView(Nothing)
-                fp_UpdateDependencies()
-            End If
             ' Year 1 is the unset Date value, meaning no chart position has been stored yet.
             If fd_LastGanttViewDate.Year <> 1 Then
                 gvGANTT.EnsureDateTimeVisible(fd_LastGanttViewDate)
@@ -323,6 +310,19 @@ Partial Public Class frmAllocate
                     fp_SendNotificationEmail(Data)
                 End If
 
+            End If
+            ' A predecessor change reloads the grid and its combos, then rebuilds the chart and
+            ' links. It comes after the watchers are notified, because the reload replaces the row.
+            If fb_ChangePredecessorTask = True Then
+                fp_ChangePredecessorTask()
+                fb_ChangePredecessorTask = False
+                fp_FillGrid(cmbEmpPrj.Value, cmbViewBy.Value = gs_Employee_CusLabels(0))
+                If cmbEmpPrj.Value IsNot Nothing Then
+                    fp_fillGridCombos(cmbEmpPrj.Value, cmbViewBy.Value = gs_Employee_CusLabels(0), cmbEmpPrj.SelectedRow.Cells("IsGroup").Value)
+                End If
+
+                fp_UpdateGANTTView(Nothing)
+                fp_UpdateDependencies()
             End If
 
             fp_fillPredecessorCombo()

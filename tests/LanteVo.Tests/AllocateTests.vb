@@ -78,6 +78,16 @@ Public Class AllocateTests
         Raise(f, "gridEmployeeProjectData_BeforeExitEditMode", grid, Nothing)
     End Sub
 
+    ''' <summary>Answers Yes to a question box.</summary>
+    Private Shared Sub Yes(ByVal box As Form)
+        Dim lb As Button = box.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes")
+        If lb IsNot Nothing Then lb.PerformClick()
+    End Sub
+
+    Private Shared Function Row(ByVal f As frmAllocate, ByVal id As Guid) As UltraGridRow
+        Return f.gridEmployeeProjectData.Rows.Cast(Of UltraGridRow)().First(Function(r) r.Cells("LineID").Value.ToString = id.ToString)
+    End Function
+
     Private Shared Function Lines(ByVal f As frmAllocate) As DataTable
         Return CType(f.gridEmployeeProjectData.DataSource, DataTable)
     End Function
@@ -107,6 +117,38 @@ Public Class AllocateTests
             grid.ActiveRow.Update()
             Console.WriteLine(String.Join(" | ", d.Seen))
             Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM EmployeeProjectData WHERE ProjectID = 'P1' AND EmployeeID = 'E1' AND IsExpense = 0 AND EndDate = ?", Monday.AddDays(2))))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J3_LaterEndMovesTheDependentTaskOffTheWeekend()
+        Using f As frmAllocate = Open(), d As New Dialogs() With {.Answer = AddressOf Yes}
+            Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
+            Dim b As Guid = AddLine("E2", #12/11/2026#, #12/11/2026#, predecessor:=a)
+            Pick(f, "P1")
+            Dim grid As UltraGrid = f.gridEmployeeProjectData
+            grid.ActiveRow = Row(f, a)
+            grid.ActiveRow.Cells("EndDate").Value = #12/11/2026#
+            grid.ActiveRow.Update()
+            Assert.True(d.Saw("dependent on this task will change"))
+            Assert.Single(d.Seen)
+            Assert.Equal(#12/14/2026#, CDate(Scalar("SELECT StartDate FROM EmployeeProjectData WHERE LineID = ?", b)))
+            Assert.Equal(#12/14/2026#, CDate(Scalar("SELECT EndDate FROM EmployeeProjectData WHERE LineID = ?", b)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J3_EndBeforeStartIsRefusedAndTheOldDateKept()
+        Using f As frmAllocate = Open(), d As New Dialogs()
+            Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
+            Pick(f, "P1")
+            Dim grid As UltraGrid = f.gridEmployeeProjectData
+            grid.ActiveRow = Row(f, a)
+            grid.ActiveRow.Cells("EndDate").Value = #12/4/2026#
+            grid.ActiveRow.Update()
+            Assert.True(d.Saw("End Date of the Task cannot be before Start Date"))
+            Assert.Equal(#12/10/2026#, CDate(grid.ActiveRow.Cells("EndDate").Value))
+            Assert.Equal(#12/10/2026#, CDate(Scalar("SELECT EndDate FROM EmployeeProjectData WHERE LineID = ?", a)))
         End Using
     End Sub
 
