@@ -152,4 +152,80 @@ Public Class AllocateTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub J4_DeletedLineGoesAndItsDependentLosesTheLink()
+        Using f As frmAllocate = Open(), d As New Dialogs() With {.Answer = AddressOf Yes}
+            Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
+            Dim b As Guid = AddLine("E2", #12/11/2026#, #12/11/2026#, predecessor:=a)
+            Pick(f, "P1")
+            f.gridEmployeeProjectData.ActiveRow = Row(f, a)
+            Tool(f, "kDelete")
+            Assert.True(d.Saw("Are you sure you want to delete"))
+            Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM EmployeeProjectData WHERE LineID = ?", a)))
+            Assert.True(IsDBNull(Scalar("SELECT PredecessorTask FROM EmployeeProjectData WHERE LineID = ?", b)))
+            Assert.Equal(1, f.gridEmployeeProjectData.Rows.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J4_DeleteWithNothingSelectedSaysSo()
+        Using f As frmAllocate = Open(), d As New Dialogs()
+            AddLine("E1", #12/7/2026#, #12/10/2026#)
+            Pick(f, "P1")
+            f.gridEmployeeProjectData.ActiveRow = Nothing
+            Tool(f, "kDelete")
+            Assert.True(d.Saw("Nothing Selected."))
+            Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM EmployeeProjectData")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J5_CopiedLinesArePastedAsNewLinesWithNoProgress()
+        Using f As frmAllocate = Open(), d As New Dialogs()
+            Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
+            Dim b As Guid = AddLine("E2", #12/11/2026#, #12/11/2026#, predecessor:=a)
+            Exec("UPDATE EmployeeProjectData SET PercentComplete = 50")
+            Pick(f, "P1")
+            Row(f, a).Selected = True : Row(f, b).Selected = True
+            Raise(f, "lnkCopy_LinkClicked", f.lnkCopy, New LinkLabelLinkClickedEventArgs(Nothing))
+            Raise(f, "lnkPaste_LinkClicked", f.lnkPaste, New LinkLabelLinkClickedEventArgs(Nothing))
+            Assert.Empty(d.Seen)
+            Assert.Equal(4, CInt(Scalar("SELECT COUNT(*) FROM EmployeeProjectData WHERE ProjectID = 'P1'")))
+            Assert.Equal(2, CInt(Scalar("SELECT COUNT(*) FROM EmployeeProjectData WHERE PercentComplete = 0 AND LineID <> ? AND LineID <> ?", a, b)))
+            ' The copy of B follows the copy of A.
+            Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM EmployeeProjectData c INNER JOIN EmployeeProjectData p ON c.PredecessorTask = p.LineID WHERE p.LineID <> ? AND p.EmployeeID = 'E1'", a)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J5_PasteSpecialMovesTheCopiesToAnotherProjectAndLater()
+        Using f As frmAllocate = Open(), d As New Dialogs()
+            Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
+            Pick(f, "P1")
+            Row(f, a).Selected = True
+            d.Answer = Sub(box)
+                           Dim g As frmGenDialog = TryCast(box, frmGenDialog)
+                           If g Is Nothing Then Exit Sub
+                           g.cmbAllocatePSProjectID.Value = "P2"
+                           g.txtAllocatePSIncStartDate.Text = "7"
+                           g.txtAllocatePSIncEndDate.Text = "7"
+                           g.fp_AllocatePasteSpecialOK()
+                       End Sub
+            Raise(f, "lnkPaste_LinkClicked", f.lnkPasteSpecial, New LinkLabelLinkClickedEventArgs(Nothing))
+            Assert.Equal(#12/14/2026#, CDate(Scalar("SELECT StartDate FROM EmployeeProjectData WHERE ProjectID = 'P2' AND EmployeeID = 'E1'")))
+            Assert.Equal(#12/17/2026#, CDate(Scalar("SELECT EndDate FROM EmployeeProjectData WHERE ProjectID = 'P2' AND EmployeeID = 'E1'")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J5_CopyWithNothingSelectedSaysSo()
+        Using f As frmAllocate = Open(), d As New Dialogs()
+            AddLine("E1", #12/7/2026#, #12/10/2026#)
+            Pick(f, "P1")
+            Raise(f, "lnkCopy_LinkClicked", f.lnkCopy, New LinkLabelLinkClickedEventArgs(Nothing))
+            Assert.True(d.Saw("No entry has been selected to copy"))
+            Assert.False(f.lnkPaste.Enabled)
+        End Using
+    End Sub
+
 End Class
