@@ -228,4 +228,57 @@ Public Class AllocateTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub J6_BudgetLinesBecomeTasks()
+        Using f As frmAllocate = Open(), d As New Dialogs() With {.Answer = AddressOf Yes}
+            Exec("INSERT INTO Budget (BudgetID) VALUES ('B1')")
+            Exec("INSERT INTO BudgetActivity (BudgetID, EmployeeID, ActivityID, BADescription, BAHours) VALUES ('B1', 'E1', 'A1', 'Design', 12)")
+            Exec("INSERT INTO BudgetActivity (BudgetID, EmployeeID, ActivityID, BADescription, BAHours) VALUES ('B1', 'E2', 'A1', 'Review', 30)")
+            Pick(f, "P1")
+            Tool(f, "kBudget")
+            Assert.True(d.Saw("import budgeted time and expense tasks"))
+            Assert.Equal(2, CInt(Scalar("SELECT COUNT(*) FROM EmployeeProjectData WHERE ProjectID = 'P1' AND IsExpense = 0")))
+            Assert.Equal(42.0, CDbl(Scalar("SELECT SUM(Units) FROM EmployeeProjectData WHERE ProjectID = 'P1'")))
+            Assert.Equal(2, f.gridEmployeeProjectData.Rows.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J6_AProjectWithoutBudgetSaysSo()
+        Using f As frmAllocate = Open(), d As New Dialogs()
+            Pick(f, "P2")
+            Tool(f, "kBudget")
+            Assert.True(d.Saw("There is no assigned Budget for this Project"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J7_TasksAreMailedAsCalendarInvites()
+        Using f As frmAllocate = Open(), d As New Dialogs()
+            Dim ls_Pickup As String = IO.Path.Combine(IO.Path.GetTempPath(), "VelroVioTests", Guid.NewGuid().ToString("N"))
+            IO.Directory.CreateDirectory(ls_Pickup)
+            Exec("INSERT INTO BQSTABLE (ParamName, ParamValue) VALUES ('EMAIL_PICKUPFOLDER', ?)", ls_Pickup)
+            Exec("INSERT INTO BQSTABLE (ParamName, ParamValue) VALUES ('SUPERVISOR_EMAIL_ADDRESS', 'boss@example.com')")
+            Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
+            Pick(f, "P1")
+            Row(f, a).Selected = True
+            Tool(f, "kSendEmail")
+            Assert.True(d.Saw("A total of 1 email sent successfully!"))
+            Dim ls_Mail As String = IO.File.ReadAllText(IO.Directory.GetFiles(ls_Pickup).Single())
+            Assert.Contains("e1@example.com", ls_Mail)
+            Assert.Contains("name=Tasks_E1", ls_Mail)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J7_NoMailWithNothingSelected()
+        Using f As frmAllocate = Open(), d As New Dialogs()
+            AddLine("E1", #12/7/2026#, #12/10/2026#)
+            Pick(f, "P1")
+            f.gridEmployeeProjectData.ActiveRow = Nothing
+            Tool(f, "kSendEmail")
+            Assert.True(d.Saw("Nothing selected."))
+        End Using
+    End Sub
+
 End Class
