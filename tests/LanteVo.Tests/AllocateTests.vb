@@ -281,4 +281,88 @@ Public Class AllocateTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub J8_NotifiedPeopleAreSetForASavedLine()
+        Dim ls_Flavor As String = gs_ProdFlavor
+        Try
+            gs_ProdFlavor = "ENT"
+            Using f As frmAllocate = Open(), d As New Dialogs()
+                Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
+                Pick(f, "P1")
+                d.Answer = Sub(box)
+                               Dim n As frmNotification = TryCast(box, frmNotification)
+                               If n Is Nothing Then Exit Sub
+                               Dim lr As UltraGridRow = n.grdNotification.DisplayLayout.Bands(0).AddNew()
+                               lr.Cells("EmployeeID").Value = "E2"
+                               lr.Cells("NotifyUpon").Value = 2
+                               lr.Cells("NotificationMethod").Value = 1
+                               lr.Update()
+                           End Sub
+                f.gridEmployeeProjectData.ActiveRow = Row(f, a)
+                Raise(f, "gridEmployeeProjectData_ClickCell", f.gridEmployeeProjectData, New ClickCellEventArgs(Row(f, a).Cells("HasNotification")))
+                Assert.Equal(-1, CInt(Scalar("SELECT HasNotification FROM EmployeeProjectData WHERE LineID = ?", a)))
+                Assert.Equal("E2", Scalar("SELECT EmployeeID FROM NotificationMembers WHERE EntryType = 1 AND NotifyUpon = 2 AND LinkedRecordID = ?", "{" & a.ToString & "}"))
+            End Using
+        Finally
+            gs_ProdFlavor = ls_Flavor
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J8_NotificationsNeedTheEnterpriseVersion()
+        Dim ls_Flavor As String = gs_ProdFlavor
+        Try
+            gs_ProdFlavor = "PRO"
+            Using f As frmAllocate = Open(), d As New Dialogs()
+                Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
+                Pick(f, "P1")
+                Raise(f, "gridEmployeeProjectData_ClickCell", f.gridEmployeeProjectData, New ClickCellEventArgs(Row(f, a).Cells("HasNotification")))
+                Assert.True(d.Saw("This feature is not available in the current version."))
+            End Using
+        Finally
+            gs_ProdFlavor = ls_Flavor
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J9_TheMemoIsSavedAsRtfWithItsLine()
+        Using f As frmAllocate = Open(), d As New Dialogs()
+            Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
+            Pick(f, "P1")
+            f.gridEmployeeProjectData.ActiveRow = Row(f, a)
+            Raise(f, "txtMemo_Enter", f.txtMemo, EventArgs.Empty)
+            f.txtMemo.Text = "Bring the drawings"
+            Raise(f, "txtMemo_Leave", f.txtMemo, EventArgs.Empty)
+            f.gridEmployeeProjectData.ActiveRow.Update()
+            Dim ls_Memo As String = CStr(Scalar("SELECT TextMemo FROM EmployeeProjectData WHERE LineID = ?", a))
+            Assert.StartsWith("{\rtf1", ls_Memo)
+            Assert.Contains("Bring the drawings", ls_Memo)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J9_WithoutMemoRightsTheMemoIsReadOnly()
+        Dim la_Rights() As Integer = CType(gi_AllocateHoursUnits.Clone(), Integer())
+        Try
+            Using f0 As frmAllocate = Open()
+            End Using
+            gb_SecurityOn = True : gs_UserID = "E1"
+            For i As Integer = 0 To gi_AllocateHoursUnits.Length - 1
+                gi_AllocateHoursUnits(i) = 1
+            Next
+            gi_AllocateHoursUnits(9) = 0
+            Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
+            Using f As New frmAllocate
+                f.Show()
+                f.cmbViewBy.Value = gs_Project_CusLabels(0)
+                Pick(f, "P1")
+                f.gridEmployeeProjectData.ActiveRow = Row(f, a)
+                Assert.True(f.txtMemo.ReadOnly)
+            End Using
+        Finally
+            gb_SecurityOn = False : gs_UserID = "SUPERVISOR"
+            la_Rights.CopyTo(gi_AllocateHoursUnits, 0)
+        End Try
+    End Sub
+
 End Class
