@@ -515,7 +515,9 @@ Partial Public Class frmAllocate
                     .Rows(lnRow).Activated = True
                     'Set the dates in the grid.
                     .Rows(lnRow).Cells("StartDate").Value = e.Task.StartDateTime.ToShortDateString()
-                    .Rows(lnRow).Cells("EndDate").Value = e.Task.EndDateTimeResolved.ToShortDateString()
+                    ' A bar runs to the midnight after the line's last day (fp_CopyFromGridRowToGanttRow),
+                    ' so the end date is the day before that midnight.
+                    .Rows(lnRow).Cells("EndDate").Value = e.Task.EndDateTimeResolved.AddSeconds(-1).ToShortDateString()
 
                     ' UpdateData commits the cell edits to the grid's data source.
                     .UpdateData()

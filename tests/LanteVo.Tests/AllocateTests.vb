@@ -365,4 +365,20 @@ Public Class AllocateTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub J10_DraggingABarTwoDaysMovesTheLineTwoDays()
+        Using f As frmAllocate = Open(), d As New Dialogs()
+            Dim a As Guid = AddLine("E1", #12/7/2026#, #12/9/2026#)
+            Pick(f, "P1")
+            If Not f.pnlGANTT.Visible Then Tool(f, "kGANTTView")
+            Dim bar As Infragistics.Win.UltraWinSchedule.Task = f.gvGANTT.CalendarInfo.Tasks(0).Tasks(0)
+            Assert.Equal(a.ToString, CStr(bar.Tag))
+            bar.StartDateTime = bar.StartDateTime.AddDays(2)
+            Raise(f, "gvGANTT_TaskElementDragComplete", f.gvGANTT, New Infragistics.Win.UltraWinGanttView.TaskElementDragCompleteEventArgs(bar))
+            Assert.Empty(d.Seen)
+            Assert.Equal(#12/9/2026#, CDate(Scalar("SELECT StartDate FROM EmployeeProjectData WHERE LineID = ?", a)))
+            Assert.Equal(#12/11/2026#, CDate(Scalar("SELECT EndDate FROM EmployeeProjectData WHERE LineID = ?", a)))
+        End Using
+    End Sub
+
 End Class
