@@ -94,7 +94,7 @@ Public Class AllocateTests
 
     <Fact>
     Public Sub J1_ProjectViewShowsExactlyThatProjectsLines()
-        Using f As frmAllocate = Open()
+        Using d As New Dialogs(), f As frmAllocate = Open()
             AddLine("E1", Monday, Monday) : AddLine("E2", Monday, Monday) : AddLine("E1", Monday, Monday, "P2")
             Pick(f, "P1")
             Assert.Equal(2, f.gridEmployeeProjectData.Rows.Count)
@@ -104,7 +104,7 @@ Public Class AllocateTests
 
     <Fact>
     Public Sub J2_NewLineGetsItsEndDateFromUnitsAndIsSaved()
-        Using f As frmAllocate = Open(), d As New Dialogs()
+        Using d As New Dialogs(), f As frmAllocate = Open()
             Pick(f, "P1")
             Tool(f, "kAddNew")
             Dim grid As UltraGrid = f.gridEmployeeProjectData
@@ -122,7 +122,7 @@ Public Class AllocateTests
 
     <Fact>
     Public Sub J3_LaterEndMovesTheDependentTaskOffTheWeekend()
-        Using f As frmAllocate = Open(), d As New Dialogs() With {.Answer = AddressOf Yes}
+        Using d As New Dialogs() With {.Answer = AddressOf Yes}, f As frmAllocate = Open()
             Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
             Dim b As Guid = AddLine("E2", #12/11/2026#, #12/11/2026#, predecessor:=a)
             Pick(f, "P1")
@@ -139,7 +139,7 @@ Public Class AllocateTests
 
     <Fact>
     Public Sub J3_EndBeforeStartIsRefusedAndTheOldDateKept()
-        Using f As frmAllocate = Open(), d As New Dialogs()
+        Using d As New Dialogs(), f As frmAllocate = Open()
             Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
             Pick(f, "P1")
             Dim grid As UltraGrid = f.gridEmployeeProjectData
@@ -154,7 +154,7 @@ Public Class AllocateTests
 
     <Fact>
     Public Sub J4_DeletedLineGoesAndItsDependentLosesTheLink()
-        Using f As frmAllocate = Open(), d As New Dialogs() With {.Answer = AddressOf Yes}
+        Using d As New Dialogs() With {.Answer = AddressOf Yes}, f As frmAllocate = Open()
             Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
             Dim b As Guid = AddLine("E2", #12/11/2026#, #12/11/2026#, predecessor:=a)
             Pick(f, "P1")
@@ -169,7 +169,7 @@ Public Class AllocateTests
 
     <Fact>
     Public Sub J4_DeleteWithNothingSelectedSaysSo()
-        Using f As frmAllocate = Open(), d As New Dialogs()
+        Using d As New Dialogs(), f As frmAllocate = Open()
             AddLine("E1", #12/7/2026#, #12/10/2026#)
             Pick(f, "P1")
             f.gridEmployeeProjectData.ActiveRow = Nothing
@@ -181,7 +181,7 @@ Public Class AllocateTests
 
     <Fact>
     Public Sub J5_CopiedLinesArePastedAsNewLinesWithNoProgress()
-        Using f As frmAllocate = Open(), d As New Dialogs()
+        Using d As New Dialogs(), f As frmAllocate = Open()
             Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
             Dim b As Guid = AddLine("E2", #12/11/2026#, #12/11/2026#, predecessor:=a)
             Exec("UPDATE EmployeeProjectData SET PercentComplete = 50")
@@ -199,7 +199,7 @@ Public Class AllocateTests
 
     <Fact>
     Public Sub J5_PasteSpecialMovesTheCopiesToAnotherProjectAndLater()
-        Using f As frmAllocate = Open(), d As New Dialogs()
+        Using d As New Dialogs(), f As frmAllocate = Open()
             Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
             Pick(f, "P1")
             Row(f, a).Selected = True
@@ -219,7 +219,7 @@ Public Class AllocateTests
 
     <Fact>
     Public Sub J5_CopyWithNothingSelectedSaysSo()
-        Using f As frmAllocate = Open(), d As New Dialogs()
+        Using d As New Dialogs(), f As frmAllocate = Open()
             AddLine("E1", #12/7/2026#, #12/10/2026#)
             Pick(f, "P1")
             Raise(f, "lnkCopy_LinkClicked", f.lnkCopy, New LinkLabelLinkClickedEventArgs(Nothing))
@@ -230,7 +230,7 @@ Public Class AllocateTests
 
     <Fact>
     Public Sub J6_BudgetLinesBecomeTasks()
-        Using f As frmAllocate = Open(), d As New Dialogs() With {.Answer = AddressOf Yes}
+        Using d As New Dialogs() With {.Answer = AddressOf Yes}, f As frmAllocate = Open()
             Exec("INSERT INTO Budget (BudgetID) VALUES ('B1')")
             Exec("INSERT INTO BudgetActivity (BudgetID, EmployeeID, ActivityID, BADescription, BAHours) VALUES ('B1', 'E1', 'A1', 'Design', 12)")
             Exec("INSERT INTO BudgetActivity (BudgetID, EmployeeID, ActivityID, BADescription, BAHours) VALUES ('B1', 'E2', 'A1', 'Review', 30)")
@@ -245,7 +245,7 @@ Public Class AllocateTests
 
     <Fact>
     Public Sub J6_AProjectWithoutBudgetSaysSo()
-        Using f As frmAllocate = Open(), d As New Dialogs()
+        Using d As New Dialogs(), f As frmAllocate = Open()
             Pick(f, "P2")
             Tool(f, "kBudget")
             Assert.True(d.Saw("There is no assigned Budget for this Project"))
@@ -254,7 +254,7 @@ Public Class AllocateTests
 
     <Fact>
     Public Sub J7_TasksAreMailedAsCalendarInvites()
-        Using f As frmAllocate = Open(), d As New Dialogs()
+        Using d As New Dialogs(), f As frmAllocate = Open()
             Dim ls_Pickup As String = IO.Path.Combine(IO.Path.GetTempPath(), "VelroVioTests", Guid.NewGuid().ToString("N"))
             IO.Directory.CreateDirectory(ls_Pickup)
             Exec("INSERT INTO BQSTABLE (ParamName, ParamValue) VALUES ('EMAIL_PICKUPFOLDER', ?)", ls_Pickup)
@@ -272,7 +272,7 @@ Public Class AllocateTests
 
     <Fact>
     Public Sub J7_NoMailWithNothingSelected()
-        Using f As frmAllocate = Open(), d As New Dialogs()
+        Using d As New Dialogs(), f As frmAllocate = Open()
             AddLine("E1", #12/7/2026#, #12/10/2026#)
             Pick(f, "P1")
             f.gridEmployeeProjectData.ActiveRow = Nothing
@@ -286,7 +286,7 @@ Public Class AllocateTests
         Dim ls_Flavor As String = gs_ProdFlavor
         Try
             gs_ProdFlavor = "ENT"
-            Using f As frmAllocate = Open(), d As New Dialogs()
+            Using d As New Dialogs(), f As frmAllocate = Open()
                 Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
                 Pick(f, "P1")
                 d.Answer = Sub(box)
@@ -313,7 +313,7 @@ Public Class AllocateTests
         Dim ls_Flavor As String = gs_ProdFlavor
         Try
             gs_ProdFlavor = "PRO"
-            Using f As frmAllocate = Open(), d As New Dialogs()
+            Using d As New Dialogs(), f As frmAllocate = Open()
                 Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
                 Pick(f, "P1")
                 Raise(f, "gridEmployeeProjectData_ClickCell", f.gridEmployeeProjectData, New ClickCellEventArgs(Row(f, a).Cells("HasNotification")))
@@ -326,7 +326,7 @@ Public Class AllocateTests
 
     <Fact>
     Public Sub J9_TheMemoIsSavedAsRtfWithItsLine()
-        Using f As frmAllocate = Open(), d As New Dialogs()
+        Using d As New Dialogs(), f As frmAllocate = Open()
             Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
             Pick(f, "P1")
             f.gridEmployeeProjectData.ActiveRow = Row(f, a)
@@ -352,7 +352,7 @@ Public Class AllocateTests
             Next
             gi_AllocateHoursUnits(9) = 0
             Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
-            Using f As New frmAllocate
+            Using d As New Dialogs(), f As New frmAllocate
                 f.Show()
                 f.cmbViewBy.Value = gs_Project_CusLabels(0)
                 Pick(f, "P1")
@@ -367,7 +367,7 @@ Public Class AllocateTests
 
     <Fact>
     Public Sub J10_DraggingABarTwoDaysMovesTheLineTwoDays()
-        Using f As frmAllocate = Open(), d As New Dialogs()
+        Using d As New Dialogs(), f As frmAllocate = Open()
             Dim a As Guid = AddLine("E1", #12/7/2026#, #12/9/2026#)
             Pick(f, "P1")
             If Not f.pnlGANTT.Visible Then Tool(f, "kGANTTView")
@@ -378,6 +378,42 @@ Public Class AllocateTests
             Assert.Empty(d.Seen)
             Assert.Equal(#12/9/2026#, CDate(Scalar("SELECT StartDate FROM EmployeeProjectData WHERE LineID = ?", a)))
             Assert.Equal(#12/11/2026#, CDate(Scalar("SELECT EndDate FROM EmployeeProjectData WHERE LineID = ?", a)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J10_ZoomStepsThroughDaysToWeeksAndBack()
+        Using d As New Dialogs(), f As frmAllocate = Open()
+            Dim lo As Infragistics.Win.UltraWinSchedule.DateInterval = f.gvGANTT.TimelineSettings.PrimaryInterval
+            lo.Interval = 4 : lo.IntervalUnits = Infragistics.Win.UltraWinSchedule.DateIntervalUnits.Days
+            Tool(f, "kZoomOut")
+            Assert.Equal(Infragistics.Win.UltraWinSchedule.DateIntervalUnits.Weeks, f.gvGANTT.TimelineSettings.PrimaryInterval.IntervalUnits)
+            Tool(f, "kZoomIn")
+            Assert.Equal(Infragistics.Win.UltraWinSchedule.DateIntervalUnits.Days, f.gvGANTT.TimelineSettings.PrimaryInterval.IntervalUnits)
+            Assert.Equal(4, f.gvGANTT.TimelineSettings.PrimaryInterval.Interval)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J10_PrintingTheChartWithoutAPrinterSaysSo()
+        Using d As New Dialogs(), f As frmAllocate = Open()
+            Pick(f, "P1")
+            Tool(f, "kPrintGanttView")
+            Assert.Equal(System.Drawing.Printing.PrinterSettings.InstalledPrinters.Count = 0, d.Saw("No printers are installed."))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J11_AStartInsideAnotherTaskOfTheEmployeeWarns()
+        Using d As New Dialogs(), f As frmAllocate = Open()
+            AddLine("E1", #12/7/2026#, #12/11/2026#, "P2")
+            Pick(f, "P1")
+            f.chkConflict.Checked = True
+            Tool(f, "kAddNew")
+            PickCell(f, f.cmbEmployeeIDForGrid, "EmployeeID", "E1")
+            f.gridEmployeeProjectData.ActiveRow.Cells("StartDate").Value = #12/9/2026#
+            Assert.True(d.Saw("There is already a task assigned to E1 that conflicts with this task."))
+            Assert.True(d.Saw("P2 | A1 | Hours: 8"))
         End Using
     End Sub
 
