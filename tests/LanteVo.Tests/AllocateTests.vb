@@ -417,4 +417,71 @@ Public Class AllocateTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub J12_AnOverbookedWeekIsRedOnTheCapacityCalendar()
+        Dim ls_Flavor As String = gs_ProdFlavor
+        Try
+            gs_ProdFlavor = "ENT"
+            Using d As New Dialogs(), f As frmAllocate = Open()
+                AddLine("E1", Monday, Monday.AddDays(4))
+                Exec("UPDATE EmployeeProjectData SET Units = 50")
+                f.cmbDate.Value = Monday
+                f.cmbViewByCal.Value = gs_Employee_CusLabels(0) & ", Hours"
+                f.UltraTabControl1.SelectedTab = f.UltraTabControl1.Tabs("kCalView")
+                Dim lr As UltraGridRow = f.gridCalView.Rows.Cast(Of UltraGridRow)().Single(Function(r) CStr(r.Cells("EmployeeID").Value) = "E1")
+                Assert.Equal(50.0, CDbl(lr.Cells("COL1").Value))
+                Assert.NotNull(lr.Cells("COL1").Appearance.ImageBackground)
+                Assert.Null(lr.Cells("COL2").Appearance.ImageBackground)
+                Assert.Empty(d.Seen)
+            End Using
+        Finally
+            gs_ProdFlavor = ls_Flavor
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J12_TheCalendarNeedsProOrEnterprise()
+        Dim ls_Flavor As String = gs_ProdFlavor
+        Try
+            gs_ProdFlavor = "BAS"
+            Using d As New Dialogs(), f As frmAllocate = Open()
+                f.UltraTabControl1.SelectedTab = f.UltraTabControl1.Tabs("kCalView")
+                Assert.True(d.Saw("This feature is not available in the current version."))
+                Assert.NotEqual("kCalView", f.UltraTabControl1.SelectedTab.Key)
+            End Using
+        Finally
+            gs_ProdFlavor = ls_Flavor
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J13_TheProjectsAllocationReportIsPreviewed()
+        Using d As New Dialogs(), f As frmAllocate = Open()
+            Pick(f, "P1")
+            d.Answer = Sub(box)
+                           Dim r As frmSelectReport = TryCast(box, frmSelectReport)
+                           If r Is Nothing Then Exit Sub
+                           r.lstReports.SelectedIndex = 0
+                           r.cmdOK.PerformClick()
+                       End Sub
+            Tool(f, "kPrint")
+            Dim lf As Form = Application.OpenForms.Cast(Of Form)().Single(Function(x) x.Text = "Report - Project Allocation Units Summary")
+            Try
+                Assert.Contains("{EmployeeProjectData.ProjectID}='P1'", lf.Controls("txtReport").Text)
+            Finally
+                lf.Close()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J13_CancellingThePickerPrintsNothing()
+        Using d As New Dialogs(), f As frmAllocate = Open()
+            Pick(f, "P1")
+            Tool(f, "kPrint")
+            Assert.Equal("", gs_SelectedRptPath)
+            Assert.DoesNotContain(Application.OpenForms.Cast(Of Form)(), Function(x) x.Text.StartsWith("Report - "))
+        End Using
+    End Sub
+
 End Class
