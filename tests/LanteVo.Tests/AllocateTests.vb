@@ -59,7 +59,7 @@ Public Class AllocateTests
     End Sub
 
     ''' <summary>Runs one of the form's own event handlers, as the control would raise it.</summary>
-    Private Shared Sub Raise(ByVal f As frmAllocate, ByVal handler As String, ByVal sender As Object, ByVal e As Object)
+    Private Shared Sub Raise(ByVal f As Form, ByVal handler As String, ByVal sender As Object, ByVal e As Object)
         f.GetType().GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(f, {sender, e})
     End Sub
 
@@ -481,6 +481,31 @@ Public Class AllocateTests
             Tool(f, "kPrint")
             Assert.Equal("", gs_SelectedRptPath)
             Assert.DoesNotContain(Application.OpenForms.Cast(Of Form)(), Function(x) x.Text.StartsWith("Report - "))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J14_AProjectQuickAddedFromThePickerIsPicked()
+        ' Without a main window shown, the screens open as windows of their own.
+        Dim lb_NonMdi As Boolean = gb_NonMdi
+        gb_NonMdi = True
+        Using d As New Dialogs(frmProject.DefInstance.GetType()), f As frmAllocate = Open()
+            d.Answer = Sub(box) If box.Controls.OfType(Of TextBox)().Any() Then box.Controls.OfType(Of TextBox)().First().Text = "P3" : box.AcceptButton.PerformClick()
+            f.cmbEmpPrj.SelectedRow = f.cmbEmpPrj.Rows(0)
+            Raise(f, "cmbEmpPrj_AfterCloseUp", f.cmbEmpPrj, EventArgs.Empty)
+            Dim p As frmProject = frmProject.DefInstance
+            Try
+                Dim lo_Data As clsScreenData = CType(p.GetType().GetField("fo_Data", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(p), clsScreenData)
+                lo_Data.Table.Rows(0)("ProjectName") = "Three"
+                lo_Data.Table.Rows(0)("ProjectStatus") = "Active"
+                Raise(p, "TB_ToolClick", p.TB, New ToolClickEventArgs(p.TB.Tools("kSave"), Nothing))
+                Raise(f, "frmAllocate_Activated", f, EventArgs.Empty)
+                Assert.Equal("P3", CStr(f.cmbEmpPrj.Value))
+                Assert.NotNull(f.cmbEmpPrj.SelectedRow)
+            Finally
+                p.Close()
+                gb_NonMdi = lb_NonMdi
+            End Try
         End Using
     End Sub
 
