@@ -489,7 +489,7 @@ Public Class AllocateTests
         ' Without a main window shown, the screens open as windows of their own.
         Dim lb_NonMdi As Boolean = gb_NonMdi
         gb_NonMdi = True
-        Using d As New Dialogs(frmProject.DefInstance.GetType()), f As frmAllocate = Open()
+        Using d As New Dialogs(), f As frmAllocate = Open()
             d.Answer = Sub(box) If box.Controls.OfType(Of TextBox)().Any() Then box.Controls.OfType(Of TextBox)().First().Text = "P3" : box.AcceptButton.PerformClick()
             f.cmbEmpPrj.SelectedRow = f.cmbEmpPrj.Rows(0)
             Raise(f, "cmbEmpPrj_AfterCloseUp", f.cmbEmpPrj, EventArgs.Empty)
