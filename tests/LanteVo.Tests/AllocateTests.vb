@@ -509,4 +509,61 @@ Public Class AllocateTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Rule_ItemAndUnitsAreRequiredAndTheLineTurnsYellow()
+        Using d As New Dialogs(), f As frmAllocate = Open()
+            Pick(f, "P1")
+            Tool(f, "kAddNew")
+            Dim grid As UltraGrid = f.gridEmployeeProjectData
+            PickCell(f, f.cmbEmployeeIDForGrid, "EmployeeID", "E1")
+            grid.ActiveRow.Update()
+            Assert.True(d.Saw("Item ID is a required field."))
+            PickCell(f, f.cmbItemIDForGrid, "ID", "A1")
+            grid.ActiveRow.Update()
+            Assert.True(d.Saw("Units is a required field."))
+            Assert.Equal(Color.FromArgb(251, 230, 148), grid.ActiveRow.Appearance.BackColor)
+            Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM EmployeeProjectData")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Rule_AnEndOnTheWeekendMovesToMonday()
+        Using d As New Dialogs(), f As frmAllocate = Open()
+            Pick(f, "P1")
+            Tool(f, "kAddNew")
+            Dim grid As UltraGrid = f.gridEmployeeProjectData
+            grid.ActiveRow.Cells("Units").Value = 16
+            grid.ActiveRow.Cells("StartDate").Value = #12/11/2026#
+            grid.ActiveCell = grid.ActiveRow.Cells("EndDate")
+            Assert.Equal(#12/14/2026#, CDate(grid.ActiveRow.Cells("EndDate").Value))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Rule_AnEmptyStartIsTheNextBusinessDay()
+        Using d As New Dialogs(), f As frmAllocate = Open()
+            Pick(f, "P1")
+            Tool(f, "kAddNew")
+            Dim grid As UltraGrid = f.gridEmployeeProjectData
+            grid.ActiveCell = grid.ActiveRow.Cells("StartDate")
+            Dim ld As Date = Today.AddDays(1)
+            If ld.DayOfWeek = DayOfWeek.Saturday Then ld = ld.AddDays(2)
+            If ld.DayOfWeek = DayOfWeek.Sunday Then ld = ld.AddDays(1)
+            Assert.Equal(ld, CDate(grid.ActiveRow.Cells("StartDate").Value))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Rule_CompletingATaskTellsThoseWhoWatchIt()
+        Using d As New Dialogs(), f As frmAllocate = Open()
+            Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
+            Exec("INSERT INTO NotificationMembers (NotificationID, LinkedRecordID, EntryType, EmployeeID, IsGroup, NotifyUpon, NotificationMethod) VALUES (?, ?, 1, 'E2', 0, 2, 0)", Guid.NewGuid(), "{" & a.ToString & "}")
+            Pick(f, "P1")
+            f.gridEmployeeProjectData.ActiveRow = Row(f, a)
+            f.gridEmployeeProjectData.ActiveRow.Cells("PercentComplete").Value = 100
+            f.gridEmployeeProjectData.ActiveRow.Update()
+            Assert.Contains("Below Task has been completed", CStr(Scalar("SELECT MessageText FROM Messages WHERE SentTo = 'E2'")))
+        End Using
+    End Sub
+
 End Class
