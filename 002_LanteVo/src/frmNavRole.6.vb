@@ -27,7 +27,7 @@ Partial Public Class frmNavRole
     ''' t_FillTreeNode, started by New, it waits until Load has finished and then runs again on
     ''' the form's thread (fp_CallFillDate), where the controls are filled.
     ''' </summary>
-    Private Sub fp_FillData()
+    Friend Sub fp_FillData()
         If Thread.CurrentThread Is t_FillTreeNode Then
             Do While (fb_FormLoading OrElse Not IsHandleCreated) AndAlso Not IsDisposed
                 Thread.Sleep(100)
