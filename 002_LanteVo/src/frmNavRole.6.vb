@@ -15,17 +15,16 @@ Partial Public Class frmNavRole
         For Each lo_Link As LinkLabel In New LinkLabel() {lnk1, lnk2, lnk3, lnk4, lnk5, lnk6, lnk7, lnk8, lnk9, lnk10, lnk11, lnk12}
             lo_Link.AutoSize = True
         Next
-        ' The messages and reminders fill their groups when these open (the group box stand-in
-        ' leaves a panel where the designer parked it while folded).
+        ' The messages fill their group when it opens (the group box stand-in leaves the panel
+        ' where the designer parked it while folded).
         UltraExpandableGroupBoxPanel2.Dock = DockStyle.Fill
-        UltraExpandableGroupBoxPanel3.Dock = DockStyle.Fill
         MyBase.OnLoad(e)
     End Sub
 
     ''' <summary>
-    ''' Fills the workflow panel: the approvals tree, the messages grid and the reminders. On
-    ''' t_FillTreeNode, started by New, it waits until Load has finished and then runs again on
-    ''' the form's thread (fp_CallFillDate), where the controls are filled.
+    ''' Fills the workflow panel: the approvals tree and the messages grid. On t_FillTreeNode,
+    ''' started by New, it waits until Load has finished and then runs again on the form's thread
+    ''' (fp_CallFillDate), where the controls are filled.
     ''' </summary>
     Friend Sub fp_FillData()
         If Thread.CurrentThread Is t_FillTreeNode Then
@@ -54,13 +53,6 @@ Partial Public Class frmNavRole
             fp_FillMessages()
         Catch ex As Exception
         End Try
-        ' The user's reminders are shown in the Reminders group, as the reminders screen has them.
-        If objReminder Is Nothing AndAlso gvi_NumOfPaidUsers > 1 AndAlso _
-           clsScreenData.gf_Allowed(gi_ReminderSec, 0) AndAlso clsScreenData.gf_Allowed(gi_MainSec, 34) Then
-            objReminder = New frmReminder With {.TopLevel = False, .FormBorderStyle = Windows.Forms.FormBorderStyle.None, .Dock = DockStyle.Fill}
-            UltraExpandableGroupBoxPanel3.Controls.Add(objReminder)
-            objReminder.Show()
-        End If
     End Sub
 
     ''' <summary>
