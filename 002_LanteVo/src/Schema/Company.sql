@@ -579,3 +579,91 @@ CREATE TABLE CheckDetails (
   CheckNumber TEXT COLLATE NOCASE,
   CheckDate DATETIME
 );
+
+CREATE TABLE Messages (
+  MessageID GUID COLLATE JETGUID PRIMARY KEY,
+  SentTo TEXT COLLATE NOCASE,
+  SentFrom TEXT COLLATE NOCASE,
+  MessageText LONGTEXT COLLATE NOCASE,
+  ActionType LONG,
+  SentOn DATETIME,
+  IsRead SHORT DEFAULT 0
+);
+
+CREATE TABLE Reminders (
+  ReminderID GUID COLLATE JETGUID PRIMARY KEY,
+  EmployeeID TEXT COLLATE NOCASE,
+  ReminderDate DATETIME,
+  Subject TEXT COLLATE NOCASE
+);
+
+CREATE TABLE Terms (
+  TermsID TEXT COLLATE NOCASE PRIMARY KEY
+);
+
+-- A rate line's LineID is made by the database when the insert leaves it out (as a fee
+-- schedule wizard's inserts do), like Jet's replication-ID AutoNumber.
+CREATE TABLE FeeScheduleDetail (
+  LineID GUID COLLATE JETGUID PRIMARY KEY DEFAULT (lower(hex(randomblob(4)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(6)))),
+  FSID TEXT COLLATE NOCASE,
+  ActivityID TEXT COLLATE NOCASE,
+  EmployeeID TEXT COLLATE NOCASE,
+  Rate CURRENCY
+);
+
+CREATE TABLE FeeScheduleDetailExp (
+  LineID GUID COLLATE JETGUID PRIMARY KEY DEFAULT (lower(hex(randomblob(4)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(6)))),
+  FSExpID TEXT COLLATE NOCASE,
+  ExpID TEXT COLLATE NOCASE,
+  Rate CURRENCY
+);
+
+CREATE TABLE Estimate (
+  EstimateID TEXT COLLATE NOCASE PRIMARY KEY
+);
+
+CREATE TABLE EstimateActivity (
+  LineID GUID COLLATE JETGUID PRIMARY KEY,
+  EstimateID TEXT COLLATE NOCASE,
+  EmployeeID TEXT COLLATE NOCASE,
+  ActivityID TEXT COLLATE NOCASE,
+  EAHours DOUBLE
+);
+
+CREATE TABLE EstimateExpense (
+  LineID GUID COLLATE JETGUID PRIMARY KEY,
+  EstimateID TEXT COLLATE NOCASE,
+  EmployeeID TEXT COLLATE NOCASE,
+  ExpID TEXT COLLATE NOCASE,
+  EEUnits DOUBLE
+);
+
+CREATE TABLE ProjectGroupDetail (
+  PGID TEXT COLLATE NOCASE,
+  ProjectID TEXT COLLATE NOCASE,
+  PRIMARY KEY (PGID, ProjectID)
+);
+
+CREATE TABLE ProjectJournalType (
+  JournalType LONG PRIMARY KEY,
+  JournalTypeName TEXT COLLATE NOCASE
+);
+
+CREATE TABLE ProjectJournal (
+  JournalID GUID COLLATE JETGUID PRIMARY KEY,
+  ProjectID TEXT COLLATE NOCASE,
+  EmployeeID TEXT COLLATE NOCASE,
+  JournalType LONG,
+  LinkID TEXT COLLATE NOCASE,
+  JournalDate DATETIME,
+  JournalMemo LONGTEXT COLLATE NOCASE
+);
+
+CREATE TABLE BillingSchedule (
+  BSID GUID COLLATE JETGUID PRIMARY KEY,
+  ProjectID TEXT COLLATE NOCASE,
+  BSDate DATETIME,
+  BSDescription TEXT COLLATE NOCASE,
+  BSAmount CURRENCY,
+  BSBilled SHORT DEFAULT 0
+);
