@@ -1,6 +1,7 @@
 -- The company database: one SQLite file per company, reached through the OLE DB stand-in
 -- (stubs/OleDb) as a Jet database. Each statement ends with a semicolon, and no other semicolon
--- appears, so the script can be run piece by piece split on semicolons.
+-- appears, so the script can be run piece by piece split on semicolons. The tables come first,
+-- then the rows every new company starts with.
 -- Types: TEXT (text, compared without regard to case), LONGTEXT (memo), GUID, DATETIME (Jet day
 -- numbers), CURRENCY, DOUBLE, SHORT (Jet Integer, -1/0 for yes/no flags), LONG (Jet Long).
 
@@ -667,3 +668,33 @@ CREATE TABLE BillingSchedule (
   BSAmount CURRENCY,
   BSBilled SHORT DEFAULT 0
 );
+
+-- The account types (their numbers are the account types of the accounting programs the lists are
+-- exchanged with: 2 bank, 5 equity, 12 other current asset ...); income and expense types are left
+-- off the balance sheet.
+INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (0, 'Accounts Payable', 0);
+INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (1, 'Accounts Receivable', 0);
+INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (2, 'Bank', 0);
+INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (3, 'Cost of Goods Sold', -1);
+INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (4, 'Credit Card', 0);
+INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (5, 'Equity', 0);
+INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (6, 'Expense', -1);
+INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (7, 'Fixed Asset', 0);
+INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (8, 'Income', -1);
+INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (9, 'Long Term Liability', 0);
+INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (10, 'Non-Posting', -1);
+INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (11, 'Other Asset', 0);
+INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (12, 'Other Current Asset', 0);
+INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (13, 'Other Current Liability', 0);
+INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (14, 'Other Expense', -1);
+INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (15, 'Other Income', -1);
+
+-- The fixed accounts the program books to (mdlGDatabase: cUnDepositedFundAccount,
+-- cDefaultRetainerLiabilityAccount, cMainServiceTax, cServiceTax, cMainExpenseTax, cExpenseTax);
+-- as system accounts they are not deleted, merged or retyped.
+INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, AccountLevel, IsInActive, ExcludeFromBalanceSheet, IsSystemType) VALUES ('12000', 12, 'Undeposited Funds', 0, 0, 0, -1);
+INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, AccountLevel, IsInActive, ExcludeFromBalanceSheet, IsSystemType) VALUES ('24000', 13, 'Retainer Liability', 0, 0, 0, -1);
+INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, AccountLevel, IsInActive, ExcludeFromBalanceSheet, IsSystemType) VALUES ('25500', 13, 'Main Service Tax', 0, 0, 0, -1);
+INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, AccountLevel, IsInActive, ExcludeFromBalanceSheet, IsSystemType) VALUES ('25510', 13, 'Service Tax', 0, 0, 0, -1);
+INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, AccountLevel, IsInActive, ExcludeFromBalanceSheet, IsSystemType) VALUES ('25600', 13, 'Main Expense Tax', 0, 0, 0, -1);
+INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, AccountLevel, IsInActive, ExcludeFromBalanceSheet, IsSystemType) VALUES ('25610', 13, 'Expense Tax', 0, 0, 0, -1);
