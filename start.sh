@@ -1,0 +1,9 @@
+#!/usr/bin/env bash
+# Builds the program and starts it under Mono; without a display it runs inside Xvfb.
+set -euo pipefail
+cd "$(dirname "$0")"
+dotnet build 002_LanteVo/src/LanteVo.vbproj -nologo -clp:ErrorsOnly
+cd bin
+export MONO_IOMAP=all
+if [ -n "${DISPLAY:-}" ]; then exec mono LanteVo.exe "$@"; fi
+exec xvfb-run -a -s "-screen 0 1280x1024x24" mono LanteVo.exe "$@"
