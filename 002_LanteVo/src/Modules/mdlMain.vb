@@ -9,15 +9,7 @@ Partial Module mdlMain
     ''' <summary>Screens are separate windows instead of children of the main window.</summary>
     Public gb_NonMdi As Boolean = False
 
-    ''' <summary>The open windows that are not children of the main window.</summary>
-    Public ReadOnly Property Forms() As FormsCollection
-        Get
-            Dim lc As New FormsCollection
-            For Each lf As Form In Application.OpenForms
-                If lf.MdiParent Is Nothing AndAlso Not lf.IsMdiContainer Then lc.Add(lf)
-            Next
-            Return lc
-        End Get
-    End Property
+    ''' <summary>The open timer windows: each joins it when it loads and leaves it when it closes (frmTimer).</summary>
+    Public ReadOnly Forms As New FormsCollection
 
 End Module
