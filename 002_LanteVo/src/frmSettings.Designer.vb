@@ -30,7 +30,7 @@ Partial Class frmSettings
         'TB
         '
         Me.TB.DockWithinContainer = Me
-        clsScreenData.gp_AddToolbar(Me.TB, "kNew", "&New Setting", "kNewLabel", "New &Label", "kSave", "&Save", "kDelete", "&Delete", "kClose", "&Close")
+        clsScreenData.gp_AddToolbar(Me.TB, "kNew", "&New Setting", "kNewLabel", "New &Label", "kSave", "&Save", "kDelete", "&Delete", "kCustomLists", "Custom &Lists...", "kDCAAPassword", "DCAA &Password...", "kClose", "&Close")
         '
         'gridSettings
         '
