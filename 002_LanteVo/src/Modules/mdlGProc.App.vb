@@ -209,9 +209,39 @@ Partial Module mdlGProc
         End Try
     End Function
 
-    ''' <summary>Checking for program updates: there is no update service for this installation.</summary>
+    ''' <summary>
+    ''' Checks for a program update at the address the company setting GENERAL/UPDATEURL names
+    ''' (none is set by default): its notice, the address of the release on the first line and the
+    ''' message after it, is shown in frmUpdate. Asked again while frmUpdate is open (its
+    ''' Download), the release's address is opened.
+    ''' </summary>
     Public Sub gp_GetUpdates(ByVal pbSilent As Boolean)
-        If Not pbSilent Then MessageBox.Show("No update service is set up for this installation of " & My.Resources.ApplicationName & ".", My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Dim ls_URL As String = gf_GetSettings("GENERAL", "UPDATEURL", "String", "") & ""
+        If ls_URL = "" Then
+            If Not pbSilent Then MessageBox.Show("No update service is set up for this installation of " & My.Resources.ApplicationName & ".", My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Exit Sub
+        End If
+        Dim ls_Doc As String = (gf_GetWebDoc(ls_URL, False, "", 0, "", "", "", Not pbSilent, 10000) & "").Replace(vbCr, "").Trim
+        If ls_Doc = "" Then
+            If Not pbSilent Then MessageBox.Show("No update is available.", My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Exit Sub
+        End If
+        Dim li As Integer = ls_Doc.IndexOf(vbLf)
+        Dim ls_Link As String = If(li < 0, ls_Doc, ls_Doc.Substring(0, li)).Trim
+        Dim lOpen As frmUpdate = TryCast(Application.OpenForms("frmUpdate"), frmUpdate)
+        If lOpen IsNot Nothing Then
+            Try
+                gp_RunProcess(ls_Link)
+            Catch ex As Exception
+                gp_ExceptionHandler(ex, False, False)
+            End Try
+            Exit Sub
+        End If
+        Dim lf As New frmUpdate
+        lf.txtMessage.Text = If(li < 0, "", ls_Doc.Substring(li + 1).Trim)
+        lf.lblLink.Tag = ls_Link
+        lf.ShowDialog()
+        lf.Dispose()
     End Sub
 
     ''' <summary>Starts the timesheet wizard program (BQTSWiz2013.exe in the program folder) when it is installed.</summary>
