@@ -300,9 +300,10 @@ Partial Public Class frmMain
                 GetDataFromQB(4)
             Case "mnuQBGetFExpCodes"
                 GetDataFromQB(5)
-            Case "mnuQBSendAll", "mnuQBSendEmployee", "mnuQBSendClients", "mnuQBSendProjects", "mnuQBSendActivity", "mnuQBSendExpense", "mnuQBSendTimeEntries", _
-                 "mnuQBGetFJobExp", "mnuQBGetFTimeEntries"
-                ' The QuickBooks bridge only brings lists in.
+            Case "mnuQBSendAll", "mnuQBSendEmployee", "mnuQBSendClients", "mnuQBSendProjects", "mnuQBSendActivity", "mnuQBSendExpense"
+                SendDataToQB(e.Tool.Key)
+            Case "mnuQBSendTimeEntries", "mnuQBGetFJobExp", "mnuQBGetFTimeEntries"
+                ' The QuickBooks bridge exchanges lists only, no transactions.
                 MsgBox("This feature is not available in the current version", MsgBoxStyle.Information, My.Resources.ApplicationName)
         End Select
     End Sub

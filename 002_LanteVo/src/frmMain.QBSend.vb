@@ -27,16 +27,17 @@ Partial Public Class frmMain
             Case Else : li_Table = enTables.GetAllList
         End Select
 
-        If g_objBQQB Is Nothing Then
-            lo_QB = New BQQBClient2013.CBQQBBridge
-            lo_QB.IsQBSingleMode = CBool(GetRegistrySettings.gf_GetRegSetting("BQ2013", "GENERAL", "QBFileModeSingle", "0"))
-            lo_QB.ConnectString = gs_ConnectString
-            lo_QB.HelpFilePath = gsHelpFilePath
-            lo_QB.HelpID = 119
-            If Not lo_QB.ConnectToQB(True) Then Return False
-        Else
-            lo_QB = g_objBQQB
-        End If
+        ' Set up as GetDataFromQB sets it up, so that both reach the same QuickBooks file.
+        lo_QB = If(g_objBQQB, New BQQBClient2013.CBQQBBridge)
+        lo_QB.UseBQSTable = True
+        lo_QB.ConnectString = gs_ConnectString
+        lo_QB.BQSettingsPath = Application.StartupPath & "\Sample_Datafile2009.bqs"
+        lo_QB.IsQBSingleMode = CBool(GetRegistrySettings.gf_GetRegSetting("BQ2013", "GENERAL", "QBFileModeSingle", "0"))
+        lo_QB.IsSilentMode = False
+        lo_QB.UsePreferencesBQ = True
+        lo_QB.HelpFilePath = gsHelpFilePath
+        lo_QB.HelpID = 119
+        If g_objBQQB Is Nothing AndAlso Not lo_QB.ConnectToQB(True) Then Return False
         Try
             System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
             lb_Ret = lo_QB.SendDataToQB(li_Table)
