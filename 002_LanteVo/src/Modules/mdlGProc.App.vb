@@ -53,18 +53,22 @@ Partial Module mdlGProc
         Next
         gs_Company_CusLabels(21) = "Check"
         Dim ls_Off As String = gf_GetRegSetting("BQ2013", "GENERAL", "CustomLabelsOff", "0")
-        If ls_Off = "1" OrElse ls_Off.ToUpper = "TRUE" OrElse ls_Off = "-1" Then Exit Sub
-        Try
-            For Each lRow As DataRow In gf_GetDataTable("SELECT ScreenName, FieldNo, Caption FROM CustomLabel WHERE Caption IS NOT NULL", Nothing).Rows
-                Dim ls_Screen As String = CStr(lRow("ScreenName") & "")
-                Dim li As Integer = CInt(Val(lRow("FieldNo") & ""))
-                If la.ContainsKey(ls_Screen) AndAlso (psWhich = "ALL" OrElse String.Equals(psWhich, ls_Screen, StringComparison.OrdinalIgnoreCase)) _
-                        AndAlso li >= 0 AndAlso li < la(ls_Screen).Length AndAlso CStr(lRow("Caption")).Trim <> "" Then
-                    la(ls_Screen)(li) = CStr(lRow("Caption")).Trim
-                End If
-            Next
-        Catch ex As Exception
-        End Try
+        If Not (ls_Off = "1" OrElse ls_Off.ToUpper = "TRUE" OrElse ls_Off = "-1") Then
+            Try
+                For Each lRow As DataRow In gf_GetDataTable("SELECT ScreenName, FieldNo, Caption FROM CustomLabel WHERE Caption IS NOT NULL", Nothing).Rows
+                    Dim ls_Screen As String = CStr(lRow("ScreenName") & "")
+                    Dim li As Integer = CInt(Val(lRow("FieldNo") & ""))
+                    If la.ContainsKey(ls_Screen) AndAlso (psWhich = "ALL" OrElse String.Equals(psWhich, ls_Screen, StringComparison.OrdinalIgnoreCase)) _
+                            AndAlso li >= 0 AndAlso li < la(ls_Screen).Length AndAlso CStr(lRow("Caption")).Trim <> "" Then
+                        la(ls_Screen)(li) = CStr(lRow("Caption")).Trim
+                    End If
+                Next
+            Catch ex As Exception
+            End Try
+        End If
+        ' The open main window's menus take the labels (after another company or user, too).
+        Dim lf_Main As frmMain = Application.OpenForms.OfType(Of frmMain)().FirstOrDefault()
+        If lf_Main IsNot Nothing Then lf_Main.fp_DisplayCustomLabels()
     End Sub
 
     ''' <summary>Takes the amount format of the current culture (digits after the decimal point).</summary>
