@@ -82,7 +82,16 @@ Partial Module mdlMain
         ' Show runs frmMain_Load to its end; the rest of the start-up needs the loaded window.
         lf_Main.Show()
         lp_FinishStartup(lf_Main)
-        System.Windows.Forms.Application.Run(lf_Main)
+        ' The run ends when the main window goes. Its closing code disposes it and the click that
+        ' closed it still reaches frmMain.DefInstance afterwards, which makes a new, hidden one:
+        ' the disposed window must no longer be the run's main form then, as Mono's menus take
+        ' their owner from it.
+        Dim lo_Run As New ApplicationContext(lf_Main)
+        AddHandler lf_Main.Disposed, Sub()
+                                         lo_Run.MainForm = Nothing
+                                         lo_Run.ExitThread()
+                                     End Sub
+        System.Windows.Forms.Application.Run(lo_Run)
     End Sub
 
     '*******************************************************************************
