@@ -422,12 +422,15 @@ Partial Public Class frmMain
             ps_Path = diaFileOpen.FileName
         End If
 
+        ' The currency in use, read (once per run) while the company it comes from is open.
+        Dim ls_Currency As String = BQGlobal.CurrencySymbol
         li_RV = gf_OpenCompanyFile(ps_Path)
         If li_RV <> 0 Then
             MessageBox.Show("Unable to open database " & ps_Path & vbLf & "Not a " & My.Resources.ApplicationName & " Data file", My.Resources.ApplicationName, MessageBoxButtons.OK)
             Return li_RV
         End If
         gp_GetCompanyInfo(True)
+        lp_CheckHomeCurrency(ls_Currency)
 
         li_RV = gf_LicKeyCheck60()
         If li_RV = 999 Then
@@ -444,6 +447,15 @@ Partial Public Class frmMain
         sbFrmMain.Items(1).ToolTipText = sbFrmMain.Items(1).Text
         Return li_RV
     End Function
+
+    '*******************************************************************************
+    'Effect: amounts keep the currency in use (BQGlobal reads it once a run), so a company
+    '        whose home currency (setting CURRENCY_SYMBOL) differs needs a restart, which
+    '        MainMenu_ToolClick asks for after the click that opened it.
+    '*******************************************************************************
+    Private Sub lp_CheckHomeCurrency(ByVal ps_InUse As String)
+        gb_AskForRestart = (gf_GetSettings("CURRENCY", "SYMBOL", "String", Globalization.NumberFormatInfo.CurrentInfo.CurrencySymbol) <> ps_InUse)
+    End Sub
 
     '*******************************************************************************
     'Effect: File > New > Company File: creates a company file from the schema, opens it
@@ -501,12 +513,14 @@ Partial Public Class frmMain
         Dim ls_PrevProvider As String = gs_DataProvider
         Dim ls_PrevDir As String = gs_DBDir
 
+        Dim ls_Currency As String = BQGlobal.CurrencySymbol
         Dim lf_SSDB As New frmSSDB
         lf_SSDB.upsize = False
         lf_SSDB.Type = ps_Type
         lf_SSDB.ShowDialog()
         If lf_SSDB.success AndAlso gf_OpenSQLCompany() Then
             gp_GetCompanyInfo(False)
+            lp_CheckHomeCurrency(ls_Currency)
             dbSet()
         ElseIf ls_PrevProvider.ToUpper = "JET" Then
             gf_OpenCompanyFile(ls_PrevDir)

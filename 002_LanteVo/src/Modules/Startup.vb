@@ -116,6 +116,9 @@ Partial Module mdlMain
             If GetRegistrySettings.gf_GetRegSetting("BQ2013", "GENERAL", "START_REMINDER", "0") <> "0" Then
                 lf_Main.fp_viewReminders()
             End If
+            ' Recurring schedules due today are offered once at start; TmrMain offers them again
+            ' each new day.
+            lf_Main.tmrRecurring.Enabled = True
         Catch ex As Exception
             gp_ExceptionHandler(ex, False, False)
         End Try

@@ -242,10 +242,14 @@ Partial Module mdlGProc
         End Try
     End Sub
 
-    ''' <summary>Starts a program, document or web address.</summary>
+    ''' <summary>Opens a document or web address with the system's opener (xdg-open where there is no Windows shell).</summary>
     Public Sub gp_RunProcess(ByVal psTarget As String)
         If psTarget Is Nothing OrElse psTarget.Trim = "" Then Exit Sub
-        Process.Start(New ProcessStartInfo(psTarget.Trim) With {.UseShellExecute = True})
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            Process.Start(New ProcessStartInfo("xdg-open", """" & psTarget.Trim.Replace("""", "\""") & """") With {.UseShellExecute = False})
+        Else
+            Process.Start(New ProcessStartInfo(psTarget.Trim) With {.UseShellExecute = True})
+        End If
     End Sub
 #End Region
 
