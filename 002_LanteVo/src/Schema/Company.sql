@@ -455,7 +455,8 @@ CREATE TABLE CustomddListDetail (
 CREATE TABLE AccountTypeList (
   AccountTypeID SHORT PRIMARY KEY,
   AccountTypeName TEXT COLLATE NOCASE,
-  ExcludeFromBalanceSheet SHORT DEFAULT 0
+  ExcludeFromBalanceSheet SHORT DEFAULT 0,
+  LastUpdated DATETIME
 );
 
 CREATE TABLE AccountList (
@@ -474,7 +475,8 @@ CREATE TABLE AccountList (
   MYOBLinkID LONG,
   AccountLevel SHORT,
   ExcludeFromBalanceSheet SHORT DEFAULT 0,
-  IsSystemType SHORT DEFAULT 0
+  IsSystemType SHORT DEFAULT 0,
+  LastJournalEntryNumber LONG
 );
 
 CREATE TABLE APTransactionTable (
