@@ -185,6 +185,20 @@ namespace Infragistics.Win.Misc
 
         public Panel ClientArea { get; }
 
+        /// <summary>
+        /// While the designer's code builds the panel (before its window exists), the ClientArea
+        /// takes the panel's size at once, so the anchored controls it was given first keep the
+        /// places and sizes the designer gave them instead of stretching by the difference.
+        /// </summary>
+        protected override void OnSizeChanged(EventArgs e)
+        {
+            base.OnSizeChanged(e);
+            if (IsHandleCreated || ClientArea == null) return;
+            ClientArea.Size = ClientSize;
+            foreach (Control control in ClientArea.Controls)
+                if (control.Dock == DockStyle.None) control.Anchor = control.Anchor;
+        }
+
         public Appearance Appearance
         {
             get { if (appearance == null) Appearance = new Appearance(); return appearance; }
