@@ -1,6 +1,7 @@
 -- The company database: one SQLite file per company, reached through the OLE DB stand-in
 -- (stubs/OleDb) as a Jet database. Each statement ends with a semicolon, and no other semicolon
--- appears, so the script can be run piece by piece split on semicolons.
+-- appears, so the script can be run piece by piece split on semicolons. The tables come first,
+-- then the rows every new company starts with.
 -- Types: TEXT (text, compared without regard to case), LONGTEXT (memo), GUID, DATETIME (Jet day
 -- numbers), CURRENCY, DOUBLE, SHORT (Jet Integer, -1/0 for yes/no flags), LONG (Jet Long).
 
@@ -65,6 +66,8 @@ CREATE TABLE Employee (
   Status TEXT COLLATE NOCASE,
   IsSub SHORT DEFAULT 0,
   BQUser SHORT DEFAULT 0,
+  QBLinkID TEXT COLLATE NOCASE,
+  MYOBLinkID LONG,
   EmpMemo LONGTEXT COLLATE NOCASE
 );
 
@@ -84,7 +87,8 @@ CREATE TABLE EmployeeControl (
   EmployeeID TEXT COLLATE NOCASE,
   ControlType LONG,
   ControlID TEXT COLLATE NOCASE,
-  Billable SHORT
+  Billable SHORT,
+  PRIMARY KEY (EmployeeID, ControlType, ControlID)
 );
 
 CREATE TABLE Client (
@@ -100,7 +104,11 @@ CREATE TABLE Client (
 );
 
 CREATE TABLE ClientContact (
-  ClientID TEXT COLLATE NOCASE
+  ContactID GUID COLLATE JETGUID PRIMARY KEY,
+  ClientID TEXT COLLATE NOCASE,
+  ContactName TEXT COLLATE NOCASE,
+  ContactPhone TEXT COLLATE NOCASE,
+  ContactEmail TEXT COLLATE NOCASE
 );
 
 CREATE TABLE ClientGroupDetail (
@@ -118,11 +126,18 @@ CREATE TABLE Project (
   ProjectConType LONG,
   DueDate DATETIME,
   BudgetID TEXT COLLATE NOCASE,
+  EstimateID TEXT COLLATE NOCASE,
+  FSID TEXT COLLATE NOCASE,
+  FSExpID TEXT COLLATE NOCASE,
+  TotalHours DOUBLE,
+  TotalAmount CURRENCY,
   ProjectControlOff SHORT DEFAULT 0,
   TEMemoRequired SHORT DEFAULT 0,
   Use_ACfromBudgetOnly SHORT DEFAULT 0,
   Use_EmpfromBudgetOnly SHORT DEFAULT 0,
   IsPeachtreeProject SHORT DEFAULT 0,
+  QBLinkID TEXT COLLATE NOCASE,
+  MYOBLinkID LONG,
   PTLinkID GUID COLLATE JETGUID,
   ProjectMemo LONGTEXT COLLATE NOCASE
 );
@@ -131,7 +146,8 @@ CREATE TABLE ProjectControl (
   ProjectID TEXT COLLATE NOCASE,
   ControlType LONG,
   ControlID TEXT COLLATE NOCASE,
-  Billable SHORT
+  Billable SHORT,
+  PRIMARY KEY (ProjectID, ControlType, ControlID)
 );
 
 CREATE TABLE Activity (
@@ -145,6 +161,8 @@ CREATE TABLE Activity (
   Other1 TEXT COLLATE NOCASE,
   Other2 TEXT COLLATE NOCASE,
   Other3 TEXT COLLATE NOCASE,
+  QBLinkID TEXT COLLATE NOCASE,
+  MYOBLinkID LONG,
   PTLinkID GUID COLLATE JETGUID
 );
 
@@ -163,6 +181,8 @@ CREATE TABLE Expense (
   ExpID TEXT COLLATE NOCASE PRIMARY KEY,
   ExpDescription TEXT COLLATE NOCASE,
   IsInActive SHORT DEFAULT 0,
+  QBLinkID TEXT COLLATE NOCASE,
+  MYOBLinkID LONG,
   PTLinkID GUID COLLATE JETGUID
 );
 
@@ -182,6 +202,7 @@ CREATE TABLE Budget (
 );
 
 CREATE TABLE BudgetActivity (
+  LineID GUID COLLATE JETGUID PRIMARY KEY,
   BudgetID TEXT COLLATE NOCASE,
   EmployeeID TEXT COLLATE NOCASE,
   EGID TEXT COLLATE NOCASE,
@@ -192,6 +213,7 @@ CREATE TABLE BudgetActivity (
 );
 
 CREATE TABLE BudgetExpense (
+  LineID GUID COLLATE JETGUID PRIMARY KEY,
   BudgetID TEXT COLLATE NOCASE,
   EmployeeID TEXT COLLATE NOCASE,
   EGID TEXT COLLATE NOCASE,
@@ -247,6 +269,7 @@ CREATE TABLE TimeEntry (
   TEBillRate CURRENCY,
   WUD CURRENCY,
   TEDescription LONGTEXT COLLATE NOCASE,
+  TEMemo LONGTEXT COLLATE NOCASE,
   TEBill SHORT,
   TETax1 SHORT DEFAULT 0,
   TETax2 SHORT DEFAULT 0,
@@ -270,6 +293,7 @@ CREATE TABLE ExpenseLog (
   ELTax1 SHORT DEFAULT 0,
   ELTax2 SHORT DEFAULT 0,
   ELTax3 SHORT DEFAULT 0,
+  ApprovalStatus LONG,
   TransactionID GUID COLLATE JETGUID
 );
 
@@ -328,9 +352,13 @@ CREATE TABLE ManInvDetail (
 );
 
 CREATE TABLE RetainerHistory (
+  RetainerID GUID COLLATE JETGUID PRIMARY KEY,
   TransactionID GUID COLLATE JETGUID,
   ClientID TEXT COLLATE NOCASE,
-  ProjectID TEXT COLLATE NOCASE
+  ProjectID TEXT COLLATE NOCASE,
+  RetainerDate DATETIME,
+  RetainerAmt CURRENCY,
+  RetainerMemo LONGTEXT COLLATE NOCASE
 );
 
 CREATE TABLE RecurringSchedules (
@@ -341,6 +369,7 @@ CREATE TABLE RecurringSchedules (
   ProcessCounter LONG DEFAULT 0,
   RecurOption LONG,
   RecurValue DOUBLE,
+  RecurInterval LONG,
   isInActive SHORT DEFAULT 0
 );
 
@@ -352,6 +381,7 @@ CREATE TABLE Payment (
   PayMethod TEXT COLLATE NOCASE,
   PayRef TEXT COLLATE NOCASE,
   PayMemo TEXT COLLATE NOCASE,
+  PayCliNote TEXT COLLATE NOCASE,
   IsLegacy SHORT DEFAULT 0,
   APTransactionID GUID COLLATE JETGUID
 );
@@ -361,22 +391,29 @@ CREATE TABLE PaymentArchive (
 );
 
 CREATE TABLE PurchaseOrder (
+  POID TEXT COLLATE NOCASE PRIMARY KEY,
+  VendorID TEXT COLLATE NOCASE,
   ClientID TEXT COLLATE NOCASE
 );
 
 CREATE TABLE PurchaseOrderDetail (
+  LineID GUID COLLATE JETGUID PRIMARY KEY,
+  POID TEXT COLLATE NOCASE,
   ClientID TEXT COLLATE NOCASE
 );
 
 CREATE TABLE ToDoTable (
+  ToDoID GUID COLLATE JETGUID PRIMARY KEY,
   TaskNumber LONG,
   LinkedRecordID TEXT COLLATE NOCASE,
   EntryType LONG
 );
 
 CREATE TABLE LinkedFiles (
+  FileID GUID COLLATE JETGUID PRIMARY KEY,
   LinkedRecordID TEXT COLLATE NOCASE,
-  EntryType LONG
+  EntryType LONG,
+  FilePath TEXT COLLATE NOCASE
 );
 
 CREATE TABLE NotificationMembers (
@@ -391,10 +428,14 @@ CREATE TABLE NotificationMembers (
 );
 
 CREATE TABLE CustomLabel (
+  ScreenName TEXT COLLATE NOCASE,
+  FieldNo LONG,
+  Caption TEXT COLLATE NOCASE,
   ListID GUID COLLATE JETGUID,
   UIType TEXT COLLATE NOCASE,
   cFieldType TEXT COLLATE NOCASE,
-  FieldSize LONG
+  FieldSize LONG,
+  PRIMARY KEY (ScreenName, FieldNo)
 );
 
 CREATE TABLE CustomddList (
@@ -529,6 +570,8 @@ CREATE TABLE TransactionDetail (
 );
 
 CREATE TABLE VendorBill (
+  BillID GUID COLLATE JETGUID PRIMARY KEY,
+  VendorID TEXT COLLATE NOCASE,
   BillNumber TEXT COLLATE NOCASE,
   BillDate DATETIME
 );
@@ -537,3 +580,121 @@ CREATE TABLE CheckDetails (
   CheckNumber TEXT COLLATE NOCASE,
   CheckDate DATETIME
 );
+
+CREATE TABLE Messages (
+  MessageID GUID COLLATE JETGUID PRIMARY KEY,
+  SentTo TEXT COLLATE NOCASE,
+  SentFrom TEXT COLLATE NOCASE,
+  MessageText LONGTEXT COLLATE NOCASE,
+  ActionType LONG,
+  SentOn DATETIME,
+  IsRead SHORT DEFAULT 0
+);
+
+CREATE TABLE Reminders (
+  ReminderID GUID COLLATE JETGUID PRIMARY KEY,
+  EmployeeID TEXT COLLATE NOCASE,
+  ReminderDate DATETIME,
+  Subject TEXT COLLATE NOCASE
+);
+
+CREATE TABLE Terms (
+  TermsID TEXT COLLATE NOCASE PRIMARY KEY
+);
+
+-- A rate line's LineID is made by the database when the insert leaves it out (as a fee
+-- schedule wizard's inserts do), like Jet's replication-ID AutoNumber.
+CREATE TABLE FeeScheduleDetail (
+  LineID GUID COLLATE JETGUID PRIMARY KEY DEFAULT (lower(hex(randomblob(4)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(6)))),
+  FSID TEXT COLLATE NOCASE,
+  ActivityID TEXT COLLATE NOCASE,
+  EmployeeID TEXT COLLATE NOCASE,
+  Rate CURRENCY
+);
+
+CREATE TABLE FeeScheduleDetailExp (
+  LineID GUID COLLATE JETGUID PRIMARY KEY DEFAULT (lower(hex(randomblob(4)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(2)) || '-' || hex(randomblob(6)))),
+  FSExpID TEXT COLLATE NOCASE,
+  ExpID TEXT COLLATE NOCASE,
+  Rate CURRENCY
+);
+
+CREATE TABLE Estimate (
+  EstimateID TEXT COLLATE NOCASE PRIMARY KEY
+);
+
+CREATE TABLE EstimateActivity (
+  LineID GUID COLLATE JETGUID PRIMARY KEY,
+  EstimateID TEXT COLLATE NOCASE,
+  EmployeeID TEXT COLLATE NOCASE,
+  ActivityID TEXT COLLATE NOCASE,
+  EAHours DOUBLE
+);
+
+CREATE TABLE EstimateExpense (
+  LineID GUID COLLATE JETGUID PRIMARY KEY,
+  EstimateID TEXT COLLATE NOCASE,
+  EmployeeID TEXT COLLATE NOCASE,
+  ExpID TEXT COLLATE NOCASE,
+  EEUnits DOUBLE
+);
+
+CREATE TABLE ProjectGroupDetail (
+  PGID TEXT COLLATE NOCASE,
+  ProjectID TEXT COLLATE NOCASE,
+  PRIMARY KEY (PGID, ProjectID)
+);
+
+CREATE TABLE ProjectJournalType (
+  JournalType LONG PRIMARY KEY,
+  JournalTypeName TEXT COLLATE NOCASE
+);
+
+CREATE TABLE ProjectJournal (
+  JournalID GUID COLLATE JETGUID PRIMARY KEY,
+  ProjectID TEXT COLLATE NOCASE,
+  EmployeeID TEXT COLLATE NOCASE,
+  JournalType LONG,
+  LinkID TEXT COLLATE NOCASE,
+  JournalDate DATETIME,
+  JournalMemo LONGTEXT COLLATE NOCASE
+);
+
+CREATE TABLE BillingSchedule (
+  BSID GUID COLLATE JETGUID PRIMARY KEY,
+  ProjectID TEXT COLLATE NOCASE,
+  BSDate DATETIME,
+  BSDescription TEXT COLLATE NOCASE,
+  BSAmount CURRENCY,
+  BSBilled SHORT DEFAULT 0
+);
+
+-- The account types (their numbers are the account types of the accounting programs the lists are
+-- exchanged with: 2 bank, 5 equity, 12 other current asset ...); income and expense types are left
+-- off the balance sheet.
+INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (0, 'Accounts Payable', 0);
+INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (1, 'Accounts Receivable', 0);
+INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (2, 'Bank', 0);
+INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (3, 'Cost of Goods Sold', -1);
+INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (4, 'Credit Card', 0);
+INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (5, 'Equity', 0);
+INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (6, 'Expense', -1);
+INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (7, 'Fixed Asset', 0);
+INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (8, 'Income', -1);
+INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (9, 'Long Term Liability', 0);
+INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (10, 'Non-Posting', -1);
+INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (11, 'Other Asset', 0);
+INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (12, 'Other Current Asset', 0);
+INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (13, 'Other Current Liability', 0);
+INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (14, 'Other Expense', -1);
+INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (15, 'Other Income', -1);
+
+-- The fixed accounts the program books to (mdlGDatabase: cUnDepositedFundAccount,
+-- cDefaultRetainerLiabilityAccount, cMainServiceTax, cServiceTax, cMainExpenseTax, cExpenseTax);
+-- as system accounts they are not deleted, merged or retyped.
+INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, AccountLevel, IsInActive, ExcludeFromBalanceSheet, IsSystemType) VALUES ('12000', 12, 'Undeposited Funds', 0, 0, 0, -1);
+INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, AccountLevel, IsInActive, ExcludeFromBalanceSheet, IsSystemType) VALUES ('24000', 13, 'Retainer Liability', 0, 0, 0, -1);
+INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, AccountLevel, IsInActive, ExcludeFromBalanceSheet, IsSystemType) VALUES ('25500', 13, 'Main Service Tax', 0, 0, 0, -1);
+INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, AccountLevel, IsInActive, ExcludeFromBalanceSheet, IsSystemType) VALUES ('25510', 13, 'Service Tax', 0, 0, 0, -1);
+INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, AccountLevel, IsInActive, ExcludeFromBalanceSheet, IsSystemType) VALUES ('25600', 13, 'Main Expense Tax', 0, 0, 0, -1);
+INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, AccountLevel, IsInActive, ExcludeFromBalanceSheet, IsSystemType) VALUES ('25610', 13, 'Expense Tax', 0, 0, 0, -1);
