@@ -163,15 +163,14 @@ Public Class DialogJobsTests
     <Fact>
     Public Sub AccountMerge_MovesTheAccountsUsesAndDeletesIt()
         TestCompany.Open()
-        gf_ExecuteQuery("INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName) VALUES (7, 'Income')", cnGlobal)
         gf_ExecuteQuery("INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, IsInActive) VALUES ('4000', 7, 'Fees', 0)", cnGlobal)
         gf_ExecuteQuery("INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, IsInActive) VALUES ('4100', 7, 'Other fees', 0)", cnGlobal)
         gf_ExecuteQuery("INSERT INTO Activity (ActivityID, ActivityDescription, IncomeAccountID) VALUES ('ACT1', 'Work', '4100')", cnGlobal)
         Using lDialogs As New Dialogs(), lf As New frmGenDialog(frmGenDialog.DlgType.COA, "4100,7")
             lf.Show()
-            Assert.Equal(1, lf.cmbMergeAccountID.Rows.Count)
-            ' Picked in the open list: the row is highlighted (active), then chosen.
-            lf.cmbMergeAccountID.ActiveRow = lf.cmbMergeAccountID.Rows(0)
+            ' Picked in the open list (of the other accounts of the type): the row is highlighted (active), then chosen.
+            lf.cmbMergeAccountID.ActiveRow = lf.cmbMergeAccountID.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow)().Single(Function(r) CStr(r.Cells("AccountID").Value) = "4000")
+            Assert.False(lf.cmbMergeAccountID.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow)().Any(Function(r) CStr(r.Cells("AccountID").Value) = "4100"))
             lf.cmbMergeAccountID.Value = "4000"
             Click(lf.TB, "kOK")
         End Using
