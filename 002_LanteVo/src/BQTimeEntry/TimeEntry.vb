@@ -99,7 +99,7 @@ Namespace BQTimeEntry
             End Get
         End Property
 
-        Private Shared Function FirstValue(ByVal pTable As DataTable, ByVal pColumn As String) As String
+        Friend Shared Function FirstValue(ByVal pTable As DataTable, ByVal pColumn As String) As String
             If pTable Is Nothing OrElse pTable.Rows.Count = 0 OrElse Not pTable.Columns.Contains(pColumn) Then Return ""
             Return pTable.Rows(0)(pColumn) & ""
         End Function
@@ -129,6 +129,7 @@ Namespace BQTimeEntry
             If GeneralTimeEntry Is Nothing Then GeneralTimeEntry = New GeneralTimeEntry(_cn)
             Try
                 _TEID = GeneralTimeEntry.Insert(Me)
+                If ApprovalStatus = 1 Then TEData.AddWorkFlow(_cn, "TimeEntry", _TEID, EmployeeID, 1)
                 _ReturnMessage = "Data saved successfully."
                 Return True
             Catch ex As Exception
@@ -181,6 +182,7 @@ Namespace BQTimeEntry
             Dim ld_Now As Date = Now
             Dim lo_Values As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase) From {
                 {"TEID", lg_ID}, {"EmployeeID", te.EmployeeID}, {"ProjectID", te.ProjectID}, {"ActivityID", te.ActivityID},
+                {"ProjectName", TimeEntry.FirstValue(te.ProjectTable, "ProjectName")},
                 {"TEDate", te.TEDate.Date}, {"TEHours", te.TEHours}, {"aHours", te.aHours}, {"TEBill", te.Billable},
                 {"TEBillRate", te.BillRate}, {"TECostRate", te.CostRate}, {"WUD", 1}, {"TEDescription", te.Description & ""},
                 {"TEMemo", te.Memo & ""}, {"TETax1", If(te.Tax1 <> 0, -1, 0)}, {"TETax2", If(te.Tax2 <> 0, -1, 0)},
@@ -197,9 +199,11 @@ Namespace BQTimeEntry
     End Class
 
     ''' <summary>
-    ''' Finds the rates of a time entry from its employee row: the bill rate (EmpBillRate), the
-    ''' cost rate (EmpCostRate) and, for overtime the user may record, the overtime rate
-    ''' (EmpOTRate) unless the activity is COMP, VAC, SICK or HOL and those are set to ignore it.
+    ''' Finds the rates of a time entry: the bill rate from the project's service fee schedule
+    ''' (FeeScheduleDetail of Project.FSID: a rate for the activity and employee, else for the
+    ''' activity, else for the employee), else from the employee row (EmpBillRate); the cost rate
+    ''' (EmpCostRate) and, for overtime the user may record, the overtime rate (EmpOTRate) unless
+    ''' the activity is COMP, VAC, SICK or HOL and those are set to ignore it.
     ''' </summary>
     Public Class RatesForTimeEntry
 
@@ -215,6 +219,20 @@ Namespace BQTimeEntry
                 ldt_Emp = TEData.Table(_cn, "SELECT * FROM Employee WHERE EmployeeID = ?", te.EmployeeID)
             End If
             te.BillRate = RateOf(ldt_Emp, "EmpBillRate")
+            Dim ls_FSID As String = TimeEntry.FirstValue(te.ProjectTable, "FSID")
+            If ls_FSID <> "" Then
+                Dim li_Best As Integer = 0
+                For Each lo_Row As DataRow In TEData.Table(_cn, "SELECT ActivityID, EmployeeID, Rate FROM FeeScheduleDetail WHERE FSID = ? AND Rate IS NOT NULL", ls_FSID).Rows
+                    Dim ls_AC As String = lo_Row("ActivityID") & "", ls_Emp As String = lo_Row("EmployeeID") & ""
+                    If (ls_AC <> "" AndAlso Not ls_AC.Equals(te.ActivityID, StringComparison.OrdinalIgnoreCase)) OrElse
+                       (ls_Emp <> "" AndAlso Not ls_Emp.Equals(te.EmployeeID, StringComparison.OrdinalIgnoreCase)) Then Continue For
+                    Dim li_Fit As Integer = If(ls_AC <> "", 2, 0) + If(ls_Emp <> "", 1, 0)
+                    If li_Fit > li_Best Then
+                        li_Best = li_Fit
+                        te.BillRate = CDec(lo_Row("Rate"))
+                    End If
+                Next
+            End If
             te.CostRate = RateOf(ldt_Emp, "EmpCostRate")
             If te.IsOverTime AndAlso te.AllowOverTime Then
                 Dim lb_Leave As Boolean = Array.IndexOf(New String() {"COMP", "VAC", "SICK", "HOL"}, te.ActivityID.ToUpper) >= 0
@@ -412,7 +430,33 @@ Namespace BQTimeEntry
             Return lo_Rows
         End Function
 
-        ''' <summary>Sets ApprovalStatus (and IsApproved) of the given entries of TimeEntry or ExpenseLog.</summary>
+        ''' <summary>
+        ''' Adds the WorkFlow step of a time entry (pTable TimeEntry: EntryType 8) or expense
+        ''' (ExpenseLog: 7) as the navigators' approvals tree reads it: the newest step of a record
+        ''' (LinkedRecordID, its key without braces) decides whether it awaits approval (action 1).
+        ''' A submission goes to the employee's manager (EmpManager), else to SUPERVISOR; an approval
+        ''' (2) or rejection (4) goes back to the employee. A step is always later than the last.
+        ''' </summary>
+        Friend Sub AddWorkFlow(ByVal cn As OleDbConnection, ByVal pTable As String, ByVal pID As Object, ByVal pEmployeeID As String, ByVal pAction As Integer)
+            Dim lb_Time As Boolean = pTable.Equals("TimeEntry", StringComparison.OrdinalIgnoreCase)
+            Dim ls_Type As String = If(lb_Time, "Time", "Expense")
+            Dim ls_ID As String = Convert.ToString(pID).Trim("{"c, "}"c)
+            Dim ls_SentTo As String = pEmployeeID
+            If pAction = 1 Then
+                ls_SentTo = Scalar(cn, "SELECT EmpManager FROM Employee WHERE EmployeeID = ?", pEmployeeID) & ""
+                If ls_SentTo.Trim = "" Then ls_SentTo = "SUPERVISOR"
+            End If
+            Dim ld_Now As Date = Now
+            Dim lo_Last As DataTable = Table(cn, "SELECT LastUpdated FROM WorkFlow WHERE LinkedRecordID = ? AND WorkFlowType = ? ORDER BY LastUpdated DESC", ls_ID, ls_Type)
+            If lo_Last.Rows.Count > 0 AndAlso IsDate(lo_Last.Rows(0)(0)) AndAlso CDate(lo_Last.Rows(0)(0)) >= ld_Now Then ld_Now = CDate(lo_Last.Rows(0)(0)).AddSeconds(1)
+            Exec(cn, "INSERT INTO WorkFlow (LinkedRecordID, EntryType, WorkFlowType, WorkFlowAction, SentTo, LastUpdated) VALUES (?, ?, ?, ?, ?, ?)",
+                 ls_ID, If(lb_Time, 8, 7), ls_Type, pAction, ls_SentTo, ld_Now)
+        End Sub
+
+        ''' <summary>
+        ''' Sets ApprovalStatus (and IsApproved) of the given entries of TimeEntry or ExpenseLog and
+        ''' adds the WorkFlow step of each: submitted (1), approved (2) or rejected (4).
+        ''' </summary>
         Friend Function SetApproval(ByVal cn As OleDbConnection, ByVal pTable As String, ByVal pKeyColumn As String, ByVal pIDs As IEnumerable(Of Object), ByVal pStatus As Integer) As Integer
             Dim li_Count As Integer = 0
             Dim lb_HasIsApproved As Boolean = Table(cn, "SELECT * FROM " & pTable & " WHERE 1=2").Columns.Contains("IsApproved")
@@ -422,6 +466,7 @@ Namespace BQTimeEntry
                 Else
                     li_Count += Exec(cn, "UPDATE " & pTable & " SET ApprovalStatus = ? WHERE " & pKeyColumn & " = ?", pStatus, lo_ID)
                 End If
+                AddWorkFlow(cn, pTable, lo_ID, Scalar(cn, "SELECT EmployeeID FROM " & pTable & " WHERE " & pKeyColumn & " = ?", lo_ID) & "", pStatus)
             Next
             Return li_Count
         End Function

@@ -285,8 +285,8 @@ Partial Module mdlGProc
 
     ''' <summary>
     ''' Reopens the timers left unsaved by an earlier session of this user (kept in the registry
-    ''' under SOFTWARE\…\BQ2013\frmTimer\user) through the timer control, asking first unless
-    ''' pbQuiet.
+    ''' under SOFTWARE\…\BQ2013\frmTimer\user): opens the timer control, then each timer as
+    ''' Open Unsaved Timers does, asking first unless pbQuiet.
     ''' </summary>
     Public Sub gp_CheckUnsavedTimersAtStartup(ByVal pbQuiet As Boolean)
         Dim li_Count As Integer = 0
@@ -295,7 +295,7 @@ Partial Module mdlGProc
                 If lSoftware Is Nothing Then Exit Sub
                 For Each ls_Vendor As String In lSoftware.GetSubKeyNames
                     Using lKey As Microsoft.Win32.RegistryKey = lSoftware.OpenSubKey(ls_Vendor & "\BQ2013\frmTimer\" & gs_UserID)
-                        If lKey IsNot Nothing Then li_Count += lKey.SubKeyCount
+                        If lKey IsNot Nothing Then li_Count += lKey.GetSubKeyNames.Count(Function(k) Not k.StartsWith(frmTimer.fg_SessionID.ToString, StringComparison.OrdinalIgnoreCase))
                     End Using
                 Next
             End Using
@@ -307,6 +307,7 @@ Partial Module mdlGProc
         Dim lMain As frmMain = TryCast(Application.OpenForms("frmMain"), frmMain)
         If lMain Is Nothing Then Exit Sub
         lMain.mnuTimeExp(lMain.MainMenu, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(lMain.MainMenu.Tools("mnuViewTimer"), Nothing))
+        lMain.mnuTimeExp(lMain.MainMenu, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(lMain.MainMenu.Tools("kOpenUnsavedTimers"), Nothing))
     End Sub
 #End Region
 
