@@ -242,10 +242,14 @@ Partial Module mdlGProc
         End Try
     End Sub
 
-    ''' <summary>Starts a program, document or web address.</summary>
+    ''' <summary>Starts a program, document or web address; says so when the system has nothing that opens it.</summary>
     Public Sub gp_RunProcess(ByVal psTarget As String)
         If psTarget Is Nothing OrElse psTarget.Trim = "" Then Exit Sub
-        Process.Start(New ProcessStartInfo(psTarget.Trim) With {.UseShellExecute = True})
+        Try
+            Process.Start(New ProcessStartInfo(psTarget.Trim) With {.UseShellExecute = True})
+        Catch ex As Exception
+            MessageBox.Show(psTarget.Trim & " could not be opened: no program on this computer opens it." & vbCrLf & ex.Message, My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+        End Try
     End Sub
 #End Region
 
