@@ -224,6 +224,13 @@ Friend Class clsScreenData
             pPanel.Controls.Add(New Label With {.Text = lCol.ColumnName & ":", .AutoSize = True, .Anchor = AnchorStyles.Left})
             pPanel.Controls.Add(lBox)
         Next
+        ' Each field takes the height of its box; an empty last row takes the rest of the panel.
+        pPanel.RowStyles.Clear()
+        pPanel.RowCount = pPanel.Controls.Count \ 2 + 1
+        For i As Integer = 1 To pPanel.RowCount - 1
+            pPanel.RowStyles.Add(New RowStyle(SizeType.AutoSize))
+        Next
+        pPanel.RowStyles.Add(New RowStyle(SizeType.Percent, 100.0!))
     End Sub
 
     ''' <summary>An emptied box leaves its field empty (not, for a date, the first day of year 1).</summary>

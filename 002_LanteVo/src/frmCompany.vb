@@ -34,7 +34,8 @@ Partial Public Class frmCompany
             Me.BackColor = gc_FormColor
             Me.Text = gs_Company_CusLabels(0) & " Information"
             fo_Data = New clsScreenData("Company", "SELECT * FROM Company")
-            If fo_Data.Table.Rows.Count = 0 Then fo_Data.AddRecord(Nothing, gs_Company_CusLabels(0) & " ID")
+            ' The company has its one record from the start, so closing the screen unchanged asks nothing.
+            If fo_Data.Table.Rows.Count = 0 AndAlso fo_Data.AddRecord(Nothing, gs_Company_CusLabels(0) & " ID") IsNot Nothing Then fo_Data.Save(Nothing)
             fo_Data.gp_BuildFields(tblFields, Not clsScreenData.gf_Allowed(gi_CompanySec, 1))
             TB.Tools("kSave").SharedProps.Enabled = clsScreenData.gf_Allowed(gi_CompanySec, 1)
         Catch ex As Exception
