@@ -70,6 +70,8 @@ Partial Public Class frmEmp
     End Sub
 
     Private Sub TB_ToolClick(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs) Handles TB.ToolClick
+        ' An edit still in the floating memo (which may keep the focus) goes into the record first.
+        If f_FloatingMemo IsNot Nothing AndAlso Not f_FloatingMemo.IsDisposed Then f_FloatingMemo.txtMemo_LostFocus(Nothing, Nothing)
         Select Case e.Tool.Key
             Case "kNew"
                 cmdNew_Click()
