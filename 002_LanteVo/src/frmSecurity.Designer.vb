@@ -33,7 +33,7 @@ Partial Class frmSecurity
         'TB
         '
         Me.TB.DockWithinContainer = Me
-        clsScreenData.gp_AddToolbar(Me.TB, "kNew", "&New", "kSave", "&Save", "kDelete", "&Delete", "kClose", "&Close")
+        clsScreenData.gp_AddToolbar(Me.TB, "kSave", "&Save", "kClose", "&Close")
         '
         'lblEmployee
         '
