@@ -155,6 +155,8 @@ Partial Public Class frmManInv
             Exit Sub
         End If
         Using lo_Dialog As New frmGenDialog(frmGenDialog.DlgType.PaymentDetail, "")
+            ' The dialog edits a currency amount: the payment taken so far, else the invoice total.
+            lo_Dialog.txtPayAmt.Text = FormatCurrency(If(fp_Paid() > 0D, fp_Paid(), CDec(lblTotal.Text)), BQGlobal.DecimalPlaces)
             lo_Dialog.ShowDialog(Me)
         End Using
     End Sub
