@@ -42,8 +42,14 @@ Partial Public Class frmLogViewer
             Dim ls_File As String = IO.Path.Combine(gf_LogFolder(), ls_Log & ".txt")
             If Not IO.File.Exists(ls_File) Then Continue For
             Try
+                Dim lPrev As DataRow = Nothing
                 For Each ls_Line As String In IO.File.ReadAllLines(ls_File)
                     If ls_Line.Trim = "" Then Continue For
+                    ' A line without the separator goes on with the entry before it (an error's stack trace).
+                    If lPrev IsNot Nothing AndAlso Not ls_Line.Contains(ls_Sep) Then
+                        lPrev("Detail") = lPrev("Detail") & vbCrLf & ls_Line.Trim
+                        Continue For
+                    End If
                     Dim la() As String = ls_Line.Split(New String() {ls_Sep}, StringSplitOptions.None)
                     Dim lRow As DataRow = ldt.NewRow
                     lRow("Log") = ls_Log
@@ -58,6 +64,7 @@ Partial Public Class frmLogViewer
                         If la.Length > 5 Then lRow("Detail") = String.Join(" ", la, 4, la.Length - 4)
                     End If
                     ldt.Rows.Add(lRow)
+                    lPrev = lRow
                 Next
             Catch ex As Exception
                 gp_ExceptionHandler(ex, False, False)
