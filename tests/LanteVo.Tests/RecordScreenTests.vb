@@ -269,6 +269,26 @@ Public Class RecordScreenTests
         End Using
     End Sub
 
+    ''' <summary>The main window's daily check opens the user's due schedules of active projects; processing one moves it on by its interval.</summary>
+    <Fact>
+    Public Sub DailyCheck_OpensTheUsersDueRecurringSchedules_AndProcessingMovesOneOn()
+        Exec("UPDATE Project SET ProjectStatus='Active'")
+        Exec("INSERT INTO RecurringSchedules (TransactionID, EmployeeID, ProjectID, StartDate, ProcessCounter, RecurOption, RecurValue, RecurInterval, isInActive) VALUES (?, 'SUPERVISOR', 'P1', ?, 0, 1, 0, 7, 0)", Guid.NewGuid(), Today.AddDays(-1))
+        Exec("INSERT INTO RecurringSchedules (TransactionID, EmployeeID, ProjectID, StartDate, ProcessCounter, RecurOption, RecurValue, RecurInterval, isInActive) VALUES (?, 'E1', 'P1', ?, 0, 1, 0, 7, 0)", Guid.NewGuid(), Today.AddDays(-1))
+        frmMain.DefInstance.tmrRecurring.Enabled = True
+        Dim lf As frmRecurringSchedule = Nothing
+        Dim ld_Until As Date = Now.AddSeconds(10)
+        Do While lf Is Nothing AndAlso Now < ld_Until
+            Application.DoEvents()
+            lf = Application.OpenForms.OfType(Of frmRecurringSchedule)().FirstOrDefault()
+        Loop
+        Assert.NotNull(lf)
+        Assert.Equal(1, lf.gridSchedules.Rows.Count)
+        Assert.True(Click(lf, "kProcess"))
+        Assert.Equal("7", Scalar("SELECT ProcessCounter FROM RecurringSchedules WHERE EmployeeID='SUPERVISOR'"))
+        Assert.Equal("0", Scalar("SELECT ProcessCounter FROM RecurringSchedules WHERE EmployeeID='E1'"))
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each lf As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Name <> "frmMain").ToList()
             lf.Dispose()
