@@ -82,7 +82,16 @@ Partial Module mdlMain
         ' Show runs frmMain_Load to its end; the rest of the start-up needs the loaded window.
         lf_Main.Show()
         lp_FinishStartup(lf_Main)
-        System.Windows.Forms.Application.Run(lf_Main)
+        ' The run ends when the main window goes. Its closing code disposes it and the click that
+        ' closed it still reaches frmMain.DefInstance afterwards, which makes a new, hidden one:
+        ' the disposed window must no longer be the run's main form then, as Mono's menus take
+        ' their owner from it.
+        Dim lo_Run As New ApplicationContext(lf_Main)
+        AddHandler lf_Main.Disposed, Sub()
+                                         lo_Run.MainForm = Nothing
+                                         lo_Run.ExitThread()
+                                     End Sub
+        System.Windows.Forms.Application.Run(lo_Run)
     End Sub
 
     '*******************************************************************************
@@ -107,6 +116,9 @@ Partial Module mdlMain
             If GetRegistrySettings.gf_GetRegSetting("BQ2013", "GENERAL", "START_REMINDER", "0") <> "0" Then
                 lf_Main.fp_viewReminders()
             End If
+            ' Recurring schedules due today are offered once at start; TmrMain offers them again
+            ' each new day.
+            lf_Main.tmrRecurring.Enabled = True
         Catch ex As Exception
             gp_ExceptionHandler(ex, False, False)
         End Try

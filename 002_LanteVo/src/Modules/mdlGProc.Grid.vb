@@ -242,10 +242,18 @@ Partial Module mdlGProc
         End Try
     End Sub
 
-    ''' <summary>Starts a program, document or web address.</summary>
+    ''' <summary>Opens a document or web address with the system's opener (xdg-open where there is no Windows shell); says so when the system has nothing that opens it.</summary>
     Public Sub gp_RunProcess(ByVal psTarget As String)
         If psTarget Is Nothing OrElse psTarget.Trim = "" Then Exit Sub
-        Process.Start(New ProcessStartInfo(psTarget.Trim) With {.UseShellExecute = True})
+        Try
+            If Environment.OSVersion.Platform = PlatformID.Unix Then
+                Process.Start(New ProcessStartInfo("xdg-open", """" & psTarget.Trim.Replace("""", "\""") & """") With {.UseShellExecute = False})
+            Else
+                Process.Start(New ProcessStartInfo(psTarget.Trim) With {.UseShellExecute = True})
+            End If
+        Catch ex As Exception
+            MessageBox.Show(psTarget.Trim & " could not be opened: no program on this computer opens it." & vbCrLf & ex.Message, My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+        End Try
     End Sub
 #End Region
 
