@@ -430,7 +430,7 @@ Public Class AllocateTests
                 f.UltraTabControl1.SelectedTab = f.UltraTabControl1.Tabs("kCalView")
                 Dim lr As UltraGridRow = f.gridCalView.Rows.Cast(Of UltraGridRow)().Single(Function(r) CStr(r.Cells("EmployeeID").Value) = "E1")
                 Assert.Equal(50.0, CDbl(lr.Cells("COL1").Value))
-                Assert.NotNull(lr.Cells("COL1").Appearance.ImageBackground)
+                Assert.Equal(Color.FromArgb(255, 118, 90).ToArgb(), CType(lr.Cells("COL1").Appearance.ImageBackground, Bitmap).GetPixel(0, 0).ToArgb())
                 Assert.Null(lr.Cells("COL2").Appearance.ImageBackground)
                 Assert.Empty(d.Seen)
             End Using
