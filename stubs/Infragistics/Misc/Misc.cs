@@ -170,6 +170,8 @@ namespace Infragistics.Win.Misc
     /// <summary>Holds the content of an UltraExpandableGroupBox.</summary>
     public class UltraExpandableGroupBoxPanel : Panel
     {
+        /// <summary>The group box lays its panel out over its content area, wherever the designer parked it.</summary>
+        public UltraExpandableGroupBoxPanel() { Dock = DockStyle.Fill; }
     }
 
     /// <summary>A panel whose controls are placed in its ClientArea.</summary>
