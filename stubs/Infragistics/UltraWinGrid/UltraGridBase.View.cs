@@ -128,6 +128,21 @@ namespace Infragistics.Win.UltraWinGrid
         {
             base.OnHandleCreated(e);
             if (displayDirty || layoutDirty) ScheduleDisplay();
+            Form form = FindForm();
+            if (form != null && form != closingForm)
+            {
+                if (closingForm != null) closingForm.FormClosing -= OnFormClosing;
+                closingForm = form;
+                form.FormClosing += OnFormClosing;
+            }
+        }
+
+        private Form closingForm;
+
+        /// <summary>Closing its form takes the focus from the grid, which updates the row being edited (Mono raises no Leave then).</summary>
+        private void OnFormClosing(object sender, FormClosingEventArgs e)
+        {
+            if (!quiet && ContainsFocus && (UpdateMode == UpdateMode.OnCellChangeOrLostFocus || UpdateMode == UpdateMode.OnRowChangeOrLostFocus)) UpdateActiveRow();
         }
 
         /// <summary>Puts the layout's columns onto the view.</summary>
