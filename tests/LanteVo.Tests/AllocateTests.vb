@@ -59,7 +59,7 @@ Public Class AllocateTests
     End Sub
 
     ''' <summary>Runs one of the form's own event handlers, as the control would raise it.</summary>
-    Private Shared Sub Raise(ByVal f As frmAllocate, ByVal handler As String, ByVal sender As Object, ByVal e As Object)
+    Private Shared Sub Raise(ByVal f As Form, ByVal handler As String, ByVal sender As Object, ByVal e As Object)
         f.GetType().GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(f, {sender, e})
     End Sub
 
@@ -414,6 +414,155 @@ Public Class AllocateTests
             f.gridEmployeeProjectData.ActiveRow.Cells("StartDate").Value = #12/9/2026#
             Assert.True(d.Saw("There is already a task assigned to E1 that conflicts with this task."))
             Assert.True(d.Saw("P2 | A1 | Hours: 8"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J12_AnOverbookedWeekIsRedOnTheCapacityCalendar()
+        Dim ls_Flavor As String = gs_ProdFlavor
+        Try
+            gs_ProdFlavor = "ENT"
+            Using d As New Dialogs(), f As frmAllocate = Open()
+                AddLine("E1", Monday, Monday.AddDays(4))
+                Exec("UPDATE EmployeeProjectData SET Units = 50")
+                f.cmbDate.Value = Monday
+                f.cmbViewByCal.Value = gs_Employee_CusLabels(0) & ", Hours"
+                f.UltraTabControl1.SelectedTab = f.UltraTabControl1.Tabs("kCalView")
+                Dim lr As UltraGridRow = f.gridCalView.Rows.Cast(Of UltraGridRow)().Single(Function(r) CStr(r.Cells("EmployeeID").Value) = "E1")
+                Assert.Equal(50.0, CDbl(lr.Cells("COL1").Value))
+                Assert.NotNull(lr.Cells("COL1").Appearance.ImageBackground)
+                Assert.Null(lr.Cells("COL2").Appearance.ImageBackground)
+                Assert.Empty(d.Seen)
+            End Using
+        Finally
+            gs_ProdFlavor = ls_Flavor
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J12_TheCalendarNeedsProOrEnterprise()
+        Dim ls_Flavor As String = gs_ProdFlavor
+        Try
+            gs_ProdFlavor = "BAS"
+            Using d As New Dialogs(), f As frmAllocate = Open()
+                f.UltraTabControl1.SelectedTab = f.UltraTabControl1.Tabs("kCalView")
+                Assert.True(d.Saw("This feature is not available in the current version."))
+                Assert.NotEqual("kCalView", f.UltraTabControl1.SelectedTab.Key)
+            End Using
+        Finally
+            gs_ProdFlavor = ls_Flavor
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J13_TheProjectsAllocationReportIsPreviewed()
+        Using d As New Dialogs(), f As frmAllocate = Open()
+            Pick(f, "P1")
+            d.Answer = Sub(box)
+                           Dim r As frmSelectReport = TryCast(box, frmSelectReport)
+                           If r Is Nothing Then Exit Sub
+                           r.lstReports.SelectedIndex = 0
+                           r.cmdOK.PerformClick()
+                       End Sub
+            Tool(f, "kPrint")
+            Dim lf As Form = Application.OpenForms.Cast(Of Form)().Single(Function(x) x.Text = "Report - Project Allocation Units Summary")
+            Try
+                Assert.Contains("{EmployeeProjectData.ProjectID}='P1'", lf.Controls("txtReport").Text)
+            Finally
+                lf.Close()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J13_CancellingThePickerPrintsNothing()
+        Using d As New Dialogs(), f As frmAllocate = Open()
+            Pick(f, "P1")
+            Tool(f, "kPrint")
+            Assert.Equal("", gs_SelectedRptPath)
+            Assert.DoesNotContain(Application.OpenForms.Cast(Of Form)(), Function(x) x.Text.StartsWith("Report - "))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J14_AProjectQuickAddedFromThePickerIsPicked()
+        ' Without a main window shown, the screens open as windows of their own.
+        Dim lb_NonMdi As Boolean = gb_NonMdi
+        gb_NonMdi = True
+        Using d As New Dialogs(), f As frmAllocate = Open()
+            d.Answer = Sub(box) If box.Controls.OfType(Of TextBox)().Any() Then box.Controls.OfType(Of TextBox)().First().Text = "P3" : box.AcceptButton.PerformClick()
+            f.cmbEmpPrj.SelectedRow = f.cmbEmpPrj.Rows(0)
+            Raise(f, "cmbEmpPrj_AfterCloseUp", f.cmbEmpPrj, EventArgs.Empty)
+            Dim p As frmProject = frmProject.DefInstance
+            Try
+                Dim lo_Data As clsScreenData = CType(p.GetType().GetField("fo_Data", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(p), clsScreenData)
+                lo_Data.Table.Rows(0)("ProjectName") = "Three"
+                lo_Data.Table.Rows(0)("ProjectStatus") = "Active"
+                Raise(p, "TB_ToolClick", p.TB, New ToolClickEventArgs(p.TB.Tools("kSave"), Nothing))
+                Raise(f, "frmAllocate_Activated", f, EventArgs.Empty)
+                Assert.Equal("P3", CStr(f.cmbEmpPrj.Value))
+                Assert.NotNull(f.cmbEmpPrj.SelectedRow)
+            Finally
+                p.Close()
+                gb_NonMdi = lb_NonMdi
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Rule_ItemAndUnitsAreRequiredAndTheLineTurnsYellow()
+        Using d As New Dialogs(), f As frmAllocate = Open()
+            Pick(f, "P1")
+            Tool(f, "kAddNew")
+            Dim grid As UltraGrid = f.gridEmployeeProjectData
+            PickCell(f, f.cmbEmployeeIDForGrid, "EmployeeID", "E1")
+            grid.ActiveRow.Update()
+            Assert.True(d.Saw("Item ID is a required field."))
+            PickCell(f, f.cmbItemIDForGrid, "ID", "A1")
+            grid.ActiveRow.Update()
+            Assert.True(d.Saw("Units is a required field."))
+            Assert.Equal(Color.FromArgb(251, 230, 148), grid.ActiveRow.Appearance.BackColor)
+            Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM EmployeeProjectData")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Rule_AnEndOnTheWeekendMovesToMonday()
+        Using d As New Dialogs(), f As frmAllocate = Open()
+            Pick(f, "P1")
+            Tool(f, "kAddNew")
+            Dim grid As UltraGrid = f.gridEmployeeProjectData
+            grid.ActiveRow.Cells("Units").Value = 16
+            grid.ActiveRow.Cells("StartDate").Value = #12/11/2026#
+            grid.ActiveCell = grid.ActiveRow.Cells("EndDate")
+            Assert.Equal(#12/14/2026#, CDate(grid.ActiveRow.Cells("EndDate").Value))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Rule_AnEmptyStartIsTheNextBusinessDay()
+        Using d As New Dialogs(), f As frmAllocate = Open()
+            Pick(f, "P1")
+            Tool(f, "kAddNew")
+            Dim grid As UltraGrid = f.gridEmployeeProjectData
+            grid.ActiveCell = grid.ActiveRow.Cells("StartDate")
+            Dim ld As Date = Today.AddDays(1)
+            If ld.DayOfWeek = DayOfWeek.Saturday Then ld = ld.AddDays(2)
+            If ld.DayOfWeek = DayOfWeek.Sunday Then ld = ld.AddDays(1)
+            Assert.Equal(ld, CDate(grid.ActiveRow.Cells("StartDate").Value))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Rule_CompletingATaskTellsThoseWhoWatchIt()
+        Using d As New Dialogs(), f As frmAllocate = Open()
+            Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
+            Exec("INSERT INTO NotificationMembers (NotificationID, LinkedRecordID, EntryType, EmployeeID, IsGroup, NotifyUpon, NotificationMethod) VALUES (?, ?, 1, 'E2', 0, 2, 0)", Guid.NewGuid(), "{" & a.ToString & "}")
+            Pick(f, "P1")
+            f.gridEmployeeProjectData.ActiveRow = Row(f, a)
+            f.gridEmployeeProjectData.ActiveRow.Cells("PercentComplete").Value = 100
+            f.gridEmployeeProjectData.ActiveRow.Update()
+            Assert.Contains("Below Task has been completed", CStr(Scalar("SELECT MessageText FROM Messages WHERE SentTo = 'E2'")))
         End Using
     End Sub
 
