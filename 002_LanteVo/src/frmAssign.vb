@@ -7,7 +7,8 @@ Imports LanteVo.BQTimeEntry
 
 ''' <summary>
 ''' Assigns to each project, as cmbViewBy chooses (rows 0 to 3), its service fee schedule, expense
-''' fee schedule, budget or estimate, picked in gridAssign and saved to Project.
+''' fee schedule, budget or estimate, or (row 4, shown when the caller picks no view: Employees to
+''' Projects) its employee, picked in gridAssign and saved to Project.
 ''' </summary>
 Partial Public Class frmAssign
     Inherits System.Windows.Forms.Form
@@ -17,7 +18,8 @@ Partial Public Class frmAssign
 
     ''' <summary>Project column, list table and list key of each view, in the order of cmbViewBy's rows.</summary>
     Private ReadOnly fs_Views(,) As String = {{"FSID", "FeeSchedule", "FSID"}, {"FSExpID", "FeeScheduleExp", "FSExpID"},
-                                              {"BudgetID", "Budget", "BudgetID"}, {"EstimateID", "Estimate", "EstimateID"}}
+                                              {"BudgetID", "Budget", "BudgetID"}, {"EstimateID", "Estimate", "EstimateID"},
+                                              {"EmployeeID", "Employee", "EmployeeID"}}
     Private fda_A As OleDbDataAdapter
     Private fdt_A As DataTable
     Private fi_View As Integer = -1
@@ -32,6 +34,7 @@ Partial Public Class frmAssign
         ldt_Views.Rows.Add(1, "Expense fee schedule")
         ldt_Views.Rows.Add(2, gs_Budget_Cuslabels(0))
         ldt_Views.Rows.Add(3, gs_Estimate_Cuslabels(0))
+        ldt_Views.Rows.Add(4, gs_Employee_CusLabels(0))
         cmbViewBy.DataSource = ldt_Views
         cmbViewBy.ValueMember = "ViewID"
         cmbViewBy.DisplayMember = "ViewBy"
@@ -93,7 +96,7 @@ Partial Public Class frmAssign
     Public Sub frmAssign_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         Try
             If fi_View < 0 Then
-                If cmbViewBy.SelectedRow Is Nothing Then cmbViewBy.SelectedRow = cmbViewBy.Rows(0)
+                If cmbViewBy.SelectedRow Is Nothing Then cmbViewBy.SelectedRow = cmbViewBy.Rows(4)
             ElseIf fdt_A IsNot Nothing AndAlso fdt_A.GetChanges Is Nothing AndAlso CInt(TEData.Scalar(Conn, "SELECT COUNT(*) FROM Project")) <> fdt_A.Rows.Count Then
                 fp_Fill(fi_View)
             End If
