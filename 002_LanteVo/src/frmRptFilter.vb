@@ -120,6 +120,10 @@ Partial Public Class frmRptFilter
 
         lblAgingDays.Visible = False
         cmbAgingDays.Visible = False
+        fb_Setting = True
+        cmbDate1.SelectedIndex = 0
+        cmbDate2.SelectedIndex = 0
+        fb_Setting = False
         Opt1AllDate.Checked = True
         Opt2AllDate.Checked = True
         chkNOT1.Checked = False

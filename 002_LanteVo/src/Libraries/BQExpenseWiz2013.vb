@@ -6,8 +6,8 @@ Imports LanteVo
 Namespace Global.BQExpenseWiz2013
 
     ''' <summary>
-    ''' The expense-code set-up wizard: asks the new expense code, its description and its income
-    ''' and expense accounts, and adds it.
+    ''' The expense-code set-up wizard: asks the new expense code, its description, whether it is
+    ''' billable and its income and expense accounts, and adds it.
     ''' </summary>
     Public Class ExpenseWiz
 
@@ -31,6 +31,7 @@ Namespace Global.BQExpenseWiz2013
             lo.AddPage("New expense code", "Enter a code that no other expense has, and what the expense is.")
             lo.AddText("ExpID", "Expense code", True)
             lo.AddText("ExpDescription", "Description")
+            lo.AddCheck("ExpBillable", "Billable", True)
             lo.AddPage("Accounts", "The accounts the expense's income and cost are posted to (optional).")
             lo.AddList("IncomeAccountID", "Income account", "SELECT AccountID, AccountName FROM AccountList WHERE IsInActive = 0 OR IsInActive IS NULL ORDER BY AccountID")
             lo.AddList("ExpenseAccountID", "Expense account", "SELECT AccountID, AccountName FROM AccountList WHERE IsInActive = 0 OR IsInActive IS NULL ORDER BY AccountID")
