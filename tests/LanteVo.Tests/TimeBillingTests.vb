@@ -121,12 +121,12 @@ Public Class TimeBillingTests
             ' It is now a timer of this session: the earlier session's key is gone.
             Assert.Null(Microsoft.Win32.Registry.CurrentUser.OpenSubKey(ls_Key & "\" & ls_Old))
         Finally
-            For Each lf As frmTimer In Application.OpenForms.OfType(Of frmTimer)().ToList()
-                lf.Dispose()
-            Next
+            ' Closing the timer control closes its timers, their time dropped.
+            Using New Dialogs() With {.Answer = Sub(f) f.DialogResult = DialogResult.No}
+                If gi_TimerControlObject IsNot Nothing Then CType(gi_TimerControlObject, Form).Close()
+            End Using
+            Assert.Equal(0, mdlMain.Forms.Count)
             Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(ls_Key, False)
-            If gi_TimerControlObject IsNot Nothing Then CType(gi_TimerControlObject, Form).Dispose()
-            gi_TimerControlObject = Nothing
             lf_Main.Hide()
         End Try
     End Sub
