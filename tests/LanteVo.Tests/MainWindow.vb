@@ -87,7 +87,7 @@ Friend Module MainWindow
             For Each lo As Object In pa
                 lcmd.Parameters.AddWithValue("?", lo)
             Next
-            Return CStr(lcmd.ExecuteScalar() & "")
+            Return Convert.ToString(lcmd.ExecuteScalar())
         End Using
     End Function
 
