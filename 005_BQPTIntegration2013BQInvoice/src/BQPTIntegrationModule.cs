@@ -148,7 +148,7 @@ public static class BQPTIntegrationModule
             date.Value = Math.Max(1, Math.Min(31, (int)Microsoft.VisualBasic.Conversion.Val(GlbProc.gf_GetSettings("REMINDER_PT", "DAYON", ref pConn, "1"))));
             var save = new Button { Text = "Save", Bounds = new Rectangle(292, 212, 75, 26), DialogResult = DialogResult.OK };
             var close = new Button { Text = "Close", Bounds = new Rectangle(373, 212, 75, 26), DialogResult = DialogResult.Cancel };
-            form.Controls.Add(new Label { Text = "Remind me to send (weekday, day of month):", Location = new Point(12, 136), AutoSize = true });
+            form.Controls.Add(new Label { Text = "Remind me to send:", Location = new Point(12, 136), AutoSize = true });
             form.Controls.AddRange(new Control[] { remind, day, date, save, close });
             form.AcceptButton = save;
             form.CancelButton = close;
