@@ -34,7 +34,6 @@ namespace BQUserManagment2013
 		private bool bFilling;
 
 		private const string cBQName = "VelroVio";
-		private const int cEvalDays = 30;
 
 		/// <param name="product">The program's product name, e.g. "BQ2013".</param>
 		/// <param name="registryKey">The licence service's registry key (no licence service here).</param>
@@ -153,25 +152,11 @@ namespace BQUserManagment2013
 
 		/// <summary>
 		/// True while a product runs as an evaluation copy: only the program itself can, while it has
-		/// no licence key and within the evaluation days counted from the start the program records
-		/// (its setting Licence\EvaluationStart).
+		/// no licence key.
 		/// </summary>
 		private bool fp_checkEval(string appCode)
 		{
-			if (appCode != "BQ" || Convert.ToString(ff_GetLicTable(appCode).Rows[0]["LicKey"]) != "") return false;
-			string start = "";
-			try
-			{
-				using (RegistryKey key = Registry.CurrentUser.OpenSubKey(@"Software\VB and VBA Program Settings\" + s_product + @"\Licence"))
-					if (key != null) start = Convert.ToString(key.GetValue("EvaluationStart"));
-			}
-			catch (Exception)
-			{
-				return false;
-			}
-			DateTime started;
-			if (!DateTime.TryParseExact(start, "yyyy-MM-dd", CultureInfo.InvariantCulture, DateTimeStyles.None, out started)) return false;
-			return DateTime.Today >= started && DateTime.Today <= started.AddDays(cEvalDays);
+			return appCode == "BQ" && Convert.ToString(ff_GetLicTable(appCode).Rows[0]["LicKey"]) == "";
 		}
 
 		/// <summary>Each product's licence key and seats: paid (Users), assigned and available.</summary>

@@ -94,20 +94,12 @@ Public Class StartupRulesTests
         Assert.Equal("0", Scalar("SELECT COUNT(*) FROM Client"))
     End Sub
 
-    ''' <summary>With no key the program runs as an evaluation copy, until 30 days after its first start; registering always fails here.</summary>
+    ''' <summary>With no key the program runs as an evaluation copy; registering always fails here.</summary>
     <Fact>
-    Public Sub Licence_EvaluationWithNoKey_OverAfter30Days_RegistrationRefused()
-        Dim ls_Start As String = gf_GetRegSetting("BQ2013", "Licence", "EvaluationStart", "")
-        Try
-            gf_SaveRegSetting("BQ2013", "Licence", "EvaluationStart", Today.AddDays(-5).ToString("yyyy-MM-dd", CultureInfo.InvariantCulture))
-            Assert.Equal(999, gf_LicKeyCheck60())
-            Assert.True(gb_InEvalMode)
-            gf_SaveRegSetting("BQ2013", "Licence", "EvaluationStart", Today.AddDays(-31).ToString("yyyy-MM-dd", CultureInfo.InvariantCulture))
-            Assert.Equal(101, gf_LicKeyCheck60())
-            Assert.NotEqual(0, gf_ValidateAndSaveRegKey("ABCD-EFGH-IJKL-MNOP", "Acme", gs_ProdCode, ""))
-        Finally
-            gf_SaveRegSetting("BQ2013", "Licence", "EvaluationStart", ls_Start)
-        End Try
+    Public Sub Licence_EvaluationWithNoKey_RegistrationRefused()
+        Assert.Equal(999, gf_LicKeyCheck60())
+        Assert.True(gb_InEvalMode)
+        Assert.NotEqual(0, gf_ValidateAndSaveRegKey("ABCD-EFGH-IJKL-MNOP", "Acme", gs_ProdCode, ""))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -3,8 +3,7 @@ Option Explicit On
 
 ''' <summary>
 ''' The licence state. With no licence key that can be verified the program runs as an
-''' evaluation copy (gf_LicKeyCheck60 = 999) for 30 days from its first start on this computer;
-''' after that the check returns error 101. No key is made or accepted here: registration
+''' evaluation copy (gf_LicKeyCheck60 = 999). No key is made or accepted here: registration
 ''' (gf_ValidateAndSaveRegKey) has no licence server to ask and always refuses.
 ''' </summary>
 Module TimeLockRegLic
@@ -18,10 +17,8 @@ Module TimeLockRegLic
     Public gb_InEvalMode As Boolean = True
     Public gb_HasAPLicense As Boolean = False
 
-    Private Const cEvalDays As Integer = 30
-    Private Const cErrEvalExpired As Integer = 101
 
-    ''' <summary>0 licensed, 999 evaluation, else an error number (101: the evaluation period is over).</summary>
+    ''' <summary>0 licensed, 999 evaluation, else an error number.</summary>
     Public Function gf_LicKeyCheck60() As Integer
         ' The licence table row is read only to show the key; a key cannot be verified here.
         Try
@@ -34,14 +31,6 @@ Module TimeLockRegLic
         Catch ex As Exception
             gs_LicKey = ""
         End Try
-
-        Dim ls_Start As String = gf_GetRegSetting("BQ2013", "Licence", "EvaluationStart", "")
-        Dim ld_Start As Date
-        If Not Date.TryParseExact(ls_Start, "yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, ld_Start) Then
-            ld_Start = Today
-            gf_SaveRegSetting("BQ2013", "Licence", "EvaluationStart", ld_Start.ToString("yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture))
-        End If
-        If Today > ld_Start.AddDays(cEvalDays) OrElse Today < ld_Start Then Return cErrEvalExpired
 
         gb_InEvalMode = True
         gs_ProdFlavor = "ENT"
