@@ -5,5 +5,7 @@ cd "$(dirname "$0")"
 dotnet build 002_LanteVo/src/LanteVo.vbproj -nologo -clp:ErrorsOnly
 cd bin
 export MONO_IOMAP=all
+# Without a locale Mono formats amounts and dates in the invariant culture.
+export LANG="${LANG:-en_US.UTF-8}"
 if [ -n "${DISPLAY:-}" ]; then exec mono LanteVo.exe "$@"; fi
 exec xvfb-run -a -s "-screen 0 1280x1024x24" mono LanteVo.exe "$@"
