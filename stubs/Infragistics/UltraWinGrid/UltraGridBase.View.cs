@@ -86,7 +86,11 @@ namespace Infragistics.Win.UltraWinGrid
             };
             View.KeyPress += (s, e) => OnKeyPress(e);
             View.KeyUp += (s, e) => OnKeyUp(e);
-            View.MouseDown += (s, e) => OnMouseDown(Translate(e));
+            View.MouseDown += (s, e) =>
+            {
+                OnViewMouseDown(e);
+                OnMouseDown(Translate(e));
+            };
             View.MouseUp += (s, e) =>
             {
                 OnMouseUp(Translate(e));
@@ -196,7 +200,6 @@ namespace Infragistics.Win.UltraWinGrid
                     int height = Math.Max(band.Resolve(o => o.DefaultRowHeight, 0), band.Resolve(o => o.MinRowHeight, 0));
                     if (height > 0) View.RowTemplate.Height = height;
                     View.ReadOnly = !band.AllowsUpdate;
-                    View.EditMode = band.CellClick == CellClickAction.RowSelect ? DataGridViewEditMode.EditProgrammatically : DataGridViewEditMode.EditOnKeystrokeOrF2;
                     var back = layout.Appearance.BackColor;
                     if (!back.IsEmpty) View.BackgroundColor = back;
                     var headerAppearance = layout.Override.HeaderAppearanceOrNull;
@@ -429,10 +432,11 @@ namespace Infragistics.Win.UltraWinGrid
         private static bool InList(IValueList list, object value) =>
             list is ValueList values ? values.FindByDataValue(value) != null : !(list is UltraDropDownBase rows) || rows.FindRowByValue(value) != null;
 
-        /// <summary>Whether the user may change a cell: the band allows updates and the column's activation allows editing.</summary>
-        internal bool CanEdit(UltraGridCell cell) => cell.Row.IsFilter
+        /// <summary>Whether the user may change a cell: the band allows updates and the column's activation allows
+        /// editing (never in the list of a drop-down, whose rows are only picked).</summary>
+        internal bool CanEdit(UltraGridCell cell) => !(this is UltraDropDownBase) && (cell.Row.IsFilter
             ? cell.Column.AllowRowFiltering != DefaultableBoolean.False && !IsCheckBox(cell.Column)
-            : cell.Row.Band.AllowsUpdate && cell.Column.CellActivation == Activation.AllowEdit && cell.Row.Band.CellClick != CellClickAction.RowSelect;
+            : cell.Row.Band.AllowsUpdate && cell.Column.CellActivation == Activation.AllowEdit);
 
         /// <summary>What the filter row shows for a column: the text its rows must start with.</summary>
         private static string FilterText(UltraGridColumn column)
@@ -711,7 +715,8 @@ namespace Infragistics.Win.UltraWinGrid
             if (e.ColumnIndex == 0 && ToggleArea(cell.Row, e.RowIndex)) return;
             FireClickCell(cell);
             var action = cell.Row.Band.CellClick;
-            if ((action == CellClickAction.Edit || action == CellClickAction.EditAndSelectText) && CanEdit(cell)
+            // Default is Edit; RowSelect leaves editing to the keyboard.
+            if (action != CellClickAction.RowSelect && CanEdit(cell)
                 && !(View.Columns[e.ColumnIndex] is DataGridViewCheckBoxColumn) && !View.IsCurrentCellInEditMode)
                 View.BeginEdit(true);
         }
@@ -756,20 +761,32 @@ namespace Infragistics.Win.UltraWinGrid
         /// <summary>Clicks on a row selector (or anywhere, when clicks select rows) select rows; Ctrl adds, Shift extends.</summary>
         private void OnCellMouseDown(object sender, DataGridViewCellMouseEventArgs e)
         {
-            if (quiet || e.Button != MouseButtons.Left || e.RowIndex < 0) return;
-            var row = RowAt(e.RowIndex);
+            if (e.Button == MouseButtons.Left && e.ColumnIndex >= 0) ClickRow(e.RowIndex, false);
+        }
+
+        /// <summary>A click on a row selector (Mono's view raises no CellMouseDown for it).</summary>
+        private void OnViewMouseDown(MouseEventArgs e)
+        {
+            var hit = View.HitTest(e.X, e.Y);
+            if (e.Button == MouseButtons.Left && hit.Type == DataGridViewHitTestType.RowHeader) ClickRow(hit.RowIndex, true);
+        }
+
+        private void ClickRow(int rowIndex, bool onSelector)
+        {
+            if (quiet || rowIndex < 0) return;
+            var row = RowAt(rowIndex);
             if (row == null || row.IsSpecial) return;
-            if (e.ColumnIndex < 0 && row != activeRow && FirstVisibleColumn() >= 0)
+            if (onSelector && row != activeRow && FirstVisibleColumn() >= 0)
             {
                 // A click on a row selector activates the row as well as selecting it.
-                try { View.CurrentCell = View[FirstVisibleColumn(), e.RowIndex]; } catch (InvalidOperationException) { }
+                try { View.CurrentCell = View[FirstVisibleColumn(), rowIndex]; } catch (InvalidOperationException) { }
                 if (row != activeRow) return;
             }
             var type = row.Band.RowSelectType;
             if (type == SelectType.None) return;
             var list = Selected.Rows.List;
             bool ctrl = (ModifierKeys & Keys.Control) != 0, shift = (ModifierKeys & Keys.Shift) != 0;
-            bool selects = e.ColumnIndex < 0 || row.Band.CellClick == CellClickAction.RowSelect || ctrl || shift;
+            bool selects = onSelector || row.Band.CellClick == CellClickAction.RowSelect || ctrl || shift;
             if (!selects)
             {
                 if (list.Count == 0) return;
@@ -788,9 +805,9 @@ namespace Infragistics.Win.UltraWinGrid
             }
             else
             {
-                int a = selectionAnchor == null ? e.RowIndex : Math.Max(0, display.IndexOf(selectionAnchor));
+                int a = selectionAnchor == null ? rowIndex : Math.Max(0, display.IndexOf(selectionAnchor));
                 list.Clear();
-                for (int i = Math.Min(a, e.RowIndex); i <= Math.Max(a, e.RowIndex); i++)
+                for (int i = Math.Min(a, rowIndex); i <= Math.Max(a, rowIndex); i++)
                     if (!display[i].IsSpecial) list.Add(display[i]);
             }
             View.Invalidate();
