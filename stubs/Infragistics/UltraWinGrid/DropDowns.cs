@@ -17,13 +17,22 @@ namespace Infragistics.Win.UltraWinGrid
     {
         private readonly ToolStripDropDown dropDown = new ToolStripDropDown { Padding = Padding.Empty, AutoClose = true, DropShadowEnabled = false };
         private readonly ToolStripControlHost host;
+        private static readonly System.Reflection.PropertyInfo keyboardActive =
+            typeof(ToolStrip).GetProperty("KeyboardActive", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic);
 
         public Popup(Control content, Action closed)
         {
             content.Dock = DockStyle.None;
             host = new ToolStripControlHost(content) { Padding = Padding.Empty, Margin = Padding.Empty, AutoSize = false, ControlAlign = ContentAlignment.TopLeft };
             dropDown.Items.Add(host);
-            dropDown.Closed += (s, e) => { IsOpen = false; closed?.Invoke(); };
+            dropDown.Closed += (s, e) =>
+            {
+                IsOpen = false;
+                // Mono leaves a closed drop-down that no menu item owns as the strip that takes the
+                // keyboard, and drops every key until the next click: let it go.
+                keyboardActive?.SetValue(dropDown, false);
+                closed?.Invoke();
+            };
         }
 
         public bool IsOpen { get; private set; }
@@ -43,10 +52,20 @@ namespace Infragistics.Win.UltraWinGrid
         public void Dispose() => dropDown.Dispose();
     }
 
+    /// <summary>The text box of a ComboFace; it can be handed keys sent to the face.</summary>
+    internal sealed class FaceBox : TextBox
+    {
+        internal void Take(ref Message m)
+        {
+            m.HWnd = Handle;
+            WndProc(ref m);
+        }
+    }
+
     /// <summary>A text box with a button that drops down a list: the face of UltraCombo and of a list cell being edited.</summary>
     internal class ComboFace : UserControl
     {
-        public readonly TextBox Box = new TextBox { BorderStyle = BorderStyle.None, Dock = DockStyle.Fill };
+        public readonly FaceBox Box = new FaceBox { BorderStyle = BorderStyle.None, Dock = DockStyle.Fill };
         public readonly Button Arrow = new Button { Dock = DockStyle.Right, Width = 17, FlatStyle = FlatStyle.Flat, TabStop = false };
         public event EventHandler DropRequested;
 
@@ -506,6 +525,8 @@ namespace Infragistics.Win.UltraWinGrid
                 EditingControlDataGridView?.NotifyCurrentCellDirty(true);
             };
             Box.KeyDown += (s, e) => { if (!e.Handled && HandleListKey(e.KeyData)) e.Handled = true; };
+            Box.KeyPress += (s, e) => completing = !e.Handled && !char.IsControl(e.KeyChar);
+            Box.TextChanged += (s, e) => { if (completing) Complete(); };
             DropRequested += (s, e) => DroppedDown = !DroppedDown;
             listBox.Click += (s, e) => PickFromList();
         }
@@ -522,6 +543,30 @@ namespace Infragistics.Win.UltraWinGrid
             cell = editing;
             hasPicked = false;
             SetText(editing.Column.FormatValue(editing.Value));
+        }
+
+        /// <summary>Mono's grid keeps the focus while a cell is edited and sends the keys to the editing
+        /// control: they belong to its text box.</summary>
+        protected override void WndProc(ref Message m)
+        {
+            const int WM_KEYDOWN = 0x100, WM_KEYUP = 0x101, WM_CHAR = 0x102;
+            if ((m.Msg == WM_KEYDOWN || m.Msg == WM_KEYUP || m.Msg == WM_CHAR) && !Box.Focused) Box.Take(ref m);
+            else base.WndProc(ref m);
+        }
+
+        private bool completing;
+
+        /// <summary>Typed text is completed with the first item of the list whose text starts with it
+        /// (the column's AutoEdit); the completed part stays selected, so typing on replaces it.</summary>
+        private void Complete()
+        {
+            completing = false;
+            string typed = Box.Text;
+            if (typed.Length == 0 || Box.SelectionStart != typed.Length || cell?.Column.ValueList == null) return;
+            var item = cell.Column.ValueList.Items.FirstOrDefault(i => i.DisplayText != null && i.DisplayText.StartsWith(typed, StringComparison.CurrentCultureIgnoreCase));
+            if (item == null || item.DisplayText.Length == typed.Length) return;
+            Box.Text = item.DisplayText;
+            Box.Select(typed.Length, item.DisplayText.Length - typed.Length);
         }
 
         private void SetText(string text)
@@ -574,7 +619,8 @@ namespace Infragistics.Win.UltraWinGrid
                 if (current != null) listBox.SelectedItem = current;
                 listCell = cell;
                 if (listPopup == null) listPopup = new Popup(listBox, () => grid.FireAfterCellListCloseUp(listCell));
-                int height = Math.Max(1, Math.Min(items.Count, 8)) * listBox.ItemHeight + 4;
+                // Mono's list box scrolls, and then fails on a click, unless it is a little taller than its items.
+                int height = Math.Max(1, Math.Min(items.Count, 8)) * listBox.ItemHeight + 8;
                 listPopup.Show(this, new Size(Math.Max(Width, 80), height));
             }
         }
