@@ -53,18 +53,22 @@ Partial Module mdlGProc
         Next
         gs_Company_CusLabels(21) = "Check"
         Dim ls_Off As String = gf_GetRegSetting("BQ2013", "GENERAL", "CustomLabelsOff", "0")
-        If ls_Off = "1" OrElse ls_Off.ToUpper = "TRUE" OrElse ls_Off = "-1" Then Exit Sub
-        Try
-            For Each lRow As DataRow In gf_GetDataTable("SELECT ScreenName, FieldNo, Caption FROM CustomLabel WHERE Caption IS NOT NULL", Nothing).Rows
-                Dim ls_Screen As String = CStr(lRow("ScreenName") & "")
-                Dim li As Integer = CInt(Val(lRow("FieldNo") & ""))
-                If la.ContainsKey(ls_Screen) AndAlso (psWhich = "ALL" OrElse String.Equals(psWhich, ls_Screen, StringComparison.OrdinalIgnoreCase)) _
-                        AndAlso li >= 0 AndAlso li < la(ls_Screen).Length AndAlso CStr(lRow("Caption")).Trim <> "" Then
-                    la(ls_Screen)(li) = CStr(lRow("Caption")).Trim
-                End If
-            Next
-        Catch ex As Exception
-        End Try
+        If Not (ls_Off = "1" OrElse ls_Off.ToUpper = "TRUE" OrElse ls_Off = "-1") Then
+            Try
+                For Each lRow As DataRow In gf_GetDataTable("SELECT ScreenName, FieldNo, Caption FROM CustomLabel WHERE Caption IS NOT NULL", Nothing).Rows
+                    Dim ls_Screen As String = CStr(lRow("ScreenName") & "")
+                    Dim li As Integer = CInt(Val(lRow("FieldNo") & ""))
+                    If la.ContainsKey(ls_Screen) AndAlso (psWhich = "ALL" OrElse String.Equals(psWhich, ls_Screen, StringComparison.OrdinalIgnoreCase)) _
+                            AndAlso li >= 0 AndAlso li < la(ls_Screen).Length AndAlso CStr(lRow("Caption")).Trim <> "" Then
+                        la(ls_Screen)(li) = CStr(lRow("Caption")).Trim
+                    End If
+                Next
+            Catch ex As Exception
+            End Try
+        End If
+        ' The open main window's menus take the labels (after another company or user, too).
+        Dim lf_Main As frmMain = Application.OpenForms.OfType(Of frmMain)().FirstOrDefault()
+        If lf_Main IsNot Nothing Then lf_Main.fp_DisplayCustomLabels()
     End Sub
 
     ''' <summary>Takes the amount format of the current culture (digits after the decimal point).</summary>
@@ -209,9 +213,39 @@ Partial Module mdlGProc
         End Try
     End Function
 
-    ''' <summary>Checking for program updates: there is no update service for this installation.</summary>
+    ''' <summary>
+    ''' Checks for a program update at the address the company setting GENERAL/UPDATEURL names
+    ''' (none is set by default): its notice, the address of the release on the first line and the
+    ''' message after it, is shown in frmUpdate. Asked again while frmUpdate is open (its
+    ''' Download), the release's address is opened.
+    ''' </summary>
     Public Sub gp_GetUpdates(ByVal pbSilent As Boolean)
-        If Not pbSilent Then MessageBox.Show("No update service is set up for this installation of " & My.Resources.ApplicationName & ".", My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Dim ls_URL As String = gf_GetSettings("GENERAL", "UPDATEURL", "String", "") & ""
+        If ls_URL = "" Then
+            If Not pbSilent Then MessageBox.Show("No update service is set up for this installation of " & My.Resources.ApplicationName & ".", My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Exit Sub
+        End If
+        Dim ls_Doc As String = (gf_GetWebDoc(ls_URL, False, "", 0, "", "", "", Not pbSilent, 10000) & "").Replace(vbCr, "").Trim
+        If ls_Doc = "" Then
+            If Not pbSilent Then MessageBox.Show("No update is available.", My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Exit Sub
+        End If
+        Dim li As Integer = ls_Doc.IndexOf(vbLf)
+        Dim ls_Link As String = If(li < 0, ls_Doc, ls_Doc.Substring(0, li)).Trim
+        Dim lOpen As frmUpdate = TryCast(Application.OpenForms("frmUpdate"), frmUpdate)
+        If lOpen IsNot Nothing Then
+            Try
+                gp_RunProcess(ls_Link)
+            Catch ex As Exception
+                gp_ExceptionHandler(ex, False, False)
+            End Try
+            Exit Sub
+        End If
+        Dim lf As New frmUpdate
+        lf.txtMessage.Text = If(li < 0, "", ls_Doc.Substring(li + 1).Trim)
+        lf.lblLink.Tag = ls_Link
+        lf.ShowDialog()
+        lf.Dispose()
     End Sub
 
     ''' <summary>Starts the timesheet wizard program (BQTSWiz2013.exe in the program folder) when it is installed.</summary>
@@ -285,8 +319,8 @@ Partial Module mdlGProc
 
     ''' <summary>
     ''' Reopens the timers left unsaved by an earlier session of this user (kept in the registry
-    ''' under SOFTWARE\…\BQ2013\frmTimer\user) through the timer control, asking first unless
-    ''' pbQuiet.
+    ''' under SOFTWARE\…\BQ2013\frmTimer\user): opens the timer control, then each timer as
+    ''' Open Unsaved Timers does, asking first unless pbQuiet.
     ''' </summary>
     Public Sub gp_CheckUnsavedTimersAtStartup(ByVal pbQuiet As Boolean)
         Dim li_Count As Integer = 0
@@ -295,7 +329,7 @@ Partial Module mdlGProc
                 If lSoftware Is Nothing Then Exit Sub
                 For Each ls_Vendor As String In lSoftware.GetSubKeyNames
                     Using lKey As Microsoft.Win32.RegistryKey = lSoftware.OpenSubKey(ls_Vendor & "\BQ2013\frmTimer\" & gs_UserID)
-                        If lKey IsNot Nothing Then li_Count += lKey.SubKeyCount
+                        If lKey IsNot Nothing Then li_Count += lKey.GetSubKeyNames.Count(Function(k) Not k.StartsWith(frmTimer.fg_SessionID.ToString, StringComparison.OrdinalIgnoreCase))
                     End Using
                 Next
             End Using
@@ -307,6 +341,7 @@ Partial Module mdlGProc
         Dim lMain As frmMain = TryCast(Application.OpenForms("frmMain"), frmMain)
         If lMain Is Nothing Then Exit Sub
         lMain.mnuTimeExp(lMain.MainMenu, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(lMain.MainMenu.Tools("mnuViewTimer"), Nothing))
+        lMain.mnuTimeExp(lMain.MainMenu, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(lMain.MainMenu.Tools("kOpenUnsavedTimers"), Nothing))
     End Sub
 #End Region
 

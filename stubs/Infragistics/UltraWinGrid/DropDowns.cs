@@ -17,13 +17,22 @@ namespace Infragistics.Win.UltraWinGrid
     {
         private readonly ToolStripDropDown dropDown = new ToolStripDropDown { Padding = Padding.Empty, AutoClose = true, DropShadowEnabled = false };
         private readonly ToolStripControlHost host;
+        private static readonly System.Reflection.PropertyInfo keyboardActive =
+            typeof(ToolStrip).GetProperty("KeyboardActive", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic);
 
         public Popup(Control content, Action closed)
         {
             content.Dock = DockStyle.None;
             host = new ToolStripControlHost(content) { Padding = Padding.Empty, Margin = Padding.Empty, AutoSize = false, ControlAlign = ContentAlignment.TopLeft };
             dropDown.Items.Add(host);
-            dropDown.Closed += (s, e) => { IsOpen = false; closed?.Invoke(); };
+            dropDown.Closed += (s, e) =>
+            {
+                IsOpen = false;
+                // Mono leaves a closed drop-down that no menu item owns as the strip that takes the
+                // keyboard, and drops every key until the next click: let it go.
+                keyboardActive?.SetValue(dropDown, false);
+                closed?.Invoke();
+            };
         }
 
         public bool IsOpen { get; private set; }
@@ -43,10 +52,20 @@ namespace Infragistics.Win.UltraWinGrid
         public void Dispose() => dropDown.Dispose();
     }
 
+    /// <summary>The text box of a ComboFace; it can be handed keys sent to the face.</summary>
+    internal sealed class FaceBox : TextBox
+    {
+        internal void Take(ref Message m)
+        {
+            m.HWnd = Handle;
+            WndProc(ref m);
+        }
+    }
+
     /// <summary>A text box with a button that drops down a list: the face of UltraCombo and of a list cell being edited.</summary>
     internal class ComboFace : UserControl
     {
-        public readonly TextBox Box = new TextBox { BorderStyle = BorderStyle.None, Dock = DockStyle.Fill };
+        public readonly FaceBox Box = new FaceBox { BorderStyle = BorderStyle.None, Dock = DockStyle.Fill };
         public readonly Button Arrow = new Button { Dock = DockStyle.Right, Width = 17, FlatStyle = FlatStyle.Flat, TabStop = false };
         public event EventHandler DropRequested;
 
@@ -123,8 +142,10 @@ namespace Infragistics.Win.UltraWinGrid
             if (row == selectedRow) return;
             selectedRow = row;
             ShowSelection();
-            if (fire) RowSelected?.Invoke(this, new RowSelectedEventArgs(row));
+            if (fire) OnRowSelected(row);
         }
+
+        internal void OnRowSelected(UltraGridRow row) => RowSelected?.Invoke(this, new RowSelectedEventArgs(row));
 
         /// <summary>Selecting a row of a drop-down picks it.</summary>
         internal override void SelectRow(UltraGridRow row, bool select)
@@ -357,9 +378,11 @@ namespace Infragistics.Win.UltraWinGrid
         internal override void SetSelectedRow(UltraGridRow row, bool fire)
         {
             bool changed = row != SelectedRow;
-            base.SetSelectedRow(row, fire);
+            base.SetSelectedRow(row, false);
+            // The combo already holds the picked row's value when RowSelected is raised.
             if (changed && row != null) SetValueAndText(ValueOf(row), TextOf(row));
             else if (changed) SetValueAndText(null, "");
+            if (changed && fire) OnRowSelected(row);
         }
 
         private void SetValueAndText(object newValue, string text)
@@ -382,7 +405,13 @@ namespace Infragistics.Win.UltraWinGrid
             // Typed text picks the row it names; text in no row is the value itself.
             string text = face.Box.Text;
             var row = FindRowByText(text);
-            if (row != null) { base.SetSelectedRow(row, true); SetValueAndText(ValueOf(row), text); }
+            if (row != null)
+            {
+                bool changed = row != SelectedRow;
+                base.SetSelectedRow(row, false);
+                SetValueAndText(ValueOf(row), text);
+                if (changed) OnRowSelected(row);
+            }
             else
             {
                 if (SelectedRow != null) base.SetSelectedRow(null, true);
@@ -496,6 +525,8 @@ namespace Infragistics.Win.UltraWinGrid
                 EditingControlDataGridView?.NotifyCurrentCellDirty(true);
             };
             Box.KeyDown += (s, e) => { if (!e.Handled && HandleListKey(e.KeyData)) e.Handled = true; };
+            Box.KeyPress += (s, e) => completing = !e.Handled && !char.IsControl(e.KeyChar);
+            Box.TextChanged += (s, e) => { if (completing) Complete(); };
             DropRequested += (s, e) => DroppedDown = !DroppedDown;
             listBox.Click += (s, e) => PickFromList();
         }
@@ -512,6 +543,30 @@ namespace Infragistics.Win.UltraWinGrid
             cell = editing;
             hasPicked = false;
             SetText(editing.Column.FormatValue(editing.Value));
+        }
+
+        /// <summary>Mono's grid keeps the focus while a cell is edited and sends the keys to the editing
+        /// control: they belong to its text box.</summary>
+        protected override void WndProc(ref Message m)
+        {
+            const int WM_KEYDOWN = 0x100, WM_KEYUP = 0x101, WM_CHAR = 0x102;
+            if ((m.Msg == WM_KEYDOWN || m.Msg == WM_KEYUP || m.Msg == WM_CHAR) && !Box.Focused) Box.Take(ref m);
+            else base.WndProc(ref m);
+        }
+
+        private bool completing;
+
+        /// <summary>Typed text is completed with the first item of the list whose text starts with it
+        /// (the column's AutoEdit); the completed part stays selected, so typing on replaces it.</summary>
+        private void Complete()
+        {
+            completing = false;
+            string typed = Box.Text;
+            if (typed.Length == 0 || Box.SelectionStart != typed.Length || cell?.Column.ValueList == null) return;
+            var item = cell.Column.ValueList.Items.FirstOrDefault(i => i.DisplayText != null && i.DisplayText.StartsWith(typed, StringComparison.CurrentCultureIgnoreCase));
+            if (item == null || item.DisplayText.Length == typed.Length) return;
+            Box.Text = item.DisplayText;
+            Box.Select(typed.Length, item.DisplayText.Length - typed.Length);
         }
 
         private void SetText(string text)
@@ -564,7 +619,8 @@ namespace Infragistics.Win.UltraWinGrid
                 if (current != null) listBox.SelectedItem = current;
                 listCell = cell;
                 if (listPopup == null) listPopup = new Popup(listBox, () => grid.FireAfterCellListCloseUp(listCell));
-                int height = Math.Max(1, Math.Min(items.Count, 8)) * listBox.ItemHeight + 4;
+                // Mono's list box scrolls, and then fails on a click, unless it is a little taller than its items.
+                int height = Math.Max(1, Math.Min(items.Count, 8)) * listBox.ItemHeight + 8;
                 listPopup.Show(this, new Size(Math.Max(Width, 80), height));
             }
         }

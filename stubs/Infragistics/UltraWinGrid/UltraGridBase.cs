@@ -83,7 +83,12 @@ namespace Infragistics.Win.UltraWinGrid
         public object DataSource
         {
             get => dataSource;
-            set { dataSource = value; SetDataBinding(); }
+            set
+            {
+                // Setting the source the grid already shows does not bind it again (DataBind does).
+                if (value != null && ReferenceEquals(value, dataSource)) return;
+                dataSource = value; SetDataBinding();
+            }
         }
 
         private void SetDataBinding()
@@ -324,8 +329,12 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 if (value != null && value.Row != activeRow) SetActiveRow(value.Row, true);
                 if (value != null && activeRow != value.Row) return;
+                // Code activating a cell raises the activation events as the user moving there does.
+                bool moved = value != null && value != activeCell;
+                if (moved && !FireBeforeCellActivate(value)) return;
                 activeCell = value;
                 ShowActiveCell();
+                if (moved) FireAfterCellActivate();
             }
         }
 
