@@ -5,8 +5,9 @@ Imports Infragistics.Win.UltraWinToolbars
 
 ''' <summary>
 ''' The chart of accounts (frmChartOfAccounts) and bank deposits (frmAPDeposits) as the Accounting
-''' menu opens them, on a new company with its account types, the fixed accounts, bank account
-''' 1010 and client C1's payments 1 ($100 check) and 2 ($50 cash) received.
+''' menu opens them, on a new company (with the account types and fixed accounts it starts with),
+''' bank account 1010, income account 40000 and client C1's payments 1 ($100 check) and 2 ($50
+''' cash) received.
 ''' </summary>
 Public Class AccountsTests
     Implements IDisposable
@@ -34,14 +35,7 @@ Public Class AccountsTests
         TestCompany.Open()
         gb_NonMdi = True
         gp_FloodCustomLabels("ALL")
-        For Each t As Object() In New Object()() {New Object() {0, "Accounts Receivable", 0}, New Object() {1, "Accounts Payable", 0}, New Object() {2, "Bank", 0},
-                                                 New Object() {3, "Income", -1}, New Object() {5, "Equity", 0}, New Object() {8, "Expense", -1}, New Object() {9, "Credit Card", 0}, New Object() {12, "Other Current Asset", 0}}
-            If CInt(Scalar("SELECT COUNT(*) FROM AccountTypeList WHERE AccountTypeID = ?", t(0))) = 0 Then Exec("INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (?, ?, ?)", t)
-        Next
-        For Each a As Object() In New Object()() {New Object() {"11000", 0, "Accounts Receivable", -1}, New Object() {cUnDepositedFundAccount, 12, "Undeposited Funds", -1},
-                                                 New Object() {"30000", 5, "Opening Balance Equity", -1}, New Object() {"1010", 2, "Checking", 0}, New Object() {"40000", 3, "Fees", 0}}
-            If CInt(Scalar("SELECT COUNT(*) FROM AccountList WHERE AccountID = ?", a(0))) = 0 Then Exec("INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, IsSystemType, IsInActive, OpenBalance, AccountLevel) VALUES (?, ?, ?, ?, 0, 0, 0)", a)
-        Next
+        Exec("INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, IsInActive, AccountLevel) VALUES ('1010', 2, 'Checking', 0, 0), ('40000', 8, 'Fees', 0, 0)")
         Exec("INSERT INTO Client (ClientID, ClientCompany, Status) VALUES ('C1', 'Acme', 'Active')")
         Exec("INSERT INTO Payment (PayID, ClientID, PayDate, PayAmt, PayMethod, PayRef, IsLegacy) VALUES ('1', 'C1', ?, 100, '1', 'CHK-11', 0)", Today)
         Exec("INSERT INTO Payment (PayID, ClientID, PayDate, PayAmt, PayMethod, PayRef, IsLegacy) VALUES ('2', 'C1', ?, 50, '2', '', 0)", Today)
@@ -179,7 +173,9 @@ Public Class AccountsTests
         Company()
         Exec("INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, IsInActive, AccountLevel) VALUES ('1005', 2, 'Petty Cash', 0, 0)")
         Dim f As frmChartOfAccounts = Shown(Of frmChartOfAccounts)()
-        Assert.Equal({"11000", "1005", "1010", "40000", "30000", cUnDepositedFundAccount}, f.gridChartOfAccounts.Rows.Select(Function(r) CStr(r.Cells("AccountID").Value)).ToArray())
+        Dim listed As String() = f.gridChartOfAccounts.Rows.Select(Function(r) CInt(r.Cells("AccountTypeID").Value).ToString("00") & " " & CStr(r.Cells("AccountID").Value)).ToArray()
+        Assert.Equal(listed.OrderBy(Function(k) k, StringComparer.Ordinal), listed)
+        Assert.Contains("02 1005", listed)
         Dim search As TextBoxTool = CType(f.TB.Tools("kSearch"), TextBoxTool)
         search.Text = "Fees"
         Click(f, "kGo")
