@@ -156,6 +156,9 @@ namespace Infragistics.Win.UltraWinTabControl
                     }
                     if (tab.TabPage != null && tab.TabPage.Parent != tab.Page)
                     {
+                        // Until the tab control lays its pages out they have Windows Forms' default
+                        // size; the page control would be squeezed to it on docking.
+                        tab.Page.Size = new Size(Math.Max(tab.Page.Width, tab.TabPage.Width), Math.Max(tab.Page.Height, tab.TabPage.Height));
                         tab.TabPage.Parent = tab.Page;
                         tab.TabPage.Dock = DockStyle.Fill;
                     }
