@@ -172,7 +172,7 @@ Module mdlAP
             If Not lRow.HasVersion(DataRowVersion.Original) Then Continue For
             If psTransactionID <> "" AndAlso ff_Guid(lRow("APTransactionID", DataRowVersion.Original)) <> ff_Guid(psTransactionID) Then Continue For
             Dim lo_Recon As Object = lRow("ReconID", DataRowVersion.Original)
-            If IsDBNull(lo_Recon) OrElse CStr(lo_Recon) = "" Then Continue For
+            If IsDBNull(lo_Recon) OrElse lo_Recon.ToString = "" Then Continue For
             Dim ld_Old As Double = ff_Amount(lRow, DataRowVersion.Original)
             Dim ld_New As Double = If(lRow.RowState = DataRowState.Deleted, 0, ff_Amount(lRow, DataRowVersion.Current))
             If lRow.RowState = DataRowState.Modified AndAlso ld_New = ld_Old Then Continue For
@@ -188,7 +188,7 @@ Module mdlAP
     End Function
 
     Private Function ff_Guid(ByVal pValue As Object) As String
-        Return CStr(pValue & "").Replace("{", "").Replace("}", "").Trim.ToLower
+        Return If(pValue Is Nothing OrElse IsDBNull(pValue), "", pValue.ToString).Replace("{", "").Replace("}", "").Trim.ToLower
     End Function
 
     Private Function ff_Amount(ByVal pRow As DataRow, ByVal pVersion As DataRowVersion) As Double
