@@ -153,6 +153,8 @@ Public Class AccountsTests
         Assert.Equal(500.0, CDbl(Scalar("SELECT OpenBalance FROM AccountList WHERE AccountID = '1099'")))
         Assert.Equal(500.0, CDbl(Row(f.gridChartOfAccounts, "AccountID", "1099").Cells("ShowBalance").Value))
         Assert.Equal(500.0, CDbl(Row(f.gridChartOfAccounts, "AccountID", "30000").Cells("ShowBalance").Value))
+        Assert.Equal(500.0, CDbl(Scalar("SELECT EndingBalance FROM Reconciliation WHERE ReconID = (SELECT ReconID FROM APTransactionDetails WHERE ThisAccountID = '1099')")))
+        Assert.Equal(500.0, CDbl(Scalar("SELECT DepositTotal FROM Deposit WHERE DepositToAccountID = '1099'")))
         f.Close()
     End Sub
 
@@ -384,11 +386,14 @@ Public Class AccountsTests
     End Sub
 
     <Fact>
-    Public Sub PreviousDepositOpensAndLosesARemovedLine()
+    Public Sub PreviousDepositOpensAndLosesARemovedLineAlsoFromItsReconciliation()
         Company()
         Dim f As frmAPDeposits = Deposits()
         Click(f, "kSelectAll")
         Click(f, "kApply")
+        Dim recon As Guid = Guid.NewGuid()
+        Exec("INSERT INTO Reconciliation (ReconID, AccountID, Debits, IsDraftRecon) VALUES (?, '1010', 150, 0)", recon)
+        Exec("UPDATE APTransactionDetails SET ReconID = ?, IsCleared = -1 WHERE ThisAccountID = '1010'", recon)
         f.utcDeposits.Tabs(1).Selected = True
         Previous(f).ActiveRow = Previous(f).Rows(0)
         Raise(f, "gridPreviousDeposits_DoubleClickRow", Nothing)
@@ -398,8 +403,10 @@ Public Class AccountsTests
         Using d As New Dialogs()
             d.Answer = Pressing("Yes")
             grid.DeleteSelectedRows()
+            Click(f, "kApply")
+            Assert.True(d.Saw("part of a finished reconciliation"))
         End Using
-        Click(f, "kApply")
+        Assert.Equal(100.0, CDbl(Scalar("SELECT Debits FROM Reconciliation")))
         Assert.Equal(100.0, CDbl(Scalar("SELECT DepositTotal FROM Deposit")))
         Assert.Equal(100.0, Balance("1010"))
         Assert.Equal(50.0, Balance(cUnDepositedFundAccount))
