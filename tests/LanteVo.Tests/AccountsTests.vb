@@ -124,9 +124,12 @@ Public Class AccountsTests
         Return mdlAP.gf_AccountBalance(id)
     End Function
 
+    ''' <summary>The text of the report shown under that title, whose window it then closes.</summary>
     Private Shared Function Report(ByVal title As String) As String
         Dim lf As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Text = "Report - " & title)
-        Return If(lf Is Nothing, Nothing, lf.Controls("txtReport").Text)
+        If lf Is Nothing Then Return Nothing
+        Report = lf.Controls("txtReport").Text
+        lf.Close()
     End Function
 
     ' ---- chart of accounts ----
