@@ -15,9 +15,6 @@ Partial Public Class frmNavRole
         For Each lo_Link As LinkLabel In New LinkLabel() {lnk1, lnk2, lnk3, lnk4, lnk5, lnk6, lnk7, lnk8, lnk9, lnk10, lnk11, lnk12}
             lo_Link.AutoSize = True
         Next
-        ' The messages fill their group when it opens (the group box stand-in leaves the panel
-        ' where the designer parked it while folded).
-        UltraExpandableGroupBoxPanel2.Dock = DockStyle.Fill
         MyBase.OnLoad(e)
     End Sub
 

@@ -138,9 +138,14 @@ namespace Infragistics.Win.Misc
 
         private void ShowState()
         {
-            foreach (Control c in Controls) c.Visible = expanded;
             if (expanded) Size = ExpandedSize;
-            else Height = HeaderHeight;
+            foreach (Control c in Controls)
+            {
+                // The designer parks a folded group's panel far off; open, the panel fills the group under its header.
+                if (c is UltraExpandableGroupBoxPanel) c.Dock = expanded ? DockStyle.Fill : DockStyle.None;
+                c.Visible = expanded;
+            }
+            if (!expanded) Height = HeaderHeight;
             Invalidate();
         }
 
