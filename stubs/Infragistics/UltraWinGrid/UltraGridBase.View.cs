@@ -182,6 +182,10 @@ namespace Infragistics.Win.UltraWinGrid
                     if (cellAlign.HasValue) v.DefaultCellStyle.Alignment = cellAlign.Value;
                     v.DefaultCellStyle.WrapMode = DataGridViewTriState.False;
                 }
+                // Mono shares the width out among fill columns when it lays the view out, not when a weight
+                // changes, and may round the shares a pixel over: columns sized to the grid never scroll sideways.
+                if (fit == AutoFitStyle.ResizeAllColumns || fit == AutoFitStyle.ExtendLastColumn) View.PerformLayout();
+                View.ScrollBars = fit == AutoFitStyle.ResizeAllColumns ? ScrollBars.Vertical : ScrollBars.Both;
                 if (band != null)
                 {
                     View.ColumnHeadersVisible = band.ColHeadersVisible;
