@@ -465,7 +465,8 @@ Public Class AllocateTests
                            r.cmdOK.PerformClick()
                        End Sub
             Tool(f, "kPrint")
-            Dim lf As Form = Application.OpenForms.Cast(Of Form)().Single(Function(x) x.Text = "Report - Project Allocation Units Summary")
+            Dim lf As Form = Application.OpenForms.Cast(Of Form)().SingleOrDefault(Function(x) x.Text = "Report - Project Allocation Units Summary")
+            Assert.True(lf IsNot Nothing, String.Join(" | ", d.Seen))
             Try
                 Assert.Contains("{EmployeeProjectData.ProjectID}='P1'", lf.Controls("txtReport").Text)
             Finally
