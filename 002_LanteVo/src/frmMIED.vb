@@ -51,6 +51,7 @@ Partial Public Class frmMIED
         gridED.DataSource = fdt_ED
         fdt_Picked = Nothing
         Me.ShowDialog(pOwner)
+        Me.Owner = Nothing
         Return fdt_Picked
     End Function
 

@@ -59,6 +59,7 @@ Partial Public Class frmMITD
         gridTD.DataSource = fdt_TD
         fdt_Picked = Nothing
         Me.ShowDialog(pOwner)
+        Me.Owner = Nothing
         Return fdt_Picked
     End Function
 
