@@ -2,7 +2,7 @@ Imports Infragistics.Win.UltraWinGrid
 Imports Infragistics.Win.UltraWinToolbars
 
 Partial Class frmExpLog
-    Inherits Form
+    Inherits frmEntryLogBase
 
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
