@@ -138,9 +138,14 @@ namespace Infragistics.Win.Misc
 
         private void ShowState()
         {
-            foreach (Control c in Controls) c.Visible = expanded;
             if (expanded) Size = ExpandedSize;
-            else Height = HeaderHeight;
+            foreach (Control c in Controls)
+            {
+                // The designer parks a folded group's panel far off; open, the panel fills the group under its header.
+                if (c is UltraExpandableGroupBoxPanel) c.Dock = expanded ? DockStyle.Fill : DockStyle.None;
+                c.Visible = expanded;
+            }
+            if (!expanded) Height = HeaderHeight;
             Invalidate();
         }
 
@@ -170,6 +175,8 @@ namespace Infragistics.Win.Misc
     /// <summary>Holds the content of an UltraExpandableGroupBox.</summary>
     public class UltraExpandableGroupBoxPanel : Panel
     {
+        /// <summary>The group box lays its panel out over its content area, wherever the designer parked it.</summary>
+        public UltraExpandableGroupBoxPanel() { Dock = DockStyle.Fill; }
     }
 
     /// <summary>A panel whose controls are placed in its ClientArea.</summary>
