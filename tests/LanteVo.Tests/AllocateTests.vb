@@ -465,8 +465,8 @@ Public Class AllocateTests
                            r.cmdOK.PerformClick()
                        End Sub
             Tool(f, "kPrint")
-            Dim lf As Form = Application.OpenForms.Cast(Of Form)().SingleOrDefault(Function(x) x.Text = "Report - Project Allocation Units Summary")
-            Assert.True(lf IsNot Nothing, String.Join(" | ", d.Seen))
+            ' The preview opens inside the main window when one is open (a hidden one, left by other tests, keeps it out of OpenForms).
+            Dim lf As Form = Application.OpenForms.Cast(Of Form)().SelectMany(Function(x) x.MdiChildren.Concat({x})).Distinct().Single(Function(x) x.Text = "Report - Project Allocation Units Summary")
             Try
                 Assert.Contains("{EmployeeProjectData.ProjectID}='P1'", lf.Controls("txtReport").Text)
             Finally
