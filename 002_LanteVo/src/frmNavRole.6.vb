@@ -21,11 +21,12 @@ Partial Public Class frmNavRole
     ''' <summary>
     ''' Fills the workflow panel: the approvals tree and the messages grid. On t_FillTreeNode,
     ''' started by New, it waits until Load has finished and then runs again on the form's thread
-    ''' (fp_CallFillDate), where the controls are filled.
+    ''' (fp_CallFillDate), where the controls are filled. Mono may raise Load before it records
+    ''' the form's thread; until then Invoke would run here again, so it waits for InvokeRequired.
     ''' </summary>
     Friend Sub fp_FillData()
         If Thread.CurrentThread Is t_FillTreeNode Then
-            Do While (fb_FormLoading OrElse Not IsHandleCreated) AndAlso Not IsDisposed
+            Do While (fb_FormLoading OrElse Not IsHandleCreated OrElse Not InvokeRequired) AndAlso Not IsDisposed
                 Thread.Sleep(100)
             Loop
             Try
