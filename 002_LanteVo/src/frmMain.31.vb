@@ -9,6 +9,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' SizeChanged also fires on plain resizes and on maximize, so every non-minimized change runs
     ''' the reattach branch, not only a restore.
+    ''' It works on this form: DefInstance, once the form is disposed on exit, would build a new one.
     ''' </summary>
     Private Sub frmMain_SizeChanged(sender As Object, e As System.EventArgs) Handles Me.SizeChanged
         ' Every exception is swallowed, so a failed cast or a missing tool silently skips the
@@ -24,7 +25,7 @@ Partial Public Class frmMain
                 ' With neither flag set, timers are searched among the MDI children. Otherwise
                 ' they are searched in mdlMain.Forms.
                 If gb_NonMdi = False And gb_TabMdi = False Then
-                    For Each child As Form In DefInstance.MdiChildren
+                    For Each child As Form In Me.MdiChildren
                         If child.Name.ToUpper = "FRMTIMER" Then
                             child.Owner = Nothing
                         End If
@@ -42,21 +43,21 @@ Partial Public Class frmMain
                     ' The cast requires a frmTimerControl whose toolbar holds a "kAlwaysOnTop"
                     ' state button.
                     If CType(CType(gi_TimerControlObject, frmTimerControl).TB.Tools("kAlwaysOnTop"), Infragistics.Win.UltraWinToolbars.StateButtonTool).Checked = True Then
-                        gi_TimerControlObject.Owner = DefInstance
+                        gi_TimerControlObject.Owner = Me
                     End If
                 End If
                 If gb_NonMdi = False And gb_TabMdi = False Then
-                    For Each child As Form In DefInstance.MdiChildren
+                    For Each child As Form In Me.MdiChildren
                         If child.Name.ToUpper = "FRMTIMER" Then
-                            frmTimerControl.Owner = DefInstance
-                            If (CType(child, frmTimer)).chkTopmost.Checked = True Then child.Owner = DefInstance
+                            frmTimerControl.Owner = Me
+                            If (CType(child, frmTimer)).chkTopmost.Checked = True Then child.Owner = Me
                         End If
                     Next
                 Else
                     For Each child As Form In mdlMain.Forms
                         If child.Name.ToUpper = "FRMTIMER" Then
-                            frmTimerControl.Owner = DefInstance
-                            If (CType(child, frmTimer)).chkTopmost.Checked = True Then child.Owner = DefInstance
+                            frmTimerControl.Owner = Me
+                            If (CType(child, frmTimer)).chkTopmost.Checked = True Then child.Owner = Me
                         End If
                     Next
 
