@@ -357,7 +357,7 @@ gridTimmer_BeforeCellUpdate_ERR:
                 lo_ValueListItemStatus.Appearance.Image = My.Resources.StopGridIcon
                 lo_ValueListItemStatus.Appearance.ImageHAlign = HAlign.Center
             End If
-            e.Layout.Bands(0).Columns("Status").ValueList = lo_ValueListTimerStatus
+            e.Layout.Bands(0).Columns("Status").ValueList = e.Layout.ValueLists("Status")
             With .Columns("frmHandle")
                 .Header.Caption = "Handle"
                 .Header.Appearance.TextHAlign = HAlign.Left
