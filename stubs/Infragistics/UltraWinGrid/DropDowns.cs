@@ -45,6 +45,8 @@ namespace Infragistics.Win.UltraWinGrid
             host.Control.Bounds = new Rectangle(Point.Empty, size);
             IsOpen = true;
             dropDown.Show(owner, location);
+            // The keys stay with the owner, which moves in the list, picks from it or leaves it (Tab).
+            keyboardActive?.SetValue(dropDown, false);
             host.Control.Bounds = new Rectangle(Point.Empty, size);
         }
 
@@ -467,6 +469,13 @@ namespace Infragistics.Win.UltraWinGrid
             e.Handled = true;
         }
 
+        /// <summary>Tab from an open list takes the highlighted row, then moves on.</summary>
+        protected override bool ProcessDialogKey(Keys keyData)
+        {
+            if ((keyData & Keys.KeyCode) == Keys.Tab && IsListDroppedDown) PickHighlighted();
+            return base.ProcessDialogKey(keyData);
+        }
+
         protected override void OnValidating(CancelEventArgs e)
         {
             base.OnValidating(e);
@@ -658,6 +667,10 @@ namespace Infragistics.Win.UltraWinGrid
                 case Keys.F4:
                     DroppedDown = false;
                     return true;
+                case Keys.Tab:
+                    // Tab takes the highlighted item and moves on to the next cell, as from a closed list.
+                    if (dd != null) dd.PickHighlighted(); else PickFromList();
+                    return false;
             }
             return false;
         }

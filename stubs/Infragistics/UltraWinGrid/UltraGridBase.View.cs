@@ -643,8 +643,8 @@ namespace Infragistics.Win.UltraWinGrid
                 raisedKey = e;
                 bool wasOpen = list != null && list.DroppedDown;
                 OnKeyDown(e);
-                // A handler that opened or closed the list has dealt with the key.
-                if (list != null && wasOpen != list.DroppedDown) return true;
+                // A handler that opened or closed the list has dealt with the key (Tab still moves on).
+                if (list != null && wasOpen != list.DroppedDown && (e.KeyCode != Keys.Tab || e.Handled)) return true;
             }
             if (e.Handled) return true;
             // The keys of an open value list go to it even when the view, not its editor, has the focus.
