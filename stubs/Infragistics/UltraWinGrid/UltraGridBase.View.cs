@@ -876,7 +876,11 @@ namespace Infragistics.Win.UltraWinGrid
             var back = cell.AppearanceOrNull?.ImageBackground;
             if (back != null)
                 using (var brush = new TextureBrush(back)) e.Graphics.FillRectangle(brush, Rectangle.Inflate(e.CellBounds, -1, -1));
+            // Text is drawn literally: an '&' in it is no mnemonic (Mono's view would underline the next letter).
+            bool text = !(View.Columns[e.ColumnIndex] is DataGridViewCheckBoxColumn) && (parts & DataGridViewPaintParts.ContentForeground) != 0;
+            if (text) parts &= ~DataGridViewPaintParts.ContentForeground;
             e.Paint(e.ClipBounds, parts & ~(DataGridViewPaintParts.Background | DataGridViewPaintParts.SelectionBackground));
+            if (text) PaintText(e);
             PaintImage(e, cell);
             if (e.ColumnIndex == 0) PaintExpansion(e, cell.Row);
             if ((phases & DrawPhase.AfterDrawFocus) != 0) filter.DrawElement(DrawPhase.AfterDrawFocus, ref p);
@@ -894,7 +898,7 @@ namespace Infragistics.Win.UltraWinGrid
             Rectangle r = Rectangle.Inflate(e.CellBounds, -3, 0);
             var glyph = header.SortGlyphDirection;
             if (glyph != SortOrder.None) r.Width -= 12;
-            var flags = TextFormatFlags.VerticalCenter | TextFormatFlags.WordBreak | TextFormatFlags.EndEllipsis
+            var flags = TextFormatFlags.NoPrefix | TextFormatFlags.VerticalCenter | TextFormatFlags.WordBreak | TextFormatFlags.EndEllipsis
                 | (align == DataGridViewContentAlignment.MiddleRight ? TextFormatFlags.Right
                 : align == DataGridViewContentAlignment.MiddleCenter ? TextFormatFlags.HorizontalCenter : TextFormatFlags.Left);
             TextRenderer.DrawText(e.Graphics, Convert.ToString(e.FormattedValue, CultureInfo.CurrentCulture), e.CellStyle.Font, r, e.CellStyle.ForeColor, flags);
@@ -904,6 +908,21 @@ namespace Infragistics.Win.UltraWinGrid
                 e.Graphics.FillPolygon(SystemBrushes.ControlText, new[] { new Point(x - 4, y - 2 * d), new Point(x + 4, y - 2 * d), new Point(x, y + 2 * d) });
             }
             e.Handled = true;
+        }
+
+        private static void PaintText(DataGridViewCellPaintingEventArgs e)
+        {
+            string value = Convert.ToString(e.FormattedValue, CultureInfo.CurrentCulture);
+            if (string.IsNullOrEmpty(value)) return;
+            var style = e.CellStyle;
+            Rectangle r = e.CellBounds;
+            r = new Rectangle(r.X + style.Padding.Left, r.Y + style.Padding.Top, r.Width - style.Padding.Horizontal - 2, r.Height - style.Padding.Vertical - 1);
+            var align = style.Alignment;
+            var flags = TextFormatFlags.NoPrefix | TextFormatFlags.SingleLine | TextFormatFlags.VerticalCenter | TextFormatFlags.PreserveGraphicsClipping
+                | (align == DataGridViewContentAlignment.MiddleRight || align == DataGridViewContentAlignment.TopRight || align == DataGridViewContentAlignment.BottomRight ? TextFormatFlags.Right
+                : align == DataGridViewContentAlignment.MiddleCenter || align == DataGridViewContentAlignment.TopCenter || align == DataGridViewContentAlignment.BottomCenter ? TextFormatFlags.HorizontalCenter : TextFormatFlags.Left);
+            var color = (e.State & DataGridViewElementStates.Selected) != 0 ? style.SelectionForeColor : style.ForeColor;
+            TextRenderer.DrawText(e.Graphics, value, style.Font, r, color, flags);
         }
 
         private static void PaintImage(DataGridViewCellPaintingEventArgs e, UltraGridCell cell)
