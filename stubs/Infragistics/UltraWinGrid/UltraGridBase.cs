@@ -153,6 +153,10 @@ namespace Infragistics.Win.UltraWinGrid
             var bands = DisplayLayout.Bands;
             PropertyDescriptorCollection props = manager != null ? manager.GetItemProperties()
                 : (list as ITypedList)?.GetItemProperties(null) ?? ListItemProperties(list);
+            // A list of strings, numbers or dates shows its items themselves, in one column.
+            Type itemType = list is ITypedList ? null : ListBindingHelper.GetListItemType(list);
+            if (itemType != null && (itemType == typeof(string) || itemType.IsPrimitive || itemType == typeof(decimal) || itemType == typeof(DateTime)))
+                props = new PropertyDescriptorCollection(new PropertyDescriptor[] { new ItemDescriptor(itemType) });
             UltraGridBand root;
             if (bands.Count == 0) bands.Add(root = new UltraGridBand("", -1));
             else root = bands[0];
@@ -168,6 +172,21 @@ namespace Infragistics.Win.UltraWinGrid
         {
             if (items == null || items.Count == 0) return new PropertyDescriptorCollection(null);
             return TypeDescriptor.GetProperties(items[0]);
+        }
+
+        /// <summary>The column of a list of simple values: the item itself, read-only.</summary>
+        private sealed class ItemDescriptor : PropertyDescriptor
+        {
+            private readonly Type type;
+            public ItemDescriptor(Type type) : base("Value", null) { this.type = type; }
+            public override Type ComponentType => typeof(object);
+            public override bool IsReadOnly => true;
+            public override Type PropertyType => type;
+            public override object GetValue(object component) => component;
+            public override void SetValue(object component, object value) => throw new NotSupportedException("The items of a list of values cannot be changed in place.");
+            public override bool CanResetValue(object component) => false;
+            public override void ResetValue(object component) { }
+            public override bool ShouldSerializeValue(object component) => false;
         }
 
         private int AddChildBands(UltraGridBand parent, DataTable table, int depth, int count)
