@@ -13,8 +13,9 @@ using System.Windows.Forms;
 namespace Infragistics.Win.UltraWinGrid
 {
     /// <summary>A pop-up that shows one control under its owner, again each time it is opened.</summary>
-    internal sealed class Popup : IDisposable
+    internal sealed class Popup : IDisposable, IMessageFilter
     {
+        private Control owner;
         private readonly ToolStripDropDown dropDown = new ToolStripDropDown { Padding = Padding.Empty, AutoClose = true, DropShadowEnabled = false };
         private readonly ToolStripControlHost host;
         private static readonly System.Reflection.PropertyInfo keyboardActive =
@@ -28,6 +29,7 @@ namespace Infragistics.Win.UltraWinGrid
             dropDown.Closed += (s, e) =>
             {
                 IsOpen = false;
+                Application.RemoveMessageFilter(this);
                 // Mono leaves a closed drop-down that no menu item owns as the strip that takes the
                 // keyboard, and drops every key until the next click: let it go.
                 keyboardActive?.SetValue(dropDown, false);
@@ -45,12 +47,25 @@ namespace Infragistics.Win.UltraWinGrid
             host.Control.Bounds = new Rectangle(Point.Empty, size);
             IsOpen = true;
             dropDown.Show(owner, location);
-            // The keys stay with the owner, which moves in the list, picks from it or leaves it (Tab).
+            // The keys stay with the owner, which moves in the list, picks from it or leaves it (Tab);
+            // a click outside the list and its owner closes it (Mono closes only a drop-down that has the keys).
             keyboardActive?.SetValue(dropDown, false);
+            this.owner = owner;
+            Application.AddMessageFilter(this);
             host.Control.Bounds = new Rectangle(Point.Empty, size);
         }
 
         public void Close() { if (IsOpen) dropDown.Close(); }
+
+        bool IMessageFilter.PreFilterMessage(ref Message m)
+        {
+            const int WM_LBUTTONDOWN = 0x201, WM_RBUTTONDOWN = 0x204, WM_NCLBUTTONDOWN = 0xA1;
+            if (m.Msg != WM_LBUTTONDOWN && m.Msg != WM_RBUTTONDOWN && m.Msg != WM_NCLBUTTONDOWN) return false;
+            for (var c = Control.FromChildHandle(m.HWnd); c != null; c = c.Parent)
+                if (c == dropDown || c == host.Control || c == owner) return false;
+            Close();
+            return false;
+        }
         public void Dispose() => dropDown.Dispose();
     }
 
@@ -218,7 +233,7 @@ namespace Infragistics.Win.UltraWinGrid
             RefreshDisplay();
             int shown = Math.Max(1, Math.Min(View.RowCount, MaxDropDownItems));
             int width = DropDownWidth > 0 ? DropDownWidth
-                : Math.Max(owner.Width, View.Columns.Cast<DataGridViewColumn>().Sum(c => c.Width) + SystemInformation.VerticalScrollBarWidth + 4);
+                : Math.Max(owner.Width, View.Columns.Cast<DataGridViewColumn>().Sum(c => c.Width) + (View.RowCount > shown ? SystemInformation.VerticalScrollBarWidth : 0) + 4);
             int height = (View.ColumnHeadersVisible ? View.ColumnHeadersHeight : 0) + shown * View.RowTemplate.Height + 4;
             if (popup == null) popup = new Popup(View, OnPopupClosed);
             popup.Show(owner, new Size(width, height));
@@ -237,7 +252,7 @@ namespace Infragistics.Win.UltraWinGrid
 
         internal void CloseDropDown() => popup?.Close();
 
-        private void Highlight(UltraGridRow row)
+        internal void Highlight(UltraGridRow row)
         {
             if (row == null) return;
             ActiveRow = row;
@@ -282,7 +297,7 @@ namespace Infragistics.Win.UltraWinGrid
         {
             Controls.Add(face);
             Size = new Size(120, 21);
-            face.DropRequested += (s, e) => Open();
+            face.DropRequested += (s, e) => { if (IsListDroppedDown) CloseDropDown(); else Open(); };
             face.Box.TextChanged += OnBoxTextChanged;
             face.Box.KeyDown += OnBoxKeyDown;
             face.Box.KeyPress += OnBoxKeyPress;
@@ -407,6 +422,12 @@ namespace Infragistics.Win.UltraWinGrid
             // Typed text picks the row it names; text in no row is the value itself.
             string text = face.Box.Text;
             var row = FindRowByText(text);
+            // In the open list the highlight goes to the first row that starts with the typed text.
+            if (IsListDroppedDown && text.Length > 0)
+            {
+                var hit = Rows.Items.FirstOrDefault(r => !r.IsFilteredOut && !r.Hidden && TextOf(r).StartsWith(text, StringComparison.CurrentCultureIgnoreCase));
+                if (hit != null) Highlight(hit); else ActiveRow = null;
+            }
             if (row != null)
             {
                 bool changed = row != SelectedRow;
@@ -437,8 +458,8 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 switch (e.KeyCode)
                 {
-                    case Keys.Down: MoveHighlight(1); e.Handled = true; break;
-                    case Keys.Up: MoveHighlight(-1); e.Handled = true; break;
+                    case Keys.Down: MoveHighlight(1); SelectedRow = ActiveRow; e.Handled = true; break;
+                    case Keys.Up: MoveHighlight(-1); SelectedRow = ActiveRow; e.Handled = true; break;
                     case Keys.Enter: PickHighlighted(); e.Handled = true; break;
                     case Keys.Escape: CloseDropDown(); e.Handled = true; break;
                 }
@@ -469,10 +490,10 @@ namespace Infragistics.Win.UltraWinGrid
             e.Handled = true;
         }
 
-        /// <summary>Tab from an open list takes the highlighted row, then moves on.</summary>
+        /// <summary>Tab from an open list closes it, keeping the text shown, then moves on.</summary>
         protected override bool ProcessDialogKey(Keys keyData)
         {
-            if ((keyData & Keys.KeyCode) == Keys.Tab && IsListDroppedDown) PickHighlighted();
+            if ((keyData & Keys.KeyCode) == Keys.Tab && IsListDroppedDown) CloseDropDown();
             return base.ProcessDialogKey(keyData);
         }
 
@@ -655,10 +676,18 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 case Keys.Down:
                 case Keys.Up:
+                    // The text follows the highlighted item, so Tab or a click elsewhere keeps it.
                     int delta = key == Keys.Down ? 1 : -1;
-                    if (dd != null) dd.MoveHighlight(delta);
+                    if (dd != null)
+                    {
+                        dd.MoveHighlight(delta);
+                        if (dd.ActiveRow != null) Pick(dd.ValueOf(dd.ActiveRow), dd.TextOf(dd.ActiveRow));
+                    }
                     else if (listBox.Items.Count > 0)
+                    {
                         listBox.SelectedIndex = Math.Max(0, Math.Min(listBox.Items.Count - 1, listBox.SelectedIndex + delta));
+                        if (listBox.SelectedItem is ValueListItem item) Pick(item.DataValue, item.DisplayText);
+                    }
                     return true;
                 case Keys.Enter:
                     if (dd != null) dd.PickHighlighted(); else PickFromList();
@@ -668,8 +697,8 @@ namespace Infragistics.Win.UltraWinGrid
                     DroppedDown = false;
                     return true;
                 case Keys.Tab:
-                    // Tab takes the highlighted item and moves on to the next cell, as from a closed list.
-                    if (dd != null) dd.PickHighlighted(); else PickFromList();
+                    // Tab closes the list and moves on to the next cell with the text shown, as from a closed list.
+                    DroppedDown = false;
                     return false;
             }
             return false;

@@ -647,6 +647,13 @@ namespace Infragistics.Win.UltraWinGrid
                 if (list != null && wasOpen != list.DroppedDown && (e.KeyCode != Keys.Tab || e.Handled)) return true;
             }
             if (e.Handled) return true;
+            // F4 or Alt+Down in a cell with a list that is not being edited drops its list down.
+            if (editor == null && (e.KeyCode == Keys.F4 || e.KeyCode == Keys.Down && e.Alt) && CellAt(View.CurrentCell) is UltraGridCell cell
+                && cell.Column.ValueList != null && CanEdit(cell))
+            {
+                DropDownCell(cell, true);
+                return true;
+            }
             // The keys of an open value list go to it even when the view, not its editor, has the focus.
             return list != null && list.HandleListKey(e.KeyData);
         }
