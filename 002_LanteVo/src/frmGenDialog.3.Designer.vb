@@ -546,7 +546,7 @@ Partial Public Class frmGenDialog
 		Me.Label10.BackColor = System.Drawing.Color.Transparent
 		Me.Label10.Location = New System.Drawing.Point(29, 86)
 		Me.Label10.Name = "Label10"
-		Me.Label10.Size = New System.Drawing.Size(60, 12)
+		Me.Label10.Size = New System.Drawing.Size(60, 14)
 		Me.Label10.TabIndex = 712
 		Me.Label10.Text = "Memo:"
 		Me.Label10.TextAlign = System.Drawing.ContentAlignment.MiddleRight
@@ -565,7 +565,7 @@ Partial Public Class frmGenDialog
 		Me.Label7.BackColor = System.Drawing.Color.Transparent
 		Me.Label7.Location = New System.Drawing.Point(5, 54)
 		Me.Label7.Name = "Label7"
-		Me.Label7.Size = New System.Drawing.Size(84, 12)
+		Me.Label7.Size = New System.Drawing.Size(84, 14)
 		Me.Label7.TabIndex = 711
 		Me.Label7.Text = "Pay Method:"
 		Me.Label7.TextAlign = System.Drawing.ContentAlignment.MiddleRight
@@ -575,7 +575,7 @@ Partial Public Class frmGenDialog
 		Me.Label6.BackColor = System.Drawing.Color.Transparent
 		Me.Label6.Location = New System.Drawing.Point(354, 54)
 		Me.Label6.Name = "Label6"
-		Me.Label6.Size = New System.Drawing.Size(44, 12)
+		Me.Label6.Size = New System.Drawing.Size(44, 14)
 		Me.Label6.TabIndex = 720
 		Me.Label6.Text = "Date:"
 		Me.Label6.TextAlign = System.Drawing.ContentAlignment.MiddleRight
@@ -585,7 +585,7 @@ Partial Public Class frmGenDialog
 		Me.Label1.BackColor = System.Drawing.Color.Transparent
 		Me.Label1.Location = New System.Drawing.Point(5, 24)
 		Me.Label1.Name = "Label1"
-		Me.Label1.Size = New System.Drawing.Size(84, 12)
+		Me.Label1.Size = New System.Drawing.Size(84, 14)
 		Me.Label1.TabIndex = 711
 		Me.Label1.Text = "Paid:"
 		Me.Label1.TextAlign = System.Drawing.ContentAlignment.MiddleRight
@@ -595,7 +595,7 @@ Partial Public Class frmGenDialog
 		Me.Label9.BackColor = System.Drawing.Color.Transparent
 		Me.Label9.Location = New System.Drawing.Point(322, 86)
 		Me.Label9.Name = "Label9"
-		Me.Label9.Size = New System.Drawing.Size(76, 12)
+		Me.Label9.Size = New System.Drawing.Size(76, 14)
 		Me.Label9.TabIndex = 710
 		Me.Label9.Text = "Reference:"
 		Me.Label9.TextAlign = System.Drawing.ContentAlignment.MiddleRight
