@@ -576,6 +576,16 @@ namespace Infragistics.Win.UltraWinToolbars
 
         protected override bool ShowWithoutActivation => true;
 
+        /// <summary>Mono focuses a form it shows whatever ShowWithoutActivation says, but not a disabled
+        /// one: so the window is shown disabled and the focus stays in the control being edited.</summary>
+        protected override void SetVisibleCore(bool value)
+        {
+            if (!value || !Enabled) { base.SetVisibleCore(value); return; }
+            Enabled = false;
+            try { base.SetVisibleCore(true); }
+            finally { Enabled = true; }
+        }
+
         protected override void OnFormClosing(FormClosingEventArgs e)
         {
             if (e.CloseReason == CloseReason.UserClosing)
