@@ -4,6 +4,7 @@
 using System;
 using System.Collections.Generic;
 using System.ComponentModel;
+using System.Reflection;
 using System.Windows.Forms;
 
 namespace Infragistics.Win.UltraWinTabbedMdi
@@ -48,10 +49,20 @@ namespace Infragistics.Win.UltraWinTabbedMdi
 
         private void OnChildActivate(object sender, EventArgs e) => Sync();
 
+        private static readonly MethodInfo onActivated = typeof(Form).GetMethod("OnActivated", BindingFlags.Instance | BindingFlags.NonPublic);
+
+        /// <summary>Brings the tab's child forward; like Windows it raises the child's Activated, which
+        /// Mono leaves out when the tab strip held the focus.</summary>
         private void OnTabSelected(object sender, EventArgs e)
         {
             if (syncing || strip.SelectedIndex < 0 || strip.SelectedIndex >= children.Count) return;
-            children[strip.SelectedIndex].Activate();
+            Form child = children[strip.SelectedIndex];
+            bool wasActive = mdiParent.ActiveMdiChild == child, activated = false;
+            EventHandler seen = (s, a) => activated = true;
+            child.Activated += seen;
+            try { child.Activate(); }
+            finally { child.Activated -= seen; }
+            if (!wasActive && !activated && mdiParent.ActiveMdiChild == child) onActivated.Invoke(child, new object[] { EventArgs.Empty });
         }
 
         private void OnChildTextChanged(object sender, EventArgs e)
