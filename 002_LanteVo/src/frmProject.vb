@@ -43,6 +43,7 @@ Partial Public Class frmProject
         InitializeComponent()
         ' The record exists before the screen loads, so a quick add can start a project at once.
         fo_Data = New clsScreenData("Project", "SELECT * FROM Project WHERE ProjectID=?", "")
+        fo_Data.Defaults("ProjectStatus") = "Active"
         f_dsProject.Tables.Add(fo_Data.Table)
     End Sub
 
@@ -126,8 +127,9 @@ Partial Public Class frmProject
     End Sub
 
     ''' <summary>
-    ''' Starts a new project: asks for the ID and shows its empty record. frmAllocate's quick add
-    ''' calls it and, once the project is saved, picks the ID up from gs_NewlyAddedRecord.
+    ''' Starts a new project, Active (the allocation picker lists active ones): asks for the ID and
+    ''' shows its empty record. frmAllocate's quick add calls it and, once the project is saved,
+    ''' picks the ID up from gs_NewlyAddedRecord.
     ''' </summary>
     Public Sub cmdNew_Click()
         If Not TB.Tools("kNew").SharedProps.Enabled Then Exit Sub

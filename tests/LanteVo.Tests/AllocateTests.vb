@@ -498,7 +498,6 @@ Public Class AllocateTests
             Try
                 Dim lo_Data As clsScreenData = CType(p.GetType().GetField("fo_Data", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(p), clsScreenData)
                 lo_Data.Table.Rows(0)("ProjectName") = "Three"
-                lo_Data.Table.Rows(0)("ProjectStatus") = "Active"
                 Raise(p, "TB_ToolClick", p.TB, New ToolClickEventArgs(p.TB.Tools("kSave"), Nothing))
                 Raise(f, "frmAllocate_Activated", f, EventArgs.Empty)
                 Assert.Equal("P3", CStr(f.cmbEmpPrj.Value))
