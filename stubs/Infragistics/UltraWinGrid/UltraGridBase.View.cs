@@ -39,6 +39,8 @@ namespace Infragistics.Win.UltraWinGrid
         private List<UltraGridColumn> shownColumns = new List<UltraGridColumn>();
         private readonly Dictionary<UltraGridBand, List<UltraGridColumn>> bandColumns = new Dictionary<UltraGridBand, List<UltraGridColumn>>();
         private bool layoutDirty, displayDirty, scheduled, quiet, pushing;
+        /// <summary>The text a cell's editor started with, to tell whether the user changed it.</summary>
+        private string editStartText;
         private const int IndentStep = 16;
 
         private void CreateView()
@@ -422,6 +424,8 @@ namespace Infragistics.Win.UltraWinGrid
             if (cell.Row.IsFilter) { SetFilterText(cell.Column, Convert.ToString(e.Value, CultureInfo.CurrentCulture)); return; }
             object value = e.Value;
             if (View.EditingControl is ListEditingControl list && list.TryGetPickedValue(out object picked)) value = picked;
+            // Tabbing or clicking through the template add-row leaves it a template: only what the user types or picks adds a row.
+            else if (cell.Row.IsTemplate && View.EditingControl != null && Convert.ToString(value, CultureInfo.CurrentCulture) == editStartText) return;
             else if (value is string text && !(View.Columns[e.ColumnIndex] is DataGridViewCheckBoxColumn))
             {
                 if (!TryParse(cell.Column, text, out value))
@@ -588,6 +592,7 @@ namespace Infragistics.Win.UltraWinGrid
                     box.Text = Convert.ToString(value, cell.Column.FormatInfo ?? CultureInfo.CurrentCulture);
             }
             if (control is ListEditingControl list) list.Setup(this, cell);
+            editStartText = box0?.Text;
         }
 
         /// <summary>Keys typed in a cell's editor: the grid's handlers see them first; Tab, Enter and Escape
