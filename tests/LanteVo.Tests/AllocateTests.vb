@@ -220,8 +220,11 @@ Public Class AllocateTests
     <Fact>
     Public Sub J5_CopyWithNothingSelectedSaysSo()
         Using d As New Dialogs(), f As frmAllocate = Open()
-            AddLine("E1", #12/7/2026#, #12/10/2026#)
+            Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
             Pick(f, "P1")
+            Row(f, a).Selected = True
+            ' Showing another project's lines leaves nothing selected.
+            Pick(f, "P2")
             Raise(f, "lnkCopy_LinkClicked", f.lnkCopy, New LinkLabelLinkClickedEventArgs(Nothing))
             Assert.True(d.Saw("No entry has been selected to copy"))
             Assert.False(f.lnkPaste.Enabled)

@@ -271,6 +271,9 @@ namespace Infragistics.Win.UltraWinGrid
                     foreach (var r in result) r.IsFilteredOut = !band.ColumnFilters.Matches(r);
                 }
                 coll.SetItems(result);
+                // Rows whose items left the data (a reload makes new items) are no longer selected.
+                var kept = new HashSet<UltraGridRow>(result);
+                foreach (var gone in old.Values) if (!kept.Contains(gone)) Selected.Rows.List.Remove(gone);
             }
             finally { syncing.Remove(coll); }
             foreach (var r in fresh) FireInitializeRow(r, false);
