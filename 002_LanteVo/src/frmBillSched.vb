@@ -136,6 +136,11 @@ Partial Public Class frmBillSched
         fp_Fill()
     End Sub
 
+    ''' <summary>A project typed in rather than picked is loaded when the user leaves the box, so new rows take it.</summary>
+    Private Sub cmbProject_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbProject.Leave
+        If fdt_BS Is Nothing OrElse fdt_BS.Columns("ProjectID").DefaultValue & "" <> cmbProject.Value & "" Then fp_Fill()
+    End Sub
+
     Private Sub frmBillSched_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If Not fp_AskSave() Then e.Cancel = True
     End Sub

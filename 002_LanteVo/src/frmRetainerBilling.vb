@@ -132,6 +132,11 @@ Partial Public Class frmRetainerBilling
         If fp_Save() Then fp_Fill()
     End Sub
 
+    ''' <summary>A client typed in rather than picked is loaded when the user leaves the box, so new rows take it.</summary>
+    Private Sub cmbClient_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbClient.Leave
+        If fdt_R Is Nothing OrElse fdt_R.Columns("ClientID").DefaultValue & "" <> cmbClient.Value & "" Then cmbClient_AfterCloseUp(sender, e)
+    End Sub
+
     Private Sub frmRetainerBilling_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         frmRetainerBilling_Activated(Nothing, Nothing)
     End Sub
