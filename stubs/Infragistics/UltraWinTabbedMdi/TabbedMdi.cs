@@ -15,6 +15,7 @@ namespace Infragistics.Win.UltraWinTabbedMdi
         private bool enabled = true, syncing;
         private readonly TabControl strip = new TabControl { Dock = DockStyle.Top, Height = 24 };
         private readonly List<Form> children = new List<Form>();
+        private MdiClient client;
 
         public UltraTabbedMdiManager() { strip.SelectedIndexChanged += OnTabSelected; }
         public UltraTabbedMdiManager(IContainer container) : base(container) { strip.SelectedIndexChanged += OnTabSelected; }
@@ -48,6 +49,19 @@ namespace Infragistics.Win.UltraWinTabbedMdi
         protected override void OnEndInit() => Sync();
 
         private void OnChildActivate(object sender, EventArgs e) => Sync();
+
+        /// <summary>A child brought to the front (BringToFront, as the screens' openers call it) becomes the
+        /// active one and shows its tab, as a Windows MDI child does; Mono only changes the order.</summary>
+        private void OnClientLayout(object sender, LayoutEventArgs e)
+        {
+            if (syncing || !enabled || client.Controls.Count == 0) return;
+            if (client.Controls[0] is Form top && children.Contains(top) && top.Visible && strip.SelectedIndex != children.IndexOf(top))
+                client.BeginInvoke((MethodInvoker)(() =>
+                {
+                    if (top.IsDisposed || client.Controls.Count == 0 || client.Controls[0] != top) return;
+                    strip.SelectedIndex = children.IndexOf(top);
+                }));
+        }
 
         private static readonly MethodInfo onActivated = typeof(Form).GetMethod("OnActivated", BindingFlags.Instance | BindingFlags.NonPublic);
 
@@ -119,6 +133,9 @@ namespace Infragistics.Win.UltraWinTabbedMdi
                     if (i >= strip.TabPages.Count) strip.TabPages.Add(new TabPage());
                     strip.TabPages[i].Text = children[i].Text;
                 }
+                if (client == null)
+                    foreach (Control c in mdiParent.Controls)
+                        if (c is MdiClient mc) { client = mc; client.Layout += OnClientLayout; }
                 if (strip.Parent != mdiParent)
                 {
                     // Docked after every other edge control, so the tabs sit over the children, inside the toolbars and panes.
