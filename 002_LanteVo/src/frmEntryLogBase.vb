@@ -87,10 +87,7 @@ Public Class frmEntryLogBase
     End Sub
 
     Private Sub fp_ShowFrameDates()
-        Dim ld_From, ld_To As Date
-        fp_GetDates(ld_From, ld_To)
-        If ld_From.Year > 1900 Then fo_From.Value = ld_From
-        If ld_To.Year < 2999 Then fo_To.Value = ld_To
+        TEData.ShowFrameDates(fo_TimeFrame.Text, fo_From, fo_To)
     End Sub
 
     Private Sub cmbViewBy_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles fo_ViewBy.SelectionChangeCommitted

@@ -49,10 +49,7 @@ Partial Public Class frmPayment
     End Sub
 
     Private Sub fp_ShowFrameDates()
-        Dim ld_From As Date = dateFrom.Value.Date, ld_To As Date = dateTo.Value.Date
-        TEData.FrameDates(cmbTimeFrame.Text, ld_From, ld_To)
-        If ld_From.Year > 1900 Then dateFrom.Value = ld_From
-        If ld_To.Year < 2999 Then dateTo.Value = ld_To
+        TEData.ShowFrameDates(cmbTimeFrame.Text, dateFrom, dateTo)
     End Sub
 
     Private Sub fp_Fill()

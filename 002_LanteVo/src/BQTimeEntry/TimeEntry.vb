@@ -327,6 +327,14 @@ Namespace BQTimeEntry
             End Select
         End Sub
 
+        ''' <summary>Shows a named time frame's dates in the two pickers; "All" and "Custom" leave them.</summary>
+        Friend Sub ShowFrameDates(ByVal pFrame As String, ByVal pFrom As DateTimePicker, ByVal pTo As DateTimePicker)
+            Dim ld_From As Date = pFrom.Value.Date, ld_To As Date = pTo.Value.Date
+            FrameDates(pFrame, ld_From, ld_To)
+            If ld_From.Year > 1900 Then pFrom.Value = ld_From
+            If ld_To.Year < 2999 Then pTo.Value = ld_To
+        End Sub
+
         ''' <summary>The leave activities whose time entries are time off (PTO) requests.</summary>
         Friend Const PTOActivitySql As String = "'COMP','VAC','SICK','HOL'"
 
