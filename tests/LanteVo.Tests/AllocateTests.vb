@@ -11,15 +11,6 @@ Public Class AllocateTests
 
     Private Shared ReadOnly Monday As Date = #12/14/2026#
 
-    Private Shared Sub Exec(ByVal sql As String, ByVal ParamArray values() As Object)
-        Using cmd As New OleDbCommand(sql, cnGlobal)
-            For Each v As Object In values
-                cmd.Parameters.AddWithValue("?", v)
-            Next
-            cmd.ExecuteNonQuery()
-        End Using
-    End Sub
-
     Private Shared Function Scalar(ByVal sql As String, ByVal ParamArray values() As Object) As Object
         Using cmd As New OleDbCommand(sql, cnGlobal)
             For Each v As Object In values

@@ -25,15 +25,6 @@ Public Class NavigatorTests
         Exec("INSERT INTO WorkFlow (LinkedRecordID, EntryType, WorkFlowType, WorkFlowAction, SentTo, LastUpdated) VALUES (?, 8, 'Time', 2, 'SUPERVISOR', ?)", lg.ToString(), Now.AddMinutes(1))
     End Sub
 
-    Private Shared Sub Exec(ByVal ps_Sql As String, ByVal ParamArray pa As Object())
-        Using lcmd As New OleDbCommand(ps_Sql, cnGlobal)
-            For Each lo As Object In pa
-                lcmd.Parameters.AddWithValue("?", lo)
-            Next
-            lcmd.ExecuteNonQuery()
-        End Using
-    End Sub
-
     Private Shared Function Submit(ByVal ps_Emp As String, ByVal ps_Proj As String, ByVal ps_Name As String, ByVal pd_Hours As Double, ByVal pi_Days As Integer, ByVal ps_To As String) As Guid
         Dim lg As Guid = Guid.NewGuid()
         Exec("INSERT INTO TimeEntry (TEID, EmployeeID, ProjectID, ProjectName, TEDate, TEHours, ApprovalStatus) VALUES (?, ?, ?, ?, ?, ?, 1)", lg, ps_Emp, ps_Proj, ps_Name, Date.Today.AddDays(pi_Days), pd_Hours)

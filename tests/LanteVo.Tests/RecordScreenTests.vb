@@ -21,15 +21,6 @@ Public Class RecordScreenTests
         frmMain.DefInstance.fb_IgnoreToolClick = False
     End Sub
 
-    Private Shared Sub Exec(ByVal ps_Sql As String, ByVal ParamArray pa As Object())
-        Using lcmd As New OleDbCommand(ps_Sql, cnGlobal)
-            For Each lo As Object In pa
-                lcmd.Parameters.AddWithValue("?", lo)
-            Next
-            lcmd.ExecuteNonQuery()
-        End Using
-    End Sub
-
     Private Shared Function Scalar(ByVal ps_Sql As String, ByVal ParamArray pa As Object()) As String
         Using lcmd As New OleDbCommand(ps_Sql, cnGlobal)
             For Each lo As Object In pa

@@ -27,15 +27,6 @@ Public Class TimeBillingTests
         Exec("INSERT INTO FeeScheduleDetail (FSID, ActivityID, Rate) VALUES ('FS1', 'A1', 150)")
     End Sub
 
-    Private Shared Sub Exec(ByVal ps_Sql As String, ByVal ParamArray pa As Object())
-        Using lcmd As New OleDbCommand(ps_Sql, cnGlobal)
-            For Each lo As Object In pa
-                lcmd.Parameters.AddWithValue("?", lo)
-            Next
-            lcmd.ExecuteNonQuery()
-        End Using
-    End Sub
-
     Private Shared Function Query(ByVal ps_Sql As String) As DataTable
         Return gf_GetDataTable(ps_Sql, cnGlobal)
     End Function
