@@ -910,9 +910,7 @@ namespace Infragistics.Win.UltraWinGrid
             Rectangle r = Rectangle.Inflate(e.CellBounds, -3, 0);
             var glyph = header.SortGlyphDirection;
             if (glyph != SortOrder.None) r.Width -= 12;
-            var flags = TextFormatFlags.NoPrefix | TextFormatFlags.VerticalCenter | TextFormatFlags.WordBreak | TextFormatFlags.EndEllipsis
-                | (align == DataGridViewContentAlignment.MiddleRight ? TextFormatFlags.Right
-                : align == DataGridViewContentAlignment.MiddleCenter ? TextFormatFlags.HorizontalCenter : TextFormatFlags.Left);
+            var flags = TextFormatFlags.NoPrefix | TextFormatFlags.VerticalCenter | TextFormatFlags.WordBreak | TextFormatFlags.EndEllipsis | HorizontalFlags(align);
             TextRenderer.DrawText(e.Graphics, Convert.ToString(e.FormattedValue, CultureInfo.CurrentCulture), e.CellStyle.Font, r, e.CellStyle.ForeColor, flags);
             if (glyph != SortOrder.None)
             {
@@ -922,6 +920,11 @@ namespace Infragistics.Win.UltraWinGrid
             e.Handled = true;
         }
 
+        /// <summary>The text flags of an alignment's horizontal part.</summary>
+        private static TextFormatFlags HorizontalFlags(DataGridViewContentAlignment align) =>
+            align == DataGridViewContentAlignment.MiddleRight || align == DataGridViewContentAlignment.TopRight || align == DataGridViewContentAlignment.BottomRight ? TextFormatFlags.Right
+            : align == DataGridViewContentAlignment.MiddleCenter || align == DataGridViewContentAlignment.TopCenter || align == DataGridViewContentAlignment.BottomCenter ? TextFormatFlags.HorizontalCenter : TextFormatFlags.Left;
+
         private static void PaintText(DataGridViewCellPaintingEventArgs e)
         {
             string value = Convert.ToString(e.FormattedValue, CultureInfo.CurrentCulture);
@@ -930,9 +933,7 @@ namespace Infragistics.Win.UltraWinGrid
             Rectangle r = e.CellBounds;
             r = new Rectangle(r.X + style.Padding.Left, r.Y + style.Padding.Top, r.Width - style.Padding.Horizontal - 2, r.Height - style.Padding.Vertical - 1);
             var align = style.Alignment;
-            var flags = TextFormatFlags.NoPrefix | TextFormatFlags.SingleLine | TextFormatFlags.VerticalCenter | TextFormatFlags.PreserveGraphicsClipping
-                | (align == DataGridViewContentAlignment.MiddleRight || align == DataGridViewContentAlignment.TopRight || align == DataGridViewContentAlignment.BottomRight ? TextFormatFlags.Right
-                : align == DataGridViewContentAlignment.MiddleCenter || align == DataGridViewContentAlignment.TopCenter || align == DataGridViewContentAlignment.BottomCenter ? TextFormatFlags.HorizontalCenter : TextFormatFlags.Left);
+            var flags = TextFormatFlags.NoPrefix | TextFormatFlags.SingleLine | TextFormatFlags.VerticalCenter | TextFormatFlags.PreserveGraphicsClipping | HorizontalFlags(align);
             var color = (e.State & DataGridViewElementStates.Selected) != 0 ? style.SelectionForeColor : style.ForeColor;
             TextRenderer.DrawText(e.Graphics, value, style.Font, r, color, flags);
         }
