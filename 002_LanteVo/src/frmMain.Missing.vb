@@ -424,7 +424,15 @@ Partial Public Class frmMain
 
         ' The currency in use, read (once per run) while the company it comes from is open.
         Dim ls_Currency As String = BQGlobal.CurrencySymbol
-        li_RV = gf_OpenCompanyFile(ps_Path)
+        Dim lo_SQL As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(ps_Path, "^(.+) at (.+)$")
+        If lo_SQL.Success AndAlso Not File.Exists(gf_NativePath(ps_Path)) Then
+            ' The hot list names a SQL Server company as "<database> at <server>" (its gs_DBDir).
+            GetRegistrySettings.gf_SaveRegSetting("BQ2013", "", "InitialCatalog", lo_SQL.Groups(1).Value)
+            GetRegistrySettings.gf_SaveRegSetting("BQ2013", "", "DataSource", lo_SQL.Groups(2).Value)
+            li_RV = If(gf_OpenSQLCompany(), 0, -1)
+        Else
+            li_RV = gf_OpenCompanyFile(ps_Path)
+        End If
         If li_RV <> 0 Then
             MessageBox.Show("Unable to open database " & ps_Path & vbLf & "Not a " & My.Resources.ApplicationName & " Data file", My.Resources.ApplicationName, MessageBoxButtons.OK)
             Return li_RV
@@ -495,6 +503,7 @@ Partial Public Class frmMain
     Friend Function fp_createNewFile(ByVal ps_Type As String) As Integer
         Dim lf_SSDB As New frmSSDB
         lf_SSDB.upsize = False
+        lf_SSDB.NewDatabase = True
         lf_SSDB.Type = ps_Type
         lf_SSDB.ShowDialog()
         If Not lf_SSDB.success Then Return 2
@@ -553,14 +562,13 @@ Partial Public Class frmMain
 
     '*******************************************************************************
     'Effect: makes the open company the one the program starts with next time and puts it
-    '        at the top of the File menu's hot list.
+    '        at the top of the File menu's hot list (a SQL Server one as "<database> at <server>").
     '*******************************************************************************
     Friend Shared Sub dbSet()
         Dim la_List As New System.Collections.Generic.List(Of String)
 
         GetRegistrySettings.gp_WritetoReg(gs_StartupRegPath, "DataProvider", IIf(gs_DataProvider.ToUpper = "SQL", "SQL", "JET"))
-        If gs_DataProvider.ToUpper = "SQL" Then Exit Sub
-        GetRegistrySettings.gp_WritetoReg(gs_StartupRegPath, "Database", gs_DBDir.Trim)
+        If gs_DataProvider.ToUpper <> "SQL" Then GetRegistrySettings.gp_WritetoReg(gs_StartupRegPath, "Database", gs_DBDir.Trim)
 
         la_List.Add(gs_DBDir.Trim)
         For li_I As Integer = 1 To fi_HotListSize

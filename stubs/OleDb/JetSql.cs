@@ -1,7 +1,9 @@
 // Stand-in for the Jet engine's SQL dialect on SQLite: turns the Jet SQL the program sends into
 // SQLite's (#date# and {guid {…}} literals, True/False, one-argument IsNull, + on text, DELETE t
-// WHERE, UNION (SELECT …), / as real division), gives Jet's functions and GUID comparison as
-// SQLite functions, and maps the company schema's column types to the .NET types Jet returns.
+// WHERE, UNION (SELECT …), / as real division, text given to a date or GUID column), gives Jet's
+// functions and GUID comparison as SQLite functions, and maps the company schema's column types
+// to the .NET types Jet returns. On SQL Server connections it also takes T-SQL (TSql.cs):
+// two-argument ISNULL, SELECT name = expression, CONVERT, INSERT … (SELECT …), INFORMATION_SCHEMA.
 using System;
 using System.Collections.Generic;
 using System.Globalization;
@@ -35,16 +37,17 @@ namespace System.Data.OleDb
         {
             foreach (var t in new[] { typeof(JetAdd), typeof(JetSwitch), typeof(JetStr), typeof(JetNow), typeof(JetFormat), typeof(GuidCollation) })
                 SqliteFunction.RegisterFunction(t);
+            TSql.Register();
         }
 
         /// <summary>Makes sure Jet's functions are registered before a SQLite connection opens.</summary>
         internal static void Init() { }
 
-        /// <summary>The SQLite text of a Jet statement.</summary>
-        internal static string Translate(string sql, Func<string, string, string> declaredType)
+        /// <summary>The SQLite text of a Jet statement, or of a T-SQL one (which may hold Jet's forms too).</summary>
+        internal static string Translate(string sql, Func<string, string, string> declaredType, bool tsql = false)
         {
             var tree = Parse(sql);
-            Rewrite(tree, declaredType);
+            Rewrite(tree, declaredType, tsql);
             return Emit(tree);
         }
 
@@ -153,22 +156,17 @@ namespace System.Data.OleDb
             return i;
         }
 
-        private static void Rewrite(List<Node> level, Func<string, string, string> declaredType)
+        private static void Rewrite(List<Node> level, Func<string, string, string> declaredType, bool tsql)
         {
             for (int i = 0; i < level.Count; i++)
             {
                 var t = level[i];
                 int next = NextSig(level, i), prev = PrevSig(level, i);
                 Node after = next < level.Count ? level[next] : null;
-                if (t.Kind == 'G') Rewrite(t.Items, declaredType);
-                else if (t.Kind == 'S' && prev > 0 && Regex.IsMatch(level[prev].Text ?? "", "^(=|<>|<|>|<=|>=)$") && IsDateColumn(level, PrevSig(level, prev), declaredType))
-                {
-                    // Jet turns text compared with or assigned to a date column into a date.
-                    DateTime d;
-                    string text = t.Text.Substring(1, t.Text.Length - 2).Replace("''", "'");
-                    if (DateTime.TryParse(text, CultureInfo.InvariantCulture, DateTimeStyles.AllowWhiteSpaces, out d))
-                        level[i] = new Node('N', d.ToOADate().ToString("R", CultureInfo.InvariantCulture));
-                }
+                if (t.Kind == 'G') Rewrite(t.Items, declaredType, tsql);
+                else if (t.Kind == 'S' && prev > 0 && Regex.IsMatch(level[prev].Text ?? "", "^(=|<>|<|>|<=|>=)$")
+                         && Stored(t, ColumnType(level, PrevSig(level, prev), declaredType)) is Node stored)
+                    level[i] = stored;
                 else if (t.Kind == 'I' && (t.Is("True") || t.Is("False")) && !(prev >= 0 && level[prev].Is(".")) && !(after != null && after.Kind == 'G'))
                     level[i] = new Node('N', t.Is("True") ? "-1" : "0");
                 else if (t.Is("IsNull") && after != null && after.Kind == 'G' && !after.Items.Any(x => x.Is(",")))
@@ -177,6 +175,25 @@ namespace System.Data.OleDb
                     var inner = new Node('G', null) { Items = after.Items };
                     after.Items = new List<Node> { inner, new Node('W', " IS NULL") };
                     level[i] = new Node('W', "");
+                }
+                else if (t.Is("IsNull") && after != null && after.Kind == 'G') level[i] = new Node('I', "ifnull");   // T-SQL's ISNULL(x, y)
+                else if (tsql && t.Is("SELECT")) AliasAssignments(level, i);
+                else if (t.Is("INTO") && after != null && (after.Kind == 'I' || after.Kind == 'B') && NextSig(level, next) < level.Count && level[NextSig(level, next)].Kind == 'G')
+                    InsertValues(level, next, NextSig(level, next), declaredType, tsql);
+                else if (tsql && t.Is("CONVERT") && after != null && after.Kind == 'G' && Split(after.Items).Count >= 2)
+                {
+                    Rewrite(after.Items, declaredType, tsql);
+                    var parts = Split(after.Items);
+                    level.RemoveRange(i + 1, next - i);
+                    level[i] = new Node('X', ConvertCall(Emit(parts[0]).Trim(), parts[1], declaredType));
+                }
+                else if (tsql && t.Is("INFORMATION_SCHEMA") && after != null && after.Is(".") && NextSig(level, next) < level.Count
+                         && (level[NextSig(level, next)].Is("TABLES") || level[NextSig(level, next)].Is("VIEWS")))
+                {
+                    bool tables = level[NextSig(level, next)].Is("TABLES");
+                    level.RemoveRange(i + 1, NextSig(level, next) - i);
+                    level[i] = new Node('X', "(SELECT name AS TABLE_NAME, '" + (tables ? "BASE TABLE" : "VIEW") + "' AS TABLE_TYPE FROM sqlite_master WHERE type = '"
+                        + (tables ? "table" : "view") + "' AND name NOT LIKE 'sqlite%')");
                 }
                 else if (t.Is("DELETE") && after != null && (after.Kind == 'I' || after.Kind == 'B') && !after.Is("FROM"))
                     level.Insert(i + 1, new Node('W', " FROM"));
@@ -198,14 +215,129 @@ namespace System.Data.OleDb
             RewritePlus(level);
         }
 
-        private static bool IsDateColumn(List<Node> level, int i, Func<string, string, string> declaredType)
+        /// <summary>The OLE DB type of the column named at i (table.column or column), Variant when it names none.</summary>
+        private static OleDbType ColumnType(List<Node> level, int i, Func<string, string, string> declaredType)
         {
-            if (i < 0 || (level[i].Kind != 'I' && level[i].Kind != 'B')) return false;
+            if (i < 0 || (level[i].Kind != 'I' && level[i].Kind != 'B')) return OleDbType.Variant;
             int dot = PrevSig(level, i);
             string table = dot > 0 && level[dot].Is(".") ? Unbracket(level[PrevSig(level, dot)].Text ?? "") : null;
             OleDbType type;
             TypeOf(declaredType(table, Unbracket(level[i].Text)), out type);
-            return type == OleDbType.Date;
+            return type;
+        }
+
+        /// <summary>
+        /// Jet and SQL Server turn text compared with or given to a date or GUID column into a date or
+        /// GUID: the literal as such a column stores it, or Nothing when it is no date or GUID.
+        /// </summary>
+        private static Node Stored(Node literal, OleDbType type)
+        {
+            string text = literal.Text.Substring(1, literal.Text.Length - 2).Replace("''", "'");
+            DateTime d;
+            Guid g;
+            if (type == OleDbType.Date && DateTime.TryParse(text, CultureInfo.InvariantCulture, DateTimeStyles.AllowWhiteSpaces, out d))
+                return new Node('N', d.ToOADate().ToString("R", CultureInfo.InvariantCulture));
+            if (type == OleDbType.Guid && Guid.TryParse(text, out g)) return new Node('S', "'" + g.ToString("D") + "'");
+            return null;
+        }
+
+        /// <summary>The parts of a list between its top-level commas.</summary>
+        private static List<List<Node>> Split(List<Node> items)
+        {
+            var parts = new List<List<Node>> { new List<Node>() };
+            foreach (var x in items)
+                if (x.Is(",")) parts.Add(new List<Node>());
+                else parts[parts.Count - 1].Add(x);
+            return parts;
+        }
+
+        /// <summary>The index ranges of the items of the select list that starts after SELECT at index select.</summary>
+        private static List<(int from, int to)> SelectItems(List<Node> level, int select)
+        {
+            var items = new List<(int from, int to)>();
+            int i = NextSig(level, select);
+            while (i < level.Count && (level[i].Is("DISTINCT") || level[i].Is("ALL"))) i = NextSig(level, i);
+            for (int from = i; i <= level.Count; i++)
+            {
+                var t = i < level.Count ? level[i] : null;
+                if (t != null && !t.Is(",") && !t.Is("FROM") && !t.Is("UNION") && !t.Is("WHERE") && !t.Is(";")) continue;
+                if (i > from) items.Add((from, i - 1));
+                if (t == null || !t.Is(",")) break;
+                from = i + 1;
+            }
+            return items;
+        }
+
+        /// <summary>T-SQL's "SELECT name = expression" is "expression AS name".</summary>
+        private static void AliasAssignments(List<Node> level, int select)
+        {
+            var items = SelectItems(level, select);
+            for (int k = items.Count - 1; k >= 0; k--)
+            {
+                int a = level[items[k].from].Kind == 'W' ? NextSig(level, items[k].from) : items[k].from, eq = NextSig(level, a);
+                if (eq > items[k].to || !level[eq].Is("=") || !(level[a].Kind == 'B' || (level[a].Kind == 'I' && !Keywords.Contains(level[a].Text)))) continue;
+                level.Insert(items[k].to + 1, new Node('W', " AS " + level[a].Text + " "));
+                level.RemoveRange(a, eq - a + 1);
+            }
+        }
+
+        /// <summary>
+        /// INSERT INTO t (columns) VALUES (…) or SELECT …: a text literal given to a date or GUID
+        /// column becomes what the column stores; T-SQL's INSERT … (SELECT …) loses its brackets.
+        /// </summary>
+        private static void InsertValues(List<Node> level, int table, int columns, Func<string, string, string> declaredType, bool tsql)
+        {
+            var names = Split(columns < level.Count ? level[columns].Items : new List<Node>()).Select(p => Unbracket(Emit(p))).ToList();
+            int v = NextSig(level, columns);
+            if (v < level.Count && level[v].Kind == 'G' && level[v].Items.FirstOrDefault(x => x.Kind != 'W')?.Is("SELECT") == true)
+            {
+                var inner = level[v].Items;
+                level.RemoveAt(v);
+                level.InsertRange(v, new[] { new Node('W', " ") }.Concat(inner).Concat(new[] { new Node('W', " ") }));
+                v = NextSig(level, v - 1);
+            }
+            List<Node> values;
+            List<(int from, int to)> items;
+            if (v < level.Count && level[v].Is("VALUES") && NextSig(level, v) < level.Count && level[NextSig(level, v)].Kind == 'G')
+            {
+                values = level[NextSig(level, v)].Items;
+                items = new List<(int from, int to)>();
+                int from = 0;
+                for (int i = 0; i <= values.Count; i++)
+                    if (i == values.Count || values[i].Is(",")) { items.Add((from, i - 1)); from = i + 1; }
+            }
+            else if (v < level.Count && level[v].Is("SELECT"))
+            {
+                if (tsql) AliasAssignments(level, v);
+                values = level;
+                items = SelectItems(level, v);
+            }
+            else return;
+            string tableName = Unbracket(level[table].Text);
+            for (int k = 0; k < items.Count && k < names.Count; k++)
+            {
+                var sig = Enumerable.Range(items[k].from, Math.Max(0, items[k].to - items[k].from + 1)).Where(x => values[x].Kind != 'W').ToList();
+                bool literal = sig.Count > 0 && values[sig[0]].Kind == 'S' && (sig.Count == 1 || (sig.Count == 2 && values[sig[1]].Kind != 'O') || (sig.Count == 3 && values[sig[1]].Is("AS")));
+                if (!literal) continue;
+                OleDbType type;
+                TypeOf(declaredType(tableName, names[k]), out type);
+                var stored = Stored(values[sig[0]], type);
+                if (stored != null) values[sig[0]] = stored;
+            }
+        }
+
+        /// <summary>
+        /// T-SQL's CONVERT(type, value[, style]): a date made text compares as the date it names (cut
+        /// to ten characters or fewer, its day); any other value is CAST.
+        /// </summary>
+        private static string ConvertCall(string type, List<Node> value, Func<string, string, string> declaredType)
+        {
+            var sig = value.Where(x => x.Kind != 'W').ToList();
+            bool date = (sig.Count == 2 && sig[1].Kind == 'G' && (sig[0].Is("GETDATE") || sig[0].Is("Now")))
+                || ((sig.Count == 1 || (sig.Count == 3 && sig[1].Is("."))) && ColumnType(sig, sig.Count - 1, declaredType) == OleDbType.Date);
+            var length = Regex.Match(type, @"^n?(?:var)?char\s*(?:\(\s*(\d+)\s*\))?$", RegexOptions.IgnoreCase);
+            if (!length.Success || !date) return "CAST(" + Emit(value) + " AS " + type + ")";
+            return length.Groups[1].Success && int.Parse(length.Groups[1].Value, CultureInfo.InvariantCulture) <= 10 ? "CAST(" + Emit(value) + " AS INTEGER)" : "(" + Emit(value) + ")";
         }
 
         private static bool IsOperand(Node t) =>

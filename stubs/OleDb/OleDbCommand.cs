@@ -1,5 +1,6 @@
 // Stand-in for System.Data.OleDb's command and parameters with the Jet provider: the Jet SQL is
-// translated (JetSql) and run by SQLite, with the positional ? parameters bound in order.
+// translated (JetSql) and run by SQLite, with the positional ? parameters bound in order; with the
+// SQL Server provider the same for T-SQL, and the server answers CREATE DATABASE (TSql).
 using System;
 using System.Collections;
 using System.Collections.Generic;
@@ -80,7 +81,7 @@ namespace System.Data.OleDb
             if (connection == null || connection.State != ConnectionState.Open)
                 throw new InvalidOperationException("The command requires an open and available Connection. The connection's current state is closed.");
             if (CommandType != CommandType.Text) throw new NotSupportedException("Only text commands are supported.");
-            sql = JetSql.Translate(CommandText, connection.DeclaredType);
+            sql = connection.IsServer && TSql.ServerStatement(connection, CommandText) ? "" : JetSql.Translate(CommandText, connection.DeclaredType, connection.IsServer);
             if (sql.Replace(";", "").Trim() == "") return null;
             string verb = sql.TrimStart().Split(' ', '\t', '\r', '\n')[0].ToUpperInvariant();
             if (verb == "CREATE" || verb == "DROP" || verb == "ALTER") connection.SchemaChanged();

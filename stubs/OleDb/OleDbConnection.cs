@@ -1,6 +1,9 @@
 // Stand-in for System.Data.OleDb's connection, transaction, exception and OleDbType with the Jet
 // provider: a company file ("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=<file>") is a SQLite
-// database opened through Mono.Data.Sqlite.
+// database opened through Mono.Data.Sqlite. With the SQL Server provider ("Provider=SQLOLEDB;
+// Data Source=<server>;Initial Catalog=<database>;…") a database is a SQLite file in the server's
+// own folder of the user's data folder (TSql.cs); without a catalog, or with master, the
+// connection reaches the server alone.
 using System;
 using System.Collections.Generic;
 using System.Data.Common;
@@ -28,8 +31,8 @@ namespace System.Data.OleDb
 
     public sealed class OleDbConnection : DbConnection
     {
-        private const string JetProvider = "Microsoft.Jet.OLEDB.4.0";
-        private string connectionString = "", dataSource = "", provider = "";
+        private const string JetProvider = "Microsoft.Jet.OLEDB.4.0", ServerProvider = "SQLOLEDB";
+        private string connectionString = "", dataSource = "", provider = "", catalog = "";
         private Dictionary<string, Dictionary<string, string>> columns;
 
         static OleDbConnection() { JetSql.Init(); }
@@ -48,13 +51,17 @@ namespace System.Data.OleDb
                 object v;
                 dataSource = b.TryGetValue("Data Source", out v) ? Convert.ToString(v) : "";
                 provider = b.TryGetValue("Provider", out v) ? Convert.ToString(v) : "";
+                catalog = b.TryGetValue("Initial Catalog", out v) ? Convert.ToString(v).Trim() : "";
                 connectionString = value ?? "";
             }
         }
 
-        /// <summary>The Jet provider: the program takes its Jet ("JET") branches with this connection.</summary>
-        public string Provider => JetProvider;
-        public override string Database => "";
+        /// <summary>True for a SQL Server connection: its SQL is T-SQL (TSql.cs).</summary>
+        internal bool IsServer => provider.Trim().Equals(ServerProvider, StringComparison.OrdinalIgnoreCase);
+
+        /// <summary>The provider: the program takes its "SQL" branches on SQLOLEDB, else its Jet ("JET") ones.</summary>
+        public string Provider => IsServer ? ServerProvider : JetProvider;
+        public override string Database => catalog;
         public override string DataSource => dataSource;
         public override string ServerVersion => "04.00.0000";
         public override ConnectionState State => Sqlite == null ? ConnectionState.Closed : ConnectionState.Open;
@@ -62,10 +69,16 @@ namespace System.Data.OleDb
         public override void Open()
         {
             if (Sqlite != null) throw new InvalidOperationException("The connection is already open.");
-            if (provider != "" && provider.IndexOf("Jet", StringComparison.OrdinalIgnoreCase) < 0)
-                throw new OleDbException("The '" + provider + "' provider is not available on this machine.", null);
-            string file = Path.DirectorySeparatorChar == '/' ? dataSource.Replace('\\', '/') : dataSource;
-            if (file == "" || !File.Exists(file)) throw new OleDbException("Could not find file '" + dataSource + "'.", null);
+            string file;
+            if (IsServer)
+                file = TSql.DatabaseFile(dataSource, catalog);
+            else
+            {
+                if (provider != "" && provider.IndexOf("Jet", StringComparison.OrdinalIgnoreCase) < 0)
+                    throw new OleDbException("The '" + provider + "' provider is not available on this machine.", null);
+                file = Path.DirectorySeparatorChar == '/' ? dataSource.Replace('\\', '/') : dataSource;
+                if (file == "" || !File.Exists(file)) throw new OleDbException("Could not find file '" + dataSource + "'.", null);
+            }
             var sqlite = new SqliteConnection(new SqliteConnectionStringBuilder { DataSource = file }.ConnectionString);
             try
             {

@@ -215,7 +215,7 @@ Partial Module mdlMain
     '*******************************************************************************
     Friend Function gf_CreateCompanyFile(ByVal ps_File As String) As Boolean
         ps_File = gf_NativePath(ps_File)
-        Dim ls_Script As String = Path.Combine(Path.GetDirectoryName(New Uri(GetType(mdlMain).Assembly.CodeBase).LocalPath), "Schema" & Path.DirectorySeparatorChar & "Company.sql")
+        Dim ls_Script As String = gf_CompanySchemaFile()
         Dim lo_Conn As OleDbConnection = Nothing
 
         Try
@@ -227,18 +227,9 @@ Partial Module mdlMain
             Directory.CreateDirectory(Path.GetDirectoryName(ps_File))
             File.WriteAllBytes(ps_File, New Byte() {})
 
-            Dim lo_Lines As New System.Text.StringBuilder
-            For Each ls_Line As String In File.ReadAllLines(ls_Script)
-                If Not ls_Line.TrimStart.StartsWith("--") Then lo_Lines.AppendLine(ls_Line)
-            Next
             lo_Conn = New OleDbConnection(gf_CompanyConnectString(ps_File))
             lo_Conn.Open()
-            For Each ls_Statement As String In lo_Lines.ToString.Split(";"c)
-                If ls_Statement.Trim <> "" Then
-                    Dim lo_Cmd As New OleDbCommand(ls_Statement, lo_Conn)
-                    lo_Cmd.ExecuteNonQuery()
-                End If
-            Next
+            gp_RunCompanySchema(lo_Conn)
             Return True
         Catch ex As Exception
             MsgBox("Unable to create the company file " & ps_File & vbCrLf & ex.Message, MsgBoxStyle.Critical, My.Resources.ApplicationName)
@@ -247,6 +238,28 @@ Partial Module mdlMain
             If lo_Conn IsNot Nothing Then lo_Conn.Close()
         End Try
     End Function
+
+    ''' <summary>The company schema script that ships with the program.</summary>
+    Friend Function gf_CompanySchemaFile() As String
+        Return Path.Combine(Path.GetDirectoryName(New Uri(GetType(mdlMain).Assembly.CodeBase).LocalPath), "Schema" & Path.DirectorySeparatorChar & "Company.sql")
+    End Function
+
+    ''' <summary>
+    ''' Makes the company's tables and starting rows in an open, empty database (a company file or a
+    ''' SQL Server database) from the schema script: statements separated by ";".
+    ''' </summary>
+    Friend Sub gp_RunCompanySchema(ByVal pcn As OleDbConnection)
+        Dim lo_Lines As New System.Text.StringBuilder
+        For Each ls_Line As String In File.ReadAllLines(gf_CompanySchemaFile())
+            If Not ls_Line.TrimStart.StartsWith("--") Then lo_Lines.AppendLine(ls_Line)
+        Next
+        For Each ls_Statement As String In lo_Lines.ToString.Split(";"c)
+            If ls_Statement.Trim <> "" Then
+                Dim lo_Cmd As New OleDbCommand(ls_Statement, pcn)
+                lo_Cmd.ExecuteNonQuery()
+            End If
+        Next
+    End Sub
 
     '*******************************************************************************
     'Effect: makes a company file the open company: checks that it is a data file of the

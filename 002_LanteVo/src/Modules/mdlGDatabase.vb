@@ -31,13 +31,16 @@ Module mdlGDatabase
     Public Const cMainExpenseTax As String = "25600"
     Public Const cExpenseTax As String = "25610"
 
-    ''' <summary>Opens cnGlobal on gs_ConnectString when pbOpen (a no-op when already open); closes it otherwise.</summary>
+    ''' <summary>
+    ''' Opens cnGlobal on gs_ConnectString, the company now open, when pbOpen (a no-op when already
+    ''' open; the upsize closes it and names the new database there); closes it otherwise.
+    ''' </summary>
     Public Sub gp_cnGlobal(ByVal pbOpen As Boolean)
         If cnGlobal Is Nothing Then cnGlobal = New OleDbConnection(gs_ConnectString)
         If pbOpen Then
             If cnGlobal.State = ConnectionState.Broken Then cnGlobal.Close()
             If cnGlobal.State = ConnectionState.Closed Then
-                If cnGlobal.ConnectionString = "" Then cnGlobal.ConnectionString = gs_ConnectString
+                If gs_ConnectString <> "" Then cnGlobal.ConnectionString = gs_ConnectString
                 cnGlobal.Open()
             End If
         ElseIf cnGlobal.State <> ConnectionState.Closed Then
