@@ -500,6 +500,7 @@ Partial Public Class frmMain
                     System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
                     Dim fLogin As New frmLogin
+                    Dim ls_PreviousUser As String = gs_UserID
                     fLogin.ShowDialog()
 
                     If Not fLogin.LoginSuccess Then
@@ -509,6 +510,7 @@ Partial Public Class frmMain
                             Me.mnuView(Me.MainMenu, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(Me.MainMenu.Tools("mnuViewNavigator"), Nothing))
                         End If
                     Else
+                        gp_RecordLogin(ls_PreviousUser)
                         gp_CheckUnsavedTimersAtStartup(False)
                         gp_fillSecurityArrays()
                         sbFrmMain.Items(0).Text = "Loading security, please wait..."

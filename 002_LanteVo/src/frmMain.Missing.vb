@@ -449,6 +449,22 @@ Partial Public Class frmMain
     End Function
 
     '*******************************************************************************
+    'Effect: the status bar's company, its file (unless OTHER2/HIDEDBLOC hides it) and the
+    '        user logged in, once the main window is open.
+    '*******************************************************************************
+    Friend Shared Sub fp_ShowCompanyAndUser()
+        If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then Exit Sub
+        With m_vb6FormDefInstance.sbFrmMain.Items(1)
+            If GetRegistrySettings.gf_GetSettings("OTHER2", "HIDEDBLOC", "String", "") = "-1" Then
+                .Text = Trim(gs_CoName) & " (" & gs_LoginID & ")"
+            Else
+                .Text = Trim(gs_CoName) & " -- " & gs_DBDir.Trim & " (" & gs_LoginID & ")"
+            End If
+            .ToolTipText = .Text
+        End With
+    End Sub
+
+    '*******************************************************************************
     'Effect: amounts keep the currency in use (BQGlobal reads it once a run), so a company
     '        whose home currency (setting CURRENCY_SYMBOL) differs needs a restart, which
     '        MainMenu_ToolClick asks for after the click that opened it.

@@ -33,7 +33,7 @@ Partial Class frmSecurity
         'TB
         '
         Me.TB.DockWithinContainer = Me
-        clsScreenData.gp_AddToolbar(Me.TB, "kSave", "&Save", "kClose", "&Close")
+        clsScreenData.gp_AddToolbar(Me.TB, "kSave", "&Save", "kPassword", "Set &Password...", "kClose", "&Close")
         '
         'lblEmployee
         '

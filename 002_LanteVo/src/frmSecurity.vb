@@ -5,7 +5,8 @@ Option Explicit On
 ''' The rights of an employee, one line per right of each module of mdlSecurity's map (a module is
 ''' the gi_MainSec index that opens it; SecurityTable keeps its flags in Settings separated by "|",
 ''' 1 allowed, 0 denied, a missing flag allowed). In module 0 the first part is the password, which
-''' is kept as it is. Only SUPERVISOR, or anyone while security is off, changes them.
+''' is kept as it is; Set Password changes it. SUPERVISOR, listed first, has every right and only a
+''' password here. Only SUPERVISOR, or anyone while security is off, changes them.
 ''' </summary>
 Partial Public Class frmSecurity
     Inherits System.Windows.Forms.Form
@@ -66,6 +67,7 @@ Partial Public Class frmSecurity
             lp_FillEmployees()
             Dim lb As Boolean = Not gb_SecurityOn OrElse gs_UserID.ToUpper = "SUPERVISOR"
             TB.Tools("kSave").SharedProps.Enabled = lb
+            TB.Tools("kPassword").SharedProps.Enabled = lb
             If Not lb Then gridSecurity.DisplayLayout.Override.AllowUpdate = Infragistics.Win.DefaultableBoolean.False
             fb_Loading = False
             If cmbEmployee.Rows.Count > 0 Then cmbEmployee.Value = cmbEmployee.Rows(0).Cells("EmployeeID").Value
@@ -77,7 +79,11 @@ Partial Public Class frmSecurity
     End Sub
 
     Private Sub lp_FillEmployees()
-        cmbEmployee.DataSource = gf_GetDataTable("SELECT EmployeeID, EmpFName, EmpLName FROM Employee WHERE isSub=0 ORDER BY EmployeeID", cnGlobal)
+        Dim ldt As DataTable = gf_GetDataTable("SELECT EmployeeID, EmpFName, EmpLName FROM Employee WHERE isSub=0 ORDER BY EmployeeID", cnGlobal)
+        Dim lRow As DataRow = ldt.NewRow()
+        lRow("EmployeeID") = "SUPERVISOR"
+        ldt.Rows.InsertAt(lRow, 0)
+        cmbEmployee.DataSource = ldt
         cmbEmployee.ValueMember = "EmployeeID"
         cmbEmployee.DisplayMember = "EmployeeID"
         fd_Loaded = Now
@@ -102,7 +108,7 @@ Partial Public Class frmSecurity
             fo_Stored(CInt(lRow("ModuleID"))) = lRow("Settings") & ""
         Next
         fdt_Rights.Clear()
-        For Each ls As String In fa_Modules
+        For Each ls As String In If(psEmployee.ToUpper = "SUPERVISOR", New String() {}, fa_Modules)
             Dim la_Part() As String = ls.Split("="c)
             Dim la_Flags() As String = If(fo_Stored.ContainsKey(CInt(la_Part(0))), fo_Stored(CInt(la_Part(0))).Split("|"c), New String() {})
             ' In module 0 the first part is the password, not a right.
@@ -167,6 +173,26 @@ Partial Public Class frmSecurity
         End Try
     End Function
 
+    ''' <summary>Asks for the shown user's new password twice and stores it where the login reads it.</summary>
+    Private Sub lp_SetPassword()
+        If fs_Employee = "" Then Exit Sub
+        Dim ls_Password As String = BQMessageBox2013.BQInputBox.Show("New password for " & fs_Employee & ":", "Set Password", "", "*", -1, -1, "", -1)
+        If BQMessageBox2013.BQInputBox.UserDialogResult <> DialogResult.OK Then Exit Sub
+        Dim ls_Confirm As String = BQMessageBox2013.BQInputBox.Show("Confirm Password", "Confirm Password", "", "*", -1, -1, "", -1)
+        If BQMessageBox2013.BQInputBox.UserDialogResult <> DialogResult.OK Then Exit Sub
+        ' Passwords ignore case unless the company setting GENERAL/MPCS is "-1".
+        Dim lb_Case As Boolean = gf_GetSettings("GENERAL", "MPCS", "String", "") & "" = "-1"
+        If Not String.Equals(ls_Password, ls_Confirm, If(lb_Case, StringComparison.Ordinal, StringComparison.OrdinalIgnoreCase)) Then
+            MessageBox.Show("Passwords do not match.", My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Exit Sub
+        End If
+        Try
+            fo_Stored(0) = gf_SetPassword(fs_Employee, ls_Password)
+        Catch ex As Exception
+            gp_ExceptionHandler(ex, False, False)
+        End Try
+    End Sub
+
     ''' <summary>Asks whether to save changed rights; False keeps them on the screen.</summary>
     Private Function ff_ConfirmClose() As Boolean
         gridSecurity.UpdateData()
@@ -195,6 +221,8 @@ Partial Public Class frmSecurity
         Select Case e.Tool.Key
             Case "kSave"
                 ff_Save()
+            Case "kPassword"
+                lp_SetPassword()
             Case "kClose"
                 Me.Close()
         End Select

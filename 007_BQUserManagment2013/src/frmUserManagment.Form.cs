@@ -202,6 +202,11 @@ namespace BQUserManagment2013
 			var products = new Dictionary<string, string>();
 			foreach (string code in ff_ProductCodes())
 				products[code] = code == "BQ" ? "" : Convert.ToString(ff_GetLicTable(code).Rows[0]["AppCode"]);
+			// A password typed here replaces the part before the "|" of the user's rights row of
+			// module 0 (grdDetails_BeforeCellUpdate): each user gets that row, with no password and
+			// every right, before he is listed.
+			mdlGProc.gf_GenericNonQueryExecute("INSERT INTO SecurityTable (EmployeeID, ModuleID, Settings) SELECT EmployeeID, 0, '|' FROM Employee " +
+				"WHERE EmployeeID NOT IN (SELECT EmployeeID FROM SecurityTable WHERE ModuleID = 0);");
 			var dtEmployees = mdlGProc.gf_genericQueryExecute("SELECT EmployeeID, EmpLName, EmpFName, BQUser FROM Employee;");
 			var dtWebUsers = mdlGProc.gf_genericQueryExecute("SELECT EmployeeID, ProductID FROM WebUsers;");
 

@@ -16,7 +16,7 @@ namespace Parts.Tests
     /// boxes are noted and closed; input boxes and the new group dialog get what the test types.
     /// </summary>
     [Collection("Windows")]
-    public class UserManagmentTests : IDisposable
+    public partial class UserManagmentTests : IDisposable
     {
         private readonly TestCompany co = new TestCompany();
         private readonly Dialogs dialogs = new Dialogs(typeof(Form), Type.GetType("BQUserManagment2013.frmGroupNew, BQUserManagment2013", true));

@@ -32,8 +32,24 @@ Partial Module mdlSecurity
             lf_Login.Dispose()
         End If
 
-        gf_UserLog(gs_UserID, "LOGIN")
-        WriteToEventLogFile(gs_UserID + "~" + Chr(246) + "~Login~" + Chr(246) + "~Logged In~" & Chr(246) & "~" & Trim(gs_CoName) & " -- " & gs_DBDir.Trim & " (" + gs_UserID + ")")
+        gp_RecordLogin("")
+    End Sub
+
+    '*******************************************************************************
+    'Effect: notes the log-in of gs_UserID in BQUsers and the event log, after logging off
+    '        ps_Previous (the user who was logged in until now, "" for none) the same way;
+    '        the open main window's status bar names the user now logged in.
+    'Called by: gp_SecurityCheck, Log In as Another User (frmMain.mnuFile)
+    '*******************************************************************************
+    Public Sub gp_RecordLogin(ByVal ps_Previous As String)
+        If ps_Previous <> "" Then lp_LogSession(ps_Previous, "LOGOFF", "Logged Out")
+        lp_LogSession(gs_UserID, "LOGIN", "Logged In")
+        frmMain.fp_ShowCompanyAndUser()
+    End Sub
+
+    Private Sub lp_LogSession(ByVal ps_User As String, ByVal ps_Action As String, ByVal ps_Event As String)
+        gf_UserLog(ps_User, ps_Action)
+        WriteToEventLogFile(ps_User + "~" + Chr(246) + "~Login~" + Chr(246) + "~" & ps_Event & "~" & Chr(246) & "~" & Trim(gs_CoName) & " -- " & gs_DBDir.Trim & " (" + ps_User + ")")
     End Sub
 
     ''' <summary>True when the open company asks users to log in.</summary>
@@ -76,6 +92,35 @@ Partial Module mdlSecurity
         End If
         If ls_Stored <> ps_Password Then Return ""
         Return ls_UserID
+    End Function
+
+    '*******************************************************************************
+    'Effect: stores a user's password where gf_CheckLogin reads it: encoded before the first
+    '        "|" of the user's SecurityTable row of module 0, which is made when the user has
+    '        none; what follows the "|" stays. Upper-cased unless GENERAL/MPCS is "-1".
+    'Returns: the row's Settings as stored
+    '*******************************************************************************
+    Friend Function gf_SetPassword(ByVal ps_UserID As String, ByVal ps_Password As String) As String
+        Dim ls_Stored As String
+        Dim lo_Cmd As OleDbCommand
+
+        If GetRegistrySettings.gf_GetSettings("GENERAL", "MPCS", "String", "") & "" <> "-1" Then ps_Password = ps_Password.ToUpper
+        gp_cnGlobal(True)
+        lo_Cmd = New OleDbCommand("SELECT Settings FROM SecurityTable WHERE EmployeeID = ? AND ModuleID = 0", cnGlobal)
+        lo_Cmd.Parameters.AddWithValue("EmployeeID", ps_UserID)
+        ls_Stored = lo_Cmd.ExecuteScalar() & ""
+        ls_Stored = DoEncrypt(ps_Password) & If(ls_Stored.IndexOf("|") >= 0, ls_Stored.Substring(ls_Stored.IndexOf("|")), "|")
+
+        lo_Cmd = New OleDbCommand("UPDATE SecurityTable SET Settings = ? WHERE EmployeeID = ? AND ModuleID = 0", cnGlobal)
+        lo_Cmd.Parameters.AddWithValue("Settings", ls_Stored)
+        lo_Cmd.Parameters.AddWithValue("EmployeeID", ps_UserID)
+        If lo_Cmd.ExecuteNonQuery() = 0 Then
+            lo_Cmd = New OleDbCommand("INSERT INTO SecurityTable (EmployeeID, ModuleID, Settings) VALUES (?, 0, ?)", cnGlobal)
+            lo_Cmd.Parameters.AddWithValue("EmployeeID", ps_UserID)
+            lo_Cmd.Parameters.AddWithValue("Settings", ls_Stored)
+            lo_Cmd.ExecuteNonQuery()
+        End If
+        Return ls_Stored
     End Function
 
 End Module

@@ -210,35 +210,48 @@ Partial Module mdlMain
 
     '*******************************************************************************
     'Effect: creates a new, empty company file from the schema script that ships with the
-    '        program (Schema\Company.sql: CREATE TABLE statements separated by ";").
+    '        program (Schema\Company.sql: CREATE TABLE statements separated by ";"); with
+    '        ps_SampleName, a sample company: the records of Schema\Sample.sql follow, and the
+    '        company is named ps_SampleName.
     'Returns: True when the file was created
     '*******************************************************************************
-    Friend Function gf_CreateCompanyFile(ByVal ps_File As String) As Boolean
+    Friend Function gf_CreateCompanyFile(ByVal ps_File As String, Optional ByVal ps_SampleName As String = "") As Boolean
         ps_File = gf_NativePath(ps_File)
-        Dim ls_Script As String = Path.Combine(Path.GetDirectoryName(New Uri(GetType(mdlMain).Assembly.CodeBase).LocalPath), "Schema" & Path.DirectorySeparatorChar & "Company.sql")
+        Dim ls_Folder As String = Path.Combine(Path.GetDirectoryName(New Uri(GetType(mdlMain).Assembly.CodeBase).LocalPath), "Schema")
+        Dim la_Scripts As New List(Of String) From {Path.Combine(ls_Folder, "Company.sql")}
+        If ps_SampleName <> "" Then la_Scripts.Add(Path.Combine(ls_Folder, "Sample.sql"))
         Dim lo_Conn As OleDbConnection = Nothing
 
         Try
-            If Not File.Exists(ls_Script) Then
-                MsgBox("The company schema " & ls_Script & " is missing; no company file can be created.", MsgBoxStyle.Critical, My.Resources.ApplicationName)
-                Return False
-            End If
+            For Each ls_Script As String In la_Scripts
+                If Not File.Exists(ls_Script) Then
+                    MsgBox("The company schema " & ls_Script & " is missing; no company file can be created.", MsgBoxStyle.Critical, My.Resources.ApplicationName)
+                    Return False
+                End If
+            Next
             ' A new company file starts empty; the script's statements make its tables.
             Directory.CreateDirectory(Path.GetDirectoryName(ps_File))
             File.WriteAllBytes(ps_File, New Byte() {})
 
-            Dim lo_Lines As New System.Text.StringBuilder
-            For Each ls_Line As String In File.ReadAllLines(ls_Script)
-                If Not ls_Line.TrimStart.StartsWith("--") Then lo_Lines.AppendLine(ls_Line)
-            Next
             lo_Conn = New OleDbConnection(gf_CompanyConnectString(ps_File))
             lo_Conn.Open()
-            For Each ls_Statement As String In lo_Lines.ToString.Split(";"c)
-                If ls_Statement.Trim <> "" Then
-                    Dim lo_Cmd As New OleDbCommand(ls_Statement, lo_Conn)
-                    lo_Cmd.ExecuteNonQuery()
-                End If
+            For Each ls_Script As String In la_Scripts
+                Dim lo_Lines As New System.Text.StringBuilder
+                For Each ls_Line As String In File.ReadAllLines(ls_Script)
+                    If Not ls_Line.TrimStart.StartsWith("--") Then lo_Lines.AppendLine(ls_Line)
+                Next
+                For Each ls_Statement As String In lo_Lines.ToString.Split(";"c)
+                    If ls_Statement.Trim <> "" Then
+                        Dim lo_Cmd As New OleDbCommand(ls_Statement, lo_Conn)
+                        lo_Cmd.ExecuteNonQuery()
+                    End If
+                Next
             Next
+            If ps_SampleName <> "" Then
+                Dim lo_Cmd As New OleDbCommand("UPDATE Company SET CompanyName = ?", lo_Conn)
+                lo_Cmd.Parameters.AddWithValue("CompanyName", ps_SampleName)
+                lo_Cmd.ExecuteNonQuery()
+            End If
             Return True
         Catch ex As Exception
             MsgBox("Unable to create the company file " & ps_File & vbCrLf & ex.Message, MsgBoxStyle.Critical, My.Resources.ApplicationName)
@@ -302,8 +315,8 @@ Partial Module mdlMain
 
     '*******************************************************************************
     'Effect: opens one of the sample companies (File > Open Sample). The key is the
-    '        upper-cased menu key; a sample that is not there yet is created empty from the
-    '        schema in the samples folder.
+    '        upper-cased menu key; a sample that is not there yet is created in the samples
+    '        folder with the sample records, named as its file.
     'Returns: 0 when the sample's file is ready (gs_ConnectString, gs_DBDir and
     '         gs_TempDBDir name it), else 1
     '*******************************************************************************
@@ -325,7 +338,7 @@ Partial Module mdlMain
 
         Dim ls_File As String = Path.Combine(Path.Combine(gf_CompanyFolder(), "Samples"), ls_Name)
         If Not File.Exists(ls_File) Then
-            If Not gf_CreateCompanyFile(ls_File) Then Return 1
+            If Not gf_CreateCompanyFile(ls_File, Path.GetFileNameWithoutExtension(ls_Name)) Then Return 1
         End If
 
         ls_File = gf_ProgramPath(ls_File)

@@ -17,18 +17,17 @@ Partial Module mdlGProc
     ''' <summary>
     ''' Reads the company's name, address, phone, fax, e-mail and closing date from the Company
     ''' table (columns CompanyName, Address1, Address2, City, State, Zip, Phone, Fax, Email,
-    ''' ClosingDate); missing columns leave "".
+    ''' ClosingDate); missing columns, or a company with no row yet (a new one), leave "".
     ''' </summary>
     Public Sub gp_GetCompanyInfo(ByVal pbShowErrors As Boolean)
         Try
             Dim ldt As DataTable = gf_GetDataTable("SELECT * FROM Company", Nothing)
-            If ldt.Rows.Count = 0 Then Exit Sub
-            Dim lRow As DataRow = ldt.Rows(0)
-            Dim lf As Func(Of String, String) = Function(c) If(ldt.Columns.Contains(c), CStr(lRow(c) & "").Trim, "")
+            Dim lRow As DataRow = If(ldt.Rows.Count = 0, Nothing, ldt.Rows(0))
+            Dim lf As Func(Of String, String) = Function(c) If(lRow IsNot Nothing AndAlso ldt.Columns.Contains(c), CStr(lRow(c) & "").Trim, "")
             gs_CoName = lf("CompanyName") : gs_CoAddress = lf("Address1") : gs_CoAddress2 = lf("Address2")
             gs_CoCity = lf("City") : gs_CoState = lf("State") : gs_CoZip = lf("Zip")
             gs_CoPhone = lf("Phone") : gs_CoFax = lf("Fax") : gs_CoEmail = lf("Email")
-            If IsDate(lf("ClosingDate")) Then gs_ClosingDate = CDate(lf("ClosingDate")).ToShortDateString
+            gs_ClosingDate = If(IsDate(lf("ClosingDate")), CDate(lf("ClosingDate")).ToShortDateString, "01/01/1900")
         Catch ex As Exception
             If pbShowErrors Then gp_ExceptionHandler(ex)
         End Try
@@ -252,7 +251,13 @@ Partial Module mdlGProc
     Public Sub gp_BQTSWizLaunch()
         Dim ls_File As String = IO.Path.Combine(AppPath, "BQTSWiz2013.exe")
         If IO.File.Exists(ls_File) Then
-            gp_RunProcess(ls_File)
+            ' A program is started itself, as File > Convert Data from Earlier Version starts its
+            ' own (gp_RunProcess opens documents and addresses).
+            Try
+                Process.Start(ls_File)
+            Catch ex As Exception
+                gp_ExceptionHandler(ex, False, False)
+            End Try
         Else
             MessageBox.Show("The timesheet wizard is not installed (" & ls_File & ").", My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
