@@ -300,11 +300,9 @@ Partial Public Class frmMain
                 GetDataFromQB(4)
             Case "mnuQBGetFExpCodes"
                 GetDataFromQB(5)
-            Case "mnuQBSendAll", "mnuQBSendEmployee", "mnuQBSendClients", "mnuQBSendProjects", "mnuQBSendActivity", "mnuQBSendExpense"
-                SendDataToQB(e.Tool.Key)
-            Case "mnuQBSendTimeEntries", "mnuQBGetFJobExp", "mnuQBGetFTimeEntries"
-                ' The QuickBooks bridge exchanges lists only, no transactions.
-                MsgBox("This feature is not available in the current version", MsgBoxStyle.Information, My.Resources.ApplicationName)
+            Case "mnuQBSendAll", "mnuQBSendEmployee", "mnuQBSendClients", "mnuQBSendProjects", "mnuQBSendActivity", "mnuQBSendExpense",
+                 "mnuQBSendTimeEntries", "mnuQBGetFJobExp", "mnuQBGetFTimeEntries"
+                ExchangeWithQB(e.Tool.Key)
         End Select
     End Sub
 

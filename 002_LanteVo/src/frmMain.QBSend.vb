@@ -5,13 +5,15 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' Sends the company's records of the list a QuickBooks "Send" tool names (mnuQBSendEmployee,
-    ''' …Clients, …Projects, …Activity, …Expense; mnuQBSendAll for all of them) to QuickBooks, as
-    ''' GetDataFromQB brings them in: through the shared bridge when real-time sync holds one,
-    ''' else through a bridge connected for this send only. False when nothing was sent.
+    ''' …Clients, …Projects, …Activity, …Expense, …TimeEntries; mnuQBSendAll for all the lists) to
+    ''' QuickBooks, or brings in QuickBooks' time (mnuQBGetFTimeEntries) or job expenses
+    ''' (mnuQBGetFJobExp), as GetDataFromQB brings the lists in: through the shared bridge when
+    ''' real-time sync holds one, else through a bridge connected for this run only. False when it failed.
     ''' </summary>
-    Private Function SendDataToQB(ByVal psKey As String) As Boolean
+    Private Function ExchangeWithQB(ByVal psKey As String) As Boolean
         Dim lo_QB As BQQBClient2013.CBQQBBridge
         Dim li_Table As enTables
+        Dim lb_Get As Boolean = psKey.StartsWith("mnuQBGetF")
         Dim lb_Ret As Boolean
 
         If gvi_NumOfPaidUsers = 1 Then
@@ -24,6 +26,8 @@ Partial Public Class frmMain
             Case "mnuQBSendProjects" : li_Table = enTables.Job
             Case "mnuQBSendActivity" : li_Table = enTables.Activity
             Case "mnuQBSendExpense" : li_Table = enTables.Expense
+            Case "mnuQBSendTimeEntries", "mnuQBGetFTimeEntries" : li_Table = enTables.TimeTracking
+            Case "mnuQBGetFJobExp" : li_Table = enTables.JobExpenses
             Case Else : li_Table = enTables.GetAllList
         End Select
 
@@ -40,9 +44,9 @@ Partial Public Class frmMain
         If g_objBQQB Is Nothing AndAlso Not lo_QB.ConnectToQB(True) Then Return False
         Try
             System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
-            lb_Ret = lo_QB.SendDataToQB(li_Table)
+            lb_Ret = If(lb_Get, lo_QB.GetDataFromQB(li_Table), lo_QB.SendDataToQB(li_Table))
             If lb_Ret AndAlso Not fb_QBMsgOff Then
-                MessageBox.Show("Send to QB task completed!", My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                MessageBox.Show(If(lb_Get, "Get from QB task completed!", "Send to QB task completed!"), My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
             Return lb_Ret
         Finally

@@ -47,7 +47,7 @@ Partial Public Class frmPO
             Me.BackColor = gc_FormColor
             lblID.Text = gs_PO_Cuslabels(0) & ":"
             fo_PO = New clsScreenData("PurchaseOrder", "SELECT * FROM PurchaseOrder ORDER BY POID")
-            fo_PO.gp_PrepareGrid(gridPO)
+            fo_PO.gp_PrepareGrid(gridPO, "MYOBLinkID")
             clsScreenData.gp_SetLookup(gridPO, "VendorID", "SELECT EmployeeID, EmpCompany FROM Employee WHERE isSub=-1 ORDER BY EmployeeID")
             clsScreenData.gp_SetLookup(gridPO, "ClientID", "SELECT ClientID, ClientCompany FROM Client ORDER BY ClientID")
             fo_Lines = New clsScreenData("PurchaseOrderDetail", "SELECT * FROM PurchaseOrderDetail WHERE POID=?", "")

@@ -114,7 +114,7 @@ Partial Public Class frmPayment
         TEData.KeyValueList(e.Layout, lo_Band, "ClientID", TEData.Table(cnGlobal, "SELECT ClientID FROM Client ORDER BY ClientID"), "ClientID")
         If Not e.Layout.ValueLists.Exists("PayMethod") Then
             Dim lo_List As Infragistics.Win.ValueList = e.Layout.ValueLists.Add("PayMethod")
-            For Each ls_Method As String In New String() {gs_Company_CusLabels(21) & "", "Cash", "Credit Card", "EFT", "Money Order", "Other", "PayPal", "E-" & (gs_Company_CusLabels(21) & "").ToUpper, "Wire Transfer"}
+            For Each ls_Method As String In TEData.PayMethodNames()
                 lo_List.ValueListItems.Add(TEData.PayMethodCode(ls_Method)).DisplayText = ls_Method
             Next
         End If

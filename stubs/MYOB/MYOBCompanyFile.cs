@@ -1,8 +1,9 @@
 // Stand-in for the MYOB accounting program, which this machine lacks. A "MYOB company file" here is
 // a plain XML file of lists (customer, supplier and employee cards, jobs, activities, items,
-// accounts): each record has the numeric record ID MYOB gives it and named fields. A new company
-// file holds no records; the file has to exist for MYOB to be "reached". Only what the program's
-// MYOB routines call is here.
+// accounts; activity slips, sales, customer payments, purchases and the lines of these, each line
+// naming its record): each record has the numeric record ID MYOB gives it and named fields. A new
+// company file holds no records; the file has to exist for MYOB to be "reached". Only what the
+// program's MYOB routines call is here.
 using System;
 using System.Collections.Generic;
 using System.IO;

@@ -1,6 +1,7 @@
 // Stand-in for the QuickBooks accounting program, which this machine lacks. A "QuickBooks company
 // file" here is a plain XML file of lists (customers, jobs, employees, vendors, items, accounts):
-// each record has the ListID QuickBooks gives it, a Name unique within its list, and named fields.
+// each record has the ListID QuickBooks gives it, a Name unique within its list, and named fields;
+// transactions (time tracking, bills and their lines) are kept the same way, with an ID and no name.
 // A new company file holds no records; the file has to exist for QuickBooks to be "reached". Only
 // what the program's QuickBooks bridge calls is here.
 using System;
@@ -74,10 +75,21 @@ namespace QuickBooks
             var list = ListElement(listName);
             if (list.Elements("Record").Any(r => string.Equals((string)r.Attribute("Name"), name, StringComparison.OrdinalIgnoreCase)))
                 throw new QBException("The name \"" + name + "\" is already in use in the " + listName + " list.");
+            return Add(list, name, fields);
+        }
+
+        /// <summary>Adds a transaction (or a line of one), which has an ID (TxnID) and no name, and saves the file.</summary>
+        public QBRecord AddTxn(string txnType, IDictionary<string, string> fields)
+        {
+            return Add(ListElement(txnType), null, fields);
+        }
+
+        private QBRecord Add(XElement list, string name, IDictionary<string, string> fields)
+        {
             long next = ((long?)doc.Root.Attribute("NextID") ?? 0x80000001L);
             doc.Root.SetAttributeValue("NextID", next + 1);
             var rec = new QBRecord { ListID = next.ToString("X8") + "-" + DateTimeOffset.UtcNow.ToUnixTimeSeconds(), Name = name };
-            var el = new XElement("Record", new XAttribute("ListID", rec.ListID), new XAttribute("Name", name));
+            var el = new XElement("Record", new XAttribute("ListID", rec.ListID), name == null ? null : new XAttribute("Name", name));
             foreach (var f in fields.Where(f => !string.IsNullOrEmpty(f.Value)))
             {
                 el.Add(new XElement("Field", new XAttribute("name", f.Key), f.Value));

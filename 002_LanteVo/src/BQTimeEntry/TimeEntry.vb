@@ -497,6 +497,12 @@ Namespace BQTimeEntry
             Return (ld_Max + 1D).ToString("0")
         End Function
 
+        ''' <summary>The payment methods by name, as the payment screens list them.</summary>
+        Friend Function PayMethodNames() As String()
+            Dim ls_Check As String = gs_Company_CusLabels(21) & ""
+            Return New String() {ls_Check, "Cash", "Credit Card", "EFT", "Money Order", "Other", "PayPal", "E-" & ls_Check.ToUpper, "Wire Transfer"}
+        End Function
+
         ''' <summary>Payment method code of Payment.PayMethod for a method name of the payment dialog.</summary>
         Friend Function PayMethodCode(ByVal pMethod As String) As String
             Dim ls_Check As String = gs_Company_CusLabels(21) & ""

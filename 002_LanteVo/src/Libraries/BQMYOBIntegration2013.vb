@@ -7,11 +7,11 @@ Imports MYOB
 Namespace Global
 
     ''' <summary>
-    ''' The MYOB menu's work: sends the company's records to the MYOB company file and brings MYOB's
-    ''' records in, keeping each record's MYOB record ID in its MYOBLinkID column so that nothing is
-    ''' added twice; and the sync settings (which MYOB file, what to sync, when to be reminded).
-    ''' The MYOB company file is the one the settings name (MYOB_COMPANYFILE), else
-    ''' "company.MYOB.xml" beside the company database.
+    ''' The MYOB menu's work: sends the company's records (lists; time entries, invoices, payments and
+    ''' purchase orders) to the MYOB company file and brings MYOB's records in, keeping each record's
+    ''' MYOB record ID in its MYOBLinkID column so that nothing is added twice; and the sync settings
+    ''' (which MYOB file, what to sync, when to be reminded). The MYOB company file is the one the
+    ''' settings name (MYOB_COMPANYFILE), else "company.MYOB.xml" beside the company database.
     ''' </summary>
     Public Module BQMYOBIntegrationModule
 
@@ -58,6 +58,17 @@ Namespace Global
             Return Nothing
         End Function
 
+        ''' <summary>The company's records of a type of the menu that MYOB keeps as transactions (Nothing for the lists).</summary>
+        Friend Function gf_MYOBRecords(ByVal psType As String) As clsTxnSync
+            Select Case psType.ToUpper
+                Case "TIME" : Return New clsMYOBSlips
+                Case "INVOICE" : Return New clsMYOBSales
+                Case "PAYMENT" : Return New clsMYOBPayments
+                Case "PO" : Return New clsMYOBOrders
+            End Select
+            Return Nothing
+        End Function
+
         ''' <summary>The MYOB company file the menu works with.</summary>
         Friend Function gf_MYOBFilePath() As String
             Dim ls As String = gf_GetSettings("MYOB", "COMPANYFILE", "String", "")
@@ -68,8 +79,9 @@ Namespace Global
         ''' <summary>Runs one send or fetch; gives True when it could not be done (the menu's "All" then stops).</summary>
         Private Function ff_Transfer(ByVal psType As String, ByVal pbSend As Boolean, ByVal pbQuiet As Boolean) As Boolean
             Dim lo_List As clsListSync = gf_MYOBList(psType)
-            If lo_List Is Nothing Then
-                If Not pbQuiet Then MessageBox.Show("Exchanging " & psType.ToLower & " records with MYOB is not part of this version; only lists (cards, jobs, activities, items and accounts) are exchanged.", "MYOB", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Dim lo_Records As clsTxnSync = If(lo_List Is Nothing, gf_MYOBRecords(psType), Nothing)
+            If lo_List Is Nothing AndAlso lo_Records Is Nothing Then
+                If Not pbQuiet Then MessageBox.Show("MYOB keeps no " & psType.ToLower & " records.", "MYOB", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Return False
             End If
             Dim lo_File As MYOBCompanyFile
@@ -83,7 +95,9 @@ Namespace Global
             Try
                 Dim la() As Integer
                 Dim ls As String
-                If pbSend Then
+                If lo_Records IsNot Nothing Then
+                    ls = If(pbSend, lo_Records.Send(New clsMYOBLists(lo_File), gs_ConnectString), lo_Records.Receive(New clsMYOBLists(lo_File), gs_ConnectString))
+                ElseIf pbSend Then
                     la = lo_List.Send(New clsMYOBLists(lo_File), gs_ConnectString)
                     ls = lo_List.Caption & " sent to MYOB: " & la(0) & " added, " & la(1) & " linked to MYOB's own."
                 Else

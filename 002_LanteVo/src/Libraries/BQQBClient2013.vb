@@ -7,12 +7,12 @@ Imports QuickBooks
 Namespace Global.BQQBClient2013
 
     ''' <summary>
-    ''' The QuickBooks bridge: connects to the QuickBooks company file, brings QuickBooks' lists into
-    ''' the company database and sends the company's records to QuickBooks, keeping each record's
-    ''' QuickBooks ListID in its QBLinkID column so that nothing is added twice. The company file is
-    ''' the one the bridge's settings name (QB_COMPANYFILE in BQSTABLE when UseBQSTable, else
-    ''' COMPANYFILE= in the settings file BQSettingsPath), else "company.QuickBooks.xml" beside the
-    ''' company database.
+    ''' The QuickBooks bridge: connects to the QuickBooks company file, brings QuickBooks' lists, time
+    ''' and job expenses into the company database and sends the company's lists and time entries to
+    ''' QuickBooks, keeping each record's QuickBooks ID in its QBLinkID column so that nothing is added
+    ''' twice. The company file is the one the bridge's settings name (QB_COMPANYFILE in BQSTABLE when
+    ''' UseBQSTable, else COMPANYFILE= in the settings file BQSettingsPath), else
+    ''' "company.QuickBooks.xml" beside the company database.
     ''' </summary>
     Public Class CBQQBBridge
 
@@ -45,6 +45,7 @@ Namespace Global.BQQBClient2013
                 Return la
             End Function
             Public Function Add(ByVal psList As String, ByVal pFields As IDictionary(Of String, String)) As String Implements IAccountingLists.Add
+                If Not pFields.ContainsKey("Name") Then Return fo_File.AddTxn(psList, pFields).ListID ' a transaction or a line of one
                 Dim ls_Name As String = If(pFields.ContainsKey("Name"), pFields("Name"), "")
                 pFields.Remove("Name")
                 Return fo_File.Add(psList, ls_Name, pFields).ListID
@@ -82,6 +83,25 @@ Namespace Global.BQQBClient2013
                 la.Add(New clsListSync("Accounts", "AccountList", "AccountID", "QBLinkID", "", "Account", "AccountID=AccountNumber", "AccountName=Name", "AccountTypeID=AccountType", "AccountDesc=Desc").Fix("IsInActive", 0))
             End If
             Return la
+        End Function
+
+        ''' <summary>The company's records of one table of the menu that QuickBooks keeps as transactions; Nothing for the lists.</summary>
+        Private Shared Function ff_Records(ByVal pTable As enTables) As clsTxnSync
+            If pTable = enTables.TimeTracking Then Return New clsQBTimeTracking(AddressOf ff_List)
+            If pTable = enTables.JobExpenses Then Return New clsQBJobExpenses(AddressOf ff_List)
+            Return Nothing
+        End Function
+
+        ''' <summary>The list of a kind the transactions name (EMPLOYEE, VENDOR, CLIENT, PROJECT, ACTIVITY, EXPENSE).</summary>
+        Private Shared Function ff_List(ByVal psKind As String) As clsListSync
+            Select Case psKind
+                Case "EMPLOYEE" : Return ff_Lists(enTables.Employee)(0)
+                Case "VENDOR" : Return ff_Lists(enTables.Vendor)(0)
+                Case "CLIENT" : Return ff_Lists(enTables.CustomerSold)(0)
+                Case "PROJECT" : Return ff_Lists(enTables.Job)(0)
+                Case "ACTIVITY" : Return ff_Lists(enTables.Activity)(0)
+            End Select
+            Return ff_Lists(enTables.Expense)(0)
         End Function
 
         ''' <summary>The QuickBooks company file the bridge talks to.</summary>
@@ -142,13 +162,17 @@ Namespace Global.BQQBClient2013
 
         Private Function ff_Transfer(ByVal pTable As enTables, ByVal pbSend As Boolean) As Boolean
             Dim la_Lists As List(Of clsListSync) = ff_Lists(pTable)
-            If la_Lists.Count = 0 Then
+            Dim lo_Records As clsTxnSync = ff_Records(pTable)
+            If la_Lists.Count = 0 AndAlso lo_Records Is Nothing Then
                 lp_Message(My.Resources.ApplicationName & " keeps no " & pTable.ToString & " list to exchange with QuickBooks.", MessageBoxIcon.Information)
                 Return False
             End If
             If fo_File Is Nothing AndAlso Not ConnectToQB(True) Then Return False
             Dim ls_Done As String = ""
             Try
+                If lo_Records IsNot Nothing Then
+                    ls_Done = If(pbSend, lo_Records.Send(New clsQBLists(fo_File), ConnectString), lo_Records.Receive(New clsQBLists(fo_File), ConnectString)) & vbCrLf
+                End If
                 For Each lo As clsListSync In la_Lists
                     If pbSend Then
                         Dim la() As Integer = lo.Send(New clsQBLists(fo_File), ConnectString)

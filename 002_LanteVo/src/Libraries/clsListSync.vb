@@ -67,7 +67,7 @@ Friend Class clsListSync
         Return ldt
     End Function
 
-    Private Shared Function ff_Text(ByVal pValue As Object) As String
+    Friend Shared Function ff_Text(ByVal pValue As Object) As String
         If pValue Is Nothing OrElse IsDBNull(pValue) Then Return ""
         If TypeOf pValue Is Date Then Return CDate(pValue).ToString("yyyy-MM-dd", CultureInfo.InvariantCulture)
         If TypeOf pValue Is IFormattable Then Return CType(pValue, IFormattable).ToString(Nothing, CultureInfo.InvariantCulture)

@@ -20,7 +20,7 @@ Module mdlGDecl
         Employee = 2
     End Enum
 
-    ''' <summary>Lists that the QuickBooks bridge reads (CBQQBBridge.GetDataFromQB).</summary>
+    ''' <summary>Lists (and, from TimeTracking on, transactions) that the QuickBooks bridge reads (CBQQBBridge.GetDataFromQB).</summary>
     Public Enum enTables
         Employee = 0
         Vendor = 1
@@ -36,6 +36,9 @@ Module mdlGDecl
         PayrollPayCode = 12
         Terms = 13
         GetAllList = 14
+        TimeTracking = 15
+        ''' <summary>Bill lines charged to a job.</summary>
+        JobExpenses = 16
     End Enum
 
     ''' <summary>When a message waiting for an employee is shown (gp_SendBQMessage, gp_CheckForMessages).</summary>
