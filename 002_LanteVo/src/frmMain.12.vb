@@ -419,10 +419,9 @@ Partial Public Class frmMain
 				ls_Address = ls_Address & "&email=" & MyUrlEncode(gs_CoEmail)
 
 				Application.DoEvents()
-				' With a URL as the file name, Process.Start opens it in the default browser.
+				' The system's opener shows the address in the default browser.
 				Dim ps_Temp As New System.Diagnostics.ProcessStartInfo("http://www.vendor.example/bq2013userpage.asp" & ls_Address)
-				'Use the ProcessStartInfo class to start new process.
-				Process.Start(ps_Temp)
+				gp_RunProcess(ps_Temp.FileName)
 
 			Case "kMessages"
 				' A count of 1 is lite, and any other count below 5, including 0, is basic.

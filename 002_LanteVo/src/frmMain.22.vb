@@ -51,12 +51,12 @@ Partial Public Class frmMain
                 End Try
             Case "kSupport"
                 Try
-                    Process.Start(New System.Diagnostics.ProcessStartInfo("http://www.vendor.example/Support.asp?pageId=Home"))
+                    gp_RunProcess("http://www.vendor.example/Support.asp?pageId=Home")
                 Catch New_Ex As System.Exception
                 End Try
             Case "kDownload"
                 Try
-                    Process.Start(New ProcessStartInfo("http://www.vendor.example/Support.asp?pageId=Download"))
+                    gp_RunProcess("http://www.vendor.example/Support.asp?pageId=Download")
                 Catch Excep As Exception
                 End Try
             Case "mnuHelpSearch"

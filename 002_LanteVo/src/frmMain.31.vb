@@ -6,10 +6,15 @@ Partial Public Class frmMain
 
 #Region " Events and Methods"
 
+    ''' <summary>The timer windows hidden with this window when it was minimized.</summary>
+    Private ReadOnly fo_HiddenTimers As New List(Of Form)
+
     ''' <summary>
     ''' SizeChanged also fires on plain resizes and on maximize, so every non-minimized change runs
     ''' the reattach branch, not only a restore.
     ''' It works on this form: DefInstance, once the form is disposed on exit, would build a new one.
+    ''' Mono hides the windows a form owns when it is minimized and shows again only those it still
+    ''' owns when it is restored: the timers whose owner is taken away are shown again then.
     ''' </summary>
     Private Sub frmMain_SizeChanged(sender As Object, e As System.EventArgs) Handles Me.SizeChanged
         ' Every exception is swallowed, so a failed cast or a missing tool silently skips the
@@ -20,6 +25,7 @@ Partial Public Class frmMain
                 'disconnect the owner of the timer to prevent the taskbar button from staying
                 'active when the frmMain taskbar button minimized
                 If gi_TimerControlObject Is Nothing = False Then
+                    If gi_TimerControlObject.Owner IsNot Nothing AndAlso gi_TimerControlObject.Visible Then fo_HiddenTimers.Add(gi_TimerControlObject)
                     gi_TimerControlObject.Owner = Nothing
                 End If
                 ' With neither flag set, timers are searched among the MDI children. Otherwise
@@ -33,11 +39,17 @@ Partial Public Class frmMain
                 Else
                     For Each child As Form In mdlMain.Forms
                         If child.Name.ToUpper = "FRMTIMER" Then
+                            If child.Owner IsNot Nothing AndAlso child.Visible Then fo_HiddenTimers.Add(child)
                             child.Owner = Nothing
                         End If
                     Next
                 End If
             Else
+                For Each lf_Timer As Form In fo_HiddenTimers
+                    lf_Timer.Hide()
+                    lf_Timer.Show()
+                Next
+                fo_HiddenTimers.Clear()
                 'reconnect only if always on top
                 If gi_TimerControlObject Is Nothing = False Then
                     ' The cast requires a frmTimerControl whose toolbar holds a "kAlwaysOnTop"

@@ -73,15 +73,13 @@ Partial Public Class frmMain
                 Dim ls_URL As String = ls_AppPath
                 System.Diagnostics.Process.Start(ls_URL)
             Else
-                System.Diagnostics.Process.Start(New System.Diagnostics.ProcessStartInfo(ls_WebURL))
+                gp_RunProcess(ls_WebURL)
             End If
         Catch ex As Exception
-            ' A failed folder launch falls back to the web page. If the web launch itself failed,
-            ' the same URL is tried once more.
+            ' A failed folder launch falls back to the web page.
             Try
-                ' Any error here is swallowed, so a click never raises, though it may show
-                ' nothing.
-                System.Diagnostics.Process.Start(New System.Diagnostics.ProcessStartInfo(ls_WebURL))
+                ' gp_RunProcess says so when nothing opens the page.
+                gp_RunProcess(ls_WebURL)
             Catch s As Exception
             End Try
         End Try

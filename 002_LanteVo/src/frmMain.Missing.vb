@@ -553,11 +553,12 @@ Partial Public Class frmMain
 
     '*******************************************************************************
     'Effect: makes the open company the one the program starts with next time and puts it
-    '        at the top of the File menu's hot list.
+    '        at the top of the File menu's hot list; Use Register lists its registers.
     '*******************************************************************************
     Friend Shared Sub dbSet()
         Dim la_List As New System.Collections.Generic.List(Of String)
 
+        If m_vb6FormDefInstance IsNot Nothing AndAlso Not m_vb6FormDefInstance.IsDisposed Then m_vb6FormDefInstance.fp_AddAccountRegisterMenuItems()
         GetRegistrySettings.gp_WritetoReg(gs_StartupRegPath, "DataProvider", IIf(gs_DataProvider.ToUpper = "SQL", "SQL", "JET"))
         If gs_DataProvider.ToUpper = "SQL" Then Exit Sub
         GetRegistrySettings.gp_WritetoReg(gs_StartupRegPath, "Database", gs_DBDir.Trim)

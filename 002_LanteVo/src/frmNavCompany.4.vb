@@ -287,8 +287,7 @@ Partial Public Class frmNavCompany
         Dim loUri As Uri = Nothing
         If Not Uri.TryCreate(lsTarget, UriKind.Absolute, loUri) Then Exit Sub
         If loUri.Scheme <> Uri.UriSchemeHttp AndAlso loUri.Scheme <> Uri.UriSchemeHttps Then Exit Sub
-        Dim startInfo As New System.Diagnostics.ProcessStartInfo(lsTarget)
-        System.Diagnostics.Process.Start(startInfo)
+        gp_RunProcess(lsTarget)
 
     End Sub
 

@@ -154,6 +154,45 @@ Partial Public Class frmNavRole
                 lnk5.Tag = "Project\Project Time Records by Activity Code.rpt"
                 lnk6.Tag = "Billing\Bill By Activity.rpt"
 
+            Case "Accounting"
+                ' What the Accounting menu offers; the registers and checks open from the chart of
+                ' accounts, as there.
+                fs_lbl1 = "Chart of Accounts"
+                fs_lbl2 = "Vendor Bills"
+                fs_lbl3 = "Deposits"
+                fs_lbl4 = "Pay Bills"
+                fs_lbl5 = "Write Checks"
+                fs_lbl6 = "Registers"
+
+                fs_Img1 = "\Company_75x75.png" : fs_Img1_Glow = "\Company_75x75_Glow.png" : fs_Img1_Off = "\Company_75x75_Grey.png"
+                fs_Img2 = "\Vendor_75x75.png" : fs_Img2_Glow = "\Vendor_75x75_Glow.png" : fs_Img2_Off = "\Vendor_75x75.png"
+                fs_Img3 = "\invoice_review_75x75.png" : fs_Img3_Glow = "\invoice_review_75x75_Glow.png" : fs_Img3_Off = "\invoice_review_75x75_Grey.png"
+                fs_Img4 = "\payment_75x75.png" : fs_Img4_Glow = "\payment_75x75_Glow.png" : fs_Img4_Off = "\payment_75x75_Grey.png"
+                fs_Img5 = "\manual_invoice_75x75.png" : fs_Img5_Glow = "\manual_invoice_75x75_Glow.png" : fs_Img5_Off = "\manual_invoice_75x75_Grey.png"
+                fs_Img6 = "\timecards_75x75.png" : fs_Img6_Glow = "\timecards_75x75_Glow.png" : fs_Img6_Off = "\timecards_75x75_Grey.png"
+
+                fs_Img1_Tag = "kChartOfAccount"
+                fs_Img2_Tag = "kVendorBills"
+                fs_Img3_Tag = "kMakeDeposits"
+                fs_Img4_Tag = "kPayVendorBills"
+                fs_Img5_Tag = "kWriteChecks"
+                fs_Img6_Tag = "kOtherRegisters"
+
+                fs_lnk1 = "Profit and Loss"
+                fs_lnk2 = "Balance Sheet"
+                fs_lnk3 = "Trial Balance"
+                fs_lnk4 = "General Ledger"
+                fs_lnk5 = "Unpaid Vendor Bills"
+                fs_lnk6 = "Payables Aging"
+
+                ' As for Principal and Billing, the link tags are report paths.
+                lnk1.Tag = "Accounts Payable\Profit & Loss - Accrual Basis.rpt"
+                lnk2.Tag = "Company\Balance Sheet Accrual - Detail.rpt"
+                lnk3.Tag = "Accounts Payable\Trial Balance.rpt"
+                lnk4.Tag = "Accounts Payable\General Ledger.rpt"
+                lnk5.Tag = "Accounts Payable\Unpaid Vendor Bills.rpt"
+                lnk6.Tag = "Accounts Payable\AP Aging(Summary)(dd).rpt"
+
             Case "Time and Expense"
                 fs_lbl1 = "Sheet View"
                 fs_lbl2 = "Simple Time Card"

@@ -45,6 +45,8 @@ Partial Public Class frmNavRole
                                 .mnuBilling(.MainMenu, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(tool, Nothing))
                             Case "mnuMoreReports"
                                 .mnuReports(.MainMenu, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(tool, Nothing))
+                            Case "kChartOfAccount", "kVendorBills", "kPayVendorBills", "kMakeDeposits", "kWriteChecks", "kOtherRegisters"
+                                .mnuAccounting(.MainMenu, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(tool, Nothing))
                             ' A key not listed above goes to mnuView.
                             Case Else
                                 .mnuView(.MainMenu, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(tool, Nothing))
@@ -229,7 +231,7 @@ Partial Public Class frmNavRole
 		' of the SubmitType labels in fp_SubmitApprove, since an unmatched string does nothing
 		' there. lnk7 to lnk12 get hover sizing but have no click routing here.
 		Select Case UseRole
-			Case "Principal", "Billing"
+			Case "Principal", "Billing", "Accounting"
 				fp_ShowReport(sender.tag)
 				
 			Case "Time and Expense"

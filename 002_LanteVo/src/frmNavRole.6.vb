@@ -19,10 +19,11 @@ Partial Public Class frmNavRole
     End Sub
 
     ''' <summary>
-    ''' Fills the workflow panel: the approvals tree and the messages grid. On t_FillTreeNode,
-    ''' started by New, it waits until Load has finished and then runs again on the form's thread
-    ''' (fp_CallFillDate), where the controls are filled. Mono may raise Load before it records
-    ''' the form's thread; until then Invoke would run here again, so it waits for InvokeRequired.
+    ''' Fills the workflow panel: the approvals tree, the messages grid and the reminders. On
+    ''' t_FillTreeNode, started by New, it waits until Load has finished and then runs again on the
+    ''' form's thread (fp_CallFillDate), where the controls are filled. Mono may raise Load before
+    ''' it records the form's thread; until then Invoke would run here again, so it waits for
+    ''' InvokeRequired.
     ''' </summary>
     Friend Sub fp_FillData()
         If Thread.CurrentThread Is t_FillTreeNode Then
@@ -51,6 +52,17 @@ Partial Public Class frmNavRole
             fp_FillMessages()
         Catch ex As Exception
         End Try
+        ' The user's reminders are shown in the Reminders group, as the reminders screen has them.
+        If objReminder Is Nothing AndAlso gvi_NumOfPaidUsers > 1 AndAlso _
+           clsScreenData.gf_Allowed(gi_ReminderSec, 0) AndAlso clsScreenData.gf_Allowed(gi_MainSec, 34) Then
+            objReminder = New frmReminder With {.TopLevel = False, .FormBorderStyle = Windows.Forms.FormBorderStyle.None, .Dock = DockStyle.Fill}
+            UltraExpandableGroupBoxPanel3.Controls.Add(objReminder)
+            ' The screen loads the reminders once shown in the open group, which stays open when
+            ' there are any.
+            GrpRemainders.Expanded = True
+            objReminder.Show()
+            GrpRemainders.Expanded = objReminder.gridReminder.Rows.Count > 0
+        End If
     End Sub
 
     ''' <summary>
@@ -183,6 +195,8 @@ Partial Public Class frmNavRole
                 Case "mnuProjectsReview" : li_Sec = 16
                 Case "mnuSheetView", "kSimpleTC" : li_Sec = 30
                 Case "mnuViewTimer" : li_Sec = 31
+                Case "kChartOfAccount" : li_Sec = 45
+                Case "kMakeDeposits" : li_Sec = 57
                 Case Else : li_Sec = -1
             End Select
             If li_Sec >= 0 AndAlso gi_MainSec(li_Sec) = 0 Then
@@ -209,6 +223,9 @@ Partial Public Class frmNavRole
         If e.Row Is Nothing Then Exit Sub
         Dim lo_ID As Object = e.Row.Cells("MessageID").Value
         fp_ShowForm("kMessages")
+        ' A messages screen already open reads the messages again once activated: that is done
+        ' first, so that the row set below stays.
+        frmMessage.DefInstance.frmMessage_Activated(Nothing, EventArgs.Empty)
         For Each lo_Row As UltraGridRow In frmMessage.DefInstance.gridMessage.Rows
             If Object.Equals(lo_Row.Cells("MessageID").Value, lo_ID) Then
                 frmMessage.DefInstance.gridMessage.ActiveRow = lo_Row

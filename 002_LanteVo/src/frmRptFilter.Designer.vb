@@ -145,6 +145,8 @@ Partial Class frmRptFilter
         Me.lblReportName.Padding = New System.Windows.Forms.Padding(6, 0, 0, 0)
         Me.lblReportName.Size = New System.Drawing.Size(464, 28)
         Me.lblReportName.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        ' Report names such as "Profit & Loss" show their "&".
+        Me.lblReportName.UseMnemonic = False
         '
         'flpFilters
         '

@@ -25,7 +25,7 @@ Partial Class frmTasks
         'TB
         '
         Me.TB.DockWithinContainer = Me
-        clsScreenData.gp_AddToolbar(Me.TB, "kNew", "&New", "kSave", "&Save", "kDelete", "&Delete", "kRefresh", "&Refresh", "Export", "E&xport", "kClose", "&Close")
+        clsScreenData.gp_AddToolbar(Me.TB, "kNew", "&New", "kSave", "&Save", "kDelete", "&Delete", "kRefresh", "&Refresh", "kTimeEntry", "Add as &Time Entry", "Export", "E&xport", "kClose", "&Close")
         '
         'gridTasks
         '

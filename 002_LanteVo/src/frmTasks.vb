@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-''' <summary>The to-do tasks (ToDoTable): add, edit, delete, export.</summary>
+''' <summary>The to-do tasks (ToDoTable): add, edit, delete, export, add one as a time entry.</summary>
 Partial Public Class frmTasks
     Inherits System.Windows.Forms.Form
 
@@ -55,6 +55,17 @@ Partial Public Class frmTasks
                 If fo_Data.DeleteSelected(gridTasks, "tasks") Then lp_Stamp()
             Case "kRefresh"
                 If fo_Data.ConfirmClose(gridTasks) Then fo_Data.Fill() : fd_Loaded = Now
+            Case "kTimeEntry"
+                ' The selected task becomes a time entry: the dialog starts with its description.
+                If gridTasks.ActiveRow Is Nothing Then
+                    MessageBox.Show("Select the task first.", My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    Exit Sub
+                End If
+                Using lf_Dialog As New frmGenDialog(frmGenDialog.DlgType.ToDoTE)
+                    lf_Dialog.Text = "Add as Time Entry"
+                    lf_Dialog.txtToDoTEDescription.Text = gridTasks.ActiveRow.Cells("Description").Value & ""
+                    lf_Dialog.ShowDialog(Me)
+                End Using
             Case "Export"
                 clsScreenData.gp_Export(Me, gridTasks)
             Case "kClose"

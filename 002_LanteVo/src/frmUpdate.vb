@@ -3,7 +3,7 @@ Public Class frmUpdate
 
     Private Sub lblLink_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblLink.LinkClicked
         ' Tag holds the release-log address, which opens with its default handler.
-        System.Diagnostics.Process.Start(New System.Diagnostics.ProcessStartInfo(sender.Tag))
+        gp_RunProcess(sender.Tag)
     End Sub
 
     Private Sub TB_ToolClick(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs) Handles TB.ToolClick
@@ -23,7 +23,7 @@ Public Class frmUpdate
 
     Private Sub txtMessage_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkClickedEventArgs) Handles txtMessage.LinkClicked
         ' Links in the message open with their default handler.
-        System.Diagnostics.Process.Start(e.LinkText)
+        gp_RunProcess(e.LinkText)
     End Sub
 
 End Class

@@ -25,15 +25,6 @@ Public Class DialogJobsTests
         pf.DialogResult = DialogResult.Yes
     End Sub
 
-    ''' <summary>Runs the message loop until the condition holds (at most about 10 s).</summary>
-    Private Shared Sub WaitFor(ByVal pCond As Func(Of Boolean))
-        Dim ld As Date = Now.AddSeconds(10)
-        Do Until pCond() OrElse Now > ld
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
-    End Sub
-
     Private Shared Sub AddTimeRecords()
         gf_ExecuteQuery("INSERT INTO Employee (EmployeeID, EmpFName, EmpLName, Status, IsSub) VALUES ('E1', 'Ann', 'Lee', 'Active', 0)", cnGlobal)
         gf_ExecuteQuery("INSERT INTO Employee (EmployeeID, EmpFName, EmpLName, Status, IsSub) VALUES ('E2', 'Bob', 'Ray', 'Active', 0)", cnGlobal)

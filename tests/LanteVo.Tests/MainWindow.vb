@@ -73,6 +73,15 @@ Friend Module MainWindow
         lo_Timer.Start()
     End Sub
 
+    ''' <summary>Runs the message loop until the condition holds (at most about 10 s).</summary>
+    Friend Sub WaitFor(ByVal pCond As Func(Of Boolean))
+        Dim ld As Date = Now.AddSeconds(10)
+        Do Until pCond() OrElse Now > ld
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
+
     Friend Sub Exec(ByVal ps_Sql As String, ByVal ParamArray pa As Object())
         Using lcmd As New OleDbCommand(ps_Sql, cnGlobal)
             For Each lo As Object In pa

@@ -46,14 +46,6 @@ Public Class MainWindowJobsTests
         Return CStr(pf.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(pf))
     End Function
 
-    Private Shared Sub WaitFor(ByVal pCond As Func(Of Boolean))
-        Dim ld As Date = Now.AddSeconds(10)
-        Do Until pCond() OrElse Now > ld
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
-    End Sub
-
     ''' <summary>Help > Register asks for the key, refuses one shorter than 16 characters, and with no licence server cannot register.</summary>
     <Fact>
     Public Sub Register_RefusesAShortKey_ThenCannotRegister_EvaluationStays()

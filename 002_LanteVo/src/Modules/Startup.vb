@@ -77,6 +77,7 @@ Partial Module mdlMain
         lp_Progress(lf_Splash, "Loading " & My.Resources.ApplicationName & "...", 95)
         Dim lf_Main As frmMain = frmMain.DefInstance
         lf_Main.fp_LoadHotList()
+        lf_Main.fp_AddAccountRegisterMenuItems()
         lf_Splash.Close()
         lf_Splash.Dispose()
         ' Show runs frmMain_Load to its end; the rest of the start-up needs the loaded window.

@@ -247,7 +247,10 @@ Partial Module mdlGProc
         If psTarget Is Nothing OrElse psTarget.Trim = "" Then Exit Sub
         Try
             If Environment.OSVersion.Platform = PlatformID.Unix Then
-                Process.Start(New ProcessStartInfo("xdg-open", """" & psTarget.Trim.Replace("""", "\""") & """") With {.UseShellExecute = False})
+                ' xdg-open ends at once with a code other than 0 (3: no program opens it); a
+                ' program it starts may keep it running, so it is waited for only briefly.
+                Dim lo_Opener As Process = Process.Start(New ProcessStartInfo("xdg-open", """" & psTarget.Trim.Replace("""", "\""") & """") With {.UseShellExecute = False})
+                If lo_Opener.WaitForExit(3000) AndAlso lo_Opener.ExitCode <> 0 Then Throw New Exception("xdg-open ended with code " & lo_Opener.ExitCode & ".")
             Else
                 Process.Start(New ProcessStartInfo(psTarget.Trim) With {.UseShellExecute = True})
             End If

@@ -408,7 +408,8 @@ CREATE TABLE ToDoTable (
   ToDoID GUID COLLATE JETGUID PRIMARY KEY,
   TaskNumber LONG,
   LinkedRecordID TEXT COLLATE NOCASE,
-  EntryType LONG
+  EntryType LONG,
+  Description TEXT COLLATE NOCASE
 );
 
 CREATE TABLE LinkedFiles (

@@ -79,10 +79,13 @@ namespace Infragistics.Win.UltraWinTabbedMdi
             if (!wasActive && !activated && mdiParent.ActiveMdiChild == child) onActivated.Invoke(child, new object[] { EventArgs.Empty });
         }
 
+        /// <summary>A tab shows its window's title as it is: an "&" there marks no key.</summary>
+        private static string TabText(Form child) => child.Text.Replace("&", "&&");
+
         private void OnChildTextChanged(object sender, EventArgs e)
         {
             int i = children.IndexOf((Form)sender);
-            if (i >= 0 && i < strip.TabPages.Count) strip.TabPages[i].Text = ((Form)sender).Text;
+            if (i >= 0 && i < strip.TabPages.Count) strip.TabPages[i].Text = TabText((Form)sender);
         }
 
         private void OnChildClosed(object sender, FormClosedEventArgs e)
@@ -131,7 +134,7 @@ namespace Infragistics.Win.UltraWinTabbedMdi
                 for (int i = 0; i < children.Count; i++)
                 {
                     if (i >= strip.TabPages.Count) strip.TabPages.Add(new TabPage());
-                    strip.TabPages[i].Text = children[i].Text;
+                    strip.TabPages[i].Text = TabText(children[i]);
                 }
                 if (client == null)
                     foreach (Control c in mdiParent.Controls)
