@@ -43,6 +43,8 @@ Partial Class frmManInv
         Dim Tool12 As New ButtonTool("Export")
         Dim Tool13 As New ButtonTool("kClose")
         Dim Tool14 As New ButtonTool("kClose")
+        Dim Tool15 As New ButtonTool("kRecurring")
+        Dim Tool16 As New ButtonTool("kRecurring")
         Me._frmManInv_Toolbars_Dock_Area_Top = New UltraToolbarsDockArea
         Me.PopUpMI = New UltraToolbarsManager(Me.components)
         Me.pnlTop = New Panel
@@ -73,7 +75,7 @@ Partial Class frmManInv
         Me.PopUpMI.Style = ToolbarStyle.Office2007
         UltraToolbar1.DockedColumn = 0
         UltraToolbar1.DockedRow = 0
-        UltraToolbar1.NonInheritedTools.AddRange(New ToolBase() {Tool1, Tool3, Tool5, Tool7, Tool9, Tool11, Tool13})
+        UltraToolbar1.NonInheritedTools.AddRange(New ToolBase() {Tool1, Tool3, Tool5, Tool7, Tool9, Tool15, Tool11, Tool13})
         UltraToolbar1.Text = "PopUpMI"
         Me.PopUpMI.Toolbars.AddRange(New UltraToolbar() {UltraToolbar1})
         Tool2.SharedPropsInternal.Caption = "&New"
@@ -83,7 +85,8 @@ Partial Class frmManInv
         Tool10.SharedPropsInternal.Caption = "&Payment"
         Tool12.SharedPropsInternal.Caption = "&Export"
         Tool14.SharedPropsInternal.Caption = "&Close"
-        Me.PopUpMI.Tools.AddRange(New ToolBase() {Tool2, Tool4, Tool6, Tool8, Tool10, Tool12, Tool14})
+        Tool16.SharedPropsInternal.Caption = "&Recurring"
+        Me.PopUpMI.Tools.AddRange(New ToolBase() {Tool2, Tool4, Tool6, Tool8, Tool10, Tool12, Tool14, Tool16})
         Me.lblProj.Location = New Point(8, 12)
         Me.lblProj.Name = "lblProj"
         Me.lblProj.Size = New Size(60, 13)

@@ -42,6 +42,8 @@ Partial Public Class frmManInv
     Private fdt_Proj As DataTable
     Private fdt_Lines As DataTable
     Private fd_ListsLoaded As Date
+    ''' <summary>The invoice saved last (its TransactionID, number, project and total), which Recurring schedules.</summary>
+    Private fa_Saved() As Object
 
     Public Sub New()
         MyBase.New()
@@ -216,6 +218,7 @@ Partial Public Class frmManInv
                 {"TransactionManInv", -1}, {"TransactionInvBillAmt", CDec(lblTotal.Text)}, {"ServiceAmt", ld_Service}, {"ExpAmt", ld_Expense},
                 {"ServiceTaxAmt", ld_ServiceTax}, {"ExpTaxAmt", ld_ExpenseTax}, {"TransactionManInvPaidToday", fp_Paid()},
                 {"PAYID", ls_PayID}, {"IsDraft", 0}, {"SubmittedBy", gs_UserID}, {"LastUpdated", ld_Now}})
+            fa_Saved = New Object() {lg_Trans, txtInvNum.Text.Trim, cmbProject.Value & "", CDec(lblTotal.Text)}
             WriteToEventLogFile(gs_UserID & "~" & Chr(246) & "~Manual Invoice~" & Chr(246) & "~New~" & Chr(246) & "~" & txtInvNum.Text.Trim)
             MessageBox.Show("Invoice " & txtInvNum.Text.Trim & " saved.", My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
         Catch ex As Exception
@@ -253,11 +256,36 @@ Partial Public Class frmManInv
                 fp_AddDetails(True)
             Case "kPayment"
                 fp_Payment()
+            Case "kRecurring"
+                fp_Recurring()
             Case "Export"
                 TEData.ExportGrid(gridManInv)
             Case "kClose"
                 Me.Close()
         End Select
+    End Sub
+
+    ''' <summary>
+    ''' Opens the recurring schedule of the invoice: the one on the screen, saved first, or when the
+    ''' screen holds no lines the invoice saved last.
+    ''' </summary>
+    Private Sub fp_Recurring()
+        gridManInv.UpdateData()
+        If fdt_Lines.Select("", "", DataViewRowState.CurrentRows).Length > 0 AndAlso Not fp_Save() Then Exit Sub
+        If fa_Saved Is Nothing Then
+            MessageBox.Show("Please enter the invoice first.", My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Exit Sub
+        End If
+        Dim lf As New frmRecurringSchedule(False, 1, CType(fa_Saved(0), Guid), CStr(fa_Saved(2)), CDec(fa_Saved(3)), "Invoice " & CStr(fa_Saved(1)))
+        frmMain.DefInstance.fp_AssignParent(lf)
+        lf.Show()
+    End Sub
+
+    ''' <summary>Starts a new invoice on the project (a project's recurring schedule opens it so).</summary>
+    Friend Sub fp_ForProject(ByVal psProjectID As String)
+        fp_FillProjects()
+        cmbProject.Value = psProjectID
+        cmbProject_AfterCloseUp(Nothing, Nothing)
     End Sub
 
     Private Sub cmbProject_AfterCloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbProject.AfterCloseUp

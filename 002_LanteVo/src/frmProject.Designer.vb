@@ -35,7 +35,7 @@ Partial Class frmProject
         'TB
         '
         Me.TB.DockWithinContainer = Me
-        clsScreenData.gp_AddToolbar(Me.TB, "kNew", "&New", "kSave", "&Save", "kDelete", "&Delete", "kRefresh", "&Refresh", "kClone", "Clo&ne", "Export", "E&xport", "kMemo", "Floating &Memo", "kClose", "&Close")
+        clsScreenData.gp_AddToolbar(Me.TB, "kNew", "&New", "kSave", "&Save", "kDelete", "&Delete", "kRefresh", "&Refresh", "kClone", "Clo&ne", "kRecurring", "Recu&rring", "Export", "E&xport", "kMemo", "Floating &Memo", "kClose", "&Close")
         '
         'gridProject
         '

@@ -117,6 +117,8 @@ Partial Public Class frmProject
                 End If
             Case "kClone"
                 lp_Clone()
+            Case "kRecurring"
+                lp_Recurring()
             Case "Export"
                 clsScreenData.gp_Export(Me, gridProject)
             Case "kMemo"
@@ -146,6 +148,15 @@ Partial Public Class frmProject
         fs_NewID = ""
         lp_Stamp()
         lp_FillList()
+    End Sub
+
+    ''' <summary>Opens the recurring schedules of the project shown (saved first).</summary>
+    Private Sub lp_Recurring()
+        If fo_Data.Table.Rows.Count = 0 OrElse (fo_Data.HasChanges AndAlso Not fo_Data.Save(gridProjectInfo)) Then Exit Sub
+        Dim ls_ID As String = fo_Data.Table.Rows(0)("ProjectID") & ""
+        Dim lf As New frmRecurringSchedule(False, 1, Guid.Empty, ls_ID, 0D, gs_Project_CusLabels(0) & " " & ls_ID)
+        frmMain.DefInstance.fp_AssignParent(lf)
+        lf.Show()
     End Sub
 
     Private Sub lp_FloatMemo()

@@ -26,6 +26,8 @@ Partial Class frmRetainerBilling
         Dim Tool6 As New ButtonTool("kDelete")
         Dim Tool7 As New ButtonTool("kClose")
         Dim Tool8 As New ButtonTool("kClose")
+        Dim Tool9 As New ButtonTool("kRecurring")
+        Dim Tool10 As New ButtonTool("kRecurring")
         Me._frmRetainerBilling_Toolbars_Dock_Area_Top = New UltraToolbarsDockArea
         Me.TB = New UltraToolbarsManager(Me.components)
         Me.pnlTop = New Panel
@@ -45,14 +47,15 @@ Partial Class frmRetainerBilling
         Me.TB.Style = ToolbarStyle.Office2007
         UltraToolbar1.DockedColumn = 0
         UltraToolbar1.DockedRow = 0
-        UltraToolbar1.NonInheritedTools.AddRange(New ToolBase() {Tool1, Tool3, Tool5, Tool7})
+        UltraToolbar1.NonInheritedTools.AddRange(New ToolBase() {Tool1, Tool3, Tool5, Tool9, Tool7})
         UltraToolbar1.Text = "TB"
         Me.TB.Toolbars.AddRange(New UltraToolbar() {UltraToolbar1})
         Tool2.SharedPropsInternal.Caption = "&Save"
         Tool4.SharedPropsInternal.Caption = "&Refresh"
         Tool6.SharedPropsInternal.Caption = "&Delete"
         Tool8.SharedPropsInternal.Caption = "&Close"
-        Me.TB.Tools.AddRange(New ToolBase() {Tool2, Tool4, Tool6, Tool8})
+        Tool10.SharedPropsInternal.Caption = "Recu&rring"
+        Me.TB.Tools.AddRange(New ToolBase() {Tool2, Tool4, Tool6, Tool8, Tool10})
         Me.lblClient.Location = New Point(8, 12)
         Me.lblClient.Name = "lblClient"
         Me.lblClient.Size = New Size(60, 13)

@@ -123,9 +123,33 @@ Partial Public Class frmRetainerBilling
                     lo_Row.Delete()
                 Next
                 fp_Save()
+            Case "kRecurring"
+                fp_Recurring()
             Case "kClose"
                 Me.Close()
         End Select
+    End Sub
+
+    ''' <summary>
+    ''' Opens the recurring schedule of the active retainer (saved first), which is kept under the
+    ''' retainer's TransactionID; only retainers of a project come due, as the due check reads them.
+    ''' </summary>
+    Private Sub fp_Recurring()
+        If gridRetainer.ActiveRow Is Nothing OrElse gridRetainer.ActiveRow.IsAddRow OrElse Not fp_Save() Then Exit Sub
+        Dim lo_ID As Object = gridRetainer.ActiveRow.Cells("RetainerID").Value
+        Dim lo_Row As DataRow = fdt_R.Rows.Cast(Of DataRow).FirstOrDefault(Function(r) r.RowState <> DataRowState.Deleted AndAlso r("RetainerID").Equals(lo_ID))
+        If lo_Row Is Nothing Then Exit Sub
+        If lo_Row("ProjectID") & "" = "" Then
+            MessageBox.Show("Please select the " & gs_Project_CusLabels(0) & " of the retainer first.", My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Exit Sub
+        End If
+        If IsDBNull(lo_Row("TransactionID")) Then
+            lo_Row("TransactionID") = Guid.NewGuid
+            If Not fp_Save() Then Exit Sub
+        End If
+        Dim lf As New frmRecurringSchedule(False, 1, CType(lo_Row("TransactionID"), Guid), lo_Row("ProjectID") & "", CDec(Val(lo_Row("RetainerAmt") & "")), "Retainer " & lo_Row("ClientID"))
+        frmMain.DefInstance.fp_AssignParent(lf)
+        lf.Show()
     End Sub
 
     Private Sub cmbClient_AfterCloseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbClient.AfterCloseUp
