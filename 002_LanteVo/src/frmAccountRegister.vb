@@ -35,7 +35,9 @@ Partial Public Class frmAccountRegister
                 Dim lo_List As Infragistics.Win.ValueList = e.Layout.ValueLists.Add("TransactionType")
                 lo_List.ValueListItems.Add(0).DisplayText = "Payment"
                 lo_List.ValueListItems.Add(CInt(TransactionType.Check)).DisplayText = "Check"
+                lo_List.ValueListItems.Add(CInt(TransactionType.Bill)).DisplayText = "Bill"
                 lo_List.ValueListItems.Add(CInt(TransactionType.Deposit)).DisplayText = "Deposit"
+                lo_List.ValueListItems.Add(CInt(TransactionType.BillPayment)).DisplayText = "Bill Payment"
                 lo_List.ValueListItems.Add(CInt(TransactionType.JournalEntry)).DisplayText = "Journal Entry"
             End If
             .Columns("TransactionType").ValueList = e.Layout.ValueLists("TransactionType")

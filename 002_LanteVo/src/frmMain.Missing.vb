@@ -323,7 +323,7 @@ Partial Public Class frmMain
                 ' Registers and checks are opened from the chart of accounts.
                 lp_ShowChild(My.Forms.frmChartOfAccounts)
             Case "kVendorBills", "kPayVendorBills"
-                lp_ShowChild(New frmVendorBills)
+                lp_ShowChild(If(Application.OpenForms("frmVendorBills"), New frmVendorBills))
             Case "kMakeDeposits"
                 lp_ShowChild(My.Forms.frmAPDeposits)
             Case "kPurchaseOrder", "kViewExistingPO"

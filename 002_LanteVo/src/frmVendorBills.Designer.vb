@@ -12,14 +12,17 @@ Partial Class frmVendorBills
 
     Friend WithEvents TB As Infragistics.Win.UltraWinToolbars.UltraToolbarsManager
     Friend WithEvents gridVendorBill As Infragistics.Win.UltraWinGrid.UltraGrid
+    Friend WithEvents gridBillLines As Infragistics.Win.UltraWinGrid.UltraGrid
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
         Me.TB = New Infragistics.Win.UltraWinToolbars.UltraToolbarsManager(Me.components)
         Me.gridVendorBill = New Infragistics.Win.UltraWinGrid.UltraGrid
+        Me.gridBillLines = New Infragistics.Win.UltraWinGrid.UltraGrid
         CType(Me.TB, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.gridVendorBill, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.gridBillLines, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
         'TB
@@ -33,16 +36,25 @@ Partial Class frmVendorBills
         Me.gridVendorBill.Name = "gridVendorBill"
         Me.gridVendorBill.TabIndex = 0
         '
+        'gridBillLines: the expense lines of the bill chosen above
+        '
+        Me.gridBillLines.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.gridBillLines.Name = "gridBillLines"
+        Me.gridBillLines.Size = New System.Drawing.Size(700, 180)
+        Me.gridBillLines.TabIndex = 1
+        '
         'frmVendorBills
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(700, 420)
+        Me.ClientSize = New System.Drawing.Size(760, 520)
         Me.Controls.Add(Me.gridVendorBill)
+        Me.Controls.Add(Me.gridBillLines)
         Me.Name = "frmVendorBills"
         Me.Text = "Vendor Bills"
         CType(Me.TB, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.gridVendorBill, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.gridBillLines, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
     End Sub
 

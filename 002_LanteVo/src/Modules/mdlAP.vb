@@ -66,6 +66,57 @@ Module mdlAP
     End Sub
 #End Region
 
+#Region "Payables"
+    ''' <summary>
+    ''' Posts one payables transaction under pgID (a bill, a check or a bill payment), replacing
+    ''' what was posted under it before: its header in APTransactionTable, one debit per line of
+    ''' pdtLines (AccountID, Amount, Memo, and Ref when it has one) that has an account and an
+    ''' amount, and the credit of their total to psCreditAccount (payables for a bill, due on
+    ''' pdDue; the bank for a check or a payment). piPayeeType: 0 vendor, 1 employee, 2 client.
+    ''' Returns the total.
+    ''' </summary>
+    Friend Function gf_PostAPTransaction(ByVal pgID As Guid, ByVal piType As TransactionType, ByVal pdDate As Date, ByVal pdDue As Object, ByVal psCreditAccount As String,
+                                         ByVal piPayeeType As Integer, ByVal psPayeeID As String, ByVal psRef As String, ByVal psCheckID As String, ByVal psMemo As String, ByVal pdtLines As DataTable) As Decimal
+        clsScreenData.gf_Execute("DELETE FROM APTransactionDetails WHERE APTransactionID = ?", pgID)
+        clsScreenData.gf_Execute("DELETE FROM APTransactionTable WHERE APTransactionID = ?", pgID)
+        Dim ld_Total As Decimal = 0D
+        For Each lRow As DataRow In pdtLines.Select()
+            If lRow("AccountID") & "" = "" OrElse Val(lRow("Amount") & "") = 0 Then Continue For
+            ld_Total += CDec(lRow("Amount"))
+            lp_InsertDetail(pgID, piType, pdDate, DBNull.Value, lRow("AccountID") & "", True, CDec(lRow("Amount")), piPayeeType, psPayeeID,
+                            If(pdtLines.Columns.Contains("Ref"), lRow("Ref"), psRef), lRow("Memo"))
+        Next
+        lp_InsertDetail(pgID, TransactionType.JRNL_PARENT_ENTRY, pdDate, If(pdDue, DBNull.Value), psCreditAccount, False, ld_Total, piPayeeType, psPayeeID, psRef, psMemo)
+        LanteVo.BQTimeEntry.TEData.InsertRow(cnGlobal, "APTransactionTable", New Dictionary(Of String, Object) From {
+            {"APTransactionID", pgID}, {"TransactionType", CInt(piType)}, {"TransactionDate", pdDate.Date}, {"ParentAccountID", psCreditAccount},
+            {"PayeeType", piPayeeType}, {"PayeeID", psPayeeID}, {"Ref", psRef}, {"CheckID", psCheckID}, {"TransactionAmount", ld_Total},
+            {"TransactionMemo", psMemo}, {"CreatedOn", Date.UtcNow}, {"LastUpdated", Date.UtcNow}, {"LastUpdatedBy", gs_UserID}})
+        Return ld_Total
+    End Function
+
+    Private Sub lp_InsertDetail(ByVal pgID As Guid, ByVal piType As TransactionType, ByVal pdDate As Date, ByVal pdDue As Object, ByVal psAccount As String, ByVal pbDebit As Boolean,
+                                ByVal pdAmount As Decimal, ByVal piPayeeType As Integer, ByVal psPayeeID As String, ByVal pRef As Object, ByVal pMemo As Object)
+        LanteVo.BQTimeEntry.TEData.InsertRow(cnGlobal, "APTransactionDetails", New Dictionary(Of String, Object) From {
+            {"APTransDetailID", Guid.NewGuid}, {"APTransactionID", pgID}, {"TransactionType", CInt(piType)}, {"TransactionDate", pdDate.Date}, {"DueDate", pdDue},
+            {"ThisAccountID", psAccount}, {If(pbDebit, "DebitAccountID", "CreditAccountID"), psAccount}, {If(pbDebit, "DebitAmount", "CreditAmount"), pdAmount},
+            {"PayeeType", piPayeeType}, {"PayeeID", psPayeeID}, {"Ref", pRef}, {"TransactionMemo", pMemo}, {"IsCleared", 0},
+            {"CreatedOn", Date.UtcNow}, {"LastUpdated", Date.UtcNow}, {"LastUpdatedBy", gs_UserID}})
+    End Sub
+
+    ''' <summary>The payables transactions of bills that are no longer in VendorBill are taken out of the books.</summary>
+    Friend Sub gp_RemoveDeletedBills()
+        Const ls_Gone As String = "SELECT APTransactionID FROM APTransactionTable WHERE TransactionType = ? AND APTransactionID NOT IN (SELECT BillID FROM VendorBill)"
+        clsScreenData.gf_Execute("DELETE FROM APTransactionDetails WHERE APTransactionID IN (" & ls_Gone & ")", CInt(TransactionType.Bill))
+        clsScreenData.gf_Execute("DELETE FROM APTransactionTable WHERE TransactionType = ? AND APTransactionID NOT IN (SELECT BillID FROM VendorBill)", CInt(TransactionType.Bill))
+    End Sub
+
+    ''' <summary>The lines a payables transaction debits: AccountID, Amount, Memo (a new, empty table for a new one).</summary>
+    Friend Function gf_APLines(ByVal pgID As Guid) As DataTable
+        Return clsScreenData.gf_Query("SELECT ThisAccountID AS AccountID, DebitAmount AS Amount, TransactionMemo AS Memo FROM APTransactionDetails " &
+                                      "WHERE APTransactionID = ? AND DebitAmount IS NOT NULL ORDER BY CreatedOn", pgID)
+    End Function
+#End Region
+
 #Region "Kinds of accounts"
     Private Function ff_AccountType(ByVal psAccountID As String, ByRef pbExcludedFromBS As Boolean) As String
         Using lcmd As New OleDbCommand("SELECT AccountTypeList.AccountTypeName, AccountTypeList.ExcludeFromBalanceSheet FROM AccountList INNER JOIN AccountTypeList ON AccountList.AccountTypeID = AccountTypeList.AccountTypeID WHERE AccountList.AccountID = ?", gf_Connection(Nothing))

@@ -25,6 +25,7 @@ Module mdlGDatabase
 
     ' Fixed accounts of the chart of accounts; a new company file holds them.
     Public Const cUnDepositedFundAccount As String = "12000"
+    Public Const cAccountsPayable As String = "20000"
     Public Const cDefaultRetainerLiabilityAccount As String = "24000"
     Public Const cMainServiceTax As String = "25500"
     Public Const cServiceTax As String = "25510"

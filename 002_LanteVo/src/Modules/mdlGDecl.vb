@@ -72,7 +72,9 @@ Module mdlGDecl
     ''' <summary>AP transaction types (APTransactionDetails.TransactionType; deposits use 3).</summary>
     Public Enum TransactionType
         Check = 1
+        Bill = 2
         Deposit = 3
+        BillPayment = 4
         JournalEntry = 7
         ''' <summary>The split parent line of a journal entry (the bank side of a deposit).</summary>
         JRNL_PARENT_ENTRY = 20

@@ -573,17 +573,21 @@ CREATE TABLE TransactionDetail (
   Date DATETIME
 );
 
+-- A bill is posted to payables under its BillID (an APTransactionTable entry of type 2); its
+-- amount is its expense lines' total, and its payments add up in BillPaidAmount.
 CREATE TABLE VendorBill (
   BillID GUID COLLATE JETGUID PRIMARY KEY,
   VendorID TEXT COLLATE NOCASE,
   BillNumber TEXT COLLATE NOCASE,
+  BillDueDate DATETIME,
+  BillAmount CURRENCY DEFAULT 0,
+  BillPaidAmount CURRENCY DEFAULT 0,
   BillDate DATETIME
 );
 
-CREATE TABLE CheckDetails (
-  CheckNumber TEXT COLLATE NOCASE,
-  CheckDate DATETIME
-);
+-- The checks written from the bank accounts: checks (type 1) and bill payments (type 4).
+CREATE VIEW CheckDetails AS SELECT CheckID AS CheckNumber, TransactionDate AS CheckDate, APTransactionID
+  FROM APTransactionTable WHERE TransactionType IN (1, 4);
 
 CREATE TABLE Messages (
   MessageID GUID COLLATE JETGUID PRIMARY KEY,
@@ -693,10 +697,11 @@ INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceS
 INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (14, 'Other Expense', -1);
 INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (15, 'Other Income', -1);
 
--- The fixed accounts the program books to (mdlGDatabase: cUnDepositedFundAccount,
+-- The fixed accounts the program books to (mdlGDatabase: cUnDepositedFundAccount, cAccountsPayable,
 -- cDefaultRetainerLiabilityAccount, cMainServiceTax, cServiceTax, cMainExpenseTax, cExpenseTax);
 -- as system accounts they are not deleted, merged or retyped.
 INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, AccountLevel, IsInActive, ExcludeFromBalanceSheet, IsSystemType) VALUES ('12000', 12, 'Undeposited Funds', 0, 0, 0, -1);
+INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, AccountLevel, IsInActive, ExcludeFromBalanceSheet, IsSystemType) VALUES ('20000', 0, 'Accounts Payable', 0, 0, 0, -1);
 INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, AccountLevel, IsInActive, ExcludeFromBalanceSheet, IsSystemType) VALUES ('24000', 13, 'Retainer Liability', 0, 0, 0, -1);
 INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, AccountLevel, IsInActive, ExcludeFromBalanceSheet, IsSystemType) VALUES ('25500', 13, 'Main Service Tax', 0, 0, 0, -1);
 INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, AccountLevel, IsInActive, ExcludeFromBalanceSheet, IsSystemType) VALUES ('25510', 13, 'Service Tax', 0, 0, 0, -1);

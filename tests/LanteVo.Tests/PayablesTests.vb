@@ -1,0 +1,101 @@
+Imports System.Reflection
+Imports Infragistics.Win.UltraWinToolbars
+
+''' <summary>
+''' Payables as the Accounting menu opens them: vendor bills with their expense lines posted to
+''' accounts payable, Pay Vendor Bills paying open bills from the bank, Write Checks; the
+''' registers, balances and the AP reports' look-ups that show them. A company with bank account
+''' 1010, expense accounts 6000 and 6100, vendors V1 and V2 and employee E1.
+''' </summary>
+Public Class PayablesTests
+    Implements IDisposable
+
+    Public Sub New()
+        TestCompany.Open()
+        gb_NonMdi = True
+        gp_FloodCustomLabels("ALL")
+        Exec("INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, IsInActive, AccountLevel) VALUES ('1010', 2, 'Checking', 0, 0), ('6000', 6, 'Supplies', 0, 0), ('6100', 6, 'Rent', 0, 0)")
+        Exec("INSERT INTO Employee (EmployeeID, EmpCompany, IsSub) VALUES ('V1', 'Paper Co', -1), ('V2', 'Landlord', -1)")
+        Exec("INSERT INTO Employee (EmployeeID, EmpFName, EmpLName, IsSub) VALUES ('E1', 'Ann', 'Lee', 0)")
+    End Sub
+
+    ''' <summary>Clicks a tool of the screen's toolbar TB.</summary>
+    Private Shared Sub Click(ByVal po_Form As Form, ByVal po_TB As UltraToolbarsManager, ByVal ps_Key As String)
+        po_Form.GetType().GetMethod("TB_ToolClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(po_Form, {po_TB, New ToolClickEventArgs(po_TB.Tools(ps_Key), Nothing)})
+    End Sub
+
+    ''' <summary>The window the Accounting menu item opens.</summary>
+    Private Shared Function Opened(Of T As Form)(ByVal ps_Key As String) As T
+        Menu(ps_Key)
+        Return Application.OpenForms.OfType(Of T)().Single()
+    End Function
+
+    Private Shared Function Balance(ByVal ps_Account As String) As Double
+        Return gf_AccountBalance(ps_Account)
+    End Function
+
+    ''' <summary>What a look-up of the filter dialog lists, as the report menu item fills it.</summary>
+    Private Shared Function Listed(ByVal ps_Menu As String, ByVal ps_Column As String) As String()
+        Menu(ps_Menu)
+        Return CType(frmRptFilter.DefInstance.cmbFilter2.DataSource, DataTable).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(ps_Column))).ToArray()
+    End Function
+
+    ''' <summary>A bill entered as the user does: a new row, its vendor and number, and its expense lines.</summary>
+    Private Shared Sub EnterBill(ByVal lf As frmVendorBills, ByVal ps_Vendor As String, ByVal ps_Number As String, ByVal ParamArray pa_Lines() As Object)
+        Click(lf, lf.TB, "kNew")
+        lf.gridVendorBill.ActiveRow.Cells("VendorID").Value = ps_Vendor
+        lf.gridVendorBill.ActiveRow.Cells("BillNumber").Value = ps_Number
+        For i As Integer = 0 To pa_Lines.Length - 1 Step 2
+            CType(lf.gridBillLines.DataSource, DataTable).Rows.Add(pa_Lines(i), pa_Lines(i + 1))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub VendorBill_IsPostedToPayablesDueOnItsDueDate_AndListedForTheAPReports()
+        Dim lf As frmVendorBills = Opened(Of frmVendorBills)("kVendorBills")
+        EnterBill(lf, "V1", "B-7", "6000", 240.5D, "6100", 100D)
+        Click(lf, lf.TB, "kSave")
+        Dim lo As DataRow = gf_GetDataTable("SELECT * FROM VendorBill", cnGlobal).Rows(0)
+        Assert.Equal("340.5|" & Today.AddDays(30), CDec(lo("BillAmount")) & "|" & CDate(lo("BillDueDate")))
+        Assert.Equal(-340.5, Balance(cAccountsPayable))
+        Assert.Equal(240.5, Balance("6000"))
+        Assert.Equal(CStr(Today.AddDays(30)), CStr(CDate(Scalar("SELECT DueDate FROM APTransactionDetails WHERE ThisAccountID = ?", cAccountsPayable))))
+
+        ' A line changed later replaces what was posted.
+        CType(lf.gridBillLines.DataSource, DataTable).Rows(1)("Amount") = 150D
+        Click(lf, lf.TB, "kSave")
+        lf.Close()
+        Assert.Equal(-390.5, Balance(cAccountsPayable))
+        Assert.Equal(150.0, Balance("6100"))
+        Assert.Equal({"B-7"}, Listed("mnuAP16", "Bill Number"))
+    End Sub
+
+    <Fact>
+    Public Sub PaidBill_CantBeDeleted_AnUnpaidOneLeavesTheBooks()
+        Dim lf As frmVendorBills = Opened(Of frmVendorBills)("kVendorBills")
+        EnterBill(lf, "V1", "B-1", "6000", 100D)
+        EnterBill(lf, "V2", "R-1", "6100", 1000D)
+        Click(lf, lf.TB, "kSave")
+        Exec("UPDATE VendorBill SET BillPaidAmount = 10 WHERE BillNumber = 'B-1'")
+        Click(lf, lf.TB, "kRefresh")
+        Using lo_Seen As New Dialogs()
+            lo_Seen.Answer = Sub(f) f.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes")?.PerformClick()
+            For Each ls As String In {"B-1", "R-1"}
+                lf.gridVendorBill.Selected.Rows.Clear()
+                lf.gridVendorBill.ActiveRow = lf.gridVendorBill.Rows.First(Function(r) CStr(r.Cells("BillNumber").Value) = ls)
+                Click(lf, lf.TB, "kDelete")
+            Next
+            Assert.True(lo_Seen.Saw("Bill B-1 is paid and can't be deleted."))
+        End Using
+        lf.Close()
+        Assert.Equal("B-1", Scalar("SELECT BillNumber FROM VendorBill"))
+        Assert.Equal(0.0, Balance("6100"))
+        Assert.Equal(-100.0, Balance(cAccountsPayable))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CloseWindows()
+        gb_NonMdi = False
+    End Sub
+
+End Class
