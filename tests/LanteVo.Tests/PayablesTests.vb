@@ -71,6 +71,34 @@ Public Class PayablesTests
     End Sub
 
     <Fact>
+    Public Sub PayVendorBills_WritesOnePaymentPerVendorFromTheBank_AndWhatIsStillOwedStaysOpen()
+        Dim lf As frmVendorBills = Opened(Of frmVendorBills)("kVendorBills")
+        EnterBill(lf, "V1", "B-1", "6000", 100D)
+        EnterBill(lf, "V1", "B-2", "6000", 50D)
+        EnterBill(lf, "V2", "R-1", "6100", 1000D)
+        Click(lf, lf.TB, "kSave")
+        lf.Close()
+
+        Dim lp As frmPayBills = Opened(Of frmPayBills)("kPayVendorBills")
+        lp.cmbBankAccount.Value = "1010"
+        lp.txtCheckNo.Text = "1001"
+        Dim ldt As DataTable = CType(lp.gridBills.DataSource, DataTable)
+        For Each lRow As DataRow In ldt.Rows
+            lRow("SEL") = True
+            If CStr(lRow("BillNumber")) = "R-1" Then lRow("Pay") = 400D
+        Next
+        Click(lp, lp.TB, "kPay")
+        Assert.Equal({"R-1"}, CType(lp.gridBills.DataSource, DataTable).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("BillNumber"))).ToArray())
+        lp.Close()
+
+        Assert.Equal(-550.0, Balance("1010"))
+        Assert.Equal(-600.0, Balance(cAccountsPayable))
+        Assert.Equal("150|400", Scalar("SELECT TransactionAmount FROM APTransactionTable WHERE CheckID = '1001' AND PayeeID = 'V1'") & "|" & Scalar("SELECT TransactionAmount FROM APTransactionTable WHERE CheckID = '1002' AND PayeeID = 'V2'"))
+        Assert.Equal("400", Scalar("SELECT BillPaidAmount FROM VendorBill WHERE BillNumber = 'R-1'"))
+        Assert.Equal({"1001", "1002"}, Listed("mnuAP3", "Check Number"))
+    End Sub
+
+    <Fact>
     Public Sub PaidBill_CantBeDeleted_AnUnpaidOneLeavesTheBooks()
         Dim lf As frmVendorBills = Opened(Of frmVendorBills)("kVendorBills")
         EnterBill(lf, "V1", "B-1", "6000", 100D)
