@@ -308,7 +308,7 @@ Partial Public Class frmMain
         End Select
     End Sub
 
-    ''' <summary>Accounting menu: chart of accounts, registers, vendor bills and paying them, deposits, purchase orders.</summary>
+    ''' <summary>Accounting menu: chart of accounts, registers, vendor bills and paying them, checks, deposits, purchase orders.</summary>
     Public Sub mnuAccounting(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs)
         If fb_IgnoreToolClick Then Exit Sub
 
@@ -319,13 +319,15 @@ Partial Public Class frmMain
         End If
 
         Select Case e.Tool.Key
-            Case "kChartOfAccount", "kOtherRegisters", "kWriteChecks", "kPrintChecks"
-                ' Registers and checks are opened from the chart of accounts.
+            Case "kChartOfAccount", "kOtherRegisters", "kPrintChecks"
+                ' Registers and printing are reached from the chart of accounts.
                 lp_ShowChild(My.Forms.frmChartOfAccounts)
             Case "kVendorBills"
                 lp_ShowChild(If(Application.OpenForms("frmVendorBills"), New frmVendorBills))
             Case "kPayVendorBills"
                 lp_ShowChild(If(Application.OpenForms("frmPayBills"), New frmPayBills))
+            Case "kWriteChecks"
+                lp_ShowChild(If(Application.OpenForms("frmWriteChecks"), New frmWriteChecks))
             Case "kMakeDeposits"
                 lp_ShowChild(My.Forms.frmAPDeposits)
             Case "kPurchaseOrder", "kViewExistingPO"

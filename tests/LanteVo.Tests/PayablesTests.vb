@@ -99,6 +99,34 @@ Public Class PayablesTests
     End Sub
 
     <Fact>
+    Public Sub WriteChecks_PaysThePayeeFromTheBank_AndTheRegisterShowsIt_ButNotWithoutAPayee()
+        Dim lf As frmWriteChecks = Opened(Of frmWriteChecks)("kWriteChecks")
+        lf.cmbBankAccount.Value = "1010"
+        lf.txtCheckNo.Text = "2001"
+        lf.cmbPayeeType.SelectedIndex = 1
+        lf.txtMemo.Text = "March parking"
+        CType(lf.gridLines.DataSource, DataTable).Rows.Add("6100", 75D, "Parking")
+        Using lo_Seen As New Dialogs()
+            Click(lf, lf.TB, "kSave")
+            Assert.True(lo_Seen.Saw("Please select whom the check pays."))
+        End Using
+        Assert.Equal("0", Scalar("SELECT COUNT(*) FROM APTransactionTable"))
+        lf.cmbPayee.Value = "E1"
+        Click(lf, lf.TB, "kSave")
+        Assert.Equal(0, CType(lf.gridLines.DataSource, DataTable).Rows.Count)
+        lf.Close()
+
+        Assert.Equal(-75.0, Balance("1010"))
+        Assert.Equal(75.0, Balance("6100"))
+        Dim lo As DataRow = gf_GetDataTable("SELECT * FROM APTransactionTable WHERE CheckID = '2001'", cnGlobal).Rows(0)
+        Assert.Equal("1|E1|1", lo("TransactionType") & "|" & lo("PayeeID") & "|" & lo("PayeeType"))
+        Using lr As New frmAccountRegister("1010", "Bank")
+            Dim lo_Row = lr.gridRegister.Rows(0)
+            Assert.Equal("Check|2001|E1|March parking|75", lo_Row.Cells("TransactionType").Text & "|" & lo_Row.Cells("Ref").Value & "|" & lo_Row.Cells("PayeeID").Value & "|" & lo_Row.Cells("Memo").Value & "|" & CDec(lo_Row.Cells("CreditAmount").Value))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PaidBill_CantBeDeleted_AnUnpaidOneLeavesTheBooks()
         Dim lf As frmVendorBills = Opened(Of frmVendorBills)("kVendorBills")
         EnterBill(lf, "V1", "B-1", "6000", 100D)
