@@ -69,8 +69,8 @@ Partial Public Class frmVendorBills
         lp_ShowLines()
     End Sub
 
+    ''' <summary>Whether lines were changed since the last save (a cell being typed in counts once the grid takes it).</summary>
     Private Function ff_LinesChanged() As Boolean
-        gridBillLines.UpdateData()
         Return fo_Lines.Values.Any(Function(t) t.GetChanges() IsNot Nothing)
     End Function
 
@@ -155,6 +155,7 @@ Partial Public Class frmVendorBills
 
     ''' <summary>Deletes the chosen bills that are not paid (after saving what is pending), and takes them out of the books.</summary>
     Private Sub lp_Delete()
+        gridBillLines.UpdateData()
         If (fo_Data.HasChanges OrElse ff_LinesChanged()) AndAlso Not lp_Save() Then Exit Sub
         For Each lGridRow As UltraGridRow In gridVendorBill.Selected.Rows.Cast(Of UltraGridRow).Concat({gridVendorBill.ActiveRow})
             Dim lRow As DataRow = fo_Data.ff_DataRow(lGridRow)
@@ -195,6 +196,8 @@ Partial Public Class frmVendorBills
     End Sub
 
     Private Sub frmVendorBills_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        gridBillLines.UpdateData()
+        gridVendorBill.UpdateData()
         If fo_Data Is Nothing OrElse Not (fo_Data.HasChanges OrElse ff_LinesChanged()) Then Exit Sub
         Select Case MessageBox.Show("Save the changes?", My.Resources.ApplicationName, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
             Case DialogResult.Yes
