@@ -60,7 +60,7 @@ Public Class LoginAndSampleCompanyTests
         Assert.Equal("1|E1", Scalar("SELECT COUNT(*) FROM BQUsers") & "|" & Scalar("SELECT EmployeeID FROM BQUsers"))
         Assert.EndsWith(gs_DBDir & " (E1)", Main().sbFrmMain.Items(1).Text)
         Dim la As String() = File.ReadAllLines(Path.Combine(gf_LogFolder(), "EventLog.txt"))
-        Assert.Contains("~SUPERVISOR~" & Chr(246) & "~Login~" & Chr(246) & "~Logged Out~", la(la.Length - 2))
+        Assert.True(la(la.Length - 2).Contains("~SUPERVISOR~" & Chr(246) & "~Login~" & Chr(246) & "~Logged Out~"), String.Join(vbLf, la.Skip(Math.Max(0, la.Length - 6))))
         Assert.Contains("~E1~" & Chr(246) & "~Login~" & Chr(246) & "~Logged In~", la.Last)
     End Sub
 

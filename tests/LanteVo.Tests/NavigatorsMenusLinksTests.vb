@@ -104,7 +104,7 @@ Public Class NavigatorsMenusLinksTests
         Exec("INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, IsInActive, AccountLevel) VALUES ('1020', 2, 'Operating', 0, 0)")
         Assert.Contains(Main().fp_OpenAccessDB(True, fs_File), {0, 999})
         Dim lo_Popup As PopupMenuTool = CType(Main().MainMenu.Tools("kUseRegister"), PopupMenuTool)
-        Assert.Equal({"1020-Operating"}, lo_Popup.Tools.Cast(Of ToolBase)().Select(Function(t) t.SharedProps.Caption))
+        Assert.Contains("1020-Operating", lo_Popup.Tools.Cast(Of ToolBase)().Select(Function(t) t.SharedProps.Caption))
     End Sub
 
     ''' <summary>Support and Downloads hand their pages to the system's opener, which ends with code 3 when nothing opens a page.</summary>

@@ -105,8 +105,6 @@ Partial Module mdlMain
 
         Try
             gp_ModifyMainMenu("")
-            ' Use Register lists the company's bank, receivable and payable accounts.
-            lf_Main.fp_AddAccountRegisterMenuItems()
             gp_CheckUnsavedTimersAtStartup(True)
 
             If GetRegistrySettings.gf_GetRegistryPrefs("GENERAL", "ON/OFF_NAVIGATOR") & "" <> "1" Then
