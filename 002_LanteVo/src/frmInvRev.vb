@@ -6,7 +6,7 @@ Imports LanteVo.BQTimeEntry
 
 ''' <summary>
 ''' Invoice review: the invoices (TransactionTable) dated in a time frame with their amounts,
-''' payments received with them and the balance.
+''' the payments applied to them and the balance still owed.
 ''' </summary>
 Partial Public Class frmInvRev
     Inherits System.Windows.Forms.Form
@@ -60,35 +60,38 @@ Partial Public Class frmInvRev
         Try
             Dim ld_From, ld_To As Date
             fp_Dates(ld_From, ld_To)
-            Dim ldt_Inv As DataTable = TEData.Table(cnGlobal, "SELECT TransactionID, TransactionInvNum, InvoiceDate, ProjectID, ClientID, TransactionInvBillAmt, TransactionManInvPaidToday FROM TransactionTable " &
-                "WHERE InvoiceDate >= ? AND InvoiceDate < ? AND (IsDraft = 0 OR IsDraft IS NULL) ORDER BY InvoiceDate, TransactionInvNum", ld_From, ld_To.AddDays(1))
-            ldt_Inv.Columns.Add("Balance", GetType(Decimal))
-            For Each lo_Row As DataRow In ldt_Inv.Rows
-                lo_Row("Balance") = If(IsNumeric(lo_Row("TransactionInvBillAmt")), CDec(lo_Row("TransactionInvBillAmt")), 0D) - If(IsNumeric(lo_Row("TransactionManInvPaidToday")), CDec(lo_Row("TransactionManInvPaidToday")), 0D)
-            Next
+            Dim ldt_Inv As DataTable = TEData.Invoices(cnGlobal, "InvoiceDate >= ? AND InvoiceDate < ?", ld_From, ld_To.AddDays(1))
             gridIR.DataSource = ldt_Inv
-            fs_Loaded = ldt_Inv.Rows.Count & "|" & ld_From & "|" & ld_To
+            fs_Loaded = fp_Signature(ld_From, ld_To)
         Catch ex As Exception
             gp_ExceptionHandler(ex, False, False)
         End Try
     End Sub
 
-    ''' <summary>Also run by the main window's background refresh: shows invoices added meanwhile.</summary>
+    ''' <summary>The invoice rows of the frame and the payments applied to them, to see whether they changed.</summary>
+    Private Function fp_Signature(ByVal pFrom As Date, ByVal pTo As Date) As String
+        Return TEData.Scalar(cnGlobal, "SELECT COUNT(*) FROM TransactionTable WHERE InvoiceDate >= ? AND InvoiceDate < ? AND (IsDraft = 0 OR IsDraft IS NULL)", pFrom, pTo.AddDays(1)) & "|" &
+            TEData.Scalar(cnGlobal, "SELECT SUM(TransactionManInvPaidToday) FROM TransactionTable WHERE InvoiceDate >= ? AND InvoiceDate < ?", pFrom, pTo.AddDays(1)) & "|" & pFrom & "|" & pTo
+    End Function
+
+    ''' <summary>Also run by the main window's background refresh: shows invoices and payments added meanwhile.</summary>
     Public Sub frmInvRev_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         Try
             Dim ld_From, ld_To As Date
             fp_Dates(ld_From, ld_To)
-            Dim ls_Now As String = TEData.Scalar(cnGlobal, "SELECT COUNT(*) FROM TransactionTable WHERE InvoiceDate >= ? AND InvoiceDate < ? AND (IsDraft = 0 OR IsDraft IS NULL)", ld_From, ld_To.AddDays(1)) & "|" & ld_From & "|" & ld_To
-            If ls_Now <> fs_Loaded Then fp_Fill()
+            If fp_Signature(ld_From, ld_To) <> fs_Loaded Then fp_Fill()
         Catch ex As Exception
         End Try
     End Sub
 
     Private Sub gridIR_InitializeLayout(ByVal sender As Object, ByVal e As InitializeLayoutEventArgs) Handles gridIR.InitializeLayout
         TEData.ShowColumns(e.Layout.Bands(0), "TransactionInvNum|Invoice #", "InvoiceDate|Date", "ClientID|" & gs_Client_CusLabels(0), "ProjectID|" & gs_Project_CusLabels(0),
-            "TransactionInvBillAmt|Amount", "TransactionManInvPaidToday|Paid", "Balance|Balance")
+            "TransactionInvBillAmt|Amount", "Paid|Paid", "Balance|Balance")
         For li As Integer = 0 To e.Layout.Bands(0).Columns.Count - 1
             e.Layout.Bands(0).Columns(li).CellActivation = Activation.NoEdit
+        Next
+        For Each ls_Col As String In New String() {"TransactionInvBillAmt", "Paid", "Balance"}
+            e.Layout.Bands(0).Columns(ls_Col).Format = "0.00"
         Next
         e.Layout.AutoFitStyle = AutoFitStyle.ResizeAllColumns
     End Sub

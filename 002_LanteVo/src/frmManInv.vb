@@ -10,7 +10,8 @@ Imports LanteVo.BQTimeEntry
 ''' and expenses (frmMIED), and a payment received with it, whose details the payment dialog
 ''' (frmGenDialog, PaymentDetail) puts into fs_Pay_Memo, fs_PayCliNote, fs_payethod, fs_PayRef,
 ''' fd_paydate, mskPaidToday and lblBalDue. Save writes the invoice into TransactionTable and
-''' ManInvDetail, marks the time and expenses it bills, and records the payment in Payment.
+''' ManInvDetail, marks the time and expenses it bills, and records the payment in Payment, applied
+''' to the invoice.
 ''' </summary>
 Partial Public Class frmManInv
     Inherits System.Windows.Forms.Form
@@ -74,15 +75,21 @@ Partial Public Class frmManInv
         End Try
     End Sub
 
+    ''' <summary>The lines of an invoice; SourceID is the time entry or expense a line bills.</summary>
+    Friend Shared Function NewLines() As DataTable
+        Dim ldt_Lines As New DataTable("ManInvDetail")
+        ldt_Lines.Columns.Add("ManInvItemID", GetType(String))
+        ldt_Lines.Columns.Add("ManInvDetailDesc", GetType(String))
+        ldt_Lines.Columns.Add("ManInvDetailAmt", GetType(Decimal)).DefaultValue = 0D
+        ldt_Lines.Columns.Add("ManInvDetailTaxAmt", GetType(Decimal)).DefaultValue = 0D
+        ldt_Lines.Columns.Add("ManInvDetailTot", GetType(Decimal)).DefaultValue = 0D
+        ldt_Lines.Columns.Add("ExpFlag", GetType(Integer)).DefaultValue = 0
+        ldt_Lines.Columns.Add("SourceID", GetType(Object))
+        Return ldt_Lines
+    End Function
+
     Private Sub fp_NewInvoice()
-        fdt_Lines = New DataTable("ManInvDetail")
-        fdt_Lines.Columns.Add("ManInvItemID", GetType(String))
-        fdt_Lines.Columns.Add("ManInvDetailDesc", GetType(String))
-        fdt_Lines.Columns.Add("ManInvDetailAmt", GetType(Decimal)).DefaultValue = 0D
-        fdt_Lines.Columns.Add("ManInvDetailTaxAmt", GetType(Decimal)).DefaultValue = 0D
-        fdt_Lines.Columns.Add("ManInvDetailTot", GetType(Decimal)).DefaultValue = 0D
-        fdt_Lines.Columns.Add("ExpFlag", GetType(Integer)).DefaultValue = 0
-        fdt_Lines.Columns.Add("SourceID", GetType(Object))
+        fdt_Lines = NewLines()
         gridManInv.DataSource = fdt_Lines
         txtInvNum.Text = TEData.NextNumber(cnGlobal, "TransactionTable", "TransactionInvNum")
         dateInv.Value = Date.Today
@@ -129,8 +136,14 @@ Partial Public Class frmManInv
         End If
         Dim lo_Picked As DataTable = If(pExpense, frmMIED.DefInstance.fp_Pick(Me, cmbProject.Value & ""), frmMITD.DefInstance.fp_Pick(Me, cmbProject.Value & ""))
         If lo_Picked Is Nothing Then Exit Sub
-        For Each lo_Src As DataRow In lo_Picked.Rows
-            Dim lo_Row As DataRow = fdt_Lines.NewRow
+        AddLines(fdt_Lines, lo_Picked, pExpense)
+        fp_Totals()
+    End Sub
+
+    ''' <summary>Adds a line for each time entry (pExpense False) or expense of pPicked, at its charge.</summary>
+    Friend Shared Sub AddLines(ByVal pLines As DataTable, ByVal pPicked As DataTable, ByVal pExpense As Boolean)
+        For Each lo_Src As DataRow In pPicked.Rows
+            Dim lo_Row As DataRow = pLines.NewRow
             If pExpense Then
                 lo_Row("ManInvItemID") = lo_Src("ExpID") & ""
                 lo_Row("ManInvDetailDesc") = Format(lo_Src("ELDate"), "d") & " " & lo_Src("ELDescription")
@@ -143,9 +156,9 @@ Partial Public Class frmManInv
                 lo_Row("ManInvDetailAmt") = frmMITD.Charge(lo_Src)
                 lo_Row("SourceID") = lo_Src("TEID")
             End If
-            fdt_Lines.Rows.Add(lo_Row)
+            lo_Row("ManInvDetailTot") = CDec(lo_Row("ManInvDetailAmt"))
+            pLines.Rows.Add(lo_Row)
         Next
-        fp_Totals()
     End Sub
 
     Private Sub fp_Payment()
@@ -179,43 +192,20 @@ Partial Public Class frmManInv
             Return False
         End If
         Try
-            Dim lg_Trans As Guid = Guid.NewGuid
             Dim ls_ClientID As String = fp_ClientID()
-            Dim ld_Service, ld_Expense, ld_ServiceTax, ld_ExpenseTax As Decimal
-            Dim li_Line As Integer = 0
-            For Each lo_Row As DataRow In fdt_Lines.Select("", "", DataViewRowState.CurrentRows)
-                li_Line += 1
-                Dim lb_Exp As Boolean = CInt(lo_Row("ExpFlag")) <> 0
-                If lb_Exp Then ld_Expense += CDec(lo_Row("ManInvDetailAmt")) : ld_ExpenseTax += CDec(lo_Row("ManInvDetailTaxAmt"))
-                If Not lb_Exp Then ld_Service += CDec(lo_Row("ManInvDetailAmt")) : ld_ServiceTax += CDec(lo_Row("ManInvDetailTaxAmt"))
-                TEData.InsertRow(cnGlobal, "ManInvDetail", New Dictionary(Of String, Object) From {
-                    {"TransactionID", lg_Trans}, {"ManInvLineNum", li_Line}, {"ManInvItemID", lo_Row("ManInvItemID") & ""},
-                    {"ManInvDetailDesc", lo_Row("ManInvDetailDesc") & ""}, {"ManInvDetailAmt", lo_Row("ManInvDetailAmt")},
-                    {"ManInvDetailTaxAmt", lo_Row("ManInvDetailTaxAmt")}, {"ManInvDetailTot", lo_Row("ManInvDetailTot")}, {"ExpFlag", lo_Row("ExpFlag")}})
-                If Not IsDBNull(lo_Row("SourceID")) Then
-                    If lb_Exp Then
-                        TEData.Exec(cnGlobal, "UPDATE ExpenseLog SET TransactionID = ? WHERE ELID = ?", lg_Trans, lo_Row("SourceID"))
-                    Else
-                        TEData.Exec(cnGlobal, "UPDATE TimeEntry SET TransactionID = ? WHERE TEID = ?", lg_Trans, lo_Row("SourceID"))
-                    End If
-                End If
-            Next
-            Dim ls_PayID As String = Nothing
+            Dim ld_Now As Date = Now
+            WriteInvoice(cmbProject.Value & "", ls_ClientID, txtInvNum.Text.Trim, dateInv.Value.Date, fdt_Lines.Select("", "", DataViewRowState.CurrentRows), True, False)
             If fp_Paid() > 0D Then
-                ls_PayID = TEData.NextNumber(cnGlobal, "Payment", "PayID")
+                ' The payment taken with the invoice is applied to it, as Receive Payments applies one.
+                Dim ls_PayID As String = TEData.NextNumber(cnGlobal, "Payment", "PayID")
+                Dim ld_PayDate As Date = If(fd_paydate = Date.MinValue, Date.UtcNow, fd_paydate)
                 TEData.InsertRow(cnGlobal, "Payment", New Dictionary(Of String, Object) From {
                     {"PayID", ls_PayID}, {"ClientID", ls_ClientID}, {"ProjectID", cmbProject.Value & ""},
-                    {"PayDate", If(fd_paydate = Date.MinValue, Date.UtcNow, fd_paydate)}, {"PayAmt", fp_Paid()},
+                    {"PayDate", ld_PayDate}, {"PayAmt", fp_Paid()},
                     {"PayMethod", TEData.PayMethodCode(fs_payethod)}, {"PayRef", fs_PayRef}, {"PayMemo", fs_Pay_Memo},
-                    {"PayCliNote", fs_PayCliNote}, {"TransactionID", lg_Trans}, {"IsLegacy", 0}, {"LastUpdated", Now}})
+                    {"PayCliNote", fs_PayCliNote}, {"IsLegacy", 0}, {"LastUpdated", ld_Now}})
+                TEData.ApplyPayment(cnGlobal, ls_PayID, txtInvNum.Text.Trim, fp_Paid(), ld_PayDate)
             End If
-            Dim ld_Now As Date = Now
-            TEData.InsertRow(cnGlobal, "TransactionTable", New Dictionary(Of String, Object) From {
-                {"TransactionID", lg_Trans}, {"ProjectID", cmbProject.Value & ""}, {"ClientID", ls_ClientID},
-                {"TransactionInvNum", txtInvNum.Text.Trim}, {"InvoiceDate", dateInv.Value.Date}, {"TransactionDate", dateInv.Value.Date},
-                {"TransactionManInv", -1}, {"TransactionInvBillAmt", CDec(lblTotal.Text)}, {"ServiceAmt", ld_Service}, {"ExpAmt", ld_Expense},
-                {"ServiceTaxAmt", ld_ServiceTax}, {"ExpTaxAmt", ld_ExpenseTax}, {"TransactionManInvPaidToday", fp_Paid()},
-                {"PAYID", ls_PayID}, {"IsDraft", 0}, {"SubmittedBy", gs_UserID}, {"LastUpdated", ld_Now}})
             WriteToEventLogFile(gs_UserID & "~" & Chr(246) & "~Manual Invoice~" & Chr(246) & "~New~" & Chr(246) & "~" & txtInvNum.Text.Trim)
             MessageBox.Show("Invoice " & txtInvNum.Text.Trim & " saved.", My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
         Catch ex As Exception
@@ -224,6 +214,41 @@ Partial Public Class frmManInv
         End Try
         fp_NewInvoice()
         Return True
+    End Function
+
+    ''' <summary>
+    ''' Writes an invoice of a project: its lines into ManInvDetail, the time entries and expenses
+    ''' they bill marked with it, and the invoice into TransactionTable (TransactionManInv for a
+    ''' manual invoice, FixedFee for a fixed fee). Returns its TransactionID.
+    ''' </summary>
+    Friend Shared Function WriteInvoice(ByVal pProjectID As String, ByVal pClientID As String, ByVal pInvNum As String, ByVal pDate As Date, ByVal pLines() As DataRow, ByVal pManual As Boolean, ByVal pFixedFee As Boolean) As Guid
+        Dim lg_Trans As Guid = Guid.NewGuid
+        Dim ld_Service, ld_Expense, ld_ServiceTax, ld_ExpenseTax As Decimal
+        Dim li_Line As Integer = 0
+        For Each lo_Row As DataRow In pLines
+            li_Line += 1
+            Dim lb_Exp As Boolean = CInt(lo_Row("ExpFlag")) <> 0
+            If lb_Exp Then ld_Expense += CDec(lo_Row("ManInvDetailAmt")) : ld_ExpenseTax += CDec(lo_Row("ManInvDetailTaxAmt"))
+            If Not lb_Exp Then ld_Service += CDec(lo_Row("ManInvDetailAmt")) : ld_ServiceTax += CDec(lo_Row("ManInvDetailTaxAmt"))
+            TEData.InsertRow(cnGlobal, "ManInvDetail", New Dictionary(Of String, Object) From {
+                {"TransactionID", lg_Trans}, {"ManInvLineNum", li_Line}, {"ManInvItemID", lo_Row("ManInvItemID") & ""},
+                {"ManInvDetailDesc", lo_Row("ManInvDetailDesc") & ""}, {"ManInvDetailAmt", lo_Row("ManInvDetailAmt")},
+                {"ManInvDetailTaxAmt", lo_Row("ManInvDetailTaxAmt")}, {"ManInvDetailTot", lo_Row("ManInvDetailTot")}, {"ExpFlag", lo_Row("ExpFlag")}})
+            If Not IsDBNull(lo_Row("SourceID")) Then
+                If lb_Exp Then
+                    TEData.Exec(cnGlobal, "UPDATE ExpenseLog SET TransactionID = ? WHERE ELID = ?", lg_Trans, lo_Row("SourceID"))
+                Else
+                    TEData.Exec(cnGlobal, "UPDATE TimeEntry SET TransactionID = ? WHERE TEID = ?", lg_Trans, lo_Row("SourceID"))
+                End If
+            End If
+        Next
+        Dim ld_Now As Date = Now
+        TEData.InsertRow(cnGlobal, "TransactionTable", New Dictionary(Of String, Object) From {
+            {"TransactionID", lg_Trans}, {"ProjectID", pProjectID}, {"ClientID", pClientID},
+            {"TransactionInvNum", pInvNum}, {"InvoiceDate", pDate}, {"TransactionDate", pDate},
+            {"TransactionManInv", If(pManual, -1, 0)}, {"TransactionInvBillAmt", ld_Service + ld_Expense + ld_ServiceTax + ld_ExpenseTax}, {"ServiceAmt", ld_Service}, {"ExpAmt", ld_Expense},
+            {"ServiceTaxAmt", ld_ServiceTax}, {"ExpTaxAmt", ld_ExpenseTax}, {"FixedFee", If(pFixedFee, -1, 0)}, {"IsDraft", 0}, {"SubmittedBy", gs_UserID}, {"LastUpdated", ld_Now}})
+        Return lg_Trans
     End Function
 
     Private Sub gridManInv_InitializeLayout(ByVal sender As Object, ByVal e As InitializeLayoutEventArgs) Handles gridManInv.InitializeLayout

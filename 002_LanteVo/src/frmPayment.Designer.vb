@@ -17,6 +17,9 @@ Partial Class frmPayment
     Friend WithEvents lblTo As Label
     Friend WithEvents dateTo As DateTimePicker
     Friend WithEvents gridP As UltraGrid
+    Friend WithEvents pnlInv As Panel
+    Friend WithEvents lblInv As Label
+    Friend WithEvents gridInv As UltraGrid
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
@@ -40,8 +43,13 @@ Partial Class frmPayment
         Me.lblTo = New Label
         Me.dateTo = New DateTimePicker
         Me.gridP = New UltraGrid
+        Me.pnlInv = New Panel
+        Me.lblInv = New Label
+        Me.gridInv = New UltraGrid
         CType(Me.TB, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.gridP, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.gridInv, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pnlInv.SuspendLayout()
         Me.pnlTop.SuspendLayout()
         Me.SuspendLayout()
         Me._frmPayment_Toolbars_Dock_Area_Top.DockedPosition = DockedPosition.Top
@@ -93,6 +101,20 @@ Partial Class frmPayment
         Me.gridP.Name = "gridP"
         Me.gridP.Size = New Size(760, 396)
         Me.gridP.TabIndex = 3
+        'pnlInv: the open invoices of the payment's client, to apply the payment to
+        Me.lblInv.Dock = DockStyle.Top
+        Me.lblInv.Name = "lblInv"
+        Me.lblInv.Size = New Size(760, 20)
+        Me.lblInv.TextAlign = ContentAlignment.MiddleLeft
+        Me.gridInv.Dock = DockStyle.Fill
+        Me.gridInv.Name = "gridInv"
+        Me.gridInv.Size = New Size(760, 180)
+        Me.gridInv.TabIndex = 4
+        Me.pnlInv.Controls.Add(Me.gridInv)
+        Me.pnlInv.Controls.Add(Me.lblInv)
+        Me.pnlInv.Dock = DockStyle.Bottom
+        Me.pnlInv.Name = "pnlInv"
+        Me.pnlInv.Size = New Size(760, 200)
         Me.pnlTop.Controls.Add(Me.lblTimeFrame)
         Me.pnlTop.Controls.Add(Me.cmbTimeFrame)
         Me.pnlTop.Controls.Add(Me.lblFrom)
@@ -104,8 +126,9 @@ Partial Class frmPayment
         Me.pnlTop.Size = New Size(760, 36)
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = AutoScaleMode.Font
-        Me.ClientSize = New Size(760, 460)
+        Me.ClientSize = New Size(760, 560)
         Me.Controls.Add(Me.gridP)
+        Me.Controls.Add(Me.pnlInv)
         Me.Controls.Add(Me.pnlTop)
         Me.Controls.Add(Me._frmPayment_Toolbars_Dock_Area_Top)
         Me.MinimumSize = New Size(500, 250)
@@ -113,6 +136,8 @@ Partial Class frmPayment
         Me.Text = "Payments"
         CType(Me.TB, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.gridP, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.gridInv, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pnlInv.ResumeLayout(False)
         Me.pnlTop.ResumeLayout(False)
         Me.pnlTop.PerformLayout()
         Me.ResumeLayout(False)

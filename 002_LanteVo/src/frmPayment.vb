@@ -7,7 +7,8 @@ Imports LanteVo.BQTimeEntry
 
 ''' <summary>
 ''' Payments received from clients over a time frame, entered and changed in gridP and saved to
-''' Payment. A payment already deposited is not deleted.
+''' Payment, and applied to the open invoices of the payment's client picked in gridInv. A payment
+''' already deposited is not deleted.
 ''' </summary>
 Partial Public Class frmPayment
     Inherits System.Windows.Forms.Form
@@ -32,6 +33,9 @@ Partial Public Class frmPayment
 
     Private fda_P As OleDbDataAdapter
     Private fdt_P As DataTable
+    Private fdt_Inv As DataTable
+    ''' <summary>The payment whose client's invoices gridInv shows.</summary>
+    Private fo_InvFor As DataRow
 
     Public Sub New()
         MyBase.New()
@@ -61,6 +65,7 @@ Partial Public Class frmPayment
             fda_P.Fill(fdt_P)
             fdt_P.Columns("PayDate").DefaultValue = Date.Today
             gridP.DataSource = fdt_P
+            fp_FillInvoices(fp_DataRow(gridP.ActiveRow))
         Catch ex As Exception
             gp_ExceptionHandler(ex, False, False)
         End Try
@@ -68,7 +73,12 @@ Partial Public Class frmPayment
 
     Private Function fp_Save() As Boolean
         gridP.UpdateData()
+        gridInv.UpdateData()
         If fdt_P Is Nothing Then Return True
+        If fdt_Inv IsNot Nothing AndAlso fp_Live(fo_InvFor) AndAlso fp_Applied() > fp_PayAmt() Then
+            MessageBox.Show("The amounts applied are more than the payment.", My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Return False
+        End If
         Try
             For Each lo_Row As DataRow In fdt_P.Rows
                 If lo_Row.RowState = DataRowState.Added Then
@@ -82,8 +92,13 @@ Partial Public Class frmPayment
                     fda_P.Update(New DataRow() {lo_Row})
                 End If
             Next
+            ' A payment deleted is applied to nothing any more.
+            For Each lo_Row As DataRow In fdt_P.Select("", "", DataViewRowState.Deleted)
+                TEData.Exec(cnGlobal, "DELETE FROM TransactionTable WHERE PayID = ?", lo_Row("PayID", DataRowVersion.Original) & "")
+            Next
             fda_P.Update(fdt_P)
             fdt_P.AcceptChanges()
+            fp_SaveApplied()
             Return True
         Catch ex As Exception
             gp_ExceptionHandler(ex, False, False)
@@ -105,6 +120,132 @@ Partial Public Class frmPayment
             lo_Row.Delete()
         Next
         fp_Save()
+    End Sub
+
+    ''' <summary>The data row a grid row shows.</summary>
+    Private Shared Function fp_DataRow(ByVal pRow As UltraGridRow) As DataRow
+        If pRow Is Nothing Then Return Nothing
+        If TypeOf pRow.ListObject Is DataRowView Then Return CType(pRow.ListObject, DataRowView).Row
+        Return TryCast(pRow.ListObject, DataRow)
+    End Function
+
+    ''' <summary>A payment that is not deleted (one still being added in the grid counts).</summary>
+    Private Function fp_Live(ByVal pRow As DataRow) As Boolean
+        Return pRow IsNot Nothing AndAlso pRow.RowState <> DataRowState.Deleted
+    End Function
+
+    ''' <summary>
+    ''' Shows the invoices of the payment's client that are owed (or that the payment is applied to),
+    ''' with the amount of the payment applied to each; Owed is the balance without this payment.
+    ''' </summary>
+    Private Sub fp_FillInvoices(ByVal pPayment As DataRow)
+        fo_InvFor = pPayment
+        Dim ls_Client As String = If(fp_Live(pPayment), pPayment("ClientID") & "", "")
+        Dim ls_PayID As String = If(ls_Client = "", "", pPayment("PayID") & "")
+        fdt_Inv = TEData.Invoices(cnGlobal, "ClientID = ?", ls_Client)
+        fdt_Inv.Columns.Add("Owed", GetType(Decimal))
+        fdt_Inv.Columns.Add("Applied", GetType(Decimal))
+        fdt_Inv.Columns.Add("Pay", GetType(Boolean))
+        For Each lo_Row As DataRow In fdt_Inv.Select()
+            Dim lo_Applied As Object = If(ls_PayID = "", Nothing, TEData.Scalar(cnGlobal, "SELECT SUM(TransactionManInvPaidToday) FROM TransactionTable WHERE PayID = ? AND TransactionInvNum = ?", ls_PayID, lo_Row("TransactionInvNum")))
+            lo_Row("Applied") = If(IsNumeric(lo_Applied), CDec(lo_Applied), 0D)
+            lo_Row("Owed") = CDec(lo_Row("Balance")) + CDec(lo_Row("Applied"))
+            lo_Row("Pay") = CDec(lo_Row("Applied")) <> 0D
+            If CDec(lo_Row("Owed")) <= 0D AndAlso Not CBool(lo_Row("Pay")) Then lo_Row.Delete()
+        Next
+        fdt_Inv.AcceptChanges()
+        gridInv.DataSource = fdt_Inv
+        fp_ShowApplied()
+    End Sub
+
+    Private Function fp_PayAmt() As Decimal
+        If Not fp_Live(fo_InvFor) OrElse Not IsNumeric(fo_InvFor("PayAmt")) Then Return 0D
+        Return CDec(fo_InvFor("PayAmt"))
+    End Function
+
+    Private Function fp_Applied() As Decimal
+        Dim ld_Applied As Decimal = 0D
+        For Each lo_Row As DataRow In fdt_Inv.Rows
+            ld_Applied += CDec(lo_Row("Applied"))
+        Next
+        Return ld_Applied
+    End Function
+
+    ''' <summary>What the client owes and how much of the payment is applied.</summary>
+    Private Sub fp_ShowApplied()
+        If Not fp_Live(fo_InvFor) OrElse fo_InvFor("ClientID") & "" = "" Then
+            lblInv.Text = "Pick a payment to apply it to the open invoices of its " & gs_Client_CusLabels(0) & "."
+            Exit Sub
+        End If
+        Dim ld_Owed As Decimal = 0D
+        For Each lo_Row As DataRow In fdt_Inv.Rows
+            ld_Owed += CDec(lo_Row("Balance"))
+        Next
+        lblInv.Text = String.Format("{0} {1} owes {2:0.00}.   Payment {3:0.00}: applied {4:0.00}, unapplied {5:0.00}.",
+            gs_Client_CusLabels(0), fo_InvFor("ClientID"), ld_Owed, fp_PayAmt(), fp_Applied(), fp_PayAmt() - fp_Applied())
+    End Sub
+
+    ''' <summary>Writes the amounts of the payment shown applied to its client's invoices (the rows with its PayID).</summary>
+    Private Sub fp_SaveApplied()
+        If Not fp_Live(fo_InvFor) OrElse fdt_Inv Is Nothing OrElse fdt_Inv.GetChanges Is Nothing Then Exit Sub
+        Dim ls_PayID As String = fo_InvFor("PayID") & ""
+        If ls_PayID = "" Then Exit Sub
+        Dim ld_Date As Date = If(IsDate(fo_InvFor("PayDate")), CDate(fo_InvFor("PayDate")), Date.Today)
+        TEData.Exec(cnGlobal, "DELETE FROM TransactionTable WHERE PayID = ?", ls_PayID)
+        For Each lo_Row As DataRow In fdt_Inv.Rows
+            If CDec(lo_Row("Applied")) > 0D Then TEData.ApplyPayment(cnGlobal, ls_PayID, lo_Row("TransactionInvNum") & "", CDec(lo_Row("Applied")), ld_Date)
+        Next
+        fp_FillInvoices(fo_InvFor)
+    End Sub
+
+    Private Sub gridInv_InitializeLayout(ByVal sender As Object, ByVal e As InitializeLayoutEventArgs) Handles gridInv.InitializeLayout
+        Dim lo_Band As UltraGridBand = e.Layout.Bands(0)
+        TEData.ShowColumns(lo_Band, "Pay|Pay", "TransactionInvNum|Invoice #", "InvoiceDate|Date", "ProjectID|" & gs_Project_CusLabels(0),
+            "TransactionInvBillAmt|Amount", "Balance|Balance", "Applied|Applied")
+        For li As Integer = 0 To lo_Band.Columns.Count - 1
+            lo_Band.Columns(li).CellActivation = Activation.NoEdit
+        Next
+        lo_Band.Columns("Pay").CellActivation = Activation.AllowEdit
+        lo_Band.Columns("Pay").Style = ColumnStyle.CheckBox
+        lo_Band.Columns("Applied").CellActivation = Activation.AllowEdit
+        For Each ls_Col As String In New String() {"TransactionInvBillAmt", "Balance", "Applied"}
+            lo_Band.Columns(ls_Col).Format = "0.00"
+        Next
+        e.Layout.AutoFitStyle = AutoFitStyle.ResizeAllColumns
+    End Sub
+
+    ''' <summary>A ticked invoice takes what is left of the payment, up to what it owes; an amount may also be typed.</summary>
+    Private Sub gridInv_AfterCellUpdate(ByVal sender As Object, ByVal e As CellEventArgs) Handles gridInv.AfterCellUpdate
+        Dim lo_Row As DataRow = fp_DataRow(e.Cell.Row)
+        If lo_Row Is Nothing Then Exit Sub
+        If IsDBNull(lo_Row("Applied")) Then lo_Row("Applied") = 0D
+        If e.Cell.Column.Key = "Pay" Then
+            lo_Row("Applied") = If(CBool(lo_Row("Pay")), Math.Max(0D, Math.Min(CDec(lo_Row("Owed")), fp_PayAmt() - fp_Applied() + CDec(lo_Row("Applied")))), 0D)
+        End If
+        lo_Row("Balance") = CDec(lo_Row("Owed")) - CDec(lo_Row("Applied"))
+        lo_Row("Pay") = CDec(lo_Row("Applied")) <> 0D
+        fp_ShowApplied()
+    End Sub
+
+    ''' <summary>A click on Pay takes effect at once, not when the cell is left.</summary>
+    Private Sub gridInv_CellChange(ByVal sender As Object, ByVal e As CellEventArgs) Handles gridInv.CellChange
+        If e.Cell.Column.Key = "Pay" Then gridInv.PerformAction(UltraGridAction.ExitEditMode)
+    End Sub
+
+    ''' <summary>Another payment picked: the applications of the one shown are saved first.</summary>
+    Private Sub gridP_AfterRowActivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles gridP.AfterRowActivate
+        Dim lo_Row As DataRow = fp_DataRow(gridP.ActiveRow)
+        If lo_Row Is fo_InvFor Then Exit Sub
+        If fdt_Inv IsNot Nothing AndAlso fdt_Inv.GetChanges IsNot Nothing AndAlso Not fp_Save() Then Exit Sub
+        fp_FillInvoices(lo_Row)
+    End Sub
+
+    Private Sub gridP_AfterCellUpdate(ByVal sender As Object, ByVal e As CellEventArgs) Handles gridP.AfterCellUpdate
+        If e.Cell.Column.Key = "ClientID" OrElse fp_DataRow(e.Cell.Row) IsNot fo_InvFor Then
+            fp_FillInvoices(fp_DataRow(e.Cell.Row))
+        Else
+            fp_ShowApplied()
+        End If
     End Sub
 
     Private Sub gridP_InitializeLayout(ByVal sender As Object, ByVal e As InitializeLayoutEventArgs) Handles gridP.InitializeLayout

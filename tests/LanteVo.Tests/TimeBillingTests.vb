@@ -247,8 +247,9 @@ Public Class TimeBillingTests
         End Using
         Dim lo_Pay As DataRow = Query("SELECT * FROM Payment").Rows(0)
         Assert.Equal("C1|100|2|R-7|Part payment|Thank you", String.Join("|", {lo_Pay("ClientID"), CDbl(lo_Pay("PayAmt")), lo_Pay("PayMethod"), lo_Pay("PayRef"), lo_Pay("PayMemo"), lo_Pay("PayCliNote")}))
-        Dim lo_Inv As DataRow = Query("SELECT * FROM TransactionTable").Rows(0)
-        Assert.Equal("1|300|100|" & lo_Pay("PayID"), String.Join("|", {lo_Inv("TransactionInvNum"), CDbl(lo_Inv("TransactionInvBillAmt")), CDbl(lo_Inv("TransactionManInvPaidToday")), lo_Inv("PayID")}))
+        ' The invoice, and the payment applied to it.
+        Assert.Equal("1|300|0|;1|0|100|" & lo_Pay("PayID"), String.Join(";", Query("SELECT * FROM TransactionTable ORDER BY TransactionInvBillAmt DESC").Rows.Cast(Of DataRow)().Select(
+            Function(r) String.Join("|", {r("TransactionInvNum"), CDbl(r("TransactionInvBillAmt")), Val(r("TransactionManInvPaidToday") & ""), r("PayID")}))))
         Assert.Equal(0, Query("SELECT * FROM TimeEntry WHERE TransactionID IS NULL").Rows.Count)
     End Sub
 

@@ -513,6 +513,37 @@ Namespace BQTimeEntry
             Return "5"
         End Function
 
+        ''' <summary>
+        ''' The invoices pWhere picks (rows of TransactionTable without a PayID, one per invoice
+        ''' number) with their amount, what is paid on them (TransactionManInvPaidToday of the rows of
+        ''' that number: each payment applied to it is a row with its PayID) and the balance owed.
+        ''' </summary>
+        Friend Function Invoices(ByVal cn As OleDbConnection, ByVal pWhere As String, ByVal ParamArray pArgs() As Object) As DataTable
+            Dim lo_Inv As DataTable = Table(cn, "SELECT TransactionInvNum, MAX(InvoiceDate) AS InvoiceDate, MAX(ClientID) AS ClientID, MAX(ProjectID) AS ProjectID, " &
+                "SUM(TransactionInvBillAmt) AS TransactionInvBillAmt, (SELECT SUM(p.TransactionManInvPaidToday) FROM TransactionTable p WHERE p.TransactionInvNum = TransactionTable.TransactionInvNum) AS PaidAmt " &
+                "FROM TransactionTable WHERE PayID IS NULL AND (IsDraft = 0 OR IsDraft IS NULL) AND (" & pWhere & ") GROUP BY TransactionInvNum ORDER BY InvoiceDate, TransactionInvNum", pArgs)
+            lo_Inv.Columns.Add("Paid", GetType(Decimal))
+            lo_Inv.Columns.Add("Balance", GetType(Decimal))
+            For Each lo_Row As DataRow In lo_Inv.Rows
+                lo_Row("Paid") = If(IsNumeric(lo_Row("PaidAmt")), CDec(lo_Row("PaidAmt")), 0D)
+                lo_Row("Balance") = If(IsNumeric(lo_Row("TransactionInvBillAmt")), CDec(lo_Row("TransactionInvBillAmt")), 0D) - CDec(lo_Row("Paid"))
+            Next
+            Return lo_Inv
+        End Function
+
+        ''' <summary>
+        ''' Applies pAmount of payment pPayID to invoice pInvNum: a row of TransactionTable with the
+        ''' invoice's number, client and project, the PayID and the amount (TransactionManInvPaidToday).
+        ''' </summary>
+        Friend Sub ApplyPayment(ByVal cn As OleDbConnection, ByVal pPayID As String, ByVal pInvNum As String, ByVal pAmount As Decimal, ByVal pDate As Date)
+            Dim lo_Inv As DataTable = Table(cn, "SELECT ClientID, ProjectID, InvoiceDate FROM TransactionTable WHERE TransactionInvNum = ? AND PayID IS NULL", pInvNum)
+            If lo_Inv.Rows.Count = 0 Then Exit Sub
+            InsertRow(cn, "TransactionTable", New Dictionary(Of String, Object) From {
+                {"TransactionID", Guid.NewGuid}, {"TransactionInvNum", pInvNum}, {"ClientID", lo_Inv.Rows(0)("ClientID")}, {"ProjectID", lo_Inv.Rows(0)("ProjectID")},
+                {"InvoiceDate", lo_Inv.Rows(0)("InvoiceDate")}, {"TransactionDate", pDate}, {"PayID", pPayID}, {"TransactionInvBillAmt", 0D},
+                {"TransactionManInvPaidToday", pAmount}, {"IsDraft", 0}, {"SubmittedBy", gs_UserID}, {"LastUpdated", Now}})
+        End Sub
+
         ''' <summary>True when pValue is a key of the list.</summary>
         Friend Function InList(ByVal pList As DataTable, ByVal pKey As String, ByVal pValue As Object) As Boolean
             If pList Is Nothing OrElse pValue Is Nothing OrElse IsDBNull(pValue) Then Return False

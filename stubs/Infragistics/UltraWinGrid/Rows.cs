@@ -52,6 +52,8 @@ namespace Infragistics.Win.UltraWinGrid
         /// <summary>True for a row the user or code is adding that is not yet in the data.</summary>
         public bool IsAddRow { get; internal set; }
         public bool IsDataRow => !IsSpecial;
+        /// <summary>The item of the bound list the row shows (for a table, its DataRowView).</summary>
+        public object ListObject => Item;
         public bool Hidden { get => hidden; set { hidden = value; Grid.OnRowsShownChanged(); } }
 
         public bool Selected
