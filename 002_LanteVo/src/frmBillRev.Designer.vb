@@ -26,6 +26,8 @@ Partial Class frmBillRev
         Dim Tool4 As New ButtonTool("Send to Excel")
         Dim Tool5 As New ButtonTool("kClose")
         Dim Tool6 As New ButtonTool("kClose")
+        Dim Tool7 As New ButtonTool("kCreateInvoices")
+        Dim Tool8 As New ButtonTool("kCreateInvoices")
         Me._frmBillRev_Toolbars_Dock_Area_Top = New UltraToolbarsDockArea
         Me.TB = New UltraToolbarsManager(Me.components)
         Me.pnlTop = New Panel
@@ -48,13 +50,14 @@ Partial Class frmBillRev
         Me.TB.Style = ToolbarStyle.Office2007
         UltraToolbar1.DockedColumn = 0
         UltraToolbar1.DockedRow = 0
-        UltraToolbar1.NonInheritedTools.AddRange(New ToolBase() {Tool1, Tool3, Tool5})
+        UltraToolbar1.NonInheritedTools.AddRange(New ToolBase() {Tool7, Tool1, Tool3, Tool5})
         UltraToolbar1.Text = "TB"
         Me.TB.Toolbars.AddRange(New UltraToolbar() {UltraToolbar1})
         Tool2.SharedPropsInternal.Caption = "&Refresh"
         Tool4.SharedPropsInternal.Caption = "&Export"
         Tool6.SharedPropsInternal.Caption = "&Close"
-        Me.TB.Tools.AddRange(New ToolBase() {Tool2, Tool4, Tool6})
+        Tool8.SharedPropsInternal.Caption = "Create &Invoices"
+        Me.TB.Tools.AddRange(New ToolBase() {Tool2, Tool4, Tool6, Tool8})
         Me.lblClient.Location = New Point(8, 12)
         Me.lblClient.Name = "lblClient"
         Me.lblClient.Size = New Size(60, 13)

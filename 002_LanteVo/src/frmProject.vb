@@ -58,6 +58,14 @@ Partial Public Class frmProject
             gridProject.DisplayLayout.Override.AllowUpdate = Infragistics.Win.DefaultableBoolean.False
             gridProject.DisplayLayout.Override.AllowDelete = Infragistics.Win.DefaultableBoolean.False
             fo_Data.gp_PrepareGrid(gridProjectInfo, "ProjectMemo")
+            ' The billing method, one of those the invoice wizard bills by.
+            If gridProjectInfo.DisplayLayout.Bands(0).Columns.Exists("ProjectConType") Then
+                Dim lVL As New Infragistics.Win.ValueList()
+                For Each ls_Method As String In frmBillRev.BillingMethods
+                    lVL.ValueListItems.Add(ls_Method, ls_Method)
+                Next
+                gridProjectInfo.DisplayLayout.Bands(0).Columns("ProjectConType").ValueList = lVL
+            End If
             Dim lMemo As New Binding("Rtf", fo_Data.Table, "ProjectMemo", True, DataSourceUpdateMode.OnValidation, "")
             AddHandler lMemo.Format, AddressOf gp_subSetRTFFormat
             txtMemo.DataBindings.Add(lMemo)
