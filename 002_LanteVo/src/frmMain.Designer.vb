@@ -29,7 +29,7 @@ Partial Public Class frmMain
         "kEnterExpense|Enter &Expenses|mnuProjectsExpense=Expense Log;kSimpleEL=Simple Expense Log", _
         "kReviewTimeExpense|&Review Time and Expenses|kReviewer=Review Submitted Time and Expenses", _
         "kPTOMnu|&Paid Time Off|kPTORequest=Request Paid Time Off;kPTO=Paid Time Off Requests", _
-        "mnuBilling|&Billing|kCreateInvoices;kReviewInvoices;kReceivePayments", _
+        "mnuBilling|&Billing|kCreateInvoices;kReviewInvoices;kReceivePayments;-kCollections=C&ollections...", _
         "kCreateInvoices|&Create Invoices|mnuBillingReview=Billing Review;mnuBillingManInv=Manual Invoice;mnuRetainerH=Retainers;-mnuBillingSchedule=Billing Schedules", _
         "kReviewInvoices|Review &Invoices|mnuBillingInvoiceReview=Invoice Review", _
         "kReceivePayments|Receive &Payments|mnuBillingApply=Receive Payments", _

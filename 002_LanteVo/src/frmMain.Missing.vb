@@ -101,6 +101,9 @@ Partial Public Class frmMain
                 lp_ShowChild(frmRetainerBilling.DefInstance)
             Case "mnuBillingSchedule"
                 lp_ShowChild(frmBillSched.DefInstance)
+            Case "kCollections"
+                ' Collections: the collection letters of the report filter, for the invoices still owed.
+                mnuCompanyReports(sender, New ToolClickEventArgs(MainMenu.Tools("company11"), Nothing))
         End Select
     End Sub
 

@@ -596,32 +596,35 @@ Partial Public Class frmRptFilter
 
 #Region "Collection letters"
     ''' <summary>
-    ''' The "First Notice" letters: one Word document from the template for each invoice (of the
-    ''' client picked, or of all) whose invoice date is at least the chosen number of days past.
+    ''' The "First Notice" letters: one Word document from the template for each invoice still owed
+    ''' (of the client picked, or of all) whose invoice date is at least the chosen number of days past.
     ''' </summary>
     Private Sub lp_CollectionLetters()
         Dim li_Days As Integer = CInt(Val(cmbAgingDays.Value & ""))
-        Dim ls_SQL As String = "SELECT TransactionTable.TransactionInvNum, TransactionTable.InvoiceDate, TransactionTable.TransactionInvBillAmt, " & _
-            "Client.ClientID, Client.ClientCompany, Client.ClientFName, Client.ClientLName " & _
-            "FROM TransactionTable INNER JOIN Client ON TransactionTable.ClientID = Client.ClientID " & _
-            "WHERE TransactionTable.PayID IS NULL AND (TransactionTable.IsDraft IS NULL OR TransactionTable.IsDraft = 0) " & _
-            "AND TransactionTable.InvoiceDate <= ?"
-        Dim lo_Client As Object = Nothing
+        Dim ls_Where As String = "InvoiceDate <= ?"
+        Dim la_Args As New List(Of Object) From {Today.AddDays(-li_Days)}
         If filterVisible1 AndAlso Not chkAll1.Checked AndAlso cmbFilter1.SelectedRow IsNot Nothing Then
-            lo_Client = cmbFilter1.Value
-            ls_SQL &= " AND Client.ClientID = ?"
+            ls_Where &= " AND ClientID = ?"
+            la_Args.Add(cmbFilter1.Value)
         End If
-        ls_SQL &= " ORDER BY Client.ClientID, TransactionTable.InvoiceDate"
-
-        Dim ldt As New DataTable
         gp_cnGlobal(True)
-        Using lo_Cmd As New System.Data.OleDb.OleDbCommand(ls_SQL, cnGlobal)
-            lo_Cmd.Parameters.AddWithValue("?", Today.AddDays(-li_Days))
-            If lo_Client IsNot Nothing Then lo_Cmd.Parameters.AddWithValue("?", lo_Client)
-            Using lo_Adapter As New System.Data.OleDb.OleDbDataAdapter(lo_Cmd)
-                lo_Adapter.Fill(ldt)
-            End Using
-        End Using
+        Dim ldt As DataTable = BQTimeEntry.TEData.Invoices(cnGlobal, ls_Where, la_Args.ToArray)
+        For Each ls_Col As String In New String() {"ClientCompany", "ClientFName", "ClientLName"}
+            ldt.Columns.Add(ls_Col, GetType(String))
+        Next
+        For Each lo_Row As DataRow In ldt.Select()
+            If CDec(lo_Row("Balance")) <= 0D Then
+                lo_Row.Delete()
+                Continue For
+            End If
+            Dim lo_Client As DataTable = BQTimeEntry.TEData.Table(cnGlobal, "SELECT ClientCompany, ClientFName, ClientLName FROM Client WHERE ClientID = ?", lo_Row("ClientID") & "")
+            If lo_Client.Rows.Count = 0 Then lo_Row.Delete() : Continue For
+            For Each ls_Col As String In New String() {"ClientCompany", "ClientFName", "ClientLName"}
+                lo_Row(ls_Col) = lo_Client.Rows(0)(ls_Col) & ""
+            Next
+        Next
+        ldt.AcceptChanges()
+        ldt.DefaultView.Sort = "ClientID, InvoiceDate"
         If ldt.Rows.Count = 0 Then
             MessageBox.Show("There are no invoices " & If(li_Days > 0, li_Days & " or more days old ", "") & "to send a notice for.", _
                 My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -629,7 +632,8 @@ Partial Public Class frmRptFilter
         End If
 
         Dim lo_Word As Object = CreateObject("Word.Application")
-        For Each lo_Row As DataRow In ldt.Rows
+        For Each lo_View As DataRowView In ldt.DefaultView
+            Dim lo_Row As DataRow = lo_View.Row
             Dim lo_Doc As Object = lo_Word.Documents.Add(fs_ReportName)
             lo_Doc.Content.InsertAfter(ff_LetterText(lo_Row))
         Next
@@ -653,7 +657,7 @@ Partial Public Class frmRptFilter
         Dim ld_Invoice As Date = CDate(pRow("InvoiceDate"))
         lo.AppendLine("Our records show that invoice " & pRow("TransactionInvNum") & " of " & Format(ld_Invoice, "d") & " for " & _
             Format(Val(pRow("TransactionInvBillAmt") & ""), "c") & ", now " & DateDiff(DateInterval.Day, ld_Invoice, Today) & _
-            " days old, is still open. If you have already sent your payment, please disregard this notice; " & _
+            " days old, is still open: " & Format(CDec(pRow("Balance")), "c") & " is owed. If you have already sent your payment, please disregard this notice; " & _
             "otherwise please send the amount due at your earliest convenience.")
         lo.AppendLine()
         lo.AppendLine("Sincerely,")
