@@ -106,8 +106,26 @@ namespace Infragistics.Win.UltraWinGrid
             View.DoubleClick += (s, e) => OnDoubleClick(e);
             View.GotFocus += (s, e) => OnGotFocus(e);
             View.LostFocus += (s, e) => OnLostFocus(e);
-            View.Scroll += (s, e) => ShowFooter();
+            View.Scroll += (s, e) => { KeepColumnsInView(); ShowFooter(); };
             View.ColumnWidthChanged += (s, e) => ShowFooter();
+        }
+
+        /// <summary>Mono's DataGridView keeps the first column it shows in this field.</summary>
+        private static readonly System.Reflection.FieldInfo firstColumnShown = typeof(DataGridView).GetField("first_col_index", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance);
+
+        /// <summary>
+        /// Columns sized to the grid have nowhere to scroll: Mono still scrolls a cell of the last column
+        /// into view when the fill widths round a pixel past the view, which hid the first column.
+        /// </summary>
+        private void KeepColumnsInView()
+        {
+            if (DisplayLayout.AutoFitStyle != AutoFitStyle.ResizeAllColumns) return;
+            if (View.HorizontalScrollingOffset != 0) View.HorizontalScrollingOffset = 0;
+            if (firstColumnShown != null && firstColumnShown.GetValue(View) is int first && first > 0)
+            {
+                firstColumnShown.SetValue(View, 0);
+                View.Invalidate();
+            }
         }
 
         private MouseEventArgs Translate(MouseEventArgs e)
