@@ -10,9 +10,10 @@ using BQPTIntegration2013.BQInvoice;
 
 /// <summary>
 /// The main window's Sage 50 menu: sends the company's records to the Sage company and brings
-/// Sage's records in (lists: clients, projects, activities, expense items, accounts; invoices are
-/// sent), with a progress window, each record keeping its Sage GUID in PTLinkID so that nothing
-/// goes twice; "Sync" opens the sync settings. A call gives True when the transfer could not be
+/// Sage's records in (lists: clients, projects, activities, expense items, accounts; employees,
+/// vendors, time and expenses, invoices, payments, vendor bills, purchase orders), with a progress
+/// window, each record keeping its Sage GUID in PTLinkID so that nothing goes twice; "Sync" opens
+/// the sync settings. A call gives True when the transfer could not be
 /// done or was cancelled, so that the menu's "All" stops there.
 /// </summary>
 public static class BQPTIntegrationModule
@@ -68,9 +69,10 @@ public static class BQPTIntegrationModule
     {
         bool invoices = pbSend && string.Equals(pType, "Invoice", StringComparison.OrdinalIgnoreCase);
         clsSageList list = clsSageList.Find(pType);
-        if (!invoices && list == null)
+        clsSageRecords records = invoices || list != null ? null : clsSageRecords.Find(pType);
+        if (!invoices && list == null && records == null)
         {
-            MessageBox.Show((pbSend ? "Sending " : "Getting ") + pType + " records " + (pbSend ? "to" : "from") + " Sage 50 is not part of this version; lists (clients, projects, activities, expense items, accounts) are exchanged and invoices are sent.", Caption, MessageBoxButtons.OK, MessageBoxIcon.Information);
+            MessageBox.Show("Sage 50 keeps no " + pType + " records.", Caption, MessageBoxButtons.OK, MessageBoxIcon.Information);
             return false;
         }
         OleDbConnection conn = ff_Open();
@@ -96,6 +98,12 @@ public static class BQPTIntegrationModule
                 if (transfer.CancelPressed) return true;
                 result = "Invoices sent to Sage 50: " + (int.Parse(GlbProc.gf_ExecuteQueryScalar(sent, ref conn)) - before) + ".";
             }
+            else if (records != null)
+            {
+                progress.lblProgress.Text = (pbSend ? "Sending " : "Getting ") + records.Caption.ToLower();
+                Application.DoEvents();
+                result = pbSend ? records.Send(conn, company) : records.Receive(conn, company);
+            }
             else
             {
                 progress.lblProgress.Text = (pbSend ? "Sending " : "Getting ") + list.Caption.ToLower();
@@ -120,15 +128,19 @@ public static class BQPTIntegrationModule
 
     /// <summary>
     /// The sync settings: the Sage company file, the default accounts invoices need (receivables,
-    /// service income, expense income) and when to be reminded to send on leaving (REMINDER_PT).
+    /// service income, expense income), payments (cash) and vendor bills and purchase orders
+    /// (payables, expense) and when to be reminded to send on leaving (REMINDER_PT).
     /// </summary>
     public static void ShowSyncSettings(OleDbConnection pConn)
     {
         string[] when = { "EXIT", "DAILY", "WEEKLY", "MONTHLY", "NEVER" };
         string[] days = { "SUNDAY", "MONDAY", "TUESDAY", "WEDNESDAY", "THURSDAY", "FRIDAY", "SATURDAY" };
         string[][] fields = { new[] { "PEACHT", "COMPANYFILE", "Sage 50 company file" }, new[] { "PEACHT", "_INV_AR", "Accounts receivable account" },
-            new[] { "PEACHT", "_ACT_GLINCOME", "Service income account" }, new[] { "PEACHT", "_EXP_GLINCOME", "Expense income account" } };
-        using (var form = new Form { Text = "Sage 50 Sync Settings", FormBorderStyle = FormBorderStyle.FixedDialog, MaximizeBox = false, MinimizeBox = false, ShowInTaskbar = false, StartPosition = FormStartPosition.CenterScreen, ClientSize = new Size(460, 250) })
+            new[] { "PEACHT", "_ACT_GLINCOME", "Service income account" }, new[] { "PEACHT", "_EXP_GLINCOME", "Expense income account" },
+            new[] { "PEACHT", "_PAY_CASH", "Cash account (payments)" }, new[] { "PEACHT", "_VB_AP", "Accounts payable account" },
+            new[] { "PEACHT", "_VB_GLEXPENSE", "Expense account (bills, orders)" } };
+        int y = 12 + fields.Length * 30;
+        using (var form = new Form { Text = "Sage 50 Sync Settings", FormBorderStyle = FormBorderStyle.FixedDialog, MaximizeBox = false, MinimizeBox = false, ShowInTaskbar = false, StartPosition = FormStartPosition.CenterScreen, ClientSize = new Size(460, y + 118) })
         {
             var boxes = new TextBox[fields.Length];
             for (int i = 0; i < fields.Length; i++)
@@ -138,17 +150,17 @@ public static class BQPTIntegrationModule
                 form.Controls.Add(boxes[i]);
             }
             string now = when.LastOrDefault(w => string.Equals(GlbProc.gf_GetSettings("REMINDER_PT", w, ref pConn, ""), "True", StringComparison.OrdinalIgnoreCase)) ?? "NEVER";
-            var remind = new ComboBox { DropDownStyle = ComboBoxStyle.DropDownList, Bounds = new Rectangle(190, 132, 100, 21) };
+            var remind = new ComboBox { DropDownStyle = ComboBoxStyle.DropDownList, Bounds = new Rectangle(190, y, 100, 21) };
             remind.Items.AddRange(when);
             remind.SelectedItem = now;
-            var day = new ComboBox { DropDownStyle = ComboBoxStyle.DropDownList, Bounds = new Rectangle(296, 132, 100, 21) };
+            var day = new ComboBox { DropDownStyle = ComboBoxStyle.DropDownList, Bounds = new Rectangle(296, y, 100, 21) };
             day.Items.AddRange(days);
             day.SelectedItem = days.FirstOrDefault(d => d == GlbProc.gf_GetSettings("REMINDER_PT", "WEEKLYON", ref pConn, "MONDAY").ToUpper()) ?? "MONDAY";
-            var date = new NumericUpDown { Minimum = 1, Maximum = 31, Bounds = new Rectangle(402, 132, 46, 20) };
+            var date = new NumericUpDown { Minimum = 1, Maximum = 31, Bounds = new Rectangle(402, y, 46, 20) };
             date.Value = Math.Max(1, Math.Min(31, (int)Microsoft.VisualBasic.Conversion.Val(GlbProc.gf_GetSettings("REMINDER_PT", "DAYON", ref pConn, "1"))));
-            var save = new Button { Text = "Save", Bounds = new Rectangle(292, 212, 75, 26), DialogResult = DialogResult.OK };
-            var close = new Button { Text = "Close", Bounds = new Rectangle(373, 212, 75, 26), DialogResult = DialogResult.Cancel };
-            form.Controls.Add(new Label { Text = "Remind me to send:", Location = new Point(12, 136), AutoSize = true });
+            var save = new Button { Text = "Save", Bounds = new Rectangle(292, y + 80, 75, 26), DialogResult = DialogResult.OK };
+            var close = new Button { Text = "Close", Bounds = new Rectangle(373, y + 80, 75, 26), DialogResult = DialogResult.Cancel };
+            form.Controls.Add(new Label { Text = "Remind me to send:", Location = new Point(12, y + 4), AutoSize = true });
             form.Controls.AddRange(new Control[] { remind, day, date, save, close });
             form.AcceptButton = save;
             form.CancelButton = close;

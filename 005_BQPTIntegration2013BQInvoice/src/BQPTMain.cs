@@ -46,6 +46,13 @@ namespace BQPTIntegration2013
         /// <summary>Imports list records (one line each, fields 0, 1, 2 …); gives their new GUIDs in order.</summary>
         public static string[] ff_ImportList(object pApplication, PeachwIEObj pKind, params string[][] pRecords)
         {
+            short[] fields = Enumerable.Range(0, pRecords.Length == 0 ? 0 : pRecords.Max(r => r.Length)).Select(i => (short)i).ToArray();
+            return ff_Import(pApplication, pKind, fields, pRecords);
+        }
+
+        /// <summary>Imports lines whose values stand for the fields listed, in order; gives the new records' GUIDs in order.</summary>
+        public static string[] ff_Import(object pApplication, PeachwIEObj pKind, short[] pFields, string[][] pRecords)
+        {
             if (pRecords.Length == 0) return new string[0];
             string file = Path.Combine(Path.GetTempPath(), "VelroVioPT" + Guid.NewGuid().ToString("N") + ".csv");
             try
@@ -53,7 +60,7 @@ namespace BQPTIntegration2013
                 File.WriteAllLines(file, pRecords.Select(r => string.Join(",", r.Select(v => "\"" + (v ?? "").Replace("\"", "\"\"") + "\""))));
                 Import importer = ((Company)pApplication).CreateImporter(pKind);
                 importer.ClearImportFieldList();
-                for (short i = 0; i < pRecords.Max(r => r.Length); i++) importer.AddToImportFieldList(i);
+                foreach (short field in pFields) importer.AddToImportFieldList(field);
                 importer.SetFilename(file);
                 importer.SetFileType(PeachwIEFileType.peachwCommaSeparated);
                 importer.SetFileIncludesHeadersFlag(0);

@@ -4,7 +4,7 @@
 // those GUIDs back, so that a later look (Records) shows what was imported. Field numbers mean
 // only what the caller's field list says; the stand-in keeps values by number and knows nothing
 // of the business behind them, but for one rule taken from the code that writes transactions:
-// field 32 on a transaction line holds how many lines that transaction has.
+// field 32 on a line of a transaction (a sale, purchase or purchase order) holds how many lines it has.
 using System;
 using System.Collections.Generic;
 using System.Data;
@@ -22,7 +22,16 @@ namespace PeachtreeAccounting
         peachwIEObjItems = 3,
         peachwIEObjAccounts = 4,
         /// <summary>Sales transactions (invoices): several lines each.</summary>
-        peachwIEObjTransaction = 5
+        peachwIEObjTransaction = 5,
+        peachwIEObjEmployees = 6,
+        peachwIEObjVendors = 7,
+        peachwIEObjTimeTickets = 8,
+        peachwIEObjExpenseTickets = 9,
+        peachwIEObjCashReceipts = 10,
+        /// <summary>Purchases (vendor bills): several lines each.</summary>
+        peachwIEObjPurchases = 11,
+        /// <summary>Purchase orders: several lines each.</summary>
+        peachwIEObjPurchaseOrders = 12
     }
 
     public enum PeachwIEFileType
@@ -48,7 +57,7 @@ namespace PeachtreeAccounting
     /// <summary>An open Sage company.</summary>
     public class Company
     {
-        /// <summary>On a transaction line: the number of lines the transaction has.</summary>
+        /// <summary>On a line of a transaction: the number of lines the transaction has.</summary>
         private const short LineCountField = 32;
 
         private readonly DataSet company = new DataSet("Company");
@@ -87,7 +96,8 @@ namespace PeachtreeAccounting
             if (!table.Columns.Contains("GUID")) table.Columns.Add("GUID");
             foreach (short field in fields)
                 if (!table.Columns.Contains("F" + field)) table.Columns.Add("F" + field);
-            int countAt = kind == PeachwIEObj.peachwIEObjTransaction ? fields.IndexOf(LineCountField) : -1;
+            bool journal = kind == PeachwIEObj.peachwIEObjTransaction || kind == PeachwIEObj.peachwIEObjPurchases || kind == PeachwIEObj.peachwIEObjPurchaseOrders;
+            int countAt = journal ? fields.IndexOf(LineCountField) : -1;
             int left = 0;
             string guid = null;
             foreach (string[] line in lines)
