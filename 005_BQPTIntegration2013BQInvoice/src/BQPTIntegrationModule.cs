@@ -138,7 +138,7 @@ public static class BQPTIntegrationModule
         string[][] fields = { new[] { "PEACHT", "COMPANYFILE", "Sage 50 company file" }, new[] { "PEACHT", "_INV_AR", "Accounts receivable account" },
             new[] { "PEACHT", "_ACT_GLINCOME", "Service income account" }, new[] { "PEACHT", "_EXP_GLINCOME", "Expense income account" },
             new[] { "PEACHT", "_PAY_CASH", "Cash account (payments)" }, new[] { "PEACHT", "_VB_AP", "Accounts payable account" },
-            new[] { "PEACHT", "_VB_GLEXPENSE", "Expense account (bills, orders)" } };
+            new[] { "PEACHT", "_VB_GLEXPENSE", "Purchase expense account" } };
         int y = 12 + fields.Length * 30;
         using (var form = new Form { Text = "Sage 50 Sync Settings", FormBorderStyle = FormBorderStyle.FixedDialog, MaximizeBox = false, MinimizeBox = false, ShowInTaskbar = false, StartPosition = FormStartPosition.CenterScreen, ClientSize = new Size(460, y + 118) })
         {

@@ -437,7 +437,7 @@ namespace BQPTIntegration2013
                     "ManInvDetailDesc", F(pLines[i], 38), "ManInvDetailAmt", amount, "ManInvDetailTaxAmt", 0m, "ManInvDetailTot", amount, "ExpFlag", charge ? -1 : 0);
             }
             Insert("TransactionTable", "TransactionID", id, "TransactionInvNum", number, "ClientID", client, "ProjectID", project, "ProjectPO", F(first, 15),
-                "TransactionDate", day, "InvoiceDate", day, "TransactionManInv", -1, "TransactionInvBillAmt", service + expense, "ServiceAmt", service, "ExpAmt", expense,
+                "TransactionDate", day, "InvoiceDate", day, "TransactionManInv", -1, "TransactionInvBillAmt", service + expense, "TransactionManInvPaidToday", 0m, "ServiceAmt", service, "ExpAmt", expense,
                 "ServiceTaxAmt", 0m, "ExpTaxAmt", 0m, "IsDraft", 0, "LastUpdated", DateTime.Now, "PTLinkID", pGUID);
         }
 
