@@ -31,6 +31,27 @@ Friend Class clsScreenData
         Table = New DataTable(psTableName)
         AddHandler Table.TableNewRow, AddressOf lp_NewRow
         Fill()
+        lp_SchemaDefaults()
+    End Sub
+
+    ''' <summary>
+    ''' A record added here starts with the schema's default of each column, as the lists that select
+    ''' on a status or flag expect (the saved record names every column, so the database's own default
+    ''' would not apply). A default that is an expression rather than a value is left out.
+    ''' </summary>
+    Private Sub lp_SchemaDefaults()
+        For Each lRow As DataRow In cnGlobal.GetOleDbSchemaTable(OleDbSchemaGuid.Columns, New Object() {Nothing, Nothing, fo_TableOf(), Nothing}).Rows
+            If Not CBool(lRow("COLUMN_HASDEFAULT")) OrElse Not Table.Columns.Contains(CStr(lRow("COLUMN_NAME"))) Then Continue For
+            Dim lCol As DataColumn = Table.Columns(CStr(lRow("COLUMN_NAME")))
+            Dim ls As String = CStr(lRow("COLUMN_DEFAULT")).Trim
+            Dim ls_Quote As String = If(ls.Length > 1, ls.Substring(0, 1), "")
+            Dim ld As Double
+            If (ls_Quote = "'" OrElse ls_Quote = """") AndAlso ls.EndsWith(ls_Quote) Then
+                If lCol.DataType Is GetType(String) Then lCol.DefaultValue = ls.Substring(1, ls.Length - 2).Replace(ls_Quote & ls_Quote, ls_Quote)
+            ElseIf Double.TryParse(ls, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, ld) AndAlso Not lCol.AutoIncrement Then
+                lCol.DefaultValue = Convert.ChangeType(ld, lCol.DataType, Globalization.CultureInfo.InvariantCulture)
+            End If
+        Next
     End Sub
 
     ''' <summary>Reads the records again, with new values for the ? placeholders when given.</summary>
@@ -109,6 +130,8 @@ Friend Class clsScreenData
     ''' empty start as "" or 0 so the line can be added. Returns Nothing when it can't be.
     ''' </summary>
     Friend Function AddLine(ByVal pGrid As UltraGrid) As DataRow
+        ' What is still in the grid's editor (the key part just typed in the last line) goes in first.
+        If pGrid IsNot Nothing Then pGrid.UpdateData()
         Dim lRow As DataRow = Table.NewRow
         For Each lCol As DataColumn In Table.PrimaryKey
             If IsDBNull(lRow(lCol)) Then lRow(lCol) = If(lCol.DataType Is GetType(String), CObj(""), CObj(0))

@@ -143,8 +143,44 @@ namespace System.Data.OleDb
             return null;
         }
 
+        /// <summary>
+        /// Only OleDbSchemaGuid.Columns: the columns of the table the third restriction names (every
+        /// table's when it is null) with TABLE_NAME, COLUMN_NAME, COLUMN_HASDEFAULT and COLUMN_DEFAULT,
+        /// the default as the schema writes it (e.g. 0 or 'Active').
+        /// </summary>
+        public DataTable GetOleDbSchemaTable(Guid schema, object[] restrictions)
+        {
+            if (schema != OleDbSchemaGuid.Columns) throw new NotSupportedException("Only the Columns schema is available.");
+            if (Sqlite == null) throw new InvalidOperationException("GetOleDbSchemaTable requires an open and available Connection.");
+            var result = new DataTable("Columns");
+            result.Columns.Add("TABLE_NAME");
+            result.Columns.Add("COLUMN_NAME");
+            result.Columns.Add("COLUMN_HASDEFAULT", typeof(bool));
+            result.Columns.Add("COLUMN_DEFAULT");
+            string only = restrictions != null && restrictions.Length > 2 ? restrictions[2] as string : null;
+            var tables = new List<string>();
+            using (var cmd = Sqlite.CreateCommand())
+            {
+                cmd.CommandText = "SELECT name FROM sqlite_master WHERE type='table'";
+                using (var r = cmd.ExecuteReader())
+                    while (r.Read()) if (only == null || string.Equals(only, r.GetString(0), StringComparison.OrdinalIgnoreCase)) tables.Add(r.GetString(0));
+                foreach (string table in tables)
+                {
+                    cmd.CommandText = "PRAGMA table_info('" + table.Replace("'", "''") + "')";
+                    using (var r = cmd.ExecuteReader())
+                        while (r.Read()) result.Rows.Add(table, r.GetString(1), !r.IsDBNull(4), r.IsDBNull(4) ? null : r.GetString(4));
+                }
+            }
+            return result;
+        }
+
         /// <summary>Forgets the column types after the schema changed.</summary>
         internal void SchemaChanged() { columns = null; }
+    }
+
+    public static class OleDbSchemaGuid
+    {
+        public static readonly Guid Columns = new Guid("c8b52214-5cf3-11ce-ade5-00aa0044773d");
     }
 
     public sealed class OleDbTransaction : DbTransaction

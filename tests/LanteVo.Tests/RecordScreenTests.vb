@@ -62,7 +62,7 @@ Public Class RecordScreenTests
     End Function
 
     ''' <summary>Answers a box as the user would: types the text into its box, then Yes or OK.</summary>
-    Private Shared Function Reply(ByVal ps_Text As String) As Action(Of Form)
+    Friend Shared Function Reply(ByVal ps_Text As String) As Action(Of Form)
         Return Sub(lf As Form)
                    Dim la As New List(Of Control)
                    Dim pending As New Stack(Of Control)(New Control() {lf})
