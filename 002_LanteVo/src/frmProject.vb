@@ -43,7 +43,6 @@ Partial Public Class frmProject
         InitializeComponent()
         ' The record exists before the screen loads, so a quick add can start a project at once.
         fo_Data = New clsScreenData("Project", "SELECT * FROM Project WHERE ProjectID=?", "")
-        fo_Data.Defaults("ProjectStatus") = "Active"
         f_dsProject.Tables.Add(fo_Data.Table)
     End Sub
 
@@ -134,6 +133,8 @@ Partial Public Class frmProject
     Public Sub cmdNew_Click()
         If Not TB.Tools("kNew").SharedProps.Enabled Then Exit Sub
         If Not fo_Data.ConfirmClose(gridProjectInfo) Then Exit Sub
+        ' A new project that the answer to the question saved joins the list, as Save makes it.
+        If fs_NewID <> "" AndAlso fo_Data.Table.Rows.Count > 0 Then lp_Saved()
         fo_Data.Table.Clear()
         fo_Data.Table.AcceptChanges()
         Dim lRow As DataRow = fo_Data.AddRecord(gridProjectInfo, gs_Project_CusLabels(0) & " ID")
@@ -142,6 +143,11 @@ Partial Public Class frmProject
 
     Private Sub lp_Save()
         If Not fo_Data.Save(gridProjectInfo) Then Exit Sub
+        lp_Saved()
+    End Sub
+
+    ''' <summary>After the project shown is saved: the list and the other screens show it.</summary>
+    Private Sub lp_Saved()
         If fs_NewID <> "" Then gs_NewlyAddedRecord = fs_NewID
         fs_NewID = ""
         lp_Stamp()

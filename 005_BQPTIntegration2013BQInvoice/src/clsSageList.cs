@@ -2,6 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Data;
 using System.Data.OleDb;
+using System.Globalization;
 using System.IO;
 using System.Linq;
 using PeachtreeAccounting;
@@ -17,19 +18,45 @@ namespace BQPTIntegration2013
     {
         public readonly string Caption, Table, Key, Name, Third, ItemClass;
         public readonly PeachwIEObj Kind;
+        /// <summary>The change stamp (GENERAL section) that tells open screens to read the list again.</summary>
+        public string StampKey { get; private set; }
+        private readonly List<KeyValuePair<string, object>> fixedValues = new List<KeyValuePair<string, object>>();
+
+        /// <summary>
+        /// The items sending invoices makes in Sage 50 for the invoices' own lines
+        /// (clsBQInvoice.SendInvoices): no activity or expense code of the company, so never brought in.
+        /// </summary>
+        private static readonly HashSet<string> InvoiceItems = new HashSet<string>(StringComparer.OrdinalIgnoreCase)
+        {
+            "Act:BQ", "Act:Discount", "Fixed Fee", "BQServiceAmt", "BQServiceTaxAmt", "BQMainServiceTaxAmt",
+            "Expense", "BQExpenseAmt", "BQExpenseTaxAmt", "BQMainExpenseTaxAmt"
+        };
 
         private clsSageList(string pCaption, string pTable, string pKey, string pName, string pThird, PeachwIEObj pKind, string pItemClass = null)
         {
             Caption = pCaption; Table = pTable; Key = pKey; Name = pName; Third = pThird; Kind = pKind; ItemClass = pItemClass;
         }
 
+        private clsSageList Stamp(string pStampKey)
+        {
+            StampKey = pStampKey;
+            return this;
+        }
+
+        /// <summary>A value a record brought in gets, as the program's lists select on it (e.g. Status = "Active").</summary>
+        private clsSageList Fix(string pColumn, object pValue)
+        {
+            fixedValues.Add(new KeyValuePair<string, object>(pColumn, pValue));
+            return this;
+        }
+
         public static readonly clsSageList[] All =
         {
-            new clsSageList("Clients", "Client", "ClientID", "ClientCompany", null, PeachwIEObj.peachwIEObjCustomers),
-            new clsSageList("Projects", "Project", "ProjectID", "ProjectName", "ClientID", PeachwIEObj.peachwIEObjJobs),
-            new clsSageList("Activities", "Activity", "ActivityID", "ActivityDescription", "IncomeAccountID", PeachwIEObj.peachwIEObjItems, "Service"),
-            new clsSageList("Expense items", "Expense", "ExpID", "ExpDescription", null, PeachwIEObj.peachwIEObjItems, "Charge"),
-            new clsSageList("Accounts", "AccountList", "AccountID", "AccountName", null, PeachwIEObj.peachwIEObjAccounts),
+            new clsSageList("Clients", "Client", "ClientID", "ClientCompany", null, PeachwIEObj.peachwIEObjCustomers).Stamp("G_DTCLIENT").Fix("Status", "Active"),
+            new clsSageList("Projects", "Project", "ProjectID", "ProjectName", "ClientID", PeachwIEObj.peachwIEObjJobs).Stamp("G_DTPROJECT").Fix("ProjectStatus", "Active"),
+            new clsSageList("Activities", "Activity", "ActivityID", "ActivityDescription", "IncomeAccountID", PeachwIEObj.peachwIEObjItems, "Service").Stamp("G_DTACTIVITY").Fix("IsInActive", 0).Fix("ActivityBillable", -1),
+            new clsSageList("Expense items", "Expense", "ExpID", "ExpDescription", null, PeachwIEObj.peachwIEObjItems, "Charge").Stamp("G_DTEXPENSE").Fix("IsInActive", 0),
+            new clsSageList("Accounts", "AccountList", "AccountID", "AccountName", null, PeachwIEObj.peachwIEObjAccounts).Fix("IsInActive", 0),
         };
 
         /// <summary>The list a type of the Sage 50 menu names ("Client", "Project", "Activity", "ExpenseItems", "COA"); null for the others.</summary>
@@ -130,26 +157,33 @@ namespace BQPTIntegration2013
             }
         }
 
-        /// <summary>Brings in Sage's records not linked yet: a company record with the same ID is linked, else one is added. Gives {added, linked}.</summary>
+        /// <summary>
+        /// Brings in Sage's records not linked yet (but the invoices' own items): a company record with
+        /// the same ID is linked, else one is added with the list's fixed values. Gives {added, linked}.
+        /// </summary>
         public int[] Receive(OleDbConnection pConn, object pApplication)
         {
             int added = 0, linked = 0;
             foreach (DataRow row in SageUnlinked(pConn, pApplication).Rows)
             {
                 string id = row["ID"] + "";
-                if (id == "") continue;
+                if (id == "" || ItemClass != null && InvoiceItems.Contains(id)) continue;
                 if (ff_Count(pConn, " AND PTLinkID IS NULL", id) > 0) { Link(pConn, id, row["GUID"] + ""); linked++; continue; }
                 if (ff_Count(pConn, "", id) > 0) continue;
-                using (var cmd = new OleDbCommand("INSERT INTO " + Table + " (" + Key + ", " + Name + (Third == null ? "" : ", " + Third) + ", PTLinkID) VALUES (?, ?" + (Third == null ? "" : ", ?") + ", ?)", pConn))
+                string fixedColumns = string.Concat(fixedValues.Select(f => ", " + f.Key)), fixedMarks = string.Concat(fixedValues.Select(f => ", ?"));
+                using (var cmd = new OleDbCommand("INSERT INTO " + Table + " (" + Key + ", " + Name + (Third == null ? "" : ", " + Third) + ", PTLinkID" + fixedColumns + ") VALUES (?, ?" + (Third == null ? "" : ", ?") + ", ?" + fixedMarks + ")", pConn))
                 {
                     cmd.Parameters.AddWithValue("?", id);
                     cmd.Parameters.AddWithValue("?", row["Name"] + "");
                     if (Third != null) cmd.Parameters.AddWithValue("?", row["Third"] + "");
                     cmd.Parameters.AddWithValue("?", new Guid(ff_GUID(row["GUID"])));
+                    foreach (var f in fixedValues) cmd.Parameters.AddWithValue("?", f.Value);
                     cmd.ExecuteNonQuery();
                 }
                 added++;
             }
+            if (StampKey != null && added + linked > 0)
+                GlbProc.gf_WriteSettings("GENERAL", StampKey, DateTime.UtcNow.ToString("yyyy-MM-dd HH:mm:ss.fff", CultureInfo.InvariantCulture), pConn);
             return new[] { added, linked };
         }
     }

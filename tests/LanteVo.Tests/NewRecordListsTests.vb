@@ -29,6 +29,17 @@ Public Class NewRecordListsTests
         Return ldv.Cast(Of DataRowView)().Select(Function(r) CStr(r(ps_Column) & "")).ToArray()
     End Function
 
+    ''' <summary>The clients the Clients screen's Merge offers to merge into.</summary>
+    Private Shared Function MergeInto(ByVal pf As frmClient) As String()
+        Dim la_Into As String() = Nothing
+        WhenShown(Of frmClientMerge)(Sub(lm)
+                                         la_Into = Listed(lm.cmbMergeClient.DataSource, "ID")
+                                         lm.Close()
+                                     End Sub)
+        Assert.True(ClickTool(pf, "kMerge"))
+        Return la_Into
+    End Function
+
     <Fact>
     Public Sub EmployeeAddedOnTheEmployeesScreen_IsOfferedByTheTimeCard()
         AddOnScreen("mnuViewEmployee", frmEmp.DefInstance, frmEmp.DefInstance.gridEmp, "E9", "EmpFName")
@@ -39,13 +50,39 @@ Public Class NewRecordListsTests
     <Fact>
     Public Sub ClientAddedOnTheClientsScreen_IsListedToMergeInto()
         AddOnScreen("mnuViewClient", frmClient.DefInstance, frmClient.DefInstance.gridClient, "C9", "ClientCompany")
-        Dim la_Into As String() = Nothing
-        WhenShown(Of frmClientMerge)(Sub(lf)
-                                         la_Into = Listed(lf.cmbMergeClient.DataSource, "ID")
-                                         lf.Close()
-                                     End Sub)
-        Assert.True(ClickTool(frmClient.DefInstance, "kMerge"))
-        Assert.Contains("C9", la_Into)
+        Assert.Contains("C9", MergeInto(frmClient.DefInstance))
+    End Sub
+
+    <Fact>
+    Public Sub ClientGotFromSage50_ShowsInTheOpenClientsScreen_AndIsListedToMergeInto()
+        Menu("mnuViewClient")
+        Dim lf As frmClient = frmClient.DefInstance
+        BQPTIntegration2013.BQPTMain.ff_ImportList(BQPTIntegration2013.clsSageList.OpenCompany(cnGlobal), PeachtreeAccounting.PeachwIEObj.peachwIEObjCustomers, New String() {"C7", "Sage Client", "", ""})
+        ' Run from the tests, the Sage 50 part can't find the program's connection by itself.
+        BQPTIntegrationModule.Connection = cnGlobal
+        Using ld As New Dialogs()
+            Menu("mnuGetFromPTClients")
+            Assert.Contains("1 added", ld.Seen.Single())
+        End Using
+        BQPTIntegrationModule.Connection = Nothing
+        ' The main window's timer reads the change stamps, then has the active screen look at them.
+        GetType(frmMain).GetMethod("BGWorkerMain_DoWork", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Main(), New Object() {Nothing, Nothing})
+        lf.frmClient_Activated(Nothing, Nothing)
+        Assert.True(clsScreenData.gf_FindRow(lf.gridClient, "ClientID", "C7"))
+        Assert.Contains("C7", MergeInto(lf))
+    End Sub
+
+    <Fact>
+    Public Sub ProjectSavedByAnsweringYesOnNew_IsInTheProjectList()
+        Menu("mnuProjectsReview")
+        Dim lf As frmProject = frmProject.DefInstance
+        Using ld As New Dialogs() With {.Answer = RecordScreenTests.Reply("P9")}
+            Assert.True(ClickTool(lf, "kNew"))
+            ld.Answer = RecordScreenTests.Reply("P8")
+            Assert.True(ClickTool(lf, "kNew"))
+            Assert.True(ld.Saw("Save the changes?"))
+        End Using
+        Assert.True(clsScreenData.gf_FindRow(lf.gridProject, "ProjectID", "P9"))
     End Sub
 
     <Fact>

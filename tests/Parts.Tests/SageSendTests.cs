@@ -11,7 +11,7 @@ namespace Parts.Tests
     public class SageSendTests
     {
         /// <summary>A client's project with two unsent invoices: 1001 from a time and an expense entry, 1002 a manual one.</summary>
-        private static void Seed(TestCompany co)
+        internal static void Seed(TestCompany co)
         {
             co.Exec("INSERT INTO Client (ClientID, ClientCompany) VALUES ('C1', 'Client One')");
             co.Exec("INSERT INTO Project (ProjectID, ProjectName, ClientID) VALUES ('P1', 'Bridge', 'C1')");
