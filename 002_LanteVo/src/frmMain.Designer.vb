@@ -29,7 +29,7 @@ Partial Public Class frmMain
         "kEnterExpense|Enter &Expenses|mnuProjectsExpense=Expense Log;kSimpleEL=Simple Expense Log", _
         "kReviewTimeExpense|&Review Time and Expenses|kReviewer=Review Submitted Time and Expenses", _
         "kPTOMnu|&Paid Time Off|kPTORequest=Request Paid Time Off;kPTO=Paid Time Off Requests", _
-        "mnuBilling|&Billing|kCreateInvoices;kReviewInvoices;kReceivePayments", _
+        "mnuBilling|&Billing|kCreateInvoices;kReviewInvoices;kReceivePayments;-kCollections=C&ollections...", _
         "kCreateInvoices|&Create Invoices|mnuBillingReview=Billing Review;mnuBillingManInv=Manual Invoice;mnuRetainerH=Retainers;-mnuBillingSchedule=Billing Schedules", _
         "kReviewInvoices|Review &Invoices|mnuBillingInvoiceReview=Invoice Review", _
         "kReceivePayments|Receive &Payments|mnuBillingApply=Receive Payments", _
@@ -55,7 +55,7 @@ Partial Public Class frmMain
         "mnuPT|&Sage 50|mnuPTSyncSettings=Sync Settings...;mnuSendToPT;mnuGetFromPT;mnuSyncWithPT;-mnuPTAbout=About Sage 50 Accounting", _
         "mnuSendToPT|&Send to Sage 50|mnuSendToPTAll=All;-mnuSendToPTEmployees=Employees;mnuSendToPTVendors=Vendors;mnuSendToPTClients=Clients;mnuSendToPTProjects=Projects;mnuSendToPTActivities=Activity Codes;mnuSendToPTExpenseItems=Expense Items;mnuSendToPTTimeEntries=Time Entries;mnuSendToPTEL=Expense Log;mnuSendToPTInvoices=Invoices;mnuSendToPTPayments=Payments;mnuSendToPTCOA=Chart of Accounts;mnuSendToPTVB=Vendor Bills;mnuSendToPTPO=Purchase Orders", _
         "mnuGetFromPT|&Get from Sage 50|mnuGetFromPTAll=All;-mnuGetFromPTEmployees=Employees;mnuGetFromPTVendors=Vendors;mnuGetFromPTClients=Clients;mnuGetFromPTJobs=Jobs as Projects;mnuGetFromPTServiceItems=Service Items;mnuGetFromPTChargeItems=Charge Items;mnuGetFromPTExpenses=Expense Log;mnuGetFromPTTimeEntries=Time Entries;mnuGetFromPTInvoices=Invoices;mnuGetFromPTPayments=Payments;mnuGetFromPTCOA=Chart of Accounts;mnuGetFromPTVB=Vendor Bills;mnuGetFromPTPO=Purchase Orders", _
-        "mnuSyncWithPT|&Match Records|kPTSmartMatch=Match Records with Sage 50...;mnuPTSmartMatch=Match Records Automatically", _
+        "mnuSyncWithPT|&Match Records|kPTSmartMatch=Match Records with Sage 50...;mnuPTSmartMatch=Smart Match...", _
         "mnuMYOB|&MYOB|mnuMYOBSyncSettings=Sync Settings...;mnuSendToMYOB;mnuGetFromMYOB;mnuSmartMatch=Match Records with MYOB...;-mnuMYOBAbout=About MYOB Premier", _
         "mnuSendToMYOB|&Send to MYOB|mnuSendToMYOBAll=All;-mnuSendToMYOBEmployees=Employees;mnuSendToMYOBVendors=Vendors;mnuSendToMYOBClients=Clients;mnuSendToMYOBProjects=Projects;mnuSendToMYOBActivities=Activity Codes;mnuSendToMYOBExpenseItems=Expense Items;mnuSendToMYOBTimeEntries=Time Entries;mnuSendToMYOBInvoices=Invoices;mnuSendToMYOBPayments=Payments;mnuSendToMYOBCOA=Chart of Accounts;mnuSendToMYOBPO=Purchase Orders", _
         "mnuGetFromMYOB|&Get from MYOB|mnuGetFromMYOBAll=All;-mnuGetFromMYOBEmployees=Employees;mnuGetFromMYOBVendors=Suppliers as Vendors;mnuGetFromMYOBClients=Clients;mnuGetFromMYOBJobs=Jobs as Projects;mnuGetFromMYOBActivities=Activity Codes;mnuGetFromMYOBExpenses=Expense Items;mnuGetFromMYOBTimeEntries=Activity Slips as Time Entries;mnuGetFromMYOBInvoices=Invoices;mnuGetFromMYOBPayments=Payments;mnuGetFromMYOBCOA=Chart of Accounts;mnuGetFromMYOBPO=Purchase Orders", _

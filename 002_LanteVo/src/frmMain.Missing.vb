@@ -101,6 +101,9 @@ Partial Public Class frmMain
                 lp_ShowChild(frmRetainerBilling.DefInstance)
             Case "mnuBillingSchedule"
                 lp_ShowChild(frmBillSched.DefInstance)
+            Case "kCollections"
+                ' Collections: the collection letters of the report filter, for the invoices still owed.
+                mnuCompanyReports(sender, New ToolClickEventArgs(MainMenu.Tools("company11"), Nothing))
         End Select
     End Sub
 
@@ -306,7 +309,7 @@ Partial Public Class frmMain
         End Select
     End Sub
 
-    ''' <summary>Accounting menu: chart of accounts, registers, vendor bills, deposits, purchase orders.</summary>
+    ''' <summary>Accounting menu: chart of accounts, registers, vendor bills and paying them, checks, deposits, purchase orders.</summary>
     Public Sub mnuAccounting(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs)
         If fb_IgnoreToolClick Then Exit Sub
 
@@ -317,11 +320,15 @@ Partial Public Class frmMain
         End If
 
         Select Case e.Tool.Key
-            Case "kChartOfAccount", "kOtherRegisters", "kWriteChecks", "kPrintChecks"
-                ' Registers and checks are opened from the chart of accounts.
+            Case "kChartOfAccount", "kOtherRegisters", "kPrintChecks"
+                ' Registers and printing are reached from the chart of accounts.
                 lp_ShowChild(My.Forms.frmChartOfAccounts)
-            Case "kVendorBills", "kPayVendorBills"
-                lp_ShowChild(New frmVendorBills)
+            Case "kVendorBills"
+                lp_ShowChild(If(Application.OpenForms("frmVendorBills"), New frmVendorBills))
+            Case "kPayVendorBills"
+                lp_ShowChild(If(Application.OpenForms("frmPayBills"), New frmPayBills))
+            Case "kWriteChecks"
+                lp_ShowChild(If(Application.OpenForms("frmWriteChecks"), New frmWriteChecks))
             Case "kMakeDeposits"
                 lp_ShowChild(My.Forms.frmAPDeposits)
             Case "kPurchaseOrder", "kViewExistingPO"
@@ -567,11 +574,12 @@ Partial Public Class frmMain
 
     '*******************************************************************************
     'Effect: makes the open company the one the program starts with next time and puts it
-    '        at the top of the File menu's hot list.
+    '        at the top of the File menu's hot list; Use Register lists its registers.
     '*******************************************************************************
     Friend Shared Sub dbSet()
         Dim la_List As New System.Collections.Generic.List(Of String)
 
+        If m_vb6FormDefInstance IsNot Nothing AndAlso Not m_vb6FormDefInstance.IsDisposed Then m_vb6FormDefInstance.fp_AddAccountRegisterMenuItems()
         GetRegistrySettings.gp_WritetoReg(gs_StartupRegPath, "DataProvider", IIf(gs_DataProvider.ToUpper = "SQL", "SQL", "JET"))
         If gs_DataProvider.ToUpper = "SQL" Then Exit Sub
         GetRegistrySettings.gp_WritetoReg(gs_StartupRegPath, "Database", gs_DBDir.Trim)

@@ -43,7 +43,6 @@ Partial Public Class frmProject
         InitializeComponent()
         ' The record exists before the screen loads, so a quick add can start a project at once.
         fo_Data = New clsScreenData("Project", "SELECT * FROM Project WHERE ProjectID=?", "")
-        fo_Data.Defaults("ProjectStatus") = "Active"
         f_dsProject.Tables.Add(fo_Data.Table)
     End Sub
 
@@ -58,6 +57,14 @@ Partial Public Class frmProject
             gridProject.DisplayLayout.Override.AllowUpdate = Infragistics.Win.DefaultableBoolean.False
             gridProject.DisplayLayout.Override.AllowDelete = Infragistics.Win.DefaultableBoolean.False
             fo_Data.gp_PrepareGrid(gridProjectInfo, "ProjectMemo")
+            ' The billing method, one of those the invoice wizard bills by.
+            If gridProjectInfo.DisplayLayout.Bands(0).Columns.Exists("ProjectConType") Then
+                Dim lVL As New Infragistics.Win.ValueList()
+                For Each ls_Method As String In frmBillRev.BillingMethods
+                    lVL.ValueListItems.Add(ls_Method, ls_Method)
+                Next
+                gridProjectInfo.DisplayLayout.Bands(0).Columns("ProjectConType").ValueList = lVL
+            End If
             Dim lMemo As New Binding("Rtf", fo_Data.Table, "ProjectMemo", True, DataSourceUpdateMode.OnValidation, "")
             AddHandler lMemo.Format, AddressOf gp_subSetRTFFormat
             txtMemo.DataBindings.Add(lMemo)
@@ -117,6 +124,8 @@ Partial Public Class frmProject
                 End If
             Case "kClone"
                 lp_Clone()
+            Case "kRecurring"
+                lp_Recurring()
             Case "Export"
                 clsScreenData.gp_Export(Me, gridProject)
             Case "kMemo"
@@ -134,6 +143,8 @@ Partial Public Class frmProject
     Public Sub cmdNew_Click()
         If Not TB.Tools("kNew").SharedProps.Enabled Then Exit Sub
         If Not fo_Data.ConfirmClose(gridProjectInfo) Then Exit Sub
+        ' A new project that the answer to the question saved joins the list, as Save makes it.
+        If fs_NewID <> "" AndAlso fo_Data.Table.Rows.Count > 0 Then lp_Saved()
         fo_Data.Table.Clear()
         fo_Data.Table.AcceptChanges()
         Dim lRow As DataRow = fo_Data.AddRecord(gridProjectInfo, gs_Project_CusLabels(0) & " ID")
@@ -142,10 +153,24 @@ Partial Public Class frmProject
 
     Private Sub lp_Save()
         If Not fo_Data.Save(gridProjectInfo) Then Exit Sub
+        lp_Saved()
+    End Sub
+
+    ''' <summary>After the project shown is saved: the list and the other screens show it.</summary>
+    Private Sub lp_Saved()
         If fs_NewID <> "" Then gs_NewlyAddedRecord = fs_NewID
         fs_NewID = ""
         lp_Stamp()
         lp_FillList()
+    End Sub
+
+    ''' <summary>Opens the recurring schedules of the project shown (saved first).</summary>
+    Private Sub lp_Recurring()
+        If fo_Data.Table.Rows.Count = 0 OrElse (fo_Data.HasChanges AndAlso Not fo_Data.Save(gridProjectInfo)) Then Exit Sub
+        Dim ls_ID As String = fo_Data.Table.Rows(0)("ProjectID") & ""
+        Dim lf As New frmRecurringSchedule(False, 1, Guid.Empty, ls_ID, 0D, gs_Project_CusLabels(0) & " " & ls_ID)
+        frmMain.DefInstance.fp_AssignParent(lf)
+        lf.Show()
     End Sub
 
     Private Sub lp_FloatMemo()
