@@ -29,9 +29,11 @@ Public Class QuickBooksAndMYOBExchangeTests
         Exec("INSERT INTO TimeEntry (TEID, EmployeeID, ProjectID, ActivityID, TEDate, TEHours, TEBillRate, WUD, TEDescription, TEBill) VALUES (?, 'E1', 'P1', 'ACT01', ?, 2.5, 80, 1, 'Draft', -1)",
              Guid.NewGuid(), #3/2/2026#)
         Dim lg As Guid = Guid.NewGuid()
-        Exec("INSERT INTO TransactionTable (TransactionID, TransactionInvNum, ClientID, ProjectID, InvoiceDate, TransactionInvBillAmt, ServiceAmt, TransactionManInv, IsDraft, PayID) VALUES (?, '1001', 'C1', 'P1', ?, 500, 500, -1, 0, '1')", lg, #3/3/2026#)
+        Exec("INSERT INTO TransactionTable (TransactionID, TransactionInvNum, ClientID, ProjectID, InvoiceDate, TransactionInvBillAmt, ServiceAmt, TransactionManInv, IsDraft) VALUES (?, '1001', 'C1', 'P1', ?, 500, 500, -1, 0)", lg, #3/3/2026#)
         Exec("INSERT INTO ManInvDetail (TransactionID, ManInvLineNum, ManInvItemID, ManInvDetailDesc, ManInvDetailAmt, ManInvDetailTaxAmt, ManInvDetailTot, ExpFlag) VALUES (?, 1, 'ACT01', 'Design', 500, 0, 500, 0)", lg)
         Exec("INSERT INTO Payment (PayID, ClientID, PayDate, PayAmt, PayMethod, PayRef, IsLegacy) VALUES ('1', 'C1', ?, 500, '1', '554', 0)", #3/5/2026#)
+        ' The payment applied to the invoice, as the payment screen applies it.
+        Exec("INSERT INTO TransactionTable (TransactionID, TransactionInvNum, ClientID, ProjectID, InvoiceDate, PayID, TransactionInvBillAmt, TransactionManInvPaidToday, IsDraft) VALUES (?, '1001', 'C1', 'P1', ?, '1', 0, 500, 0)", Guid.NewGuid(), #3/3/2026#)
         Exec("INSERT INTO PurchaseOrder (POID, VendorID, PODate) VALUES ('PO-1', 'V1', ?)", #3/4/2026#)
         Exec("INSERT INTO PurchaseOrderDetail (LineID, POID, PODetailDesc, PODetailQty, PODetailAmt) VALUES (?, 'PO-1', 'Paper', 10, 45)", Guid.NewGuid())
     End Sub
@@ -119,9 +121,10 @@ Public Class QuickBooksAndMYOBExchangeTests
             Assert.Contains("MYOB: " & ls & " brought in from MYOB: 0 added.", la_Second)
         Next
         Assert.Equal({"J9|CONS|1.5|120|Review|-1"}, Rows("SELECT ProjectID, ActivityID, TEHours, TEBillRate, TEDescription, TEBill FROM TimeEntry WHERE EmployeeID = 'E9'"))
-        Assert.Equal({"C9|J9|224|180|40|4|-1"}, Rows("SELECT ClientID, ProjectID, TransactionInvBillAmt, ServiceAmt, ExpAmt, ExpTaxAmt, TransactionManInv FROM TransactionTable WHERE TransactionInvNum = 'M-1'"))
+        Assert.Equal({"C9|J9|224|180|40|4|-1"}, Rows("SELECT ClientID, ProjectID, TransactionInvBillAmt, ServiceAmt, ExpAmt, ExpTaxAmt, TransactionManInv FROM TransactionTable WHERE TransactionInvNum = 'M-1' AND PayID IS NULL"))
         Assert.Equal({"1|CONS|180|0", "2|TRVL|44|-1"}, Rows("SELECT ManInvLineNum, ManInvItemID, ManInvDetailTot, ExpFlag FROM ManInvDetail WHERE ManInvItemID <> 'ACT01' ORDER BY ManInvLineNum"))
         Assert.Equal({"C9|224|8|Invoice M-1"}, Rows("SELECT ClientID, PayAmt, PayMethod, PayMemo FROM Payment WHERE PayID = '2'"))
+        Assert.Equal({"M-1|224"}, Rows("SELECT TransactionInvNum, TransactionManInvPaidToday FROM TransactionTable WHERE PayID = '2'"))
         Assert.Equal({"S9|Bolts|4|10"}, Rows("SELECT VendorID, PODetailDesc, PODetailQty, PODetailAmt FROM PurchaseOrder INNER JOIN PurchaseOrderDetail ON PurchaseOrder.POID = PurchaseOrderDetail.POID WHERE PurchaseOrder.POID = 'PO-9'"))
         Assert.Equal("0", Scalar("SELECT COUNT(*) FROM PurchaseOrder WHERE POID = 'B-1'"))
     End Sub
@@ -135,7 +138,7 @@ Public Class QuickBooksAndMYOBExchangeTests
         MYOBAdd("Sales", "InvoiceNumber", "1001", "CustomerCardID", "C1", "JobNumber", "P1", "SaleDate", "2026-03-07")
         Assert.Equal({"MYOB: Invoices brought in from MYOB: 0 added." & vbCrLf & "Not brought in:" & vbCrLf & "Sale M-2: the client C7 is not in VelroVio." & vbCrLf &
                       "Sale 1001: VelroVio has another invoice numbered 1001."}, Click("mnuGetFromMYOBInvoices"))
-        Assert.Equal("1", Scalar("SELECT COUNT(*) FROM TransactionTable"))
+        Assert.Equal("1", Scalar("SELECT COUNT(*) FROM TransactionTable WHERE PayID IS NULL"))
     End Sub
 
     <Fact>

@@ -59,7 +59,8 @@ Namespace Global
 
     ''' <summary>
     ''' Invoices as MYOB sales (Sales, with their SaleLines): a manual invoice's lines, else the time
-    ''' and expense entries billed on it. A sale brought in becomes a manual invoice.
+    ''' and expense entries billed on it; the rows of payments applied to an invoice (with a PayID)
+    ''' are not invoices. A sale brought in becomes a manual invoice.
     ''' </summary>
     Friend NotInheritable Class clsMYOBSales
         Inherits clsTxnSync
@@ -72,7 +73,7 @@ Namespace Global
 
         Protected Overrides ReadOnly Property Unsent As String
             Get
-                Return "SELECT * FROM TransactionTable WHERE MYOBLinkID IS NULL AND (IsDraft IS NULL OR IsDraft = 0) AND TransactionInvNum <> '0' ORDER BY InvoiceDate, TransactionInvNum"
+                Return "SELECT * FROM TransactionTable WHERE MYOBLinkID IS NULL AND PayID IS NULL AND (IsDraft IS NULL OR IsDraft = 0) AND TransactionInvNum <> '0' ORDER BY InvoiceDate, TransactionInvNum"
             End Get
         End Property
 
@@ -148,7 +149,10 @@ Namespace Global
         End Function
     End Class
 
-    ''' <summary>Payments as MYOB customer payments (CustomerPayments), naming the invoice they paid.</summary>
+    ''' <summary>
+    ''' Payments as MYOB customer payments (CustomerPayments), naming the invoice they paid; one
+    ''' brought in is applied to that invoice when the company has it.
+    ''' </summary>
     Friend NotInheritable Class clsMYOBPayments
         Inherits clsTxnSync
 
@@ -182,6 +186,7 @@ Namespace Global
             If ls_Memo = "" AndAlso Field(pFields, "InvoiceNumber") <> "" Then ls_Memo = "Invoice " & Field(pFields, "InvoiceNumber")
             Insert("Payment", "PayID", ls_PayID, "ClientID", ls_Client, "PayDate", lo_Date, "PayAmt", Amount(pFields, "Amount"), "PayMethod", TEData.PayMethodCode(Field(pFields, "PaymentMethod")),
                    "PayRef", Field(pFields, "ReferenceNumber"), "PayMemo", ls_Memo, "IsLegacy", 0)
+            If Field(pFields, "InvoiceNumber") <> "" Then TEData.ApplyPayment(CN, ls_PayID, Field(pFields, "InvoiceNumber"), Amount(pFields, "Amount"), CDate(lo_Date))
             Return ls_PayID
         End Function
 
