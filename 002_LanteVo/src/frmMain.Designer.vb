@@ -29,7 +29,7 @@ Partial Public Class frmMain
         "kEnterExpense|Enter &Expenses|mnuProjectsExpense=Expense Log;kSimpleEL=Simple Expense Log", _
         "kReviewTimeExpense|&Review Time and Expenses|kReviewer=Review Submitted Time and Expenses", _
         "kPTOMnu|&Paid Time Off|kPTORequest=Request Paid Time Off;kPTO=Paid Time Off Requests", _
-        "mnuBilling|&Billing|kCreateInvoices;kReviewInvoices;kReceivePayments", _
+        "mnuBilling|&Billing|kCreateInvoices;kReviewInvoices;kReceivePayments;-kCollections=C&ollections...", _
         "kCreateInvoices|&Create Invoices|mnuBillingReview=Billing Review;mnuBillingManInv=Manual Invoice;mnuRetainerH=Retainers;-mnuBillingSchedule=Billing Schedules", _
         "kReviewInvoices|Review &Invoices|mnuBillingInvoiceReview=Invoice Review", _
         "kReceivePayments|Receive &Payments|mnuBillingApply=Receive Payments", _
@@ -50,12 +50,12 @@ Partial Public Class frmMain
         "mnuIntegration|E&xchange|menuQB;mnuPT;mnuMYOB;-mnuExportInvToLedes;-Wizards", _
         "menuQB|&QuickBooks|mnuQBSend;mnuQBGet;mnuQBSync", _
         "mnuQBSend|&Send to QuickBooks|mnuQBSendAll=All;-mnuQBSendEmployee=Employee;mnuQBSendClients=Client;mnuQBSendProjects=Project;mnuQBSendActivity=Activity;mnuQBSendExpense=Expense;mnuQBSendTimeEntries=Time Entries", _
-        "mnuQBGet|&Get from QuickBooks|mnuQBGetFEmployee=Employee;mnuQBGetFCustomers=Client;mnuQBGetFJobs=Project;mnuQBGetFActivity=Activity;mnuQBGetFExpCodes=Expense", _
+        "mnuQBGet|&Get from QuickBooks|mnuQBGetFEmployee=Employee;mnuQBGetFCustomers=Client;mnuQBGetFJobs=Project;mnuQBGetFActivity=Activity;mnuQBGetFExpCodes=Expense;-mnuQBGetFTimeEntries=Time Entries;mnuQBGetFJobExp=Expense Log", _
         "mnuQBSync|Sync &Options|!mnuSingleMode=Single-User Company File;!MnuQbDelete=Delete Records Deleted in QuickBooks;!MnuSubscribe=Real-Tim&e Sync With QuickBooks", _
         "mnuPT|&Sage 50|mnuPTSyncSettings=Sync Settings...;mnuSendToPT;mnuGetFromPT;mnuSyncWithPT;-mnuPTAbout=About Sage 50 Accounting", _
         "mnuSendToPT|&Send to Sage 50|mnuSendToPTAll=All;-mnuSendToPTEmployees=Employees;mnuSendToPTVendors=Vendors;mnuSendToPTClients=Clients;mnuSendToPTProjects=Projects;mnuSendToPTActivities=Activity Codes;mnuSendToPTExpenseItems=Expense Items;mnuSendToPTTimeEntries=Time Entries;mnuSendToPTEL=Expense Log;mnuSendToPTInvoices=Invoices;mnuSendToPTPayments=Payments;mnuSendToPTCOA=Chart of Accounts;mnuSendToPTVB=Vendor Bills;mnuSendToPTPO=Purchase Orders", _
         "mnuGetFromPT|&Get from Sage 50|mnuGetFromPTAll=All;-mnuGetFromPTEmployees=Employees;mnuGetFromPTVendors=Vendors;mnuGetFromPTClients=Clients;mnuGetFromPTJobs=Jobs as Projects;mnuGetFromPTServiceItems=Service Items;mnuGetFromPTChargeItems=Charge Items;mnuGetFromPTExpenses=Expense Log;mnuGetFromPTTimeEntries=Time Entries;mnuGetFromPTInvoices=Invoices;mnuGetFromPTPayments=Payments;mnuGetFromPTCOA=Chart of Accounts;mnuGetFromPTVB=Vendor Bills;mnuGetFromPTPO=Purchase Orders", _
-        "mnuSyncWithPT|&Match Records|kPTSmartMatch=Match Records with Sage 50...;mnuPTSmartMatch=Match Records Automatically", _
+        "mnuSyncWithPT|&Match Records|kPTSmartMatch=Match Records with Sage 50...;mnuPTSmartMatch=Smart Match...", _
         "mnuMYOB|&MYOB|mnuMYOBSyncSettings=Sync Settings...;mnuSendToMYOB;mnuGetFromMYOB;mnuSmartMatch=Match Records with MYOB...;-mnuMYOBAbout=About MYOB Premier", _
         "mnuSendToMYOB|&Send to MYOB|mnuSendToMYOBAll=All;-mnuSendToMYOBEmployees=Employees;mnuSendToMYOBVendors=Vendors;mnuSendToMYOBClients=Clients;mnuSendToMYOBProjects=Projects;mnuSendToMYOBActivities=Activity Codes;mnuSendToMYOBExpenseItems=Expense Items;mnuSendToMYOBTimeEntries=Time Entries;mnuSendToMYOBInvoices=Invoices;mnuSendToMYOBPayments=Payments;mnuSendToMYOBCOA=Chart of Accounts;mnuSendToMYOBPO=Purchase Orders", _
         "mnuGetFromMYOB|&Get from MYOB|mnuGetFromMYOBAll=All;-mnuGetFromMYOBEmployees=Employees;mnuGetFromMYOBVendors=Suppliers as Vendors;mnuGetFromMYOBClients=Clients;mnuGetFromMYOBJobs=Jobs as Projects;mnuGetFromMYOBActivities=Activity Codes;mnuGetFromMYOBExpenses=Expense Items;mnuGetFromMYOBTimeEntries=Activity Slips as Time Entries;mnuGetFromMYOBInvoices=Invoices;mnuGetFromMYOBPayments=Payments;mnuGetFromMYOBCOA=Chart of Accounts;mnuGetFromMYOBPO=Purchase Orders", _
@@ -69,7 +69,7 @@ Partial Public Class frmMain
         "kAddOns|Add-&Ons|keTools=Email Tools;kAgent=Billing Agent;kAssistant=Assistant;kOutlook=Calendar Link;kPalm=Handheld Time Entry;kCE=Pocket Time Entry;kHR=Human Resources;kWebSuite=Web Time Entry;kMobile=Mobile Time Entry", _
         "mnuHelp|&Help|mnuHelpContents=&Contents...;mnuHelpSearch=&Search...;mnuHelpFAQ=Frequently Asked Questions;kSupport=Support;kDownload=Downloads;mnuGetUpdates=Check for &Updates...;-open1;-mnuHelpAbout=&About VelroVio...", _
         "open1|&Registration and Users|mnuHelpRegister=&Register VelroVio...;kLicUserMgt=Users and Licences...;kLogViewer=View Activity Logs...", _
-        "|(not in a menu)|kReAssignEmployee=Reassign Employee;mnuQBGetFJobExp=Expense Log;mnuQBGetFTimeEntries=Time Entries;menuEmployee=Employee;menuClient=Client;menuProject=Project;mnuEmpControl=Employee Control;mnuImportAC=Import Activity Codes;mnuSendToSBAEmployees=Employees;mnuSendToSBAClients=Clients;mnuSendToSBAProjects=Projects;mnuSendToSBAActivities=Activity;mnuSendToSBAExpenseItems=Expense Items;mnuSendToSBATimeEntries=Time Entries;mnuSendToSBAVendors=Vendors;mnuGetFromSBAEmployees=Employees;mnuGetFromSBAClients=Clients;mnuGetFromSBAExpenses=Expense Log;mnuGetFromSBATimeEntries=Time Entries;mnuGetFromSBAVendors=Vendors"}
+        "|(not in a menu)|kReAssignEmployee=Reassign Employee;menuEmployee=Employee;menuClient=Client;menuProject=Project;mnuEmpControl=Employee Control;mnuImportAC=Import Activity Codes;mnuSendToSBAEmployees=Employees;mnuSendToSBAClients=Clients;mnuSendToSBAProjects=Projects;mnuSendToSBAActivities=Activity;mnuSendToSBAExpenseItems=Expense Items;mnuSendToSBATimeEntries=Time Entries;mnuSendToSBAVendors=Vendors;mnuGetFromSBAEmployees=Employees;mnuGetFromSBAClients=Clients;mnuGetFromSBAExpenses=Expense Log;mnuGetFromSBATimeEntries=Time Entries;mnuGetFromSBAVendors=Vendors"}
 
     ' The menu bar (Toolbars(0)).
     Private Shared ReadOnly fa_MenuBar() As String = {"mnuFile", "mnuEdit", "mnuView", "mnuProjects", "mnuTimeExpense", "mnuBilling", "keyAccounts", "mnuReports", "mnuIntegration", "mnuSettings", "kAddOns", "mnuHelp"}

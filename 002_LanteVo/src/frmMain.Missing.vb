@@ -101,6 +101,9 @@ Partial Public Class frmMain
                 lp_ShowChild(frmRetainerBilling.DefInstance)
             Case "mnuBillingSchedule"
                 lp_ShowChild(frmBillSched.DefInstance)
+            Case "kCollections"
+                ' Collections: the collection letters of the report filter, for the invoices still owed.
+                mnuCompanyReports(sender, New ToolClickEventArgs(MainMenu.Tools("company11"), Nothing))
         End Select
     End Sub
 
@@ -300,15 +303,13 @@ Partial Public Class frmMain
                 GetDataFromQB(4)
             Case "mnuQBGetFExpCodes"
                 GetDataFromQB(5)
-            Case "mnuQBSendAll", "mnuQBSendEmployee", "mnuQBSendClients", "mnuQBSendProjects", "mnuQBSendActivity", "mnuQBSendExpense"
-                SendDataToQB(e.Tool.Key)
-            Case "mnuQBSendTimeEntries", "mnuQBGetFJobExp", "mnuQBGetFTimeEntries"
-                ' The QuickBooks bridge exchanges lists only, no transactions.
-                MsgBox("This feature is not available in the current version", MsgBoxStyle.Information, My.Resources.ApplicationName)
+            Case "mnuQBSendAll", "mnuQBSendEmployee", "mnuQBSendClients", "mnuQBSendProjects", "mnuQBSendActivity", "mnuQBSendExpense",
+                 "mnuQBSendTimeEntries", "mnuQBGetFJobExp", "mnuQBGetFTimeEntries"
+                ExchangeWithQB(e.Tool.Key)
         End Select
     End Sub
 
-    ''' <summary>Accounting menu: chart of accounts, registers, vendor bills, deposits, purchase orders.</summary>
+    ''' <summary>Accounting menu: chart of accounts, registers, vendor bills and paying them, checks, deposits, purchase orders.</summary>
     Public Sub mnuAccounting(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs)
         If fb_IgnoreToolClick Then Exit Sub
 
@@ -319,11 +320,15 @@ Partial Public Class frmMain
         End If
 
         Select Case e.Tool.Key
-            Case "kChartOfAccount", "kOtherRegisters", "kWriteChecks", "kPrintChecks"
-                ' Registers and checks are opened from the chart of accounts.
+            Case "kChartOfAccount", "kOtherRegisters", "kPrintChecks"
+                ' Registers and printing are reached from the chart of accounts.
                 lp_ShowChild(My.Forms.frmChartOfAccounts)
-            Case "kVendorBills", "kPayVendorBills"
-                lp_ShowChild(New frmVendorBills)
+            Case "kVendorBills"
+                lp_ShowChild(If(Application.OpenForms("frmVendorBills"), New frmVendorBills))
+            Case "kPayVendorBills"
+                lp_ShowChild(If(Application.OpenForms("frmPayBills"), New frmPayBills))
+            Case "kWriteChecks"
+                lp_ShowChild(If(Application.OpenForms("frmWriteChecks"), New frmWriteChecks))
             Case "kMakeDeposits"
                 lp_ShowChild(My.Forms.frmAPDeposits)
             Case "kPurchaseOrder", "kViewExistingPO"
@@ -457,6 +462,22 @@ Partial Public Class frmMain
     End Function
 
     '*******************************************************************************
+    'Effect: the status bar's company, its file (unless OTHER2/HIDEDBLOC hides it) and the
+    '        user logged in, once the main window is open.
+    '*******************************************************************************
+    Friend Shared Sub fp_ShowCompanyAndUser()
+        If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then Exit Sub
+        With m_vb6FormDefInstance.sbFrmMain.Items(1)
+            If GetRegistrySettings.gf_GetSettings("OTHER2", "HIDEDBLOC", "String", "") = "-1" Then
+                .Text = Trim(gs_CoName) & " (" & gs_LoginID & ")"
+            Else
+                .Text = Trim(gs_CoName) & " -- " & gs_DBDir.Trim & " (" & gs_LoginID & ")"
+            End If
+            .ToolTipText = .Text
+        End With
+    End Sub
+
+    '*******************************************************************************
     'Effect: amounts keep the currency in use (BQGlobal reads it once a run), so a company
     '        whose home currency (setting CURRENCY_SYMBOL) differs needs a restart, which
     '        MainMenu_ToolClick asks for after the click that opened it.
@@ -562,11 +583,13 @@ Partial Public Class frmMain
 
     '*******************************************************************************
     'Effect: makes the open company the one the program starts with next time and puts it
-    '        at the top of the File menu's hot list (a SQL Server one as "<database> at <server>").
+    '        at the top of the File menu's hot list (a SQL Server one as "<database> at <server>");
+    '        Use Register lists its registers.
     '*******************************************************************************
     Friend Shared Sub dbSet()
         Dim la_List As New System.Collections.Generic.List(Of String)
 
+        If m_vb6FormDefInstance IsNot Nothing AndAlso Not m_vb6FormDefInstance.IsDisposed Then m_vb6FormDefInstance.fp_AddAccountRegisterMenuItems()
         GetRegistrySettings.gp_WritetoReg(gs_StartupRegPath, "DataProvider", IIf(gs_DataProvider.ToUpper = "SQL", "SQL", "JET"))
         If gs_DataProvider.ToUpper <> "SQL" Then GetRegistrySettings.gp_WritetoReg(gs_StartupRegPath, "Database", gs_DBDir.Trim)
 

@@ -77,6 +77,7 @@ Partial Module mdlMain
         lp_Progress(lf_Splash, "Loading " & My.Resources.ApplicationName & "...", 95)
         Dim lf_Main As frmMain = frmMain.DefInstance
         lf_Main.fp_LoadHotList()
+        lf_Main.fp_AddAccountRegisterMenuItems()
         lf_Splash.Close()
         lf_Splash.Dispose()
         ' Show runs frmMain_Load to its end; the rest of the start-up needs the loaded window.
@@ -210,26 +211,38 @@ Partial Module mdlMain
 
     '*******************************************************************************
     'Effect: creates a new, empty company file from the schema script that ships with the
-    '        program (Schema\Company.sql: CREATE TABLE statements separated by ";").
+    '        program (Schema\Company.sql: CREATE TABLE statements separated by ";"); with
+    '        ps_SampleName, a sample company: the records of Schema\Sample.sql follow, and the
+    '        company is named ps_SampleName.
     'Returns: True when the file was created
     '*******************************************************************************
-    Friend Function gf_CreateCompanyFile(ByVal ps_File As String) As Boolean
+    Friend Function gf_CreateCompanyFile(ByVal ps_File As String, Optional ByVal ps_SampleName As String = "") As Boolean
         ps_File = gf_NativePath(ps_File)
-        Dim ls_Script As String = gf_CompanySchemaFile()
+        Dim la_Scripts As New List(Of String) From {gf_SchemaFile("Company.sql")}
+        If ps_SampleName <> "" Then la_Scripts.Add(gf_SchemaFile("Sample.sql"))
         Dim lo_Conn As OleDbConnection = Nothing
 
         Try
-            If Not File.Exists(ls_Script) Then
-                MsgBox("The company schema " & ls_Script & " is missing; no company file can be created.", MsgBoxStyle.Critical, My.Resources.ApplicationName)
-                Return False
-            End If
+            For Each ls_Script As String In la_Scripts
+                If Not File.Exists(ls_Script) Then
+                    MsgBox("The company schema " & ls_Script & " is missing; no company file can be created.", MsgBoxStyle.Critical, My.Resources.ApplicationName)
+                    Return False
+                End If
+            Next
             ' A new company file starts empty; the script's statements make its tables.
             Directory.CreateDirectory(Path.GetDirectoryName(ps_File))
             File.WriteAllBytes(ps_File, New Byte() {})
 
             lo_Conn = New OleDbConnection(gf_CompanyConnectString(ps_File))
             lo_Conn.Open()
-            gp_RunCompanySchema(lo_Conn)
+            For Each ls_Script As String In la_Scripts
+                gp_RunCompanySchema(lo_Conn, ls_Script)
+            Next
+            If ps_SampleName <> "" Then
+                Dim lo_Cmd As New OleDbCommand("UPDATE Company SET CompanyName = ?", lo_Conn)
+                lo_Cmd.Parameters.AddWithValue("CompanyName", ps_SampleName)
+                lo_Cmd.ExecuteNonQuery()
+            End If
             Return True
         Catch ex As Exception
             MsgBox("Unable to create the company file " & ps_File & vbCrLf & ex.Message, MsgBoxStyle.Critical, My.Resources.ApplicationName)
@@ -239,18 +252,18 @@ Partial Module mdlMain
         End Try
     End Function
 
-    ''' <summary>The company schema script that ships with the program.</summary>
-    Friend Function gf_CompanySchemaFile() As String
-        Return Path.Combine(Path.GetDirectoryName(New Uri(GetType(mdlMain).Assembly.CodeBase).LocalPath), "Schema" & Path.DirectorySeparatorChar & "Company.sql")
+    ''' <summary>A script of the Schema folder that ships with the program.</summary>
+    Friend Function gf_SchemaFile(ByVal ps_Name As String) As String
+        Return Path.Combine(Path.Combine(Path.GetDirectoryName(New Uri(GetType(mdlMain).Assembly.CodeBase).LocalPath), "Schema"), ps_Name)
     End Function
 
     ''' <summary>
-    ''' Makes the company's tables and starting rows in an open, empty database (a company file or a
-    ''' SQL Server database) from the schema script: statements separated by ";".
+    ''' Runs a script of the Schema folder (statements separated by ";") in an open database (a
+    ''' company file or a SQL Server database): the company schema makes its tables and starting rows.
     ''' </summary>
-    Friend Sub gp_RunCompanySchema(ByVal pcn As OleDbConnection)
+    Friend Sub gp_RunCompanySchema(ByVal pcn As OleDbConnection, Optional ByVal ps_Script As String = "")
         Dim lo_Lines As New System.Text.StringBuilder
-        For Each ls_Line As String In File.ReadAllLines(gf_CompanySchemaFile())
+        For Each ls_Line As String In File.ReadAllLines(If(ps_Script = "", gf_SchemaFile("Company.sql"), ps_Script))
             If Not ls_Line.TrimStart.StartsWith("--") Then lo_Lines.AppendLine(ls_Line)
         Next
         For Each ls_Statement As String In lo_Lines.ToString.Split(";"c)
@@ -315,8 +328,8 @@ Partial Module mdlMain
 
     '*******************************************************************************
     'Effect: opens one of the sample companies (File > Open Sample). The key is the
-    '        upper-cased menu key; a sample that is not there yet is created empty from the
-    '        schema in the samples folder.
+    '        upper-cased menu key; a sample that is not there yet is created in the samples
+    '        folder with the sample records, named as its file.
     'Returns: 0 when the sample's file is ready (gs_ConnectString, gs_DBDir and
     '         gs_TempDBDir name it), else 1
     '*******************************************************************************
@@ -338,7 +351,7 @@ Partial Module mdlMain
 
         Dim ls_File As String = Path.Combine(Path.Combine(gf_CompanyFolder(), "Samples"), ls_Name)
         If Not File.Exists(ls_File) Then
-            If Not gf_CreateCompanyFile(ls_File) Then Return 1
+            If Not gf_CreateCompanyFile(ls_File, Path.GetFileNameWithoutExtension(ls_Name)) Then Return 1
         End If
 
         ls_File = gf_ProgramPath(ls_File)

@@ -63,11 +63,12 @@ CREATE TABLE Employee (
   EmpEmail TEXT COLLATE NOCASE,
   EmpBillRate CURRENCY,
   StandardHours DOUBLE,
-  Status TEXT COLLATE NOCASE,
+  Status TEXT COLLATE NOCASE DEFAULT 'Active',
   IsSub SHORT DEFAULT 0,
   BQUser SHORT DEFAULT 0,
   QBLinkID TEXT COLLATE NOCASE,
   MYOBLinkID LONG,
+  PTLinkID GUID COLLATE JETGUID,
   EmpMemo LONGTEXT COLLATE NOCASE
 );
 
@@ -96,7 +97,7 @@ CREATE TABLE Client (
   ClientCompany TEXT COLLATE NOCASE,
   ClientFName TEXT COLLATE NOCASE,
   ClientLName TEXT COLLATE NOCASE,
-  Status TEXT COLLATE NOCASE,
+  Status TEXT COLLATE NOCASE DEFAULT 'Active',
   QBLinkID TEXT COLLATE NOCASE,
   MYOBLinkID LONG,
   PTLinkID GUID COLLATE JETGUID,
@@ -122,8 +123,9 @@ CREATE TABLE Project (
   ParentProjectID TEXT COLLATE NOCASE,
   ClientID TEXT COLLATE NOCASE,
   EmployeeID TEXT COLLATE NOCASE,
-  ProjectStatus TEXT COLLATE NOCASE,
-  ProjectConType LONG,
+  ProjectStatus TEXT COLLATE NOCASE DEFAULT 'Active',
+  ProjectConType TEXT COLLATE NOCASE,
+  ProjectConAmt CURRENCY,
   DueDate DATETIME,
   BudgetID TEXT COLLATE NOCASE,
   EstimateID TEXT COLLATE NOCASE,
@@ -153,7 +155,7 @@ CREATE TABLE ProjectControl (
 CREATE TABLE Activity (
   ActivityID TEXT COLLATE NOCASE PRIMARY KEY,
   ActivityDescription TEXT COLLATE NOCASE,
-  ActivityBillable SHORT,
+  ActivityBillable SHORT DEFAULT -1,
   AC_MinHours DOUBLE,
   IncomeAccountID TEXT COLLATE NOCASE,
   ExpenseAccountID TEXT COLLATE NOCASE,
@@ -180,7 +182,7 @@ CREATE TABLE ActivityGroupDetail (
 CREATE TABLE Expense (
   ExpID TEXT COLLATE NOCASE PRIMARY KEY,
   ExpDescription TEXT COLLATE NOCASE,
-  ExpBillable SHORT,
+  ExpBillable SHORT DEFAULT -1,
   IsInActive SHORT DEFAULT 0,
   QBLinkID TEXT COLLATE NOCASE,
   MYOBLinkID LONG,
@@ -271,12 +273,15 @@ CREATE TABLE TimeEntry (
   WUD CURRENCY,
   TEDescription LONGTEXT COLLATE NOCASE,
   TEMemo LONGTEXT COLLATE NOCASE,
+  QBLinkID TEXT COLLATE NOCASE,
+  MYOBLinkID LONG,
   TEBill SHORT,
   TEOverTime SHORT DEFAULT 0,
   TETax1 SHORT DEFAULT 0,
   TETax2 SHORT DEFAULT 0,
   TETax3 SHORT DEFAULT 0,
   ApprovalStatus LONG,
+  PTLinkID GUID COLLATE JETGUID,
   TransactionID GUID COLLATE JETGUID
 );
 
@@ -287,6 +292,7 @@ CREATE TABLE ExpenseLog (
   ExpID TEXT COLLATE NOCASE,
   ELDate DATETIME,
   ELDescription LONGTEXT COLLATE NOCASE,
+  QBLinkID TEXT COLLATE NOCASE,
   ElUnits DOUBLE,
   ELCost CURRENCY,
   ELMarkup CURRENCY,
@@ -296,6 +302,7 @@ CREATE TABLE ExpenseLog (
   ELTax2 SHORT DEFAULT 0,
   ELTax3 SHORT DEFAULT 0,
   ApprovalStatus LONG,
+  PTLinkID GUID COLLATE JETGUID,
   TransactionID GUID COLLATE JETGUID
 );
 
@@ -314,6 +321,7 @@ CREATE TABLE TransactionTable (
   ClientID TEXT COLLATE NOCASE,
   ProjectID TEXT COLLATE NOCASE,
   ProjectPO TEXT COLLATE NOCASE,
+  MYOBLinkID LONG,
   TransactionDate DATETIME,
   InvoiceDate DATETIME,
   PayID TEXT COLLATE NOCASE,
@@ -382,9 +390,11 @@ CREATE TABLE Payment (
   PayAmt CURRENCY,
   PayMethod TEXT COLLATE NOCASE,
   PayRef TEXT COLLATE NOCASE,
+  MYOBLinkID LONG,
   PayMemo TEXT COLLATE NOCASE,
   PayCliNote TEXT COLLATE NOCASE,
   IsLegacy SHORT DEFAULT 0,
+  PTLinkID GUID COLLATE JETGUID,
   APTransactionID GUID COLLATE JETGUID
 );
 
@@ -394,13 +404,19 @@ CREATE TABLE PaymentArchive (
 
 CREATE TABLE PurchaseOrder (
   POID TEXT COLLATE NOCASE PRIMARY KEY,
+  MYOBLinkID LONG,
   VendorID TEXT COLLATE NOCASE,
+  PODate DATETIME,
+  PTLinkID GUID COLLATE JETGUID,
   ClientID TEXT COLLATE NOCASE
 );
 
 CREATE TABLE PurchaseOrderDetail (
   LineID GUID COLLATE JETGUID PRIMARY KEY,
   POID TEXT COLLATE NOCASE,
+  PODetailDesc TEXT COLLATE NOCASE,
+  PODetailQty DOUBLE,
+  PODetailAmt CURRENCY,
   ClientID TEXT COLLATE NOCASE
 );
 
@@ -408,7 +424,8 @@ CREATE TABLE ToDoTable (
   ToDoID GUID COLLATE JETGUID PRIMARY KEY,
   TaskNumber LONG,
   LinkedRecordID TEXT COLLATE NOCASE,
-  EntryType LONG
+  EntryType LONG,
+  Description TEXT COLLATE NOCASE
 );
 
 CREATE TABLE LinkedFiles (
@@ -573,17 +590,22 @@ CREATE TABLE TransactionDetail (
   Date DATETIME
 );
 
+-- A bill is posted to payables under its BillID (an APTransactionTable entry of type 2); its
+-- amount is its expense lines' total, and its payments add up in BillPaidAmount.
 CREATE TABLE VendorBill (
   BillID GUID COLLATE JETGUID PRIMARY KEY,
   VendorID TEXT COLLATE NOCASE,
   BillNumber TEXT COLLATE NOCASE,
+  BillDueDate DATETIME,
+  BillAmount CURRENCY DEFAULT 0,
+  BillPaidAmount CURRENCY DEFAULT 0,
+  PTLinkID GUID COLLATE JETGUID,
   BillDate DATETIME
 );
 
-CREATE TABLE CheckDetails (
-  CheckNumber TEXT COLLATE NOCASE,
-  CheckDate DATETIME
-);
+-- The checks written from the bank accounts: checks (type 1) and bill payments (type 4).
+CREATE VIEW CheckDetails AS SELECT CheckID AS CheckNumber, TransactionDate AS CheckDate, APTransactionID
+  FROM APTransactionTable WHERE TransactionType IN (1, 4);
 
 CREATE TABLE Messages (
   MessageID GUID COLLATE JETGUID PRIMARY KEY,
@@ -693,10 +715,11 @@ INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceS
 INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (14, 'Other Expense', -1);
 INSERT INTO AccountTypeList (AccountTypeID, AccountTypeName, ExcludeFromBalanceSheet) VALUES (15, 'Other Income', -1);
 
--- The fixed accounts the program books to (mdlGDatabase: cUnDepositedFundAccount,
+-- The fixed accounts the program books to (mdlGDatabase: cUnDepositedFundAccount, cAccountsPayable,
 -- cDefaultRetainerLiabilityAccount, cMainServiceTax, cServiceTax, cMainExpenseTax, cExpenseTax);
 -- as system accounts they are not deleted, merged or retyped.
 INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, AccountLevel, IsInActive, ExcludeFromBalanceSheet, IsSystemType) VALUES ('12000', 12, 'Undeposited Funds', 0, 0, 0, -1);
+INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, AccountLevel, IsInActive, ExcludeFromBalanceSheet, IsSystemType) VALUES ('20000', 0, 'Accounts Payable', 0, 0, 0, -1);
 INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, AccountLevel, IsInActive, ExcludeFromBalanceSheet, IsSystemType) VALUES ('24000', 13, 'Retainer Liability', 0, 0, 0, -1);
 INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, AccountLevel, IsInActive, ExcludeFromBalanceSheet, IsSystemType) VALUES ('25500', 13, 'Main Service Tax', 0, 0, 0, -1);
 INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, AccountLevel, IsInActive, ExcludeFromBalanceSheet, IsSystemType) VALUES ('25510', 13, 'Service Tax', 0, 0, 0, -1);
