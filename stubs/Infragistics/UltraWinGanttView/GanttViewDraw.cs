@@ -127,6 +127,8 @@ namespace Infragistics.Win.UltraWinGanttView
         {
             base.OnResize(e);
             UpdateScrollBars();
+            // The view's size sets the span it shows, first when it is laid out.
+            OnTimelineVisibleDateTimeRangeChanged(new VisibleDateTimeRangeChangedEventArgs(new DateRange(viewStart, VisibleEnd)));
         }
 
         // ---- layout ---------------------------------------------------------------------------

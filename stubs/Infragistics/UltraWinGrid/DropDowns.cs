@@ -252,6 +252,13 @@ namespace Infragistics.Win.UltraWinGrid
 
         internal void CloseDropDown() => popup?.Close();
 
+        /// <summary>Text typed in a cell this list serves picks the row it names (none when it names none).</summary>
+        internal void FollowText(string text)
+        {
+            var row = FindRowByText(text);
+            if (row != selectedRow) SetSelectedRow(row, row != null);
+        }
+
         internal void Highlight(UltraGridRow row)
         {
             if (row == null) return;
@@ -557,6 +564,7 @@ namespace Infragistics.Win.UltraWinGrid
             Box.KeyDown += (s, e) => { if (!e.Handled && HandleListKey(e.KeyData)) e.Handled = true; };
             Box.KeyPress += (s, e) => completing = !e.Handled && !char.IsControl(e.KeyChar);
             Box.TextChanged += (s, e) => { if (completing) Complete(); };
+            Box.TextChanged += (s, e) => { if (!settingText && !TryGetPickedValue(out _)) DropDownGrid?.FollowText(Box.Text); };
             DropRequested += (s, e) => DroppedDown = !DroppedDown;
             listBox.Click += (s, e) => PickFromList();
         }

@@ -330,13 +330,20 @@ namespace Infragistics.Win.UltraWinGrid
     {
         private readonly HashSet<GridEventIds> disabled = new HashSet<GridEventIds>();
 
-        public bool AllEventsEnabled { get; set; } = true;
+        private bool allEnabled = true;
+
+        /// <summary>False switches every event off; True switches every event on, those turned off one by one too.</summary>
+        public bool AllEventsEnabled
+        {
+            get => allEnabled;
+            set { allEnabled = value; if (value) disabled.Clear(); }
+        }
 
         public void SetEnabled(GridEventIds eventId, bool enabled)
         {
             if (enabled) disabled.Remove(eventId); else disabled.Add(eventId);
         }
 
-        internal bool IsEnabled(GridEventIds eventId) => AllEventsEnabled && !disabled.Contains(eventId);
+        internal bool IsEnabled(GridEventIds eventId) => allEnabled && !disabled.Contains(eventId);
     }
 }

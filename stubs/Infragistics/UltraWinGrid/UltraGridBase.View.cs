@@ -300,7 +300,7 @@ namespace Infragistics.Win.UltraWinGrid
 
         private void AddShown(List<UltraGridRow> items, int depth)
         {
-            foreach (var r in items)
+            foreach (var r in InShownOrder(items))
             {
                 if (r.Hidden || r.IsFilteredOut) continue;
                 display.Add(r);
@@ -612,10 +612,15 @@ namespace Infragistics.Win.UltraWinGrid
             e.Handled = true;
         }
 
-        private void MoveFromEditor(int columnStep, int rowStep)
+        /// <summary>Ends the edit and moves on; false when there is no cell to move to.</summary>
+        private bool MoveFromEditor(int columnStep, int rowStep)
         {
+            if (View.CurrentCell == null) return false;
+            if (!View.EndEdit()) return true;
+            // The value may have started a row in the template add-row, which moves the rows: show them first.
+            if (displayDirty || layoutDirty) RefreshDisplay();
             var current = View.CurrentCell;
-            if (current == null || !View.EndEdit()) return;
+            if (current == null) return false;
             int r = current.RowIndex, c = current.ColumnIndex;
             if (columnStep != 0)
             {
@@ -627,8 +632,9 @@ namespace Infragistics.Win.UltraWinGrid
                 } while (r >= 0 && r < View.RowCount && !View.Columns[c].Visible);
             }
             else r += rowStep;
-            if (r < 0 || r >= View.RowCount) return;
+            if (r < 0 || r >= View.RowCount) return false;
             try { View.CurrentCell = View[c, r]; } catch (InvalidOperationException) { }
+            return true;
         }
         private void OnEditorTextChanged(object sender, EventArgs e) { if (!quiet && View.IsCurrentCellInEditMode && CellAt(View.CurrentCell) is UltraGridCell c) FireCellChange(c); }
         private void OnEditorKeyPress(object sender, KeyPressEventArgs e) => OnKeyPress(e);
@@ -660,7 +666,9 @@ namespace Infragistics.Win.UltraWinGrid
                 return true;
             }
             // The keys of an open value list go to it even when the view, not its editor, has the focus.
-            return list != null && list.HandleListKey(e.KeyData);
+            if (list != null && list.HandleListKey(e.KeyData)) return true;
+            // Tab out of a cell being edited ends the edit before the next cell is found, as the view's own Tab would not.
+            return e.KeyCode == Keys.Tab && !e.Control && View.IsCurrentCellInEditMode && MoveFromEditor(e.Shift ? -1 : 1, 0);
         }
 
         private void OnViewKeyDown(KeyEventArgs e)

@@ -266,8 +266,7 @@ namespace Infragistics.Win.UltraWinGrid
                         result.Add(row);
                     }
                     if (band.SortedColumns.Count > 0) result.Sort(band.CompareRows);
-                    bool onTop = IsOnTop(band.AddNewStyle);
-                    foreach (var r in adding) if (onTop) result.Insert(0, r); else result.Add(r);
+                    result.AddRange(adding);
                     foreach (var r in result) r.IsFilteredOut = !band.ColumnFilters.Matches(r);
                 }
                 coll.SetItems(result);
@@ -281,6 +280,10 @@ namespace Infragistics.Win.UltraWinGrid
 
         private static bool IsOnTop(AllowAddNew style) =>
             style == AllowAddNew.TemplateOnTop || style == AllowAddNew.TemplateOnTopWithTabRepeat || style == AllowAddNew.FixedAddRowOnTop;
+
+        /// <summary>Rows in the order shown: rows being added come last in the rows, as in the data, but show on top where AllowAddNew puts the add row.</summary>
+        private static IEnumerable<UltraGridRow> InShownOrder(List<UltraGridRow> items) =>
+            items.Count > 0 && IsOnTop(items[0].Band.AddNewStyle) ? items.Where(r => r.IsAddRow).Concat(items.Where(r => !r.IsAddRow)) : items;
 
         internal void FireInitializeRow(UltraGridRow row, bool reInitialize)
         {
@@ -554,8 +557,7 @@ namespace Infragistics.Win.UltraWinGrid
             template.IsTemplate = false;
             template.IsAddRow = true;
             template.Initialized = true;
-            var items = rows.Items;
-            if (IsOnTop(template.Band.AddNewStyle)) items.Insert(0, template); else items.Add(template);
+            rows.Items.Add(template);
             template.ParentCollection = rows;
             MakeTemplateRow();
             displayDirty = true;
@@ -570,8 +572,7 @@ namespace Infragistics.Win.UltraWinGrid
             if (table == null || band.ParentBand != null) throw new NotSupportedException("Rows can be added only to a bound table's first band.");
             if (activeRow != null && !SetActiveRow(null, true)) return null;
             var row = new UltraGridRow(this, band, table.NewRow(), null) { IsAddRow = true, Initialized = true };
-            var items = rows.Items;
-            if (IsOnTop(band.AddNewStyle)) items.Insert(0, row); else items.Add(row);
+            rows.Items.Add(row);
             row.ParentCollection = rows;
             FireInitializeRow(row, false);
             RefreshDisplay();
@@ -579,11 +580,12 @@ namespace Infragistics.Win.UltraWinGrid
             return row;
         }
 
+        /// <summary>The first row as shown (a row being added, where it shows on top) or the last row of the band.</summary>
         public UltraGridRow GetRow(ChildRow child)
         {
             var items = rows.Items;
             if (items.Count == 0) return null;
-            return child == ChildRow.First ? items[0] : items[items.Count - 1];
+            return child == ChildRow.First ? InShownOrder(items).First() : items[items.Count - 1];
         }
 
         internal virtual bool IsSelected(UltraGridRow row) => Selected.Rows.Contains(row);
