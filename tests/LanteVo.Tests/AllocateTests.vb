@@ -11,7 +11,7 @@ Public Class AllocateTests
 
     Private Shared ReadOnly Monday As Date = #12/14/2026#
 
-    Private Shared Function Scalar(ByVal sql As String, ByVal ParamArray values() As Object) As Object
+    Friend Shared Function Scalar(ByVal sql As String, ByVal ParamArray values() As Object) As Object
         Using cmd As New OleDbCommand(sql, cnGlobal)
             For Each v As Object In values
                 cmd.Parameters.AddWithValue("?", v)
@@ -21,7 +21,7 @@ Public Class AllocateTests
     End Function
 
     ''' <summary>An allocation line of project P1 (or another) saved beforehand.</summary>
-    Private Shared Function AddLine(ByVal emp As String, ByVal start As Date, ByVal finish As Date, Optional ByVal project As String = "P1", Optional ByVal predecessor As Object = Nothing) As Guid
+    Friend Shared Function AddLine(ByVal emp As String, ByVal start As Date, ByVal finish As Date, Optional ByVal project As String = "P1", Optional ByVal predecessor As Object = Nothing) As Guid
         Dim id As Guid = Guid.NewGuid()
         Exec("INSERT INTO EmployeeProjectData (LineID, EmployeeID, ProjectID, ID, Units, IsExpense, IsItemGroup, IsEmployeeGroup, StartDate, EndDate, PercentComplete, PredecessorTask, Delay, HasNotification) VALUES (?, ?, ?, 'A1', 8, 0, 0, 0, ?, ?, 0, ?, 0, 0)",
              id, emp, project, start, finish, If(predecessor, DBNull.Value))
@@ -29,7 +29,7 @@ Public Class AllocateTests
     End Function
 
     ''' <summary>The company, and the screen opened on project P1 in project view.</summary>
-    Private Shared Function Open() As frmAllocate
+    Friend Shared Function Open() As frmAllocate
         TestCompany.Open()
         gp_FloodCustomLabels("ALL")
         Exec("INSERT INTO Employee (EmployeeID, EmpFName, EmpLName, EmpEmail, Status, IsSub) VALUES ('E1', 'Eve', 'One', 'e1@example.com', 'Active', 0)")
@@ -44,7 +44,7 @@ Public Class AllocateTests
         Return f
     End Function
 
-    Private Shared Sub Pick(ByVal f As frmAllocate, ByVal id As String)
+    Friend Shared Sub Pick(ByVal f As frmAllocate, ByVal id As String)
         f.cmbEmpPrj.Value = id
         Application.DoEvents()
     End Sub
@@ -54,12 +54,12 @@ Public Class AllocateTests
         f.GetType().GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(f, {sender, e})
     End Sub
 
-    Private Shared Sub Tool(ByVal f As frmAllocate, ByVal key As String)
+    Friend Shared Sub Tool(ByVal f As frmAllocate, ByVal key As String)
         Raise(f, "TB_ToolClick", f.TB, New ToolClickEventArgs(f.TB.Tools(key), Nothing))
     End Sub
 
     ''' <summary>Picks a value from a cell's drop-down list, as the user does.</summary>
-    Private Shared Sub PickCell(ByVal f As frmAllocate, ByVal combo As UltraCombo, ByVal key As String, ByVal value As String)
+    Friend Shared Sub PickCell(ByVal f As frmAllocate, ByVal combo As UltraCombo, ByVal key As String, ByVal value As String)
         Dim grid As UltraGrid = f.gridEmployeeProjectData
         grid.ActiveCell = grid.ActiveRow.Cells(key)
         grid.PerformAction(UltraGridAction.ExitEditMode)
@@ -70,12 +70,12 @@ Public Class AllocateTests
     End Sub
 
     ''' <summary>Answers Yes to a question box.</summary>
-    Private Shared Sub Yes(ByVal box As Form)
+    Friend Shared Sub Yes(ByVal box As Form)
         Dim lb As Button = box.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes")
         If lb IsNot Nothing Then lb.PerformClick()
     End Sub
 
-    Private Shared Function Row(ByVal f As frmAllocate, ByVal id As Guid) As UltraGridRow
+    Friend Shared Function Row(ByVal f As frmAllocate, ByVal id As Guid) As UltraGridRow
         Return f.gridEmployeeProjectData.Rows.Cast(Of UltraGridRow)().First(Function(r) r.Cells("LineID").Value.ToString = id.ToString)
     End Function
 

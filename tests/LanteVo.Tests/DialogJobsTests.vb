@@ -10,7 +10,7 @@ Imports LanteVo
 Public Class DialogJobsTests
 
     ''' <summary>Clicks a toolbar tool as the user does (an enabled tool raises the manager's ToolClick).</summary>
-    Private Shared Sub Click(ByVal pTB As UltraToolbarsManager, ByVal psKey As String)
+    Friend Shared Sub Click(ByVal pTB As UltraToolbarsManager, ByVal psKey As String)
         Dim lTool As ToolBase = pTB.Tools(psKey)
         Assert.True(lTool.SharedProps.Enabled, psKey & " is disabled")
         GetType(UltraToolbarsManager).GetMethod("OnToolClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(pTB, New Object() {lTool})
@@ -21,7 +21,7 @@ Public Class DialogJobsTests
     End Function
 
     ''' <summary>Answers Yes in a message box that asks.</summary>
-    Private Shared Sub Yes(ByVal pf As Form)
+    Friend Shared Sub Yes(ByVal pf As Form)
         pf.DialogResult = DialogResult.Yes
     End Sub
 
@@ -34,7 +34,7 @@ Public Class DialogJobsTests
         Loop
     End Sub
 
-    Private Shared Sub AddTimeRecords()
+    Friend Shared Sub AddTimeRecords()
         gf_ExecuteQuery("INSERT INTO Employee (EmployeeID, EmpFName, EmpLName, Status, IsSub) VALUES ('E1', 'Ann', 'Lee', 'Active', 0)", cnGlobal)
         gf_ExecuteQuery("INSERT INTO Employee (EmployeeID, EmpFName, EmpLName, Status, IsSub) VALUES ('E2', 'Bob', 'Ray', 'Active', 0)", cnGlobal)
         gf_ExecuteQuery("INSERT INTO Client (ClientID, ClientCompany, Status) VALUES ('C1', 'One Ltd', 'Active')", cnGlobal)
@@ -204,7 +204,7 @@ Public Class DialogJobsTests
 #Region "frmTimerControl"
 
     ''' <summary>Opens the panel as mnuViewTimer does and n timers in it, each run for a second.</summary>
-    Private Shared Function OpenPanel(ByVal piTimers As Integer) As frmTimerControl
+    Friend Shared Function OpenPanel(ByVal piTimers As Integer) As frmTimerControl
         Dim lPanel As New frmTimerControl()
         lPanel.Show()
         gi_TimerControlObject = lPanel
@@ -217,7 +217,7 @@ Public Class DialogJobsTests
     End Function
 
     ''' <summary>Closes the panel, and with it the timers, dropping the time they still hold.</summary>
-    Private Shared Sub ClosePanel(ByVal pPanel As frmTimerControl, ByVal pDialogs As Dialogs)
+    Friend Shared Sub ClosePanel(ByVal pPanel As frmTimerControl, ByVal pDialogs As Dialogs)
         pDialogs.Answer = Sub(f As Form) f.DialogResult = DialogResult.No
         pPanel.Close()
         Assert.Equal(0, mdlMain.Forms.Count)

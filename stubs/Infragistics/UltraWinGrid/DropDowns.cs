@@ -638,7 +638,10 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 if (value == DroppedDown || cell == null) return;
                 if (!value) { listPopup?.Close(); DropDownGrid?.CloseDropDown(); return; }
+                // Focusing selects the text: what the user has begun typing keeps its caret, so the next key adds to it.
+                int caret = Box.SelectionStart, length = Box.SelectionLength;
                 Box.Focus();
+                Box.Select(caret, length);
                 if (!grid.FireBeforeCellListDropDown(cell)) return;
                 var target = cell;
                 if (DropDownGrid is UltraDropDownBase dd)

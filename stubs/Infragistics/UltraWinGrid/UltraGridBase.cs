@@ -270,9 +270,14 @@ namespace Infragistics.Win.UltraWinGrid
                     foreach (var r in result) r.IsFilteredOut = !band.ColumnFilters.Matches(r);
                 }
                 coll.SetItems(result);
-                // Rows whose items left the data (a reload makes new items) are no longer selected.
+                // Rows whose items left the data (a reload makes new items) are no longer selected or active.
                 var kept = new HashSet<UltraGridRow>(result);
-                foreach (var gone in old.Values) if (!kept.Contains(gone)) Selected.Rows.List.Remove(gone);
+                foreach (var gone in old.Values)
+                {
+                    if (kept.Contains(gone)) continue;
+                    Selected.Rows.List.Remove(gone);
+                    if (gone == activeRow) { activeRow = null; activeCell = null; }
+                }
             }
             finally { syncing.Remove(coll); }
             foreach (var r in fresh) FireInitializeRow(r, false);
@@ -311,6 +316,15 @@ namespace Infragistics.Win.UltraWinGrid
                     break;
                 default:
                     MarkStale(rows);
+                    // A row whose data went while one of its cells was edited takes the edit with it.
+                    var edited = View.IsCurrentCellInEditMode ? CellAt(View.CurrentCell)?.Row : null;
+                    var state = edited?.DataRow?.RowState;
+                    if (edited != null && !edited.IsAddRow && (state == DataRowState.Detached || state == DataRowState.Deleted))
+                    {
+                        bool wasQuiet = quiet;
+                        quiet = true;
+                        try { View.CancelEdit(); View.EndEdit(); } finally { quiet = wasQuiet; }
+                    }
                     ScheduleDisplay();
                     break;
             }
