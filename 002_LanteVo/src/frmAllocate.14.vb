@@ -81,6 +81,10 @@ Partial Public Class frmAllocate
                 End If
             End If
 
+            ' The chart is rebuilt from the grid, as after a delete, so it shows the pasted lines.
+            gvGANTT.EventManager.AllEventsEnabled = False
+            fp_UpdateGANTTView(Nothing)
+            gvGANTT.EventManager.AllEventsEnabled = True
             frmMain.DefInstance.sbFrmMain.Items(0).Text = ""
         Catch ex As Exception
 
