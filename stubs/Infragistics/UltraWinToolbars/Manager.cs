@@ -256,7 +256,7 @@ namespace Infragistics.Win.UltraWinToolbars
             Form form = container as Form;
             foreach (var toolbar in Toolbars)
             {
-                ToolStrip strip = toolbar.IsMainMenuBar ? new MenuStrip() : new ToolStrip();
+                ToolStrip strip = toolbar.IsMainMenuBar ? new MenuBar() : (ToolStrip)new Toolbar();
                 strip.Tag = toolbar;
                 strip.GripStyle = ToolStripGripStyle.Hidden;
                 strip.Text = toolbar.Text;
@@ -557,6 +557,34 @@ namespace Infragistics.Win.UltraWinToolbars
         }
 
         internal Form Form => container?.FindForm();
+    }
+
+    /// <summary>
+    /// A toolbar takes a letter only with Alt (Alt+mnemonic), as the real one never takes the
+    /// keyboard (Mono's strips take any letter the focused control leaves). A button is clicked
+    /// without making the strip Mono's keyboard capture, which a tool that closes the screen would
+    /// leave pointing at a disposed strip.
+    /// </summary>
+    internal sealed class Toolbar : ToolStrip
+    {
+        protected override bool ProcessMnemonic(char charCode)
+        {
+            if ((ModifierKeys & Keys.Alt) == 0) return false;
+            foreach (ToolStripItem item in Items)
+                if (item is ToolStripButton && item.Enabled && item.Available && IsMnemonic(charCode, item.Text)) { item.PerformClick(); return true; }
+            return base.ProcessMnemonic(charCode);
+        }
+    }
+
+    /// <summary>The menu bar takes a letter with Alt, or once Alt has made it active (an item selected).</summary>
+    internal sealed class MenuBar : MenuStrip
+    {
+        protected override bool ProcessMnemonic(char charCode)
+        {
+            bool active = false;
+            foreach (ToolStripItem item in Items) active |= item.Selected;
+            return ((ModifierKeys & Keys.Alt) != 0 || active) && base.ProcessMnemonic(charCode);
+        }
     }
 
     /// <summary>The small window a floating toolbar sits in; closing it hides the toolbar.</summary>
