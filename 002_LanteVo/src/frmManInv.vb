@@ -265,7 +265,7 @@ Partial Public Class frmManInv
         fp_Totals()
     End Sub
 
-    Private Sub gridManInv_AfterRowsDeleted(ByVal sender As Object, ByVal e As System.EventArgs) Handles gridManInv.AfterRowsDeleted
+    Private Sub gridManInv_AfterRowsDeleted(ByVal sender As Object, ByVal e As System.EventArgs) Handles gridManInv.AfterRowsDeleted, gridManInv.AfterRowUpdate
         fp_Totals()
     End Sub
 
