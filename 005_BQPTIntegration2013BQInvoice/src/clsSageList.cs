@@ -145,7 +145,15 @@ namespace BQPTIntegration2013
             }
             string[] guids = BQPTMain.ff_ImportList(pApplication, Kind, records.ToArray());
             for (int i = 0; i < guids.Length; i++) Link(pConn, ids[i], guids[i]);
+            ff_Stamp(pConn, guids.Length + linked);
             return new[] { guids.Length, linked };
+        }
+
+        /// <summary>Stamps the change when records were linked or added, so that open screens read the list again.</summary>
+        private void ff_Stamp(OleDbConnection pConn, int pChanged)
+        {
+            if (StampKey != null && pChanged > 0)
+                GlbProc.gf_WriteSettings("GENERAL", StampKey, DateTime.UtcNow.ToString("yyyy-MM-dd HH:mm:ss.fff", CultureInfo.InvariantCulture), pConn);
         }
 
         private int ff_Count(OleDbConnection pConn, string pAnd, string pID)
@@ -182,8 +190,7 @@ namespace BQPTIntegration2013
                 }
                 added++;
             }
-            if (StampKey != null && added + linked > 0)
-                GlbProc.gf_WriteSettings("GENERAL", StampKey, DateTime.UtcNow.ToString("yyyy-MM-dd HH:mm:ss.fff", CultureInfo.InvariantCulture), pConn);
+            ff_Stamp(pConn, added + linked);
             return new[] { added, linked };
         }
     }

@@ -118,6 +118,7 @@ namespace BQPTIntegration2013
             }
             string[] guids = BQPTMain.ff_Import(pApplication, Kind, Fields, lines.ToArray());
             for (int i = 0; i < guids.Length; i++) Link(keys[i], guids[i]);
+            ff_Stamp(guids.Length + linked);
             return ff_Result(" sent to Sage 50: ", guids.Length, linked, left, "Not sent");
         }
 
@@ -149,8 +150,14 @@ namespace BQPTIntegration2013
                 if (why.Count > 0) left.Add(DescribeSage(lines[0]) + ": " + string.Join("; ", why) + ".");
                 else added++;
             }
-            if (Stamp != null && added + linked > 0) GlbProc.gf_WriteSettings("GENERAL", Stamp, DateTime.Now.ToUniversalTime().ToString(), Conn);
+            ff_Stamp(added + linked);
             return ff_Result(" brought in from Sage 50: ", added, linked, left, "Not brought in");
+        }
+
+        /// <summary>Stamps the change when records were linked or added, so that open screens read them again.</summary>
+        private void ff_Stamp(int pChanged)
+        {
+            if (Stamp != null && pChanged > 0) GlbProc.gf_WriteSettings("GENERAL", Stamp, DateTime.Now.ToUniversalTime().ToString(), Conn);
         }
 
         private void Begin(OleDbConnection pConn, object pApplication)
