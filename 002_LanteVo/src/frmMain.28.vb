@@ -24,6 +24,9 @@ Partial Public Class frmMain
         ' notice.
         Dim bResult As Boolean = False
         Dim sMessage As String
+        ' What a get brings in is posted and applied as the program's own screens do it.
+        BQPTIntegration2013.clsSageRecords.PostBill = AddressOf gf_PostBill
+        BQPTIntegration2013.clsSageRecords.ApplyPayment = AddressOf LanteVo.BQTimeEntry.TEData.ApplyPayment
 
         ' There is no Case Else, so a tool key not listed here does nothing. Each string must
         ' match its toolbar tool key exactly.

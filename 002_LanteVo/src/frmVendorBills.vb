@@ -6,7 +6,7 @@ Imports Infragistics.Win.UltraWinGrid
 ''' <summary>
 ''' The bills of the vendors (VendorBill): vendor, number, bill and due dates above, and below the
 ''' expense lines of the bill chosen there (an account, an amount and a memo each). Saving posts
-''' each changed bill to payables under its BillID (gf_PostAPTransaction): its lines debit their
+''' each changed bill to payables under its BillID (gf_PostBill): its lines debit their
 ''' accounts and its total, the bill's amount, credits accounts payable, due on its due date. A
 ''' bill that is paid, even in part, can't be deleted.
 ''' </summary>
@@ -140,8 +140,7 @@ Partial Public Class frmVendorBills
         Try
             For Each lRow As DataRow In la
                 Dim ldt As DataTable = ff_Lines(lRow)
-                lRow("BillAmount") = gf_PostAPTransaction(CType(lRow("BillID"), Guid), TransactionType.Bill, CDate(lRow("BillDate")), lRow("BillDueDate"), cAccountsPayable,
-                                                          0, lRow("VendorID") & "", lRow("BillNumber") & "", Nothing, "Bill " & lRow("BillNumber"), ldt)
+                lRow("BillAmount") = gf_PostBill(lRow, ldt)
                 ldt.AcceptChanges()
             Next
             fo_Data.Save(Nothing)

@@ -50,6 +50,11 @@ namespace BQPTIntegration2013
         /// <summary>The change stamp (GENERAL setting) that makes the open screens read the records again.</summary>
         protected string Stamp;
 
+        /// <summary>The program's posting of a vendor bill brought in (its VendorBill row, its lines: AccountID, Amount, Memo) to payables, as its Vendor Bills screen posts one.</summary>
+        public static Func<DataRow, DataTable, decimal> PostBill;
+        /// <summary>The program's applying of a payment brought in to the invoice it pays (connection, PayID, invoice number, amount, date), as Receive Payments applies one.</summary>
+        public static Action<OleDbConnection, string, string, decimal, DateTime> ApplyPayment;
+
         protected OleDbConnection Conn;
         private Company company;
         private readonly Dictionary<PeachwIEObj, DataTable> sage = new Dictionary<PeachwIEObj, DataTable>();
@@ -481,13 +486,16 @@ namespace BQPTIntegration2013
         protected override void FromSage(Guid pGUID, DataRow[] pLines, List<string> pWhy)
         {
             DataRow line = pLines[0];
-            string client = ProgramID(Client, F(line, 0), pWhy);
+            string client = ProgramID(Client, F(line, 0), pWhy), invoice = F(line, 6);
             object day = Date(F(line, 2), pWhy);
+            if (invoice != "" && Scalar("SELECT COUNT(*) FROM TransactionTable WHERE TransactionInvNum = ? AND PayID IS NULL", invoice) == "0")
+                pWhy.Add("the invoice " + invoice + " is not in VelroVio (get invoices first)");
             if (pWhy.Count > 0) return;
             decimal last = Query("SELECT PayID FROM Payment").Rows.Cast<DataRow>().Select(r => (r[0] + "").Trim()).Where(v => v != "" && v.All(char.IsDigit)).Select(decimal.Parse).DefaultIfEmpty(0m).Max();
-            string method = (Methods.FirstOrDefault(m => string.Equals(m[1], F(line, 3), StringComparison.OrdinalIgnoreCase)) ?? Methods.Last())[0];
-            Insert("Payment", "PayID", (last + 1).ToString("0"), "ClientID", client, "PayDate", day, "PayAmt", Amount(F(line, 5)), "PayMethod", method, "PayRef", F(line, 1),
-                "PayMemo", F(line, 6) == "" ? "" : "Invoice " + F(line, 6), "IsLegacy", 0, "PTLinkID", pGUID);
+            string method = (Methods.FirstOrDefault(m => string.Equals(m[1], F(line, 3), StringComparison.OrdinalIgnoreCase)) ?? Methods.Last())[0], id = (last + 1).ToString("0");
+            Insert("Payment", "PayID", id, "ClientID", client, "PayDate", day, "PayAmt", Amount(F(line, 5)), "PayMethod", method, "PayRef", F(line, 1),
+                "PayMemo", invoice == "" ? "" : "Invoice " + invoice, "IsLegacy", 0, "PTLinkID", pGUID);
+            if (invoice != "") ApplyPayment?.Invoke(Conn, id, invoice, Amount(F(line, 5)), (DateTime)day);
         }
 
         protected override string Describe(DataRow pRow) => "Payment " + pRow["PayID"] + " of " + pRow["ClientID"];
@@ -520,9 +528,20 @@ namespace BQPTIntegration2013
             DataRow first = pLines[0];
             string vendor = ProgramID(Vendor, F(first, 0), pWhy);
             object day = Date(F(first, 2), pWhy);
+            var lines = new DataTable();
+            lines.Columns.Add("AccountID");
+            lines.Columns.Add("Amount", typeof(decimal));
+            lines.Columns.Add("Memo");
+            foreach (DataRow line in pLines.Where(l => Amount(F(l, 6)) != 0m))
+            {
+                if (Scalar("SELECT COUNT(*) FROM AccountList WHERE AccountID = ?", F(line, 5)) == "0") pWhy.Add(F(line, 5) == "" ? "a line has no account" : "the account " + F(line, 5) + " is not in VelroVio (get accounts first)");
+                lines.Rows.Add(F(line, 5), Amount(F(line, 6)), F(line, 7));
+            }
             if (pWhy.Count > 0) return;
-            Insert("VendorBill", "BillID", Guid.NewGuid(), "VendorID", vendor, "BillNumber", F(first, 1), "BillDate", day, "BillDueDate", Date(F(first, 3), null),
+            Guid id = Guid.NewGuid();
+            Insert("VendorBill", "BillID", id, "VendorID", vendor, "BillNumber", F(first, 1), "BillDate", day, "BillDueDate", Date(F(first, 3), null),
                 "BillAmount", pLines.Sum(l => Amount(F(l, 6))), "PTLinkID", pGUID);
+            PostBill?.Invoke(Query("SELECT * FROM VendorBill WHERE BillID = ?", id).Rows[0], lines);
         }
 
         protected override string Describe(DataRow pRow) => "Bill " + pRow["BillNumber"] + " of " + pRow["VendorID"];

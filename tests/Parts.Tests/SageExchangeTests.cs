@@ -140,6 +140,7 @@ namespace Parts.Tests
         public void GetPayments_AddsTheReceiptUnderTheNextPaymentNumberOnce()
         {
             co.Exec("INSERT INTO Payment (PayID, ClientID, PayDate, PayAmt, PayMethod) VALUES ('7', 'C1', ?, 10, '2')", day);
+            co.Exec("INSERT INTO TransactionTable (TransactionID, TransactionInvNum, ClientID, TransactionInvBillAmt) VALUES (?, '2001', 'C1', 500)", Guid.NewGuid());
             SendLists();
             Enter(PeachwIEObj.peachwIEObjCashReceipts, new short[] { 0, 1, 2, 3, 5, 6 }, new[] { "C1", "8890", "03/07/2026", "Wire Transfer", "500", "2001" });
             Assert.Equal(new[] { Caption + "Payments brought in from Sage 50: 1 added.", Caption + "Payments brought in from Sage 50: 0 added." }, Get("Payment", "Payment"));
@@ -167,6 +168,7 @@ namespace Parts.Tests
         [Fact]
         public void GetBillsAndOrders_AddsThemToTheirScreensOnceAndNamesTheVendorNotKnown()
         {
+            co.Exec("INSERT INTO AccountList (AccountID, AccountName) VALUES ('60000', 'Supplies'), ('61000', 'Postage')");
             SendLists();
             Enter(PeachwIEObj.peachwIEObjPurchases, new short[] { 0, 1, 2, 3, 32, 5, 6 }, new[] { "V1", "INV-9", "03/08/2026", "04/07/2026", "2", "60000", "100" },
                 new[] { "V1", "INV-9", "03/08/2026", "04/07/2026", "2", "61000", "25.5" });

@@ -103,6 +103,12 @@ Module mdlAP
             {"CreatedOn", Date.UtcNow}, {"LastUpdated", Date.UtcNow}, {"LastUpdatedBy", gs_UserID}})
     End Sub
 
+    ''' <summary>Posts a bill (its VendorBill row) with its lines to payables under its BillID, due on its due date; returns its amount.</summary>
+    Friend Function gf_PostBill(ByVal pBill As DataRow, ByVal pdtLines As DataTable) As Decimal
+        Return gf_PostAPTransaction(CType(pBill("BillID"), Guid), TransactionType.Bill, CDate(pBill("BillDate")), pBill("BillDueDate"), cAccountsPayable,
+                                    0, pBill("VendorID") & "", pBill("BillNumber") & "", Nothing, "Bill " & pBill("BillNumber"), pdtLines)
+    End Function
+
     ''' <summary>The payables transactions of bills that are no longer in VendorBill are taken out of the books.</summary>
     Friend Sub gp_RemoveDeletedBills()
         Const ls_Gone As String = "SELECT APTransactionID FROM APTransactionTable WHERE TransactionType = ? AND APTransactionID NOT IN (SELECT BillID FROM VendorBill)"
