@@ -50,6 +50,11 @@ namespace BQPTIntegration2013
         /// <summary>The change stamp (GENERAL setting) that makes the open screens read the records again.</summary>
         protected string Stamp;
 
+        /// <summary>The program's posting of a vendor bill brought in (its VendorBill row, its lines: AccountID, Amount, Memo) to payables, as its Vendor Bills screen posts one.</summary>
+        public static Func<DataRow, DataTable, decimal> PostBill;
+        /// <summary>The program's applying of a payment brought in to the invoice it pays (connection, PayID, invoice number, amount, date), as Receive Payments applies one.</summary>
+        public static Action<OleDbConnection, string, string, decimal, DateTime> ApplyPayment;
+
         protected OleDbConnection Conn;
         private Company company;
         private readonly Dictionary<PeachwIEObj, DataTable> sage = new Dictionary<PeachwIEObj, DataTable>();
@@ -118,6 +123,7 @@ namespace BQPTIntegration2013
             }
             string[] guids = BQPTMain.ff_Import(pApplication, Kind, Fields, lines.ToArray());
             for (int i = 0; i < guids.Length; i++) Link(keys[i], guids[i]);
+            ff_Stamp(guids.Length + linked);
             return ff_Result(" sent to Sage 50: ", guids.Length, linked, left, "Not sent");
         }
 
@@ -149,8 +155,14 @@ namespace BQPTIntegration2013
                 if (why.Count > 0) left.Add(DescribeSage(lines[0]) + ": " + string.Join("; ", why) + ".");
                 else added++;
             }
-            if (Stamp != null && added + linked > 0) GlbProc.gf_WriteSettings("GENERAL", Stamp, DateTime.Now.ToUniversalTime().ToString(), Conn);
+            ff_Stamp(added + linked);
             return ff_Result(" brought in from Sage 50: ", added, linked, left, "Not brought in");
+        }
+
+        /// <summary>Stamps the change when records were linked or added, so that open screens read them again.</summary>
+        private void ff_Stamp(int pChanged)
+        {
+            if (Stamp != null && pChanged > 0) GlbProc.gf_WriteSettings("GENERAL", Stamp, DateTime.Now.ToUniversalTime().ToString(), Conn);
         }
 
         private void Begin(OleDbConnection pConn, object pApplication)
@@ -474,13 +486,16 @@ namespace BQPTIntegration2013
         protected override void FromSage(Guid pGUID, DataRow[] pLines, List<string> pWhy)
         {
             DataRow line = pLines[0];
-            string client = ProgramID(Client, F(line, 0), pWhy);
+            string client = ProgramID(Client, F(line, 0), pWhy), invoice = F(line, 6);
             object day = Date(F(line, 2), pWhy);
+            if (invoice != "" && Scalar("SELECT COUNT(*) FROM TransactionTable WHERE TransactionInvNum = ? AND PayID IS NULL", invoice) == "0")
+                pWhy.Add("the invoice " + invoice + " is not in VelroVio (get invoices first)");
             if (pWhy.Count > 0) return;
             decimal last = Query("SELECT PayID FROM Payment").Rows.Cast<DataRow>().Select(r => (r[0] + "").Trim()).Where(v => v != "" && v.All(char.IsDigit)).Select(decimal.Parse).DefaultIfEmpty(0m).Max();
-            string method = (Methods.FirstOrDefault(m => string.Equals(m[1], F(line, 3), StringComparison.OrdinalIgnoreCase)) ?? Methods.Last())[0];
-            Insert("Payment", "PayID", (last + 1).ToString("0"), "ClientID", client, "PayDate", day, "PayAmt", Amount(F(line, 5)), "PayMethod", method, "PayRef", F(line, 1),
-                "PayMemo", F(line, 6) == "" ? "" : "Invoice " + F(line, 6), "IsLegacy", 0, "PTLinkID", pGUID);
+            string method = (Methods.FirstOrDefault(m => string.Equals(m[1], F(line, 3), StringComparison.OrdinalIgnoreCase)) ?? Methods.Last())[0], id = (last + 1).ToString("0");
+            Insert("Payment", "PayID", id, "ClientID", client, "PayDate", day, "PayAmt", Amount(F(line, 5)), "PayMethod", method, "PayRef", F(line, 1),
+                "PayMemo", invoice == "" ? "" : "Invoice " + invoice, "IsLegacy", 0, "PTLinkID", pGUID);
+            if (invoice != "") ApplyPayment?.Invoke(Conn, id, invoice, Amount(F(line, 5)), (DateTime)day);
         }
 
         protected override string Describe(DataRow pRow) => "Payment " + pRow["PayID"] + " of " + pRow["ClientID"];
@@ -513,9 +528,20 @@ namespace BQPTIntegration2013
             DataRow first = pLines[0];
             string vendor = ProgramID(Vendor, F(first, 0), pWhy);
             object day = Date(F(first, 2), pWhy);
+            var lines = new DataTable();
+            lines.Columns.Add("AccountID");
+            lines.Columns.Add("Amount", typeof(decimal));
+            lines.Columns.Add("Memo");
+            foreach (DataRow line in pLines.Where(l => Amount(F(l, 6)) != 0m))
+            {
+                if (Scalar("SELECT COUNT(*) FROM AccountList WHERE AccountID = ?", F(line, 5)) == "0") pWhy.Add(F(line, 5) == "" ? "a line has no account" : "the account " + F(line, 5) + " is not in VelroVio (get accounts first)");
+                lines.Rows.Add(F(line, 5), Amount(F(line, 6)), F(line, 7));
+            }
             if (pWhy.Count > 0) return;
-            Insert("VendorBill", "BillID", Guid.NewGuid(), "VendorID", vendor, "BillNumber", F(first, 1), "BillDate", day, "BillDueDate", Date(F(first, 3), null),
+            Guid id = Guid.NewGuid();
+            Insert("VendorBill", "BillID", id, "VendorID", vendor, "BillNumber", F(first, 1), "BillDate", day, "BillDueDate", Date(F(first, 3), null),
                 "BillAmount", pLines.Sum(l => Amount(F(l, 6))), "PTLinkID", pGUID);
+            PostBill?.Invoke(Query("SELECT * FROM VendorBill WHERE BillID = ?", id).Rows[0], lines);
         }
 
         protected override string Describe(DataRow pRow) => "Bill " + pRow["BillNumber"] + " of " + pRow["VendorID"];
