@@ -56,7 +56,7 @@ namespace BQPTIntegration2013
             new clsSageList("Projects", "Project", "ProjectID", "ProjectName", "ClientID", PeachwIEObj.peachwIEObjJobs).Stamp("G_DTPROJECT").Fix("ProjectStatus", "Active"),
             new clsSageList("Activities", "Activity", "ActivityID", "ActivityDescription", "IncomeAccountID", PeachwIEObj.peachwIEObjItems, "Service").Stamp("G_DTACTIVITY").Fix("IsInActive", 0).Fix("ActivityBillable", -1),
             new clsSageList("Expense items", "Expense", "ExpID", "ExpDescription", null, PeachwIEObj.peachwIEObjItems, "Charge").Stamp("G_DTEXPENSE").Fix("IsInActive", 0),
-            new clsSageList("Accounts", "AccountList", "AccountID", "AccountName", null, PeachwIEObj.peachwIEObjAccounts).Fix("IsInActive", 0),
+            new clsSageList("Accounts", "AccountList", "AccountID", "AccountName", "AccountTypeID", PeachwIEObj.peachwIEObjAccounts).Fix("IsInActive", 0),
         };
 
         /// <summary>The list a type of the Sage 50 menu names ("Client", "Project", "Activity", "ExpenseItems", "COA"); null for the others.</summary>
@@ -183,7 +183,7 @@ namespace BQPTIntegration2013
                 {
                     cmd.Parameters.AddWithValue("?", id);
                     cmd.Parameters.AddWithValue("?", row["Name"] + "");
-                    if (Third != null) cmd.Parameters.AddWithValue("?", row["Third"] + "");
+                    if (Third != null) cmd.Parameters.AddWithValue("?", row["Third"] + "" == "" ? (object)DBNull.Value : row["Third"] + "");
                     cmd.Parameters.AddWithValue("?", new Guid(ff_GUID(row["GUID"])));
                     foreach (var f in fixedValues) cmd.Parameters.AddWithValue("?", f.Value);
                     cmd.ExecuteNonQuery();

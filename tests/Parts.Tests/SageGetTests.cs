@@ -32,5 +32,22 @@ namespace Parts.Tests
                 Assert.NotNull(co.Scalar("SELECT ParamValue FROM BQSTABLE WHERE ParamName = 'GENERAL_G_DTACTIVITY'"));
             }
         }
+
+        /// <summary>An account got from Sage 50 keeps its type, which the chart of accounts lists it under.</summary>
+        [Fact]
+        public void GetAccounts_BringsInTheirType()
+        {
+            using (var co = new TestCompany())
+            {
+                BQPTIntegrationModule.Connection = co.Conn;
+                using (new Dialogs())
+                {
+                    BQPTMain.ff_ImportList(clsSageList.OpenCompany(co.Conn), PeachwIEObj.peachwIEObjAccounts, new[] { "10500", "Petty Cash", "2" });
+                    Assert.False(BQPTIntegrationModule.GetDataFromPT("COA"));
+                }
+                BQPTIntegrationModule.Connection = null;
+                Assert.Equal("2", co.Scalar("SELECT AccountTypeID FROM AccountList WHERE AccountID = '10500' AND IsInActive = 0") + "");
+            }
+        }
     }
 }
