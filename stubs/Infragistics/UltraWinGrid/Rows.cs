@@ -263,7 +263,8 @@ namespace Infragistics.Win.UltraWinGrid
         public UltraGridRow this[int index] => Items[index];
         internal int IndexOf(UltraGridRow row) => Items.IndexOf(row);
 
-        public ColumnFiltersCollection ColumnFilters => Band.ColumnFilters;
+        /// <summary>The band's filters; an unbound grid's rows have its first band's.</summary>
+        public ColumnFiltersCollection ColumnFilters => (Band ?? Grid.DisplayLayout.Bands[0]).ColumnFilters;
         public SummaryValuesCollection SummaryValues => new SummaryValuesCollection(this);
 
         /// <summary>The rows that pass the filters.</summary>
