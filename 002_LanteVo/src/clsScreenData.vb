@@ -142,7 +142,11 @@ Friend Class clsScreenData
             gp_ExceptionHandler(ex, False, False)
             Return Nothing
         End Try
-        If pGrid IsNot Nothing Then gp_ActivateRow(pGrid, lRow)
+        If pGrid IsNot Nothing Then
+            gp_ActivateRow(pGrid, lRow)
+            ' The user goes on typing in the new line.
+            pGrid.Focus()
+        End If
         Return lRow
     End Function
 

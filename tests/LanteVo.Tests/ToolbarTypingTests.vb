@@ -9,7 +9,7 @@ Public Class ToolbarTypingTests
             Dim lf As frmSettings = frmSettings.DefInstance
             Try
                 Assert.True(ClickTool(lf, "kNewLabel"))
-                ' The key goes where the main window keeps the keyboard: its tabs of open screens.
+                ' A key that reaches the main window (here its tabs of open screens).
                 Dim lo_Tabs As TabControl = Controls(Main()).OfType(Of TabControl)().First()
                 Dim lm As Message = Message.Create(lo_Tabs.Handle, &H102, New IntPtr(AscW("C"c)), IntPtr.Zero)
                 lo_Tabs.PreProcessMessage(lm)

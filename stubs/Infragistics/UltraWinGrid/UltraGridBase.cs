@@ -644,6 +644,8 @@ namespace Infragistics.Win.UltraWinGrid
                 case UltraGridAction.EnterEditMode:
                     if (activeCell == null && activeRow != null) activeCell = FirstEditableCell(activeRow);
                     ShowActiveCell();
+                    // The cell's editor takes the focus, as the real grid's does (Mono's BeginEdit leaves it).
+                    if (View.CurrentCell != null && !View.ContainsFocus) View.Focus();
                     return View.CurrentCell != null && View.BeginEdit(true);
                 case UltraGridAction.ToggleCellSel:
                     if (activeRow == null) return false;

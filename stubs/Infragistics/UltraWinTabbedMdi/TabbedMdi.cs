@@ -59,7 +59,7 @@ namespace Infragistics.Win.UltraWinTabbedMdi
                 client.BeginInvoke((MethodInvoker)(() =>
                 {
                     if (top.IsDisposed || client.Controls.Count == 0 || client.Controls[0] != top) return;
-                    strip.SelectedIndex = children.IndexOf(top);
+                    SelectTab(children.IndexOf(top));
                 }));
         }
 
@@ -77,6 +77,16 @@ namespace Infragistics.Win.UltraWinTabbedMdi
             try { child.Activate(); }
             finally { child.Activated -= seen; }
             if (!wasActive && !activated && mdiParent.ActiveMdiChild == child) onActivated.Invoke(child, new object[] { EventArgs.Empty });
+        }
+
+        /// <summary>Shows the tab of the active child. Mono's tab control takes the focus when its tab
+        /// changes; the real tabs never do, so it is disabled meanwhile (but when it has the focus).</summary>
+        private void SelectTab(int index)
+        {
+            bool focused = strip.Focused;
+            strip.Enabled = focused;
+            try { strip.SelectedIndex = index; }
+            finally { strip.Enabled = true; }
         }
 
         /// <summary>A tab shows its window's title as it is: an "&" there marks no key.</summary>
@@ -149,7 +159,7 @@ namespace Infragistics.Win.UltraWinTabbedMdi
                 Form active = mdiParent.ActiveMdiChild;
                 if (active != null && children.Contains(active))
                 {
-                    strip.SelectedIndex = children.IndexOf(active);
+                    SelectTab(children.IndexOf(active));
                     if (active.WindowState != FormWindowState.Maximized) active.WindowState = FormWindowState.Maximized;
                 }
             }
