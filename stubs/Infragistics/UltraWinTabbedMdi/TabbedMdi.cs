@@ -77,6 +77,8 @@ namespace Infragistics.Win.UltraWinTabbedMdi
             try { child.Activate(); }
             finally { child.Activated -= seen; }
             if (!wasActive && !activated && mdiParent.ActiveMdiChild == child) onActivated.Invoke(child, new object[] { EventArgs.Empty });
+            // The window of the tab takes the keyboard; Mono leaves it on the window itself, in no control.
+            if (child.ActiveControl == null) child.SelectNextControl(null, true, true, true, false);
         }
 
         /// <summary>Shows the tab of the active child. Mono's tab control takes the focus when its tab
