@@ -37,6 +37,8 @@ Public Class AllocateTests
         Exec("INSERT INTO Activity (ActivityID, ActivityDescription, IsInActive) VALUES ('A1', 'Design', 0)")
         Exec("INSERT INTO Project (ProjectID, ProjectName, EmployeeID, ProjectStatus, BudgetID) VALUES ('P1', 'One', 'E1', 'Active', 'B1')")
         Exec("INSERT INTO Project (ProjectID, ProjectName, EmployeeID, ProjectStatus) VALUES ('P2', 'Two', 'E2', 'Active')")
+        ' The screen opens on the project it was closed on; these tests pick their own.
+        GetRegistrySettings.gf_SaveRegSetting("BQ2013", "frmAllocate", "cmbEmpPrj", "")
         Dim f As New frmAllocate
         f.Show()
         Application.DoEvents()
