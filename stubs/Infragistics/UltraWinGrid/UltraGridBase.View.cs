@@ -358,7 +358,18 @@ namespace Infragistics.Win.UltraWinGrid
                 if (c < 0 || c >= View.Columns.Count) c = View.CurrentCell != null ? View.CurrentCell.ColumnIndex : FirstVisibleColumn();
                 if (c < 0) return;
                 if (View.CurrentCell == null || View.CurrentCell.RowIndex != r || View.CurrentCell.ColumnIndex != c)
+                {
                     View.CurrentCell = View[c, r];
+                    // A click that saved a row which then moved (the rows re-sorted) leaves Mono's view
+                    // selecting the place clicked: the selection follows the current row once it is done.
+                    if (IsHandleCreated) BeginInvoke(new Action(() =>
+                    {
+                        var current = View.CurrentRow;
+                        if (current == null || current.Selected) return;
+                        View.ClearSelection();
+                        current.Selected = true;
+                    }));
+                }
             }
             catch (InvalidOperationException) { }
             finally { quiet = wasQuiet; }
