@@ -87,9 +87,10 @@ namespace BQPTIntegration2013
             return Company.OpenCompany(CompanyFile(pConn));
         }
 
-        private static string ff_GUID(object pValue)
+        /// <summary>A GUID as text to compare: upper case, without braces.</summary>
+        internal static string ff_GUID(object pValue)
         {
-            return (pValue + "").Trim('{', '}').ToUpperInvariant();
+            return (pValue + "").Trim('{', '}', ' ').ToUpperInvariant();
         }
 
         /// <summary>Sage's records of the list: GUID, ID, name and third field.</summary>
@@ -152,8 +153,13 @@ namespace BQPTIntegration2013
         /// <summary>Stamps the change when records were linked or added, so that open screens read the list again.</summary>
         private void ff_Stamp(OleDbConnection pConn, int pChanged)
         {
-            if (StampKey != null && pChanged > 0)
-                GlbProc.gf_WriteSettings("GENERAL", StampKey, DateTime.UtcNow.ToString("yyyy-MM-dd HH:mm:ss.fff", CultureInfo.InvariantCulture), pConn);
+            if (pChanged > 0) WriteStamp(pConn, StampKey);
+        }
+
+        /// <summary>Writes the change stamp (GENERAL section) pKey, when there is one, to the millisecond.</summary>
+        internal static void WriteStamp(OleDbConnection pConn, string pKey)
+        {
+            if (pKey != null) GlbProc.gf_WriteSettings("GENERAL", pKey, DateTime.UtcNow.ToString("yyyy-MM-dd HH:mm:ss.fff", CultureInfo.InvariantCulture), pConn);
         }
 
         private int ff_Count(OleDbConnection pConn, string pAnd, string pID)

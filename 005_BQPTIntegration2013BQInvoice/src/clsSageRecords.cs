@@ -105,10 +105,10 @@ namespace BQPTIntegration2013
             int linked = 0, count = Array.IndexOf(Fields, (short)32);
             foreach (DataRow row in Query(Unsent).Rows)
             {
-                DataRow same = SameColumn == null ? null : Sage(Kind).Rows.Cast<DataRow>().FirstOrDefault(r => !taken.Contains(ff_GUID(r["GUID"])) && ff_Same(F(r, SameField), row[SameColumn]));
+                DataRow same = SameColumn == null ? null : Sage(Kind).Rows.Cast<DataRow>().FirstOrDefault(r => !taken.Contains(clsSageList.ff_GUID(r["GUID"])) && ff_Same(F(r, SameField), row[SameColumn]));
                 if (same != null)
                 {
-                    taken.Add(ff_GUID(same["GUID"]));
+                    taken.Add(clsSageList.ff_GUID(same["GUID"]));
                     Link(row[Key], same["GUID"]);
                     linked++;
                     continue;
@@ -134,7 +134,7 @@ namespace BQPTIntegration2013
             HashSet<string> taken = Linked();
             int added = 0, linked = 0;
             var left = new List<string>();
-            foreach (IGrouping<string, DataRow> record in Sage(Kind).Rows.Cast<DataRow>().GroupBy(r => ff_GUID(r["GUID"])).Where(g => !taken.Contains(g.Key)))
+            foreach (IGrouping<string, DataRow> record in Sage(Kind).Rows.Cast<DataRow>().GroupBy(r => clsSageList.ff_GUID(r["GUID"])).Where(g => !taken.Contains(g.Key)))
             {
                 DataRow[] lines = record.ToArray();
                 var why = new List<string>();
@@ -162,7 +162,7 @@ namespace BQPTIntegration2013
         /// <summary>Stamps the change when records were linked or added, so that open screens read them again.</summary>
         private void ff_Stamp(int pChanged)
         {
-            if (Stamp != null && pChanged > 0) GlbProc.gf_WriteSettings("GENERAL", Stamp, DateTime.Now.ToUniversalTime().ToString(), Conn);
+            if (pChanged > 0) clsSageList.WriteStamp(Conn, Stamp);
         }
 
         private void Begin(OleDbConnection pConn, object pApplication)
@@ -192,11 +192,6 @@ namespace BQPTIntegration2013
             return pLine.Table.Columns.Contains("F" + pField) ? (pLine["F" + pField] + "").Trim() : "";
         }
 
-        private static string ff_GUID(object pValue)
-        {
-            return (pValue + "").Trim('{', '}', ' ').ToUpperInvariant();
-        }
-
         private static bool ff_Same(object pA, object pB)
         {
             return string.Equals((pA + "").Trim(), (pB + "").Trim(), StringComparison.OrdinalIgnoreCase);
@@ -204,21 +199,21 @@ namespace BQPTIntegration2013
 
         private HashSet<string> Linked()
         {
-            return new HashSet<string>(Query("SELECT PTLinkID FROM " + Table + " WHERE PTLinkID IS NOT NULL").Rows.Cast<DataRow>().Select(r => ff_GUID(r[0])));
+            return new HashSet<string>(Query("SELECT PTLinkID FROM " + Table + " WHERE PTLinkID IS NOT NULL").Rows.Cast<DataRow>().Select(r => clsSageList.ff_GUID(r[0])));
         }
 
         private void Link(object pKey, object pGUID)
         {
-            Exec("UPDATE " + Table + " SET PTLinkID = ? WHERE " + Key + " = ?", new Guid(ff_GUID(pGUID)), pKey);
+            Exec("UPDATE " + Table + " SET PTLinkID = ? WHERE " + Key + " = ?", new Guid(clsSageList.ff_GUID(pGUID)), pKey);
         }
 
         /// <summary>The Sage record of the company's record (by its link, else of the same ID); null, with a reason, when Sage has none.</summary>
         protected DataRow SageRecord(Ref pRef, object pID, List<string> pWhy)
         {
             string id = (pID + "").Trim();
-            string link = ff_GUID(Scalar("SELECT PTLinkID FROM " + pRef.Table + " WHERE " + pRef.Key + " = ?" + pRef.Where, id));
+            string link = clsSageList.ff_GUID(Scalar("SELECT PTLinkID FROM " + pRef.Table + " WHERE " + pRef.Key + " = ?" + pRef.Where, id));
             IEnumerable<DataRow> records = Sage(pRef.Kind).Rows.Cast<DataRow>();
-            DataRow record = records.FirstOrDefault(r => link != "" && ff_GUID(r["GUID"]) == link) ?? records.FirstOrDefault(r => id != "" && ff_Same(F(r, 0), id));
+            DataRow record = records.FirstOrDefault(r => link != "" && clsSageList.ff_GUID(r["GUID"]) == link) ?? records.FirstOrDefault(r => id != "" && ff_Same(F(r, 0), id));
             if (record == null) pWhy.Add(id == "" ? "it has no " + pRef.Name : "the " + pRef.Name + " " + id + " is not in Sage 50 (send " + pRef.Name + "s first)");
             return record;
         }
@@ -234,7 +229,7 @@ namespace BQPTIntegration2013
         protected string ProgramID(Ref pRef, string pSageID, List<string> pWhy)
         {
             DataRow record = Sage(pRef.Kind).Rows.Cast<DataRow>().FirstOrDefault(r => pSageID != "" && ff_Same(F(r, 0), pSageID));
-            string id = record == null ? "" : Scalar("SELECT " + pRef.Key + " FROM " + pRef.Table + " WHERE PTLinkID = ?" + pRef.Where, new Guid(ff_GUID(record["GUID"])));
+            string id = record == null ? "" : Scalar("SELECT " + pRef.Key + " FROM " + pRef.Table + " WHERE PTLinkID = ?" + pRef.Where, new Guid(clsSageList.ff_GUID(record["GUID"])));
             if (id == "" && pSageID != "") id = Scalar("SELECT " + pRef.Key + " FROM " + pRef.Table + " WHERE " + pRef.Key + " = ?" + pRef.Where, pSageID);
             if (id != "") return id;
             pWhy?.Add(pSageID == "" ? "it has no " + pRef.Name : "the " + pRef.Name + " " + pSageID + " is not in VelroVio");
