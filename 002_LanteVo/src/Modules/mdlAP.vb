@@ -113,7 +113,7 @@ Module mdlAP
     Friend Sub gp_RemoveDeletedBills()
         Const ls_Gone As String = "SELECT APTransactionID FROM APTransactionTable WHERE TransactionType = ? AND APTransactionID NOT IN (SELECT BillID FROM VendorBill)"
         clsScreenData.gf_Execute("DELETE FROM APTransactionDetails WHERE APTransactionID IN (" & ls_Gone & ")", CInt(TransactionType.Bill))
-        clsScreenData.gf_Execute("DELETE FROM APTransactionTable WHERE TransactionType = ? AND APTransactionID NOT IN (SELECT BillID FROM VendorBill)", CInt(TransactionType.Bill))
+        clsScreenData.gf_Execute("DELETE FROM APTransactionTable WHERE APTransactionID IN (" & ls_Gone & ")", CInt(TransactionType.Bill))
     End Sub
 
     ''' <summary>The lines a payables transaction debits: AccountID, Amount, Memo (a new, empty table for a new one).</summary>
