@@ -456,8 +456,7 @@ Partial Public Class frmMain
         End If
 
         dbSet()
-        sbFrmMain.Items(1).Text = Trim(gs_CoName) & " -- " & gs_DBDir.Trim & " (" & gs_LoginID & ")"
-        sbFrmMain.Items(1).ToolTipText = sbFrmMain.Items(1).Text
+        fp_ShowCompanyAndUser()
         Return li_RV
     End Function
 
