@@ -327,6 +327,9 @@ Partial Public Class frmAPDeposits
 
                     ldrCurrentRow("TransactionDate") = dtpDepositDate.Value
                     ldrCurrentRow("CreditAmount") = ldr_Deposit(i)("PayAmt")
+                    ldrCurrentRow("Ref") = ldr_Deposit(i)("Pay Ref")
+                    ldrCurrentRow("PayeeType") = ldr_Deposit(i)("DepositorType")
+                    ldrCurrentRow("PayeeID") = ldr_Deposit(i)("DepositorID")
                     ldrCurrentRow("LastUpdated") = Date.UtcNow
                     ldrCurrentRow("LastUpdatedBy") = gs_UserID
                     ldrCurrentRow.EndEdit()

@@ -29,6 +29,7 @@ Partial Public Class frmAccountRegister
     Private Sub gridRegister_InitializeLayout(ByVal sender As Object, ByVal e As InitializeLayoutEventArgs) Handles gridRegister.InitializeLayout
         With e.Layout.Bands(0)
             .Columns("AccountID").Hidden = True
+            .Columns("CreatedOn").Hidden = True
             .Columns("TransactionDate").Header.Caption = "Date"
             .Columns("TransactionType").Header.Caption = "Type"
             If Not e.Layout.ValueLists.Exists("TransactionType") Then

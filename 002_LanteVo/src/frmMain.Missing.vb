@@ -320,9 +320,11 @@ Partial Public Class frmMain
         End If
 
         Select Case e.Tool.Key
-            Case "kChartOfAccount", "kOtherRegisters", "kPrintChecks"
-                ' Registers and printing are reached from the chart of accounts.
+            Case "kChartOfAccount", "kOtherRegisters"
+                ' Registers are reached from the chart of accounts.
                 lp_ShowChild(My.Forms.frmChartOfAccounts)
+            Case "kPrintChecks"
+                lp_ShowChild(If(Application.OpenForms("frmPrintChecks"), New frmPrintChecks))
             Case "kVendorBills"
                 lp_ShowChild(If(Application.OpenForms("frmVendorBills"), New frmVendorBills))
             Case "kPayVendorBills"

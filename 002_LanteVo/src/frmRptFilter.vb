@@ -536,10 +536,15 @@ Partial Public Class frmRptFilter
         Return "Date(" & ld.Year & "," & ld.Month & "," & ld.Day & ")"
     End Function
 
-    ''' <summary>{Table.Column} = the value picked, written as its column's type asks.</summary>
+    ''' <summary>
+    ''' {Table.Column} = the value picked, written as its column's type asks. A look-up that lists a
+    ''' label beside the raw value (in a column named like the field's column) gives the raw value.
+    ''' </summary>
     Private Shared Function ff_FilterFormula(ByVal psField As String, ByVal pAll As CheckBox, ByVal pCombo As UltraCombo) As String
         If Trim(psField & "") = "" OrElse pAll.Checked OrElse pCombo.SelectedRow Is Nothing Then Return ""
         Dim lo_Value As Object = pCombo.Value
+        Dim ls_Column As String = Mid(psField, InStrRev(psField, ".") + 1)
+        If pCombo.SelectedRow.Cells.Exists(ls_Column) Then lo_Value = pCombo.SelectedRow.Cells(ls_Column).Value
         If lo_Value Is Nothing OrElse IsDBNull(lo_Value) Then Return "IsNull({" & psField & "})"
         Dim ls_Value As String
         Select Case Type.GetTypeCode(lo_Value.GetType)

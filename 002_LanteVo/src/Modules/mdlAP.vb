@@ -14,23 +14,23 @@ Module mdlAP
 #Region "Balances"
     ''' <summary>
     ''' The ledger: AccountID, TransactionDate, TransactionType (the transaction's; 0 for a payment),
-    ''' Ref, PayeeID, Memo, DebitAmount, CreditAmount. A payment received (by a method a deposit
+    ''' Ref, PayeeID, Memo, DebitAmount, CreditAmount, CreatedOn. A payment received (by a method a deposit
     ''' takes, not legacy, not deposited straight to a bank) is a debit of undeposited funds, which
-    ''' its deposit credits again.
+    ''' its deposit credits again; it keeps no time of entry (CreatedOn is empty).
     ''' </summary>
     Private Function ff_LedgerSQL() As String
         Return "SELECT APTransactionDetails.ThisAccountID AS AccountID, APTransactionDetails.TransactionDate AS TransactionDate, APTransactionTable.TransactionType AS TransactionType, " &
                "APTransactionDetails.Ref AS Ref, APTransactionDetails.PayeeID AS PayeeID, IIF(APTransactionDetails.TransactionMemo IS NULL, APTransactionTable.TransactionMemo, APTransactionDetails.TransactionMemo) AS Memo, " &
-               "APTransactionDetails.DebitAmount AS DebitAmount, APTransactionDetails.CreditAmount AS CreditAmount FROM APTransactionDetails LEFT JOIN APTransactionTable ON APTransactionDetails.APTransactionID = APTransactionTable.APTransactionID " &
+               "APTransactionDetails.DebitAmount AS DebitAmount, APTransactionDetails.CreditAmount AS CreditAmount, APTransactionDetails.CreatedOn AS CreatedOn FROM APTransactionDetails LEFT JOIN APTransactionTable ON APTransactionDetails.APTransactionID = APTransactionTable.APTransactionID " &
                "WHERE APTransactionDetails.ThisAccountID IS NOT NULL UNION ALL " &
-               "SELECT '" & cUnDepositedFundAccount & "', PayDate, 0, PayRef, ClientID, PayMemo, PayAmt, NULL FROM Payment " &
+               "SELECT '" & cUnDepositedFundAccount & "', PayDate, 0, PayRef, ClientID, PayMemo, PayAmt, NULL, NULL FROM Payment " &
                "WHERE PayMethod IN ('1','2','7','8','9','5','12','13','14') AND (IsLegacy IS NULL OR IsLegacy=0) AND APTransactionID IS NULL"
     End Function
 
-    ''' <summary>The lines booked on one account, oldest first.</summary>
+    ''' <summary>The lines booked on one account, oldest first: by date, then in the order entered (a day's payments, which keep no time of entry, first).</summary>
     Friend Function gf_AccountLedger(ByVal psAccountID As String) As DataTable
         Dim ldt As New DataTable
-        Using lda As New OleDbDataAdapter("SELECT * FROM (" & ff_LedgerSQL() & ") WHERE AccountID = ? ORDER BY TransactionDate", gf_Connection(Nothing))
+        Using lda As New OleDbDataAdapter("SELECT * FROM (" & ff_LedgerSQL() & ") WHERE AccountID = ? ORDER BY TransactionDate, CreatedOn", gf_Connection(Nothing))
             lda.SelectCommand.Parameters.AddWithValue("?", If(psAccountID, ""))
             lda.Fill(ldt)
         End Using

@@ -509,6 +509,7 @@ CREATE TABLE APTransactionTable (
   CheckID TEXT COLLATE NOCASE,
   TransactionAmount CURRENCY,
   TransactionMemo TEXT COLLATE NOCASE,
+  IsPrinted SHORT DEFAULT 0,
   CreatedOn DATETIME,
   LastUpdated DATETIME,
   LastUpdatedBy TEXT COLLATE NOCASE
