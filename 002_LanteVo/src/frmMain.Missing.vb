@@ -331,8 +331,14 @@ Partial Public Class frmMain
                 lp_ShowChild(If(Application.OpenForms("frmWriteChecks"), New frmWriteChecks))
             Case "kMakeDeposits"
                 lp_ShowChild(My.Forms.frmAPDeposits)
-            Case "kPurchaseOrder", "kViewExistingPO"
-                lp_ShowChild(New frmPO)
+            Case "kPurchaseOrder"
+                lp_ShowChild(If(Application.OpenForms("frmPO"), New frmPO))
+            Case "kViewExistingPO"
+                Dim ls_PO As String = frmPO.ff_PickOrder()
+                If ls_PO = "" Then Exit Sub
+                Dim lf_PO As frmPO = If(TryCast(Application.OpenForms("frmPO"), frmPO), New frmPO)
+                lp_ShowChild(lf_PO)
+                lf_PO.gp_ShowOrder(ls_PO)
             Case "kAccountRecon"
                 If gf_SecurityAllowOpenForm("frmAPAccountReconciliation") Then lp_ShowChild(My.Forms.frmAPAccountReconciliation)
         End Select

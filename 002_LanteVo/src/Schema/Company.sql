@@ -411,12 +411,18 @@ CREATE TABLE PurchaseOrder (
   ClientID TEXT COLLATE NOCASE
 );
 
+-- A line of a purchase order: the expense item, what it is, how many at what cost, the
+-- amount, for which project and client, and how many were received so far (Receive Items).
 CREATE TABLE PurchaseOrderDetail (
   LineID GUID COLLATE JETGUID PRIMARY KEY,
   POID TEXT COLLATE NOCASE,
+  ExpID TEXT COLLATE NOCASE,
   PODetailDesc TEXT COLLATE NOCASE,
   PODetailQty DOUBLE,
+  PODetailCost CURRENCY,
   PODetailAmt CURRENCY,
+  PODetailReceived DOUBLE DEFAULT 0,
+  ProjectID TEXT COLLATE NOCASE,
   ClientID TEXT COLLATE NOCASE
 );
 
