@@ -129,10 +129,11 @@ Partial Public Class frmPO
             lf.Controls.Add(lGrid)
             lf.Controls.Add(lOpen)
             lf.AcceptButton = lOpen
-            lGrid.DataSource = clsScreenData.gf_Query("SELECT PurchaseOrder.POID, VendorID, PODate, SUM(PODetailAmt) AS Amount, SUM(PODetailQty - PODetailReceived) AS ToReceive " &
+            lGrid.DataSource = clsScreenData.gf_Query("SELECT PurchaseOrder.POID, VendorID, PODate, SUM(PODetailAmt) AS Amount, SUM(PODetailQty - IIf(IsNull(PODetailReceived), 0, PODetailReceived)) AS ToReceive " &
                 "FROM PurchaseOrder LEFT JOIN PurchaseOrderDetail ON PurchaseOrder.POID = PurchaseOrderDetail.POID GROUP BY PurchaseOrder.POID, VendorID, PODate ORDER BY PurchaseOrder.POID")
             LanteVo.BQTimeEntry.TEData.ShowColumns(lGrid.DisplayLayout.Bands(0), "POID|" & gs_PO_Cuslabels(0) & " Number", "VendorID|" & gs_Vendor_CusLabels(0),
                 "PODate|Date", "Amount|Amount", "ToReceive|To Receive")
+            clsScreenData.gp_SetLookup(lGrid, "VendorID", "SELECT EmployeeID, EmpCompany FROM Employee WHERE isSub=-1 ORDER BY EmployeeID")
             lGrid.DisplayLayout.Override.AllowUpdate = Infragistics.Win.DefaultableBoolean.False
             AddHandler lGrid.DoubleClickRow, Sub() lf.DialogResult = DialogResult.OK
             If lf.ShowDialog() <> DialogResult.OK OrElse lGrid.ActiveRow Is Nothing Then Return ""

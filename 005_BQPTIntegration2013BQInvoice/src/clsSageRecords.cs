@@ -581,7 +581,7 @@ namespace BQPTIntegration2013
             if (pWhy.Count > 0) return;
             Insert("PurchaseOrder", "POID", F(first, 1), "VendorID", vendor, "PODate", Date(F(first, 2), null), "PTLinkID", pGUID);
             foreach (DataRow line in pLines.Where(l => F(l, 4) != "" || Amount(F(l, 7)) != 0m))
-                Insert("PurchaseOrderDetail", "LineID", Guid.NewGuid(), "POID", F(first, 1), "PODetailDesc", F(line, 4), "PODetailQty", (double)Amount(F(line, 5)), "PODetailCost", Amount(F(line, 6)), "PODetailAmt", Amount(F(line, 7)));
+                Insert("PurchaseOrderDetail", "LineID", Guid.NewGuid(), "POID", F(first, 1), "PODetailDesc", F(line, 4), "PODetailQty", (double)Amount(F(line, 5)), "PODetailCost", F(line, 6) == "" ? (decimal?)null : Amount(F(line, 6)), "PODetailAmt", Amount(F(line, 7)));
         }
 
         protected override string Describe(DataRow pRow) => "Purchase order " + pRow["POID"] + " to " + pRow["VendorID"];

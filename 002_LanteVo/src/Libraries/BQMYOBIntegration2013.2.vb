@@ -250,7 +250,7 @@ Namespace Global
             For Each lo As IDictionary(Of String, String) In pLines
                 Dim ld_Qty As Decimal = Amount(lo, "Quantity", 1D)
                 Insert("PurchaseOrderDetail", "LineID", Guid.NewGuid, "POID", ls_POID, "PODetailDesc", Field(lo, "Description"), "PODetailQty", CDbl(ld_Qty),
-                       "PODetailCost", Amount(lo, "Price"), "PODetailAmt", Amount(lo, "Amount", ld_Qty * Amount(lo, "Price")))
+                       "PODetailCost", If(Field(lo, "Price") = "", Nothing, CObj(Amount(lo, "Price"))), "PODetailAmt", Amount(lo, "Amount", ld_Qty * Amount(lo, "Price")))
             Next
             Return ls_POID
         End Function
