@@ -199,8 +199,9 @@ Partial Public Class frmMain
 
                 Try
 
-                    ' A timer control already loaded is left as it is. gi_TimerControlObject also
-                    ' blocks a second instance when IsLoaded does not find one.
+                    ' A timer control loaded as an MDI child is brought to the front by IsLoaded, one
+                    ' loaded as a window of its own below. gi_TimerControlObject also blocks a second
+                    ' instance when IsLoaded does not find one.
                     If IsLoaded("frmTimerControl", True) = True Then
                     ElseIf gi_TimerControlObject Is Nothing Then
 
@@ -241,6 +242,8 @@ Partial Public Class frmMain
                         ' leaves it Nothing and the next click tries again.
                         gi_TimerControlObject = myTimerControl
 
+                    Else
+                        gp_ShowUnownedForm(gi_TimerControlObject)
                     End If
 
                     Cursor.Current = System.Windows.Forms.Cursors.Default

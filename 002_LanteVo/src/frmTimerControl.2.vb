@@ -55,6 +55,7 @@ Partial Public Class frmTimerControl
                     Me.Owner = frmMain.DefInstance
                 Else
                     Me.Owner = Nothing
+                    gp_ShowUnownedForm(Me)
                 End If
             Case "kShowHideToolbar"
                 Dim st As Ultrawintoolbars.stateButtonTool

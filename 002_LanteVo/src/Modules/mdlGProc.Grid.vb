@@ -317,6 +317,32 @@ Partial Module mdlGProc
         piY = ff_RegInt(pForm.Name, "Top", lArea.Top + Math.Max(0, (lArea.Height - piHeight) \ 2))
     End Sub
 
+    ''' <summary>
+    ''' Shows again, at the front, a window whose owner was taken away. Mono moves such a window
+    ''' into a hidden holder window of its own, where it is seen no more though Visible: under X it
+    ''' is put back on the desktop first, through Mono's own X calls.
+    ''' </summary>
+    Public Sub gp_ShowUnownedForm(ByVal pForm As Form)
+        Const lf As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Static Or Reflection.BindingFlags.Instance
+        Dim lt_X11 As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUIX11")
+        Dim lt_Hwnd As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.Hwnd")
+        Dim lp As Point = pForm.Location
+        Try
+            If lt_X11 IsNot Nothing AndAlso lt_Hwnd IsNot Nothing AndAlso lt_X11.GetField("DisplayHandle", lf).GetValue(Nothing) <> IntPtr.Zero Then
+                Dim lo_Hwnd As Object = lt_Hwnd.GetMethod("ObjectFromHandle", lf).Invoke(Nothing, New Object() {pForm.Handle})
+                lt_X11.GetMethod("XReparentWindow", lf).Invoke(Nothing, New Object() {lt_X11.GetField("DisplayHandle", lf).GetValue(Nothing), lt_Hwnd.GetField("whole_window", lf).GetValue(lo_Hwnd), lt_X11.GetField("RootWindow", lf).GetValue(Nothing), pForm.Left, pForm.Top})
+            End If
+        Catch ex As Exception
+        End Try
+        If pForm.WindowState = FormWindowState.Minimized Then pForm.WindowState = FormWindowState.Normal
+        pForm.Hide()
+        pForm.Show()
+        pForm.Location = New Point(lp.X + 1, lp.Y)
+        pForm.Location = lp
+        pForm.BringToFront()
+        pForm.Activate()
+    End Sub
+
     Private Function ff_RegInt(ByVal psSection As String, ByVal psKey As String, ByVal piDefault As Integer) As Integer
         Dim ls As String = gf_GetRegSetting("BQ2013", psSection, psKey, "")
         Return If(IsNumeric(ls), CInt(ls), piDefault)

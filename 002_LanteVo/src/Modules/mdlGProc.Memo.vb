@@ -6,7 +6,8 @@ Imports Infragistics.Win.UltraWinToolbars
 ''' <summary>
 ''' The memo boxes (RichTextBox) and their formatting toolbar (TBSpell: kCut, kCopy, kPaste,
 ''' kUndo, kRedo, kBold, kItalics, kUnderline, kStrikeout, kLeft, kCenter, kRight, kBullet,
-''' kFontList, kFontSize, kDateTime, kNewAC, kSpell). No spelling checker is installed here.
+''' kFontList, kFontSize, kDateTime, kNewAC, kSpell). Spelling is checked by WeCantSpell.Hunspell
+''' with Debian's en_US dictionary (hunspell-en-us).
 ''' </summary>
 Partial Module mdlGProc
 
@@ -29,8 +30,7 @@ Partial Module mdlGProc
             Case "kBullet" : pRTB.SelectionBullet = Not pRTB.SelectionBullet
             Case "kDateTime" : pRTB.SelectedText = Now.ToString("g")
             Case "kNewAC" : g_objAutoComp.AddEntry(pRTB.SelectedText)
-            Case "kSpell"
-                MessageBox.Show("No spelling checker is installed.", My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Case "kSpell" : fp_SpellCheck(pRTB)
             Case "kBold", "kItalics", "kUnderline", "kStrikeout"
                 Dim li As Integer = Array.IndexOf(fa_StyleKeys, ls_Key)
                 If CType(e.Tool, StateButtonTool).Checked Then pStyle = pStyle Or fa_Styles(li) Else pStyle = pStyle And Not fa_Styles(li)
@@ -45,6 +45,57 @@ Partial Module mdlGProc
                 fp_ApplyFont(pRTB, pStyle, psFontName, piFontSize)
         End Select
         If ls_Key <> "kSpell" Then pRTB.Focus()
+    End Sub
+
+    Private Const fs_SpellDictionary As String = "/usr/share/hunspell/en_US.dic"
+    Private fo_SpellWords As WeCantSpell.Hunspell.WordList
+    Private ReadOnly fo_SpellWord As New Text.RegularExpressions.Regex("(?<![\p{L}\p{N}'])\p{L}+(?:'\p{L}+)*(?![\p{L}\p{N}])")
+
+    ''' <summary>
+    ''' Checks the memo's spelling word by word: each word the dictionary lacks is selected and shown
+    ''' with its suggestions (frmSpellCheck), and the word chosen replaces it. Says when the check is
+    ''' done, or that no word is misspelt; Cancel stops it where it is.
+    ''' </summary>
+    Private Sub fp_SpellCheck(ByVal pRTB As RichTextBox)
+        If fo_SpellWords Is Nothing Then
+            If Not IO.File.Exists(fs_SpellDictionary) Then
+                MessageBox.Show("The spelling dictionary " & fs_SpellDictionary & " is not installed.", My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Exit Sub
+            End If
+            fo_SpellWords = WeCantSpell.Hunspell.WordList.CreateFromFiles(fs_SpellDictionary)
+        End If
+        Dim lo_Ignored As New List(Of String)
+        Dim lo_ChangeAll As New Dictionary(Of String, String)
+        Dim li_Misspelt As Integer = 0
+        Dim li_Pos As Integer = 0
+        Using lf As New frmSpellCheck
+            Do
+                Dim lm As Text.RegularExpressions.Match = fo_SpellWord.Match(pRTB.Text, li_Pos)
+                If Not lm.Success Then Exit Do
+                li_Pos = lm.Index + lm.Length
+                If lo_Ignored.Contains(lm.Value) OrElse fo_SpellWords.Check(lm.Value) Then Continue Do
+                Dim ls_New As String = Nothing
+                If Not lo_ChangeAll.TryGetValue(lm.Value, ls_New) Then
+                    li_Misspelt += 1
+                    pRTB.Select(lm.Index, lm.Length)
+                    pRTB.ScrollToCaret()
+                    Select Case lf.ff_Ask(lm.Value, fo_SpellWords.Suggest(lm.Value), pRTB.FindForm)
+                        Case "" : Exit Sub
+                        Case "IgnoreAll" : lo_Ignored.Add(lm.Value)
+                        Case "Change" : ls_New = lf.txtChangeTo.Text
+                        Case "ChangeAll"
+                            ls_New = lf.txtChangeTo.Text
+                            lo_ChangeAll(lm.Value) = ls_New
+                    End Select
+                End If
+                If ls_New IsNot Nothing Then
+                    pRTB.Select(lm.Index, lm.Length)
+                    pRTB.SelectedText = ls_New
+                    li_Pos = lm.Index + ls_New.Length
+                End If
+            Loop
+        End Using
+        MessageBox.Show(If(li_Misspelt = 0, "No misspelt word was found.", "The spelling check is complete."), My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
     End Sub
 
     Private Function ff_ToolText(ByVal pTool As Object) As String
@@ -66,17 +117,25 @@ Partial Module mdlGProc
     ''' <summary>Shows the style, font and size of the memo's selection on the formatting toolbar.</summary>
     Public Sub gp_RTBSelectionChanged(ByVal sender As Object, ByVal e As EventArgs, ByVal pRTB As Object, ByVal pTB As UltraToolbarsManager)
         Dim lRTB As RichTextBox = TryCast(pRTB, RichTextBox)
-        If lRTB Is Nothing OrElse pTB Is Nothing OrElse lRTB.SelectionFont Is Nothing Then Exit Sub
+        If lRTB Is Nothing OrElse pTB Is Nothing Then Exit Sub
+        Dim lFont As Font
+        Try
+            lFont = lRTB.SelectionFont
+        Catch ex As NullReferenceException
+            ' Mono's RichTextBox fails here with the caret on a new, empty last line.
+            Exit Sub
+        End Try
+        If lFont Is Nothing Then Exit Sub
         Dim lb_Events As Boolean = pTB.EventManager.AllEventsEnabled
         pTB.EventManager.AllEventsEnabled = False
         Try
             For i As Integer = 0 To fa_StyleKeys.Length - 1
-                CType(pTB.Tools(fa_StyleKeys(i)), StateButtonTool).Checked = (lRTB.SelectionFont.Style And fa_Styles(i)) <> 0
+                CType(pTB.Tools(fa_StyleKeys(i)), StateButtonTool).Checked = (lFont.Style And fa_Styles(i)) <> 0
             Next
             Dim lo As Object = pTB.Tools("kFontList")
-            lo.Text = lRTB.SelectionFont.FontFamily.Name
+            lo.Text = lFont.FontFamily.Name
             lo = pTB.Tools("kFontSize")
-            lo.Text = CStr(CInt(lRTB.SelectionFont.SizeInPoints))
+            lo.Text = CStr(CInt(lFont.SizeInPoints))
         Catch ex As Exception
         Finally
             pTB.EventManager.AllEventsEnabled = lb_Events
