@@ -318,9 +318,11 @@ Partial Module mdlGProc
     End Sub
 
     ''' <summary>
-    ''' Shows again, at the front, a window whose owner was taken away. Mono moves such a window
-    ''' into a hidden holder window of its own, where it is seen no more though Visible: under X it
-    ''' is put back on the desktop first, through Mono's own X calls.
+    ''' Shows again, at the front and in its place, a window whose owner was taken away. Mono moves
+    ''' such a window into a hidden holder window of its own, where it is seen no more though
+    ''' Visible: under X it is put back on the desktop first, through Mono's own X calls. The window
+    ''' manager places it anew when it is shown, so it is moved back (Mono skips a move to where it
+    ''' believes the window already is).
     ''' </summary>
     Public Sub gp_ShowUnownedForm(ByVal pForm As Form)
         Const lf As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Static Or Reflection.BindingFlags.Instance
