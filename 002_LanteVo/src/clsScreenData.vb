@@ -133,8 +133,12 @@ Friend Class clsScreenData
         ' What is still in the grid's editor (the key part just typed in the last line) goes in first.
         If pGrid IsNot Nothing Then pGrid.UpdateData()
         Dim lRow As DataRow = Table.NewRow
+        Dim ls_Fill As String = ""
         For Each lCol As DataColumn In Table.PrimaryKey
-            If IsDBNull(lRow(lCol)) Then lRow(lCol) = If(lCol.DataType Is GetType(String), CObj(""), CObj(0))
+            If IsDBNull(lRow(lCol)) Then
+                lRow(lCol) = If(lCol.DataType Is GetType(String), CObj(""), CObj(0))
+                If ls_Fill = "" Then ls_Fill = lCol.ColumnName
+            End If
         Next
         Try
             Table.Rows.Add(lRow)
@@ -144,7 +148,10 @@ Friend Class clsScreenData
         End Try
         If pGrid IsNot Nothing Then
             gp_ActivateRow(pGrid, lRow)
-            ' The user goes on typing in the new line.
+            ' The user goes on typing in the new line, in the first key part left to fill (a link's
+            ' ID, not the type it starts with).
+            If ls_Fill <> "" AndAlso pGrid.ActiveRow IsNot Nothing AndAlso pGrid.DisplayLayout.Bands(0).Columns.Exists(ls_Fill) _
+               AndAlso Not pGrid.DisplayLayout.Bands(0).Columns(ls_Fill).Hidden Then pGrid.ActiveCell = pGrid.ActiveRow.Cells(ls_Fill)
             pGrid.Focus()
         End If
         Return lRow

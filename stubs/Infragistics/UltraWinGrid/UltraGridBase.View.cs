@@ -21,6 +21,15 @@ namespace Infragistics.Win.UltraWinGrid
         /// <summary>Asked before the current cell moves (row, column); false keeps it where it is.</summary>
         public Func<int, int, bool> CellChanging;
 
+        /// <summary>True while the view ends its edit because the focus leaves it.</summary>
+        public bool Leaving { get; private set; }
+
+        protected override void OnLeave(EventArgs e)
+        {
+            Leaving = true;
+            try { base.OnLeave(e); } finally { Leaving = false; }
+        }
+
         protected override bool ProcessDataGridViewKey(KeyEventArgs e) => (PreviewKey != null && PreviewKey(e)) || base.ProcessDataGridViewKey(e);
 
         protected override bool SetCurrentCellAddressCore(int columnIndex, int rowIndex, bool setAnchorCellAddress, bool validateCurrentCell, bool throughMouseClick)
@@ -39,6 +48,8 @@ namespace Infragistics.Win.UltraWinGrid
         private List<UltraGridColumn> shownColumns = new List<UltraGridColumn>();
         private readonly Dictionary<UltraGridBand, List<UltraGridColumn>> bandColumns = new Dictionary<UltraGridBand, List<UltraGridColumn>>();
         private bool layoutDirty, displayDirty, scheduled, quiet, pushing;
+        /// <summary>The cell and text of the last value the view could not take that was reported.</summary>
+        private string reportedEdit;
         /// <summary>The text a cell's editor started with, to tell whether the user changed it.</summary>
         private string editStartText;
         private const int IndentStep = 16;
@@ -77,7 +88,20 @@ namespace Infragistics.Win.UltraWinGrid
                 if (View.Columns[e.ColumnIndex] is DataGridViewCheckBoxColumn && CanEdit(c)) FireCellChange(c);
             };
             View.ColumnHeaderMouseClick += OnColumnHeaderMouseClick;
-            View.DataError += (s, e) => { e.ThrowException = false; ReportError("Unable to update the data value: " + e.Exception?.Message, e.Exception); };
+            View.DataError += (s, e) =>
+            {
+                e.ThrowException = false;
+                // Leaving the grid with a value it can't take drops the value, and a value already reported
+                // is not reported again: the box takes the focus, and Mono's view, given it back, leaves the
+                // grid again (which would report it again, and again).
+                string edit = e.RowIndex + "," + e.ColumnIndex + ":" + e.Exception?.Message;
+                bool leaving = View.Leaving;
+                if (leaving && IsHandleCreated)
+                    BeginInvoke(new Action(() => { if (View.IsCurrentCellInEditMode) { View.CancelEdit(); View.EndEdit(); } }));
+                if (leaving && edit == reportedEdit) return;
+                reportedEdit = edit;
+                ReportError("Unable to update the data value: " + e.Exception?.Message, e.Exception);
+            };
             View.CellPainting += OnCellPainting;
             View.PreviewKey = OnPreviewKey;
             View.KeyDown += (s, e) =>
@@ -764,7 +788,12 @@ namespace Infragistics.Win.UltraWinGrid
             if (row != null && row.IsFilter) return;
             if (row != activeRow)
             {
-                if (row != null && row.IsTemplate) { activeRow = row; activeCell = null; }
+                if (row != null && row.IsTemplate)
+                {
+                    activeRow = row; activeCell = null;
+                    // The rows selected before are no longer the ones worked on.
+                    if (Selected.Rows.Count > 0) { Selected.Rows.Clear(); FireAfterSelectChange(); }
+                }
                 else SetActiveRow(row, false);
             }
             var cell = CellAt(current);
@@ -773,6 +802,9 @@ namespace Infragistics.Win.UltraWinGrid
                 activeCell = cell;
                 if (FireBeforeCellActivate(cell)) FireAfterCellActivate();
             }
+            // A check box the user may not change (e.g. its column disabled on activation) takes no click
+            // or space: Mono's view toggles any that is not read-only.
+            if (cell != null && current is DataGridViewCheckBoxCell && !View.ReadOnly) current.ReadOnly = !CanEdit(cell);
         }
 
         private void OnCellClick(object sender, DataGridViewCellEventArgs e)

@@ -691,7 +691,19 @@ namespace Infragistics.Win.UltraWinGrid
         {
             var e = new ErrorEventArgs(text, ex);
             if (On(GridEventIds.Error)) Error?.Invoke(this, e);
-            if (!e.Cancel) MessageBox.Show(e.ErrorText, "Data Error", MessageBoxButtons.OK, MessageBoxIcon.Error);
+            if (e.Cancel) return;
+            // Keys the user goes on typing don't reach the box: Mono's message box fails on some letters
+            // (an 'i' where it has no Ignore button) and the program ends.
+            var noKeys = new TypedCharsFilter();
+            Application.AddMessageFilter(noKeys);
+            try { MessageBox.Show(e.ErrorText, "Data Error", MessageBoxButtons.OK, MessageBoxIcon.Error); }
+            finally { Application.RemoveMessageFilter(noKeys); }
+        }
+
+        /// <summary>Drops typed characters (Enter, Escape and Space still answer a box).</summary>
+        private sealed class TypedCharsFilter : IMessageFilter
+        {
+            public bool PreFilterMessage(ref Message m) => m.Msg == 0x102; // WM_CHAR
         }
 
         #endregion
