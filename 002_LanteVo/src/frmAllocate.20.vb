@@ -12,13 +12,4 @@ Partial Public Class frmAllocate
         Next
     End Sub
 
-    ''' <summary>
-    ''' A click on a control gives it the focus. Under Mono a RichTextBox does not take it itself, and
-    ''' leaving a grid cell being edited leaves no control focused, so what was typed into the memo
-    ''' afterwards was lost.
-    ''' </summary>
-    Private Sub txtMemo_MouseDownFocus(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles txtMemo.MouseDown
-        If Not txtMemo.Focused Then txtMemo.Focus()
-    End Sub
-
 End Class

@@ -106,6 +106,8 @@ namespace Infragistics.Win.UltraWinGrid
         internal object GetOriginalValue(UltraGridColumn column)
         {
             DataRow row = DataRow;
+            // A row being added had no value before the user's (e.g. a deposit line's amount adds all of it to the total).
+            if (column.Descriptor != null && row != null && row.RowState == DataRowState.Detached) return DBNull.Value;
             if (column.Descriptor != null && row != null && row.HasVersion(DataRowVersion.Current) && row.Table.Columns.Contains(column.Key))
                 return row[column.Key, DataRowVersion.Current];
             return GetValue(column);

@@ -73,7 +73,13 @@ namespace Infragistics.Win.UltraWinGrid
             View.CellValuePushed += OnCellValuePushed;
             View.CellFormatting += OnCellFormatting;
             View.CellBeginEdit += OnCellBeginEdit;
-            View.CellEndEdit += (s, e) => { if (displayDirty || layoutDirty) ScheduleDisplay(); };
+            View.CellEndEdit += (s, e) =>
+            {
+                if (displayDirty || layoutDirty) ScheduleDisplay();
+                // The edit ended because the user went to another control (a memo, a box beside the grid): that
+                // control takes the keys. Mono ends the edit while handing it the focus and leaves none focused.
+                if (View.Leaving && IsHandleCreated) BeginInvoke(new Action(FocusActiveControl));
+            };
             View.CellValidating += (s, e) => { if (!quiet && View.IsCurrentCellInEditMode && !FireBeforeExitEditMode()) e.Cancel = true; };
             View.EditingControlShowing += OnEditingControlShowing;
             View.CellChanging = OnViewCellChanging;
@@ -772,6 +778,13 @@ namespace Infragistics.Win.UltraWinGrid
             return UpdateMode == UpdateMode.OnUpdate || !(activeRow.Dirty || activeRow.IsAddRow) || CommitRow(activeRow);
         }
 
+        private void FocusActiveControl()
+        {
+            Control c = FindForm();
+            while (c is ContainerControl container && container.ActiveControl != null) c = container.ActiveControl;
+            if (c != null && !(c is Form) && !Contains(c) && !c.Focused && c.CanFocus) c.Focus();
+        }
+
         private void UpdateActiveRow()
         {
             if (activeRow == null) return;
@@ -796,6 +809,13 @@ namespace Infragistics.Win.UltraWinGrid
                 }
                 else SetActiveRow(row, false);
             }
+            ActivateCurrentCell();
+        }
+
+        /// <summary>The view's current cell becomes the active cell, with the activation events.</summary>
+        private void ActivateCurrentCell()
+        {
+            var current = View.CurrentCell;
             var cell = CellAt(current);
             if (cell != null && cell != activeCell)
             {
@@ -862,6 +882,9 @@ namespace Infragistics.Win.UltraWinGrid
         private void OnCellMouseDown(object sender, DataGridViewCellMouseEventArgs e)
         {
             if (e.Button == MouseButtons.Left && e.ColumnIndex >= 0) ClickRow(e.RowIndex, false);
+            // A click on the cell the view already had current (put there by code) activates it as well.
+            var current = View.CurrentCell;
+            if (!quiet && e.Button == MouseButtons.Left && current != null && current.RowIndex == e.RowIndex && current.ColumnIndex == e.ColumnIndex) ActivateCurrentCell();
         }
 
         /// <summary>A click on a row selector (Mono's view raises no CellMouseDown for it).</summary>
