@@ -629,6 +629,7 @@ namespace Infragistics.Win.UltraWinGrid
         {
             var cell = CellAt(e.RowIndex, e.ColumnIndex);
             if (cell == null || !CanEdit(cell)) e.Cancel = true;
+            else reportedEdit = null;
         }
 
         private void OnEditingControlShowing(object sender, DataGridViewEditingControlShowingEventArgs e)
