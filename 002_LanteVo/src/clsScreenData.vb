@@ -174,6 +174,10 @@ Friend Class clsScreenData
                 pGrid.UpdateData()
             End If
             gp_cnGlobal(True)
+            ' A row still in an edit that a bound control began (a memo written in while it was open) is ended, so it is written too.
+            For Each lRow As DataRow In Table.Rows
+                If lRow.HasVersion(DataRowVersion.Proposed) Then lRow.EndEdit()
+            Next
             fo_Adapter.Update(Table)
             Return True
         Catch ex As OleDbException When ex.ErrorCode = -2147467259

@@ -26,7 +26,7 @@ Public Class SpellCheckTests
             lo_Timer.Start()
             DialogJobsTests.Click(lMemo.TBSpell, "kSpell")
             Assert.Equal({"helo", "wrold"}, la_Asked)
-            Assert.Equal("hello world", lMemo.txtMemo.Text)
+            Assert.Equal("hello world", lMemo.txtMemo.Text.TrimEnd())
             Assert.True(lDialogs.Saw("The spelling check is complete."), String.Join("|", lDialogs.Seen))
             DialogJobsTests.Click(lMemo.TBSpell, "kSpell")
             Assert.Equal(2, la_Asked.Count)

@@ -89,6 +89,8 @@ Partial Module mdlGProc
                     End Select
                 End If
                 If ls_New IsNot Nothing Then
+                    ' Focused, so the screens that mirror only the user's edits (the floating memo) take it.
+                    pRTB.Focus()
                     pRTB.Select(lm.Index, lm.Length)
                     pRTB.SelectedText = ls_New
                     li_Pos = lm.Index + ls_New.Length
