@@ -32,7 +32,11 @@ Public Class SpellCheckTests
             Assert.Equal(2, la_Asked.Count)
             Assert.True(lDialogs.Saw("No misspelt word was found."), String.Join("|", lDialogs.Seen))
             lMemo.Close()
+            ' The corrected memo is saved, so the screen closes without asking (and no later test finds it open).
+            DialogJobsTests.Click(lClient.TB, "kSave")
+            Assert.Contains("hello world", CStr(gf_ExecuteQueryScalar("SELECT ClientMemo FROM Client WHERE ClientID = 'C1'", cnGlobal, True)))
             lClient.Close()
+            Assert.True(lClient.IsDisposed, String.Join("|", lDialogs.Seen))
         End Using
     End Sub
 
