@@ -18,6 +18,8 @@ Friend Class clsScreenData
     Friend ReadOnly Table As DataTable
     ''' <summary>Values a record added to the table starts with (e.g. the parent's key).</summary>
     Friend ReadOnly Defaults As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
+    ''' <summary>True when the last ConfirmClose saved the record (the answer was Yes).</summary>
+    Friend ConfirmSaved As Boolean
 
     ''' <summary>psSQL selects from one table; its ? placeholders take pa_Values in order.</summary>
     Friend Sub New(ByVal psTableName As String, ByVal psSQL As String, ByVal ParamArray pa_Values() As Object)
@@ -285,10 +287,12 @@ Friend Class clsScreenData
             Catch ex As Exception
             End Try
         End If
+        ConfirmSaved = False
         If Not HasChanges Then Return True
         Select Case MessageBox.Show("Save the changes?", My.Resources.ApplicationName, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
             Case DialogResult.Yes
-                Return Save(Nothing)
+                ConfirmSaved = Save(Nothing)
+                Return ConfirmSaved
             Case DialogResult.No
                 Table.RejectChanges()
                 Return True

@@ -97,8 +97,10 @@ Partial Public Class frmProject
     Private Sub lp_Show(ByVal psProjectID As String)
         If fo_Data.Table.Rows.Count > 0 AndAlso String.Equals(fo_Data.Table.Rows(0)("ProjectID") & "", psProjectID, StringComparison.OrdinalIgnoreCase) Then Exit Sub
         If Not fo_Data.ConfirmClose(gridProjectInfo) Then Exit Sub
-        fs_NewID = ""
+        If Not fo_Data.ConfirmSaved Then fs_NewID = ""
         fo_Data.Fill(psProjectID)
+        ' A project that the answer to the question saved shows in the list as saved, as Save makes it.
+        If fo_Data.ConfirmSaved Then lp_Saved()
     End Sub
 
     Private Sub gridProject_AfterRowActivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles gridProject.AfterRowActivate
@@ -143,8 +145,8 @@ Partial Public Class frmProject
     Public Sub cmdNew_Click()
         If Not TB.Tools("kNew").SharedProps.Enabled Then Exit Sub
         If Not fo_Data.ConfirmClose(gridProjectInfo) Then Exit Sub
-        ' A new project that the answer to the question saved joins the list, as Save makes it.
-        If fs_NewID <> "" AndAlso fo_Data.Table.Rows.Count > 0 Then lp_Saved()
+        ' A project that the answer to the question saved shows in the list as saved, as Save makes it.
+        If fo_Data.ConfirmSaved Then lp_Saved()
         fo_Data.Table.Clear()
         fo_Data.Table.AcceptChanges()
         Dim lRow As DataRow = fo_Data.AddRecord(gridProjectInfo, gs_Project_CusLabels(0) & " ID")

@@ -193,6 +193,7 @@ Partial Public Class frmTimerControl
                 Case "EMPLOYEEID"
                     fp_FillProjectOrActivity("EmployeeID", CStr(e.Cell.Value))
                 Case "DESCRIPTION"
+                    txtDescription.Text = e.Cell.Value & ""
                     fp_FillProjectOrActivity("Description", CStr(e.Cell.Value))
             End Select
         End With

@@ -75,6 +75,18 @@ Public Class AllocationAndTimerPanelTests
     End Sub
 
     <Fact>
+    Public Sub TimerPanel_ADescriptionTypedInTheGridIsLoggedWithItsTime()
+        Using d As New Dialogs()
+            Dim lPanel As frmTimerControl = OpenPanel(1)
+            lPanel.gridTimer.Rows(0).Activate()
+            lPanel.gridTimer.Rows(0).Cells("Description").Value = "Typed in the panel"
+            DialogJobsTests.Click(lPanel.TB, "kLog")
+            Assert.Equal("1", MainWindow.Scalar("SELECT COUNT(*) FROM TimeEntry WHERE TEDescription = ?", "Typed in the panel"))
+            DialogJobsTests.ClosePanel(lPanel, d)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TimerPanel_ATimerClosedWhileItsCellIsEditedLeavesTheGrid()
         Using d As New Dialogs() With {.Answer = AddressOf DialogJobsTests.Yes}
             Dim lPanel As frmTimerControl = OpenPanel(2)

@@ -8,11 +8,13 @@ Public Class ScreenFocusTests
             AllocateTests.Open().Close()
             Menu("kAllocateUnits")
             Dim f As frmAllocate = Application.OpenForms.OfType(Of frmAllocate)().Single()
+            WaitFor(Function() f.ContainsFocus)
             Assert.True(f.ContainsFocus)
             AllocateTests.Pick(f, "P1")
             Assert.True(ClickTool(f, "kAddNew"))
             Dim grid As DataGridView = f.gridEmployeeProjectData.Controls.OfType(Of DataGridView)().Single()
             Assert.True(grid.IsCurrentCellInEditMode)
+            WaitFor(Function() grid.ContainsFocus)
             Assert.True(grid.ContainsFocus)
         End Using
     End Sub
@@ -22,6 +24,7 @@ Public Class ScreenFocusTests
         TestCompany.Open()
         Menu("mnuCustomLabel")
         Assert.True(ClickTool(frmSettings.DefInstance, "kNewLabel"))
+        WaitFor(Function() frmSettings.DefInstance.gridLabels.ContainsFocus)
         Assert.True(frmSettings.DefInstance.gridLabels.ContainsFocus)
     End Sub
 
