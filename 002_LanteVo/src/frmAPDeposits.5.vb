@@ -400,6 +400,7 @@ Partial Public Class frmAPDeposits
             Dim lForm As New frmSelectReport
             lForm.fs_CallingForm = "FRMAPDEPOSITS"
             lForm.ShowDialog()
+            lForm.Dispose()
             lForm = Nothing
             ' An empty path means no report was chosen in the dialog, so nothing prints.
             If gs_SelectedRptPath = "" Then

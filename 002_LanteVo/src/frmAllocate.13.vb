@@ -108,6 +108,7 @@ Partial Public Class frmAllocate
 					.fs_CallingForm = "FRMALLOCATE"
 					.fs_Flag = SelectiaRptName
 					.ShowDialog()
+					.Dispose()
 				End With
 				tmpForm = Nothing
 

@@ -79,6 +79,7 @@ Partial Public Class frmAllocate
                         End If
                     End If
                 End If
+                lfrmGen.Dispose()
             End If
 
             ' The chart is rebuilt from the grid, as after a delete, so it shows the pasted lines.

@@ -452,6 +452,7 @@ Partial Public Class frmChartOfAccounts
                     fdt_BSAccountBalance = gf_AccountBalanceDataTable()
                     fp_PopulateGrid()
                 End If
+                .Dispose()
             End With
         Catch ex As Exception
 

@@ -191,6 +191,7 @@ Partial Public Class frmChartOfAccounts
                 ' The old ID is prefilled from the active row when there is one.
                 If Not Me.gridChartOfAccounts.ActiveRow Is Nothing Then dlgChange.cmbOldID.Value = Me.gridChartOfAccounts.ActiveRow.Cells("AccountID").Text
                 dlgChange.ShowDialog()
+                dlgChange.Dispose()
 
             Case "kReconcile"
                 If gb_HasAPLicense = False And gb_InEvalMode = False Then

@@ -56,6 +56,7 @@ Partial Public Class frmMain
                lFrmExportToLedesMainWiz.ExportTo = BQInvoicesToLedesExportWiz2013.frmBilllQuickInvoicesToLedesExportMainWiz.ExportFormat.OriginalFormat
             End If
             lFrmExportToLedesMainWiz.StartWizard("BQ2013", "SOFTWARE\BRINOMEX\BQ2013\", gsHelpFilePath)
+            lFrmExportToLedesMainWiz.Dispose()
             lFrmExportToLedesMainWiz = Nothing
 
          Case "mnuAboutLedes"

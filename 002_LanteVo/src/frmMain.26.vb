@@ -585,6 +585,8 @@ Partial Public Class frmMain
                             frmPhasedInv.ConnectString = gs_ConnectString
                             frmPhasedInv.FormBackColor = gc_FormColor
                             frmPhasedInv.LaunchMe(True, gb_SecurityOn, gs_UserID, "BQ2013", "SOFTWARE\BQE\BQ2013\", gsHelpFilePath)
+                            frmPhasedInv.Dispose()
+                            mfrmPrjJrnl.Dispose()
                             frmPhasedInv = Nothing
 
                         Catch ex As Exception

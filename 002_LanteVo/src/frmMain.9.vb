@@ -396,6 +396,7 @@ Partial Public Class frmMain
                         fSSDB.upsize = True
                         fSSDB.Type = "SQL"
                         fSSDB.ShowDialog()
+                        fSSDB.Dispose()
                         ' Open forms are already closed at this point. A cancelled or failed
                         ' dialog leaves the user with no forms open.
                         If Not fSSDB.success Then
@@ -502,6 +503,7 @@ Partial Public Class frmMain
                     Dim fLogin As New frmLogin
                     Dim ls_PreviousUser As String = gs_UserID
                     fLogin.ShowDialog()
+                    fLogin.Dispose()
 
                     If Not fLogin.LoginSuccess Then
                         ' The navigator handler is invoked here only while frmNavCompany is

@@ -114,6 +114,7 @@ Partial Public Class frmMain
                 Dim lf_Select As New frmSelectReport
                 lf_Select.fs_CallingForm = "FRMMAIN"
                 lf_Select.ShowDialog()
+                lf_Select.Dispose()
                 lf_Select = Nothing
                 ' An empty path means no report was chosen.
                 If gs_SelectedRptPath <> "" Then lp_PrintReport(gs_SelectedRptPath)
@@ -238,6 +239,7 @@ Partial Public Class frmMain
                     End Select
                 End With
                 lf_Change.ShowDialog()
+                lf_Change.Dispose()
         End Select
     End Sub
 
@@ -534,6 +536,7 @@ Partial Public Class frmMain
         lf_SSDB.NewDatabase = True
         lf_SSDB.Type = ps_Type
         lf_SSDB.ShowDialog()
+        lf_SSDB.Dispose()
         If Not lf_SSDB.success Then Return 2
         If Not gf_OpenSQLCompany() Then Return 2
         gp_GetCompanyInfo(False)
@@ -555,6 +558,7 @@ Partial Public Class frmMain
         lf_SSDB.upsize = False
         lf_SSDB.Type = ps_Type
         lf_SSDB.ShowDialog()
+        lf_SSDB.Dispose()
         If lf_SSDB.success AndAlso gf_OpenSQLCompany() Then
             gp_GetCompanyInfo(False)
             lp_CheckHomeCurrency(ls_Currency)

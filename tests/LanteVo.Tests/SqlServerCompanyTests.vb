@@ -185,9 +185,7 @@ Public Class SqlServerCompanyTests
                 Exec("DELETE FROM RecurringSchedules")
                 Exec("INSERT INTO RecurringSchedules (TransactionID, EmployeeID, ProjectID, StartDate, ProcessCounter, RecurOption, RecurValue, RecurInterval, isInActive) VALUES (?, 'SUPERVISOR', 'P1', ?, 0, 1, 0, 7, 0)", Guid.NewGuid(), pd)
                 Main().tmrRecurring.Enabled = True
-                Do While Main().tmrRecurring.Enabled
-                    Application.DoEvents()
-                Loop
+                WaitFor(Function() Not Main().tmrRecurring.Enabled)
                 Application.DoEvents()
                 Return Application.OpenForms.OfType(Of frmRecurringSchedule)().Any()
             End Function

@@ -236,6 +236,7 @@ Friend Class frmSetupWizard
         lp_ShowPage(0)
         If pbModal Then
             If TypeOf pParent Is IWin32Window Then ShowDialog(CType(pParent, IWin32Window)) Else ShowDialog()
+            Dispose()
         Else
             Show()
         End If
