@@ -52,7 +52,7 @@ Partial Public Class frmCompany
                     ' The name, address and closing date the program shows come from here.
                     gp_GetCompanyInfo(False)
                     frmMain.fp_ShowCompanyAndUser()
-                    For Each lf As frmNavRole In frmMain.DefInstance.MdiChildren.OfType(Of frmNavRole)()
+                    For Each lf As frmNavRole In Application.OpenForms.OfType(Of frmNavRole)()
                         lf.lblCompanyName.Text = gs_CoName
                     Next
                     gp_ShowConfirmMessage(gs_Company_CusLabels(0) & " information saved.", False, True)
