@@ -372,6 +372,27 @@ Friend Class clsScreenData
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Shows the rows as a list the user ticks: a column SEL (a check box, each row ticked or not to
+    ''' start with) that alone may be changed, and the listed columns ("Key|Caption", SEL's among them).
+    ''' </summary>
+    Friend Shared Sub gp_ShowTickList(ByVal pGrid As UltraGrid, ByVal pdt As DataTable, ByVal pbTicked As Boolean, ByVal ParamArray pa_Columns() As String)
+        pdt.Columns.Add("SEL", GetType(Boolean))
+        For Each lRow As DataRow In pdt.Rows
+            lRow("SEL") = pbTicked
+        Next
+        pdt.AcceptChanges()
+        pGrid.DataSource = pdt
+        With pGrid.DisplayLayout
+            LanteVo.BQTimeEntry.TEData.ShowColumns(.Bands(0), pa_Columns)
+            For Each lCol As UltraGridColumn In .Bands(0).Columns
+                If lCol.Key <> "SEL" Then lCol.CellActivation = Activation.NoEdit
+            Next
+            .Bands(0).Columns("SEL").Style = ColumnStyle.CheckBox
+            .AutoFitStyle = AutoFitStyle.ResizeAllColumns
+        End With
+    End Sub
+
     ''' <summary>Writes the grid's rows to a spreadsheet file and opens it, as the main menu's export does.</summary>
     Friend Shared Sub gp_Export(ByVal pForm As Form, ByVal pGrid As UltraGrid)
         Dim ls_Sheet As String = gp_SendToExcel(pGrid)

@@ -10,6 +10,9 @@ Option Explicit On
 Partial Public Class frmPO
     Inherits System.Windows.Forms.Form
 
+    ''' <summary>The vendors an order's VendorID is looked up in.</summary>
+    Private Const cs_VendorLookup As String = "SELECT EmployeeID, EmpCompany FROM Employee WHERE isSub=-1 ORDER BY EmployeeID"
+
     ''' <summary>What the screen is used for: writing orders or receiving their items.</summary>
     Public Enum FormRole
         CREATE = 0
@@ -52,7 +55,7 @@ Partial Public Class frmPO
             fo_PO.gp_PrepareGrid(gridPO, "MYOBLinkID")
             LanteVo.BQTimeEntry.TEData.ShowColumns(gridPO.DisplayLayout.Bands(0), "POID|" & gs_PO_Cuslabels(0) & " Number", "VendorID|" & gs_Vendor_CusLabels(0),
                 "PODate|Date", "ClientID|" & gs_Client_CusLabels(0))
-            clsScreenData.gp_SetLookup(gridPO, "VendorID", "SELECT EmployeeID, EmpCompany FROM Employee WHERE isSub=-1 ORDER BY EmployeeID")
+            clsScreenData.gp_SetLookup(gridPO, "VendorID", cs_VendorLookup)
             clsScreenData.gp_SetLookup(gridPO, "ClientID", "SELECT ClientID, ClientCompany FROM Client ORDER BY ClientID")
             fo_Lines = New clsScreenData("PurchaseOrderDetail", "SELECT * FROM PurchaseOrderDetail WHERE POID=?", "")
             fo_Lines.Table.Columns.Add("Remaining", GetType(Double), "ISNULL(PODetailQty, 0) - ISNULL(PODetailReceived, 0)")
@@ -133,7 +136,7 @@ Partial Public Class frmPO
                 "FROM PurchaseOrder LEFT JOIN PurchaseOrderDetail ON PurchaseOrder.POID = PurchaseOrderDetail.POID GROUP BY PurchaseOrder.POID, VendorID, PODate ORDER BY PurchaseOrder.POID")
             LanteVo.BQTimeEntry.TEData.ShowColumns(lGrid.DisplayLayout.Bands(0), "POID|" & gs_PO_Cuslabels(0) & " Number", "VendorID|" & gs_Vendor_CusLabels(0),
                 "PODate|Date", "Amount|Amount", "ToReceive|To Receive")
-            clsScreenData.gp_SetLookup(lGrid, "VendorID", "SELECT EmployeeID, EmpCompany FROM Employee WHERE isSub=-1 ORDER BY EmployeeID")
+            clsScreenData.gp_SetLookup(lGrid, "VendorID", cs_VendorLookup)
             lGrid.DisplayLayout.Override.AllowUpdate = Infragistics.Win.DefaultableBoolean.False
             AddHandler lGrid.DoubleClickRow, Sub() lf.DialogResult = DialogResult.OK
             If lf.ShowDialog() <> DialogResult.OK OrElse lGrid.ActiveRow Is Nothing Then Return ""

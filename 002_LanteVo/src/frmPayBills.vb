@@ -34,23 +34,17 @@ Partial Public Class frmPayBills
         txtCheckNo.Text = LanteVo.BQTimeEntry.TEData.NextNumber(cnGlobal, "APTransactionTable", "CheckID")
         Dim ldt As DataTable = clsScreenData.gf_Query("SELECT BillID, VendorID, BillNumber, BillDate, BillDueDate, BillAmount, BillPaidAmount FROM VendorBill " &
                                                       "WHERE BillAmount > BillPaidAmount ORDER BY BillDueDate, VendorID")
-        ldt.Columns.Add("SEL", GetType(Boolean))
         ldt.Columns.Add("Pay", GetType(Decimal))
         For Each lRow As DataRow In ldt.Rows
-            lRow("SEL") = False
             lRow("Pay") = CDec(lRow("BillAmount")) - CDec(lRow("BillPaidAmount"))
         Next
-        ldt.AcceptChanges()
-        gridBills.DataSource = ldt
-        With gridBills.DisplayLayout
-            LanteVo.BQTimeEntry.TEData.ShowColumns(.Bands(0), "SEL|Pay", "VendorID|" & gs_Vendor_CusLabels(0), "BillNumber|Bill Number", "BillDate|Bill Date",
-                "BillDueDate|Due Date", "BillAmount|Amount", "BillPaidAmount|Paid", "Pay|Payment")
-            For Each lCol As UltraGridColumn In .Bands(0).Columns
-                If lCol.Key <> "SEL" AndAlso lCol.Key <> "Pay" Then lCol.CellActivation = Activation.NoEdit
-                If lCol.Key = "BillAmount" OrElse lCol.Key = "BillPaidAmount" OrElse lCol.Key = "Pay" Then lCol.Format = "N2"
+        clsScreenData.gp_ShowTickList(gridBills, ldt, False, "SEL|Pay", "VendorID|" & gs_Vendor_CusLabels(0), "BillNumber|Bill Number", "BillDate|Bill Date",
+            "BillDueDate|Due Date", "BillAmount|Amount", "BillPaidAmount|Paid", "Pay|Payment")
+        With gridBills.DisplayLayout.Bands(0)
+            .Columns("Pay").CellActivation = Activation.AllowEdit
+            For Each ls As String In New String() {"BillAmount", "BillPaidAmount", "Pay"}
+                .Columns(ls).Format = "N2"
             Next
-            .Bands(0).Columns("SEL").Style = ColumnStyle.CheckBox
-            .AutoFitStyle = AutoFitStyle.ResizeAllColumns
         End With
     End Sub
 

@@ -1,8 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports Infragistics.Win.UltraWinGrid
-
 ''' <summary>
 ''' Print Checks: the checks written from a bank account (Write Checks and Pay Vendor Bills:
 ''' APTransactionTable types 1 and 4 that credit the account) that are not printed yet, under the
@@ -32,22 +30,9 @@ Partial Public Class frmPrintChecks
         Dim ldt As DataTable = clsScreenData.gf_Query("SELECT APTransactionID, CheckID, TransactionDate, PayeeID, TransactionAmount, TransactionMemo FROM APTransactionTable " &
                                                       "WHERE TransactionType IN (?, ?) AND ParentAccountID = ? AND (IsPrinted IS NULL OR IsPrinted = 0) ORDER BY CreatedOn",
                                                       CInt(TransactionType.Check), CInt(TransactionType.BillPayment), cmbBankAccount.Value & "")
-        ldt.Columns.Add("SEL", GetType(Boolean))
-        For Each lRow As DataRow In ldt.Rows
-            lRow("SEL") = True
-        Next
-        ldt.AcceptChanges()
-        gridChecks.DataSource = ldt
-        With gridChecks.DisplayLayout
-            LanteVo.BQTimeEntry.TEData.ShowColumns(.Bands(0), "SEL|Print", "CheckID|" & gs_Company_CusLabels(21) & " #", "TransactionDate|Date",
-                "PayeeID|Payee", "TransactionAmount|Amount", "TransactionMemo|Memo")
-            For Each lCol As UltraGridColumn In .Bands(0).Columns
-                If lCol.Key <> "SEL" Then lCol.CellActivation = Activation.NoEdit
-            Next
-            .Bands(0).Columns("SEL").Style = ColumnStyle.CheckBox
-            .Bands(0).Columns("TransactionAmount").Format = "N2"
-            .AutoFitStyle = AutoFitStyle.ResizeAllColumns
-        End With
+        clsScreenData.gp_ShowTickList(gridChecks, ldt, True, "SEL|Print", "CheckID|" & gs_Company_CusLabels(21) & " #", "TransactionDate|Date",
+            "PayeeID|Payee", "TransactionAmount|Amount", "TransactionMemo|Memo")
+        gridChecks.DisplayLayout.Bands(0).Columns("TransactionAmount").Format = "N2"
     End Sub
 
     Private Sub cmbBankAccount_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbBankAccount.ValueChanged
