@@ -214,7 +214,7 @@ namespace BQPTIntegration2013
             string link = clsSageList.ff_GUID(Scalar("SELECT PTLinkID FROM " + pRef.Table + " WHERE " + pRef.Key + " = ?" + pRef.Where, id));
             IEnumerable<DataRow> records = Sage(pRef.Kind).Rows.Cast<DataRow>();
             DataRow record = records.FirstOrDefault(r => link != "" && clsSageList.ff_GUID(r["GUID"]) == link) ?? records.FirstOrDefault(r => id != "" && ff_Same(F(r, 0), id));
-            if (record == null) pWhy.Add(id == "" ? "it has no " + pRef.Name : "the " + pRef.Name + " " + id + " is not in Sage 50 (send " + pRef.Name + "s first)");
+            if (record == null) pWhy.Add(id == "" ? "it has no " + pRef.Name : "the " + pRef.Name + " " + id + " is not in Sage 50 (send " + (pRef.Name.EndsWith("y") ? pRef.Name.TrimEnd('y') + "ies" : pRef.Name + "s") + " first)");
             return record;
         }
 

@@ -85,13 +85,13 @@ namespace Parts.Tests
         }
 
         [Fact]
-        public void SendTimeAndExpenses_SendsEachEntryOnceAndNamesTheEmployeeSageLacks()
+        public void SendTimeAndExpenses_SendsEachEntryOnceAndNamesTheRecordsSageLacks()
         {
             co.Exec("INSERT INTO TimeEntry (TEID, EmployeeID, ProjectID, ActivityID, TEDate, TEHours, TEBillRate, TEDescription, TEBill) VALUES (?, ?, 'P1', 'ACT01', ?, 2.5, 80, 'Survey', -1)", Guid.NewGuid(), "E1", day);
-            co.Exec("INSERT INTO TimeEntry (TEID, EmployeeID, ProjectID, ActivityID, TEDate, TEHours, TEBillRate, TEDescription, TEBill) VALUES (?, ?, 'P1', 'ACT01', ?, 1, 80, 'Visit', 0)", Guid.NewGuid(), "E9", day);
+            co.Exec("INSERT INTO TimeEntry (TEID, EmployeeID, ProjectID, ActivityID, TEDate, TEHours, TEBillRate, TEDescription, TEBill) VALUES (?, ?, 'P1', 'ACT09', ?, 1, 80, 'Visit', 0)", Guid.NewGuid(), "E9", day);
             co.Exec("INSERT INTO ExpenseLog (ELID, EmployeeID, ProjectID, ExpID, ELDate, ElUnits, ELCost, ELMarkup, ELChgAmt, ELDescription, ELBillable) VALUES (?, 'E1', 'P1', 'EXP01', ?, 3, 10, 20, 36, 'Prints', -1)", Guid.NewGuid(), day);
             SendLists();
-            string refused = NL + "Not sent:" + NL + "Time entry of 03/02/2026 by E9: the employee E9 is not in Sage 50 (send employees first).";
+            string refused = NL + "Not sent:" + NL + "Time entry of 03/02/2026 by E9: the employee E9 is not in Sage 50 (send employees first); the activity ACT09 is not in Sage 50 (send activities first).";
             Assert.Equal(new[] { Caption + "Time entries sent to Sage 50: 1 added." + refused, Caption + "Expenses sent to Sage 50: 1 added.",
                 Caption + "Time entries sent to Sage 50: 0 added." + refused, Caption + "Expenses sent to Sage 50: 0 added." }, Send("TE", "EL", "TE", "EL"));
             Assert.Equal(new[] { "E1|03/02/2026|C1|P1|ACT01|2.5|80|200|Survey|Billable" }, Fields(PeachwIEObj.peachwIEObjTimeTickets, 0, 1, 2, 3, 4, 5, 6, 7, 8, 9));

@@ -388,7 +388,7 @@ Partial Module mdlGProc
 
     ''' <summary>Shows a confirmation in the main window's status bar ("" clears it); pbBeep also sounds.</summary>
     Public Sub gp_ShowConfirmMessage(ByVal psMessage As String, ByVal pbBeep As Boolean, ByVal pbStatusBar As Boolean)
-        If pbBeep AndAlso psMessage <> "" Then Media.SystemSounds.Asterisk.Play()
+        If pbBeep AndAlso psMessage <> "" Then Beep()
         Dim lMain As frmMain = TryCast(Application.OpenForms("frmMain"), frmMain)
         If lMain Is Nothing Then Exit Sub
         Try
