@@ -180,7 +180,9 @@ Friend Class clsScreenData
             For Each lRow As DataRow In Table.Rows
                 If lRow.HasVersion(DataRowVersion.Proposed) Then lRow.EndEdit()
             Next
-            fo_Adapter.Update(Table)
+            ' A line whose key the grid refused still holds AddLine's "" there: it is not written until the user corrects it.
+            fo_Adapter.Update(Table.Rows.Cast(Of DataRow)().Where(Function(r) r.RowState <> DataRowState.Added OrElse
+                Not Table.PrimaryKey.Any(Function(c) c.DataType Is GetType(String) AndAlso (r(c) & "") = "")).ToArray())
             Return True
         Catch ex As OleDbException When ex.ErrorCode = -2147467259
             MessageBox.Show("The record could not be saved: its ID is already used." & vbCrLf & ex.Message, My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)

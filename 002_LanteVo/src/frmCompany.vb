@@ -51,10 +51,6 @@ Partial Public Class frmCompany
                 If fo_Data.Save(Nothing) Then
                     ' The name, address and closing date the program shows come from here.
                     gp_GetCompanyInfo(False)
-                    frmMain.fp_ShowCompanyAndUser()
-                    For Each lf As frmNavRole In Application.OpenForms.OfType(Of frmNavRole)()
-                        lf.lblCompanyName.Text = gs_CoName
-                    Next
                     gp_ShowConfirmMessage(gs_Company_CusLabels(0) & " information saved.", False, True)
                 End If
             Case "kClose"

@@ -31,6 +31,8 @@ Public Class frmEntryLogBase
     Private fda_Entries As OleDbDataAdapter
     Private fdt_Entries As DataTable
     Private fdt_Emp, fdt_Proj, fdt_Items As DataTable
+    Private fo_ItemList As Func(Of OleDbConnection, DataTable)
+    Private fd_ListsLoaded As Date
     Private fb_SelfOnly As Boolean
     Private fs_Loaded As String = ""
 
@@ -55,9 +57,8 @@ Public Class frmEntryLogBase
         fo_ViewBy.Text = gs_Employee_CusLabels(0)
         fo_TimeFrame.Text = "This Week"
         fp_ShowFrameDates()
-        fdt_Emp = TEData.EmployeeList(cnGlobal, fb_SelfOnly)
-        fdt_Proj = TEData.ProjectList(cnGlobal)
-        fdt_Items = pItemList(cnGlobal)
+        fo_ItemList = pItemList
+        fp_FillLists()
         fp_FillViewCombo()
         If TEData.InList(fdt_Emp, "EmployeeID", gs_UserID) Then fo_Emp.Value = gs_UserID
         CType(fo_TB.Tools("kAutoRefresh"), StateButtonTool).Checked = True
@@ -69,6 +70,24 @@ Public Class frmEntryLogBase
     Private Function fp_ByProject() As Boolean
         Return fo_ViewBy.Text = gs_Project_CusLabels(0)
     End Function
+
+    ''' <summary>Reads the employee, project and item lists the screen offers.</summary>
+    Private Sub fp_FillLists()
+        fdt_Emp = TEData.EmployeeList(cnGlobal, fb_SelfOnly)
+        fdt_Proj = TEData.ProjectList(cnGlobal)
+        fdt_Items = fo_ItemList(cnGlobal)
+        fd_ListsLoaded = Now
+    End Sub
+
+    ''' <summary>Coming back to the screen, the lists are read again when others changed them.</summary>
+    Private Sub frmEntryLogBase_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+        If fo_ItemList Is Nothing OrElse {g_dtEmployee, g_dtProject, g_dtActivity, g_dtExpense}.Max() <= fd_ListsLoaded Then Exit Sub
+        Dim lo_Value As Object = fo_Emp.Value
+        fp_FillLists()
+        fp_FillViewCombo()
+        fo_Emp.Value = lo_Value
+        fp_ValueLists(fo_Grid.DisplayLayout)
+    End Sub
 
     Private Sub fp_FillViewCombo()
         fo_EmpLabel.Text = fo_ViewBy.Text & ":"
@@ -249,13 +268,18 @@ Public Class frmEntryLogBase
     Private Sub gridEntries_InitializeLayout(ByVal sender As Object, ByVal e As InitializeLayoutEventArgs) Handles fo_Grid.InitializeLayout
         Dim lo_Band As UltraGridBand = e.Layout.Bands(0)
         fp_LayoutColumns(lo_Band)
-        TEData.KeyValueList(e.Layout, lo_Band, "EmployeeID", fdt_Emp, "EmployeeID")
-        TEData.KeyValueList(e.Layout, lo_Band, "ProjectID", fdt_Proj, "ProjectID")
-        TEData.KeyValueList(e.Layout, lo_Band, fs_ItemColumn, fdt_Items, fs_ItemColumn)
+        fp_ValueLists(e.Layout)
         TEData.ApprovalValueList(e.Layout, lo_Band)
         e.Layout.Override.AllowAddNew = AllowAddNew.TemplateOnBottom
         e.Layout.Override.SelectTypeRow = SelectType.Extended
         e.Layout.AutoFitStyle = AutoFitStyle.ResizeAllColumns
+    End Sub
+
+    Private Sub fp_ValueLists(ByVal pLayout As UltraGridLayout)
+        If pLayout.Bands.Count = 0 Then Exit Sub
+        TEData.KeyValueList(pLayout, pLayout.Bands(0), "EmployeeID", fdt_Emp, "EmployeeID")
+        TEData.KeyValueList(pLayout, pLayout.Bands(0), "ProjectID", fdt_Proj, "ProjectID")
+        TEData.KeyValueList(pLayout, pLayout.Bands(0), fs_ItemColumn, fdt_Items, fs_ItemColumn)
     End Sub
 
     ''' <summary>Submitted and approved entries are not changed.</summary>

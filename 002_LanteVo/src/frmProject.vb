@@ -150,7 +150,10 @@ Partial Public Class frmProject
         fo_Data.Table.Clear()
         fo_Data.Table.AcceptChanges()
         Dim lRow As DataRow = fo_Data.AddRecord(gridProjectInfo, gs_Project_CusLabels(0) & " ID")
-        If lRow IsNot Nothing Then fs_NewID = CStr(lRow("ProjectID"))
+        If lRow Is Nothing Then Exit Sub
+        fs_NewID = CStr(lRow("ProjectID"))
+        ' The list no longer stands on a project: clicking any, the one shown before too, shows it.
+        gridProject.ActiveRow = Nothing
     End Sub
 
     Private Sub lp_Save()

@@ -63,8 +63,15 @@ Public Class GridFaultsTests
             Next
             Assert.True(ClickTool(lf, "kSave"))
             Assert.Empty(d.Seen)
+            ' A line with E1 again is refused, and the line is not stored blank.
+            Assert.True(ClickTool(lf, "kNew"))
+            Assert.True(lf.gridControl.PerformAction(UltraGridAction.EnterEditMode))
+            Type(lf.gridControl, "E1")
+            Assert.True(ClickTool(lf, "kSave"))
+            Assert.True(d.Saw("constrained to be unique"))
         End Using
         Assert.Equal("2", Scalar("SELECT COUNT(*) FROM ProjectControl WHERE ProjectID = 'P1' AND ControlType = 1 AND ControlID IN ('E1', 'E2')"))
+        Assert.Equal("2", Scalar("SELECT COUNT(*) FROM ProjectControl"))
     End Sub
 
     ''' <summary>Make Deposits on a new company with bank account 1010, income account 40000 and, when asked, a $100 payment received.</summary>

@@ -41,10 +41,14 @@ Public Class NewRecordListsTests
     End Function
 
     <Fact>
-    Public Sub EmployeeAddedOnTheEmployeesScreen_IsOfferedByTheTimeCard()
-        AddOnScreen("mnuViewEmployee", frmEmp.DefInstance, frmEmp.DefInstance.gridEmp, "E9", "EmpFName")
+    Public Sub EmployeeAddedOnTheEmployeesScreen_IsOfferedByTheOpenTimeCard()
         Menu("mnuSheetView")
+        AddOnScreen("mnuViewEmployee", frmEmp.DefInstance, frmEmp.DefInstance.gridEmp, "E9", "EmpFName")
+        ' Back to the time card, its filter and its grid offer the new employee.
+        Menu("mnuSheetView")
+        WaitFor(Function() Listed(frmTimeCard.DefInstance.cmbEmp.DataSource, "EmployeeID").Contains("E9"))
         Assert.Contains("E9", Listed(frmTimeCard.DefInstance.cmbEmp.DataSource, "EmployeeID"))
+        Assert.Equal({"E9"}, CType(frmTimeCard.DefInstance.gridTE.DisplayLayout.Bands(0).Columns("EmployeeID").ValueList, Infragistics.Win.ValueList).Items.Select(Function(i) i.DisplayText))
     End Sub
 
     <Fact>
@@ -81,8 +85,12 @@ Public Class NewRecordListsTests
             ld.Answer = RecordScreenTests.Reply("P8")
             Assert.True(ClickTool(lf, "kNew"))
             Assert.True(ld.Saw("Save the changes?"))
+            ' P9, listed, is clicked after New: the question comes again and P9 is shown.
+            Assert.True(clsScreenData.gf_FindRow(lf.gridProject, "ProjectID", "P9"))
+            Assert.Equal(2, ld.Seen.Where(Function(s) s.Contains("Save the changes?")).Count())
         End Using
-        Assert.True(clsScreenData.gf_FindRow(lf.gridProject, "ProjectID", "P9"))
+        Assert.Equal("P9", lf.gridProjectInfo.Rows(0).Cells("ProjectID").Value)
+        Assert.Equal("1", Scalar("SELECT COUNT(*) FROM Project WHERE ProjectID = 'P8'"))
     End Sub
 
     <Fact>

@@ -75,6 +75,7 @@ Public Class SetupWizardTests
         Next
         Assert.Equal("1", Scalar("SELECT COUNT(*) FROM Company"))
         Assert.Equal("Firm & Co", Scalar("SELECT CompanyName FROM Company"))
+        Assert.StartsWith("Firm & Co -- ", Main().sbFrmMain.Items(1).Text)
         Assert.Equal("CASH", Scalar("SELECT ParamValue FROM BQSTABLE WHERE ParamName = 'AP_REPORT_BASIS'"))
     End Sub
 

@@ -93,6 +93,11 @@ Partial Module mdlMain
                                          lo_Run.ExitThread()
                                      End Sub
         System.Windows.Forms.Application.Run(lo_Run)
+        ' The windows still open (a timer panel of its own) go with the run, as under Windows,
+        ' while the display is still there rather than in the finalizer after it has gone.
+        For li_Form As Integer = System.Windows.Forms.Application.OpenForms.Count - 1 To 0 Step -1
+            System.Windows.Forms.Application.OpenForms(li_Form).Dispose()
+        Next
     End Sub
 
     '*******************************************************************************

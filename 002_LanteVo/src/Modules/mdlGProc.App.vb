@@ -18,6 +18,7 @@ Partial Module mdlGProc
     ''' Reads the company's name, address, phone, fax, e-mail and closing date from the Company
     ''' table (columns CompanyName, Address1, Address2, City, State, Zip, Phone, Fax, Email,
     ''' ClosingDate); missing columns, or a company with no row yet (a new one), leave "".
+    ''' The status bar and the open navigators show the name read.
     ''' </summary>
     Public Sub gp_GetCompanyInfo(ByVal pbShowErrors As Boolean)
         Try
@@ -31,6 +32,10 @@ Partial Module mdlGProc
         Catch ex As Exception
             If pbShowErrors Then gp_ExceptionHandler(ex)
         End Try
+        frmMain.fp_ShowCompanyAndUser()
+        For Each lf As frmNavRole In Application.OpenForms.OfType(Of frmNavRole)()
+            lf.lblCompanyName.Text = gs_CoName
+        Next
     End Sub
 
     ''' <summary>
