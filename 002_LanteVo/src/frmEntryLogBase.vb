@@ -275,6 +275,7 @@ Public Class frmEntryLogBase
         e.Layout.AutoFitStyle = AutoFitStyle.ResizeAllColumns
     End Sub
 
+    ''' <summary>The grid offers the employees, projects and items read.</summary>
     Private Sub fp_ValueLists(ByVal pLayout As UltraGridLayout)
         If pLayout.Bands.Count = 0 Then Exit Sub
         TEData.KeyValueList(pLayout, pLayout.Bands(0), "EmployeeID", fdt_Emp, "EmployeeID")
