@@ -563,15 +563,17 @@ namespace Infragistics.Win.UltraWinToolbars
     /// A toolbar takes a letter only with Alt (Alt+mnemonic), as the real one never takes the
     /// keyboard (Mono's strips take any letter the focused control leaves). A button is clicked
     /// without making the strip Mono's keyboard capture, which a tool that closes the screen would
-    /// leave pointing at a disposed strip.
+    /// leave pointing at a disposed strip. Mono offers the letter to every strip of the main window,
+    /// those of hidden screens and of tabs behind too: only a shown strip of the screen in front takes it.
     /// </summary>
     internal sealed class Toolbar : ToolStrip
     {
         protected override bool ProcessMnemonic(char charCode)
         {
-            if ((ModifierKeys & Keys.Alt) == 0) return false;
+            Form form = FindForm();
+            if ((ModifierKeys & Keys.Alt) == 0 || !Visible || form?.MdiParent != null && form.MdiParent.ActiveMdiChild != form) return false;
             foreach (ToolStripItem item in Items)
-                if (item is ToolStripButton && item.Enabled && item.Available && IsMnemonic(charCode, item.Text)) { item.PerformClick(); return true; }
+                if (item is ToolStripButton && item.Enabled && item.Available && IsMnemonic(charCode, item.Text ?? "")) { item.PerformClick(); return true; }
             return base.ProcessMnemonic(charCode);
         }
     }
