@@ -28,6 +28,18 @@ Public Class ScreenFocusTests
         Assert.True(frmSettings.DefInstance.gridLabels.ContainsFocus)
     End Sub
 
+    <Fact>
+    Public Sub ClosingTheScreenInFront_LeavesTheKeyboardInTheScreenBehind()
+        Using d As New Dialogs()
+            TestCompany.Open()
+            Menu("mnuSettingsCompany")
+            Menu("mnuViewClient")
+            Assert.True(ClickTool(frmClient.DefInstance, "kClose"))
+            WaitFor(Function() frmCompany.DefInstance.ContainsFocus)
+            Assert.True(frmCompany.DefInstance.ContainsFocus)
+        End Using
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Using d As New Dialogs()
             CloseWindows()

@@ -81,13 +81,16 @@ namespace Infragistics.Win.UltraWinTabbedMdi
             if (child.ActiveControl == null) child.SelectNextControl(null, true, true, true, false);
         }
 
-        /// <summary>Shows the tab of the active child. Mono's tab control takes the focus when its tab
-        /// changes; the real tabs never do, so it is disabled meanwhile (but when it has the focus).</summary>
-        private void SelectTab(int index)
+        /// <summary>Shows the tab of the active child.</summary>
+        private void SelectTab(int index) => Quietly(() => strip.SelectedIndex = index);
+
+        /// <summary>Changes the tabs. Mono's tab control takes the focus when its tab changes, a tab
+        /// removed included; the real tabs never do, so it is disabled meanwhile (but when it has the focus).</summary>
+        private void Quietly(Action change)
         {
             bool focused = strip.Focused;
             strip.Enabled = focused;
-            try { strip.SelectedIndex = index; }
+            try { change(); }
             finally { strip.Enabled = true; }
         }
 
@@ -98,6 +101,20 @@ namespace Infragistics.Win.UltraWinTabbedMdi
         {
             int i = children.IndexOf((Form)sender);
             if (i >= 0 && i < strip.TabPages.Count) strip.TabPages[i].Text = TabText((Form)sender);
+        }
+
+        /// <summary>A child maximized before it is first shown keeps the size of a normal window in Mono
+        /// (the others are maximized by Mono as they open over a maximized one): the only child is laid
+        /// out maximized once it has been shown.</summary>
+        private void OnChildShown(object sender, EventArgs e)
+        {
+            var child = (Form)sender;
+            child.BeginInvoke((MethodInvoker)(() =>
+            {
+                if (!enabled || child.IsDisposed || children.Count != 1 || children[0] != child || child.WindowState != FormWindowState.Maximized) return;
+                child.WindowState = FormWindowState.Normal;
+                child.WindowState = FormWindowState.Maximized;
+            }));
         }
 
         private void OnChildClosed(object sender, FormClosedEventArgs e)
@@ -141,13 +158,17 @@ namespace Infragistics.Win.UltraWinTabbedMdi
                         children.Add(child);
                         child.TextChanged += OnChildTextChanged;
                         child.FormClosed += OnChildClosed;
+                        child.Shown += OnChildShown;
                     }
-                while (strip.TabPages.Count > children.Count) strip.TabPages.RemoveAt(strip.TabPages.Count - 1);
-                for (int i = 0; i < children.Count; i++)
+                Quietly(() =>
                 {
-                    if (i >= strip.TabPages.Count) strip.TabPages.Add(new TabPage());
-                    strip.TabPages[i].Text = TabText(children[i]);
-                }
+                    while (strip.TabPages.Count > children.Count) strip.TabPages.RemoveAt(strip.TabPages.Count - 1);
+                    for (int i = 0; i < children.Count; i++)
+                    {
+                        if (i >= strip.TabPages.Count) strip.TabPages.Add(new TabPage());
+                        strip.TabPages[i].Text = TabText(children[i]);
+                    }
+                });
                 if (client == null)
                     foreach (Control c in mdiParent.Controls)
                         if (c is MdiClient mc) { client = mc; client.Layout += OnClientLayout; }
