@@ -77,6 +77,7 @@ Partial Public Class frmActivity
 
     Private Sub frmActivity_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If fo_Data IsNot Nothing AndAlso Not fo_Data.ConfirmClose(gridActivity) Then e.Cancel = True
+        If fo_Data IsNot Nothing AndAlso fo_Data.ConfirmSaved Then lp_Stamp()
     End Sub
 
 End Class

@@ -157,6 +157,7 @@ Public Class frmBudgetEstimateBase
     Private Sub frmBudgetEstimateBase_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If fo_Expense Is Nothing Then Exit Sub
         If Not fo_Service.ConfirmClose(fo_ServiceGrid) OrElse Not fo_Expense.ConfirmClose(fo_ExpenseGrid) Then e.Cancel = True
+        If fo_Service.ConfirmSaved OrElse fo_Expense.ConfirmSaved Then fd_Loaded = fp_Stamp()
     End Sub
 
 End Class

@@ -63,6 +63,7 @@ Partial Public Class frmCompany
         clsScreenData.gp_WriteBoxes(Me)
         Me.BindingContext(fo_Data.Table).EndCurrentEdit()
         If Not fo_Data.ConfirmClose(Nothing) Then e.Cancel = True
+        If fo_Data.ConfirmSaved Then gp_GetCompanyInfo(False)
     End Sub
 
 End Class

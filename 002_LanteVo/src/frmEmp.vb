@@ -76,7 +76,7 @@ Partial Public Class frmEmp
             Case "kNew"
                 cmdNew_Click()
             Case "kSave"
-                lp_Save()
+                If fo_Data.Save(gridEmp) Then lp_Saved()
             Case "kDelete"
                 If fo_Data.DeleteSelected(gridEmp, gs_Employee_CusLabels(0) & "s") Then lp_Stamp()
             Case "kRefresh"
@@ -100,8 +100,8 @@ Partial Public Class frmEmp
         If lRow IsNot Nothing Then fs_NewID = CStr(lRow("EmployeeID"))
     End Sub
 
-    Private Sub lp_Save()
-        If Not fo_Data.Save(gridEmp) Then Exit Sub
+    ''' <summary>After the employees are saved: a new one goes to the quick add, and the other screens read them again.</summary>
+    Private Sub lp_Saved()
         If fs_NewID <> "" Then gs_NewlyAddedRecord = fs_NewID
         fs_NewID = ""
         lp_Stamp()
@@ -130,6 +130,7 @@ Partial Public Class frmEmp
     Private Sub frmEmp_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If f_FloatingMemo IsNot Nothing AndAlso Not f_FloatingMemo.IsDisposed Then f_FloatingMemo.Close()
         If fo_Data IsNot Nothing AndAlso Not fo_Data.ConfirmClose(gridEmp) Then e.Cancel = True
+        If fo_Data IsNot Nothing AndAlso fo_Data.ConfirmSaved Then lp_Saved()
     End Sub
 
 End Class

@@ -77,6 +77,7 @@ Partial Public Class frmExpense
 
     Private Sub frmExpense_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If fo_Data IsNot Nothing AndAlso Not fo_Data.ConfirmClose(gridExpense) Then e.Cancel = True
+        If fo_Data IsNot Nothing AndAlso fo_Data.ConfirmSaved Then lp_Stamp()
     End Sub
 
 End Class

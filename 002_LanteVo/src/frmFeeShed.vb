@@ -115,6 +115,7 @@ Partial Public Class frmFeeShed
     Private Sub frmFeeShed_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If fo_Detail Is Nothing Then Exit Sub
         If Not fo_Data.ConfirmClose(gridFS) OrElse Not fo_Detail.ConfirmClose(gridFSDetail) Then e.Cancel = True
+        If fo_Data.ConfirmSaved OrElse fo_Detail.ConfirmSaved Then lp_Stamp()
     End Sub
 
 End Class

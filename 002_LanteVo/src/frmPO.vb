@@ -202,6 +202,7 @@ Partial Public Class frmPO
     Private Sub frmPO_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If fo_Lines Is Nothing Then Exit Sub
         If Not fo_PO.ConfirmClose(gridPO) OrElse Not fo_Lines.ConfirmClose(ff_Grid) Then e.Cancel = True
+        If fo_PO.ConfirmSaved OrElse fo_Lines.ConfirmSaved Then lp_Stamp()
     End Sub
 
 End Class

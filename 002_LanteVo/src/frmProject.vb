@@ -284,6 +284,7 @@ Partial Public Class frmProject
     Private Sub frmProject_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If f_FloatingMemo IsNot Nothing AndAlso Not f_FloatingMemo.IsDisposed Then f_FloatingMemo.Close()
         If Not fo_Data.ConfirmClose(gridProjectInfo) Then e.Cancel = True
+        If fo_Data.ConfirmSaved Then lp_Saved()
     End Sub
 
 End Class

@@ -90,11 +90,7 @@ Partial Public Class frmProjectCenter
         If f_FloatingMemo IsNot Nothing AndAlso Not f_FloatingMemo.IsDisposed Then f_FloatingMemo.txtMemo_LostFocus(Nothing, Nothing)
         Select Case e.Tool.Key
             Case "kSave"
-                If fo_Data.Save(gridProjectInfo) Then
-                    g_dtProject = Now
-                    fd_Loaded = g_dtProject
-                    ff_WriteSettings("GENERAL", "G_DTPROJECT", Now.ToUniversalTime)
-                End If
+                If fo_Data.Save(gridProjectInfo) Then lp_Stamp()
             Case "kRefresh"
                 lp_Show(fs_ProjectID)
             Case "kMemo"
@@ -115,6 +111,14 @@ Partial Public Class frmProjectCenter
     Private Sub frmProjectCenter_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If f_FloatingMemo IsNot Nothing AndAlso Not f_FloatingMemo.IsDisposed Then f_FloatingMemo.Close()
         If fo_Data IsNot Nothing AndAlso Not fo_Data.ConfirmClose(gridProjectInfo) Then e.Cancel = True
+        If fo_Data IsNot Nothing AndAlso fo_Data.ConfirmSaved Then lp_Stamp()
+    End Sub
+
+    ''' <summary>Tells the other screens (and users) that the projects changed.</summary>
+    Private Sub lp_Stamp()
+        g_dtProject = Now
+        fd_Loaded = g_dtProject
+        ff_WriteSettings("GENERAL", "G_DTPROJECT", Now.ToUniversalTime)
     End Sub
 
 End Class

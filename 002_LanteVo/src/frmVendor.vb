@@ -123,6 +123,7 @@ Partial Public Class frmVendor
     Private Sub frmVendor_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If f_FloatingMemo IsNot Nothing AndAlso Not f_FloatingMemo.IsDisposed Then f_FloatingMemo.Close()
         If fo_Data IsNot Nothing AndAlso Not fo_Data.ConfirmClose(gridVendor) Then e.Cancel = True
+        If fo_Data IsNot Nothing AndAlso fo_Data.ConfirmSaved Then lp_Stamp()
     End Sub
 
 End Class

@@ -52,6 +52,24 @@ Public Class NewRecordListsTests
     End Sub
 
     <Fact>
+    Public Sub ActivitySavedByAnsweringYesOnClosing_IsOfferedByTheOpenTimeCard()
+        Menu("mnuSheetView")
+        Menu("mnuViewActivity")
+        Dim lf As frmActivity = frmActivity.DefInstance
+        Using ld As New Dialogs() With {.Answer = RecordScreenTests.Reply("A1")}
+            Assert.True(ClickTool(lf, "kNew"))
+            lf.gridActivity.ActiveRow.Cells("ActivityDescription").Value = "Consulting"
+            Assert.True(ClickTool(lf, "kClose"))
+            Assert.True(ld.Saw("Save the changes?"))
+        End Using
+        ' Back on the time card, a line's list offers the code.
+        Menu("mnuSheetView")
+        Dim lo_List As Func(Of String()) = Function() CType(frmTimeCard.DefInstance.gridTE.DisplayLayout.Bands(0).Columns("ActivityID").ValueList, Infragistics.Win.ValueList).Items.Select(Function(i) i.DisplayText).ToArray()
+        WaitFor(Function() lo_List().Contains("A1"))
+        Assert.Equal({"A1"}, lo_List())
+    End Sub
+
+    <Fact>
     Public Sub ClientAddedOnTheClientsScreen_IsListedToMergeInto()
         AddOnScreen("mnuViewClient", frmClient.DefInstance, frmClient.DefInstance.gridClient, "C9", "ClientCompany")
         Assert.Contains("C9", MergeInto(frmClient.DefInstance))
