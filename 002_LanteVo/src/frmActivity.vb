@@ -61,6 +61,7 @@ Partial Public Class frmActivity
                 If fo_Data.DeleteSelected(gridActivity, gs_ActivityCode_CusLabels(0) & " codes") Then lp_Stamp()
             Case "kRefresh"
                 If fo_Data.ConfirmClose(gridActivity) Then fo_Data.Fill() : fd_Loaded = Now
+                If fo_Data.ConfirmSaved Then lp_Stamp()
             Case "Export"
                 clsScreenData.gp_Export(Me, gridActivity)
             Case "kClose"

@@ -78,7 +78,9 @@ Public Class frmBudgetEstimateBase
 
     ''' <summary>Shows the lines of the header (after asking to save the lines shown).</summary>
     Private Sub lp_Show(ByVal psID As String)
-        If Not fo_Service.ConfirmClose(fo_ServiceGrid) OrElse Not fo_Expense.ConfirmClose(fo_ExpenseGrid) Then
+        Dim lb_Confirmed As Boolean = fo_Service.ConfirmClose(fo_ServiceGrid) AndAlso fo_Expense.ConfirmClose(fo_ExpenseGrid)
+        If fo_Service.ConfirmSaved OrElse fo_Expense.ConfirmSaved Then fd_Loaded = fp_Stamp()
+        If Not lb_Confirmed Then
             fb_Loading = True
             fo_ID.Value = fs_ID
             fb_Loading = False

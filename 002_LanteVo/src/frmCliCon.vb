@@ -65,6 +65,7 @@ Partial Public Class frmCliCon
                 If fo_Data.DeleteSelected(grdCliCon, gs_ClientContact_CusLabels(0) & "s") Then lp_Stamp()
             Case "kRefresh"
                 If fo_Data.ConfirmClose(grdCliCon) Then fo_Data.Fill() : fd_Loaded = Now
+                If fo_Data.ConfirmSaved Then lp_Stamp()
             Case "Excel"
                 clsScreenData.gp_Export(Me, grdCliCon)
             Case "kClose"

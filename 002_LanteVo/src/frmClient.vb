@@ -78,6 +78,7 @@ Partial Public Class frmClient
                 If fo_Data.DeleteSelected(gridClient, gs_Client_CusLabels(0) & "s") Then lp_Stamp()
             Case "kRefresh"
                 If fo_Data.ConfirmClose(gridClient) Then fo_Data.Fill() : fd_Loaded = Now
+                If fo_Data.ConfirmSaved Then lp_Stamp()
             Case "Excel"
                 clsScreenData.gp_Export(Me, gridClient)
             Case "kMemo"
@@ -105,6 +106,7 @@ Partial Public Class frmClient
     ''' <summary>Merges clients into one (frmClientMerge) and reads the clients again when it did.</summary>
     Private Sub lp_Merge()
         If Not fo_Data.ConfirmClose(gridClient) Then Exit Sub
+        If fo_Data.ConfirmSaved Then lp_Stamp()
         Dim lf As New frmClientMerge
         lf.ShowDialog()
         If lf.ClientsMerged Then

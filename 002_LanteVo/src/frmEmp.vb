@@ -81,6 +81,7 @@ Partial Public Class frmEmp
                 If fo_Data.DeleteSelected(gridEmp, gs_Employee_CusLabels(0) & "s") Then lp_Stamp()
             Case "kRefresh"
                 If fo_Data.ConfirmClose(gridEmp) Then fo_Data.Fill() : fd_Loaded = Now
+                If fo_Data.ConfirmSaved Then lp_Saved()
             Case "Excel"
                 clsScreenData.gp_Export(Me, gridEmp)
             Case "kMemo"

@@ -61,6 +61,7 @@ Partial Public Class frmExpense
                 If fo_Data.DeleteSelected(gridExpense, gs_ExpenseCode_CusLabels(0) & " codes") Then lp_Stamp()
             Case "kRefresh"
                 If fo_Data.ConfirmClose(gridExpense) Then fo_Data.Fill() : fd_Loaded = Now
+                If fo_Data.ConfirmSaved Then lp_Stamp()
             Case "Export"
                 clsScreenData.gp_Export(Me, gridExpense)
             Case "kClose"

@@ -69,6 +69,7 @@ Partial Public Class frmFeeSchedExp
     Private Sub lp_ShowDetail()
         If fo_Detail Is Nothing Then Exit Sub
         If Not fo_Detail.ConfirmClose(gridFSExpDetail) Then Exit Sub
+        If fo_Detail.ConfirmSaved Then lp_Stamp()
         fo_Detail.Defaults("FSExpID") = fs_Current()
         fo_Detail.Fill(fs_Current())
     End Sub
@@ -94,7 +95,9 @@ Partial Public Class frmFeeSchedExp
                     lp_ShowDetail()
                 End If
             Case "kRefresh"
-                If fo_Data.ConfirmClose(gridFSExp) AndAlso fo_Detail.ConfirmClose(gridFSExpDetail) Then
+                Dim lb_Confirmed As Boolean = fo_Data.ConfirmClose(gridFSExp) AndAlso fo_Detail.ConfirmClose(gridFSExpDetail)
+                If fo_Data.ConfirmSaved OrElse fo_Detail.ConfirmSaved Then lp_Stamp()
+                If lb_Confirmed Then
                     fo_Data.Fill()
                     fd_Loaded = Now
                     lp_ShowDetail()

@@ -69,6 +69,7 @@ Partial Public Class frmFeeShed
     Private Sub lp_ShowDetail()
         If fo_Detail Is Nothing Then Exit Sub
         If Not fo_Detail.ConfirmClose(gridFSDetail) Then Exit Sub
+        If fo_Detail.ConfirmSaved Then lp_Stamp()
         fo_Detail.Defaults("FSID") = fs_Current()
         fo_Detail.Fill(fs_Current())
     End Sub
@@ -94,7 +95,9 @@ Partial Public Class frmFeeShed
                     lp_ShowDetail()
                 End If
             Case "kRefresh"
-                If fo_Data.ConfirmClose(gridFS) AndAlso fo_Detail.ConfirmClose(gridFSDetail) Then
+                Dim lb_Confirmed As Boolean = fo_Data.ConfirmClose(gridFS) AndAlso fo_Detail.ConfirmClose(gridFSDetail)
+                If fo_Data.ConfirmSaved OrElse fo_Detail.ConfirmSaved Then lp_Stamp()
+                If lb_Confirmed Then
                     fo_Data.Fill()
                     fd_Loaded = Now
                     lp_ShowDetail()

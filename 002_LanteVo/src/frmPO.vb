@@ -93,6 +93,7 @@ Partial Public Class frmPO
         Dim ls As String = If(gridPO.ActiveRow Is Nothing, "", gridPO.ActiveRow.Cells("POID").Value & "")
         If ls = fs_ID AndAlso fo_Lines.Table.Rows.Count > 0 Then Exit Sub
         If Not fo_Lines.ConfirmClose(ff_Grid) Then Exit Sub
+        If fo_Lines.ConfirmSaved Then lp_Stamp()
         fs_ID = ls
         fo_Lines.Defaults("POID") = ls
         fo_Lines.Fill(ls)

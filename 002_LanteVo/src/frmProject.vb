@@ -121,7 +121,7 @@ Partial Public Class frmProject
                 If fo_Data.DeleteSelected(gridProjectInfo, gs_Project_CusLabels(0)) Then lp_Stamp() : lp_FillList()
             Case "kRefresh"
                 If fo_Data.ConfirmClose(gridProjectInfo) Then
-                    lp_FillList()
+                    If fo_Data.ConfirmSaved Then lp_Saved() Else lp_FillList()
                     If fo_Data.Table.Rows.Count > 0 Then fo_Data.Fill(fo_Data.Table.Rows(0)("ProjectID") & "")
                 End If
             Case "kClone"
@@ -206,6 +206,7 @@ Partial Public Class frmProject
     Private Sub lp_Clone()
         If fo_Data.Table.Rows.Count = 0 OrElse fo_Data.Table.Rows(0).RowState = DataRowState.Added Then Exit Sub
         If Not TB.Tools("kNew").SharedProps.Enabled OrElse Not fo_Data.ConfirmClose(gridProjectInfo) Then Exit Sub
+        If fo_Data.ConfirmSaved Then lp_Saved()
         Dim ls_From As String = fo_Data.Table.Rows(0)("ProjectID") & ""
         Dim lf As New frmProjectCloneOptions
         If lf.ShowDialog() <> DialogResult.OK Then lf.Dispose() : Exit Sub

@@ -65,6 +65,7 @@ Partial Public Class frmProjectCenter
             cmbProject.Value = fs_ProjectID
             Exit Sub
         End If
+        If fo_Data.ConfirmSaved Then lp_Stamp()
         fs_ProjectID = psProjectID
         fo_Data.Fill(psProjectID)
         gridTime.DataSource = clsScreenData.gf_Query("SELECT * FROM TimeEntry WHERE ProjectID=? ORDER BY TEDate DESC", psProjectID)

@@ -71,6 +71,7 @@ Partial Public Class frmReminder
                 If fo_Data.DeleteSelected(gridReminder, "reminders") Then lp_Stamp()
             Case "kRefresh"
                 If fo_Data.ConfirmClose(gridReminder) Then fo_Data.Fill() : fd_Loaded = Now
+                If fo_Data.ConfirmSaved Then lp_Stamp()
             Case "kExcel"
                 clsScreenData.gp_Export(Me, gridReminder)
             Case "kClose"

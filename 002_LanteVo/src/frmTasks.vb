@@ -55,6 +55,7 @@ Partial Public Class frmTasks
                 If fo_Data.DeleteSelected(gridTasks, "tasks") Then lp_Stamp()
             Case "kRefresh"
                 If fo_Data.ConfirmClose(gridTasks) Then fo_Data.Fill() : fd_Loaded = Now
+                If fo_Data.ConfirmSaved Then lp_Stamp()
             Case "kTimeEntry"
                 ' The selected task becomes a time entry: the dialog starts with its description.
                 If gridTasks.ActiveRow Is Nothing Then

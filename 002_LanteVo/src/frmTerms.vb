@@ -61,6 +61,7 @@ Partial Public Class frmTerms
                 If fo_Data.DeleteSelected(gridTerms, "terms") Then lp_Stamp()
             Case "kRefresh"
                 If fo_Data.ConfirmClose(gridTerms) Then fo_Data.Fill() : fd_Loaded = Now
+                If fo_Data.ConfirmSaved Then lp_Stamp()
             Case "Export"
                 clsScreenData.gp_Export(Me, gridTerms)
             Case "kClose"

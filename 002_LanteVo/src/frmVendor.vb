@@ -91,6 +91,7 @@ Partial Public Class frmVendor
                 If fo_Data.DeleteSelected(gridVendor, gs_Vendor_CusLabels(0) & "s") Then lp_Stamp()
             Case "kRefresh"
                 If fo_Data.ConfirmClose(gridVendor) Then fo_Data.Fill() : fd_Loaded = Now
+                If fo_Data.ConfirmSaved Then lp_Stamp()
             Case "Excel"
                 clsScreenData.gp_Export(Me, gridVendor)
             Case "kMemo"

@@ -102,6 +102,7 @@ Partial Public Class frmprojectCtrl
     ''' </summary>
     Private Sub lp_ShowControls(ByVal psID As String)
         If fo_Data IsNot Nothing AndAlso Not fo_Data.ConfirmClose(gridControl) Then Exit Sub
+        If fo_Data IsNot Nothing AndAlso fo_Data.ConfirmSaved Then lp_Stamp()
         Dim ls_Table As String = If(fb_EmpControl, "EmployeeControl", "ProjectControl")
         Dim ls_Key As String = If(fb_EmpControl, "EmployeeID", "ProjectID")
         fo_Data = New clsScreenData(ls_Table, "SELECT * FROM " & ls_Table & " WHERE " & ls_Key & "=? ORDER BY ControlType, ControlID", psID)

@@ -53,21 +53,31 @@ Public Class NewRecordListsTests
 
     <Fact>
     Public Sub ActivitySavedByAnsweringYesOnClosing_IsOfferedByTheOpenTimeCard()
+        Assert.Equal({"A1"}, ActivityOfferedAfterYesOn("kClose"))
+    End Sub
+
+    <Fact>
+    Public Sub ActivitySavedByAnsweringYesOnRefresh_IsOfferedByTheOpenTimeCard()
+        Assert.Equal({"A1"}, ActivityOfferedAfterYesOn("kRefresh"))
+    End Sub
+
+    ''' <summary>With the time card open: a new activity code on Activity Codes, the tool psTool answered Yes; what a time card line's list then offers.</summary>
+    Private Function ActivityOfferedAfterYesOn(ByVal psTool As String) As String()
         Menu("mnuSheetView")
         Menu("mnuViewActivity")
         Dim lf As frmActivity = frmActivity.DefInstance
         Using ld As New Dialogs() With {.Answer = RecordScreenTests.Reply("A1")}
             Assert.True(ClickTool(lf, "kNew"))
             lf.gridActivity.ActiveRow.Cells("ActivityDescription").Value = "Consulting"
-            Assert.True(ClickTool(lf, "kClose"))
+            Assert.True(ClickTool(lf, psTool))
             Assert.True(ld.Saw("Save the changes?"))
         End Using
         ' Back on the time card, a line's list offers the code.
         Menu("mnuSheetView")
         Dim lo_List As Func(Of String()) = Function() CType(frmTimeCard.DefInstance.gridTE.DisplayLayout.Bands(0).Columns("ActivityID").ValueList, Infragistics.Win.ValueList).Items.Select(Function(i) i.DisplayText).ToArray()
         WaitFor(Function() lo_List().Contains("A1"))
-        Assert.Equal({"A1"}, lo_List())
-    End Sub
+        Return lo_List()
+    End Function
 
     <Fact>
     Public Sub ClientAddedOnTheClientsScreen_IsListedToMergeInto()
