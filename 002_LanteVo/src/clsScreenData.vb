@@ -77,7 +77,7 @@ Friend Class clsScreenData
                     Case DataRowState.Modified
                         For Each lCol As DataColumn In Table.Columns
                             ' Compared as text: a bound box writes an empty field back as "" and a number as its own type.
-                            If CStr(lRow(lCol, DataRowVersion.Original) & "") <> CStr(lRow(lCol, DataRowVersion.Current) & "") Then Return True
+                            If Convert.ToString(lRow(lCol, DataRowVersion.Original)) <> Convert.ToString(lRow(lCol, DataRowVersion.Current)) Then Return True
                         Next
                 End Select
             Next

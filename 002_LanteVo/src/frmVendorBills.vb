@@ -179,7 +179,7 @@ Partial Public Class frmVendorBills
             Case "kDelete"
                 lp_Delete()
             Case "kRefresh"
-                If fo_Data.ConfirmClose(gridVendorBill) Then lp_Reload()
+                If ff_ConfirmClose() Then lp_Reload()
             Case "kExporttoExcel"
                 clsScreenData.gp_Export(Me, gridVendorBill)
             Case "kClose"
@@ -195,15 +195,21 @@ Partial Public Class frmVendorBills
     End Sub
 
     Private Sub frmVendorBills_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        If Not ff_ConfirmClose() Then e.Cancel = True
+    End Sub
+
+    ''' <summary>Asks whether to save changed bills or lines (posting them on Yes); False keeps them on the screen.</summary>
+    Private Function ff_ConfirmClose() As Boolean
         gridBillLines.UpdateData()
         gridVendorBill.UpdateData()
-        If fo_Data Is Nothing OrElse Not (fo_Data.HasChanges OrElse ff_LinesChanged()) Then Exit Sub
+        If fo_Data Is Nothing OrElse Not (fo_Data.HasChanges OrElse ff_LinesChanged()) Then Return True
         Select Case MessageBox.Show("Save the changes?", My.Resources.ApplicationName, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
             Case DialogResult.Yes
-                e.Cancel = Not lp_Save()
+                Return lp_Save()
             Case DialogResult.Cancel
-                e.Cancel = True
+                Return False
         End Select
-    End Sub
+        Return True
+    End Function
 
 End Class

@@ -147,7 +147,7 @@ Partial Public Class frmprojectCtrl
     End Sub
 
     Private Sub lp_Stamp()
-        If fb_EmpControl Then
+        If fo_Data.Table.TableName = "EmployeeControl" Then
             g_dtEmployee = Now
             ff_WriteSettings("GENERAL", "G_DTEMPLOYEE", Now.ToUniversalTime)
         Else

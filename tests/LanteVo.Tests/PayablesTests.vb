@@ -71,6 +71,22 @@ Public Class PayablesTests
     End Sub
 
     <Fact>
+    Public Sub VendorBillSavedByAnsweringYesOnRefresh_IsPostedWithItsLine()
+        Dim lf As frmVendorBills = Opened(Of frmVendorBills)("kVendorBills")
+        EnterBill(lf, "V1", "B-100", "6000", 120D)
+        ' Then, once stored, its line changed: the bill's amount follows it.
+        For Each ld_Amount As Decimal In {120D, 150D}
+            CType(lf.gridBillLines.DataSource, DataTable).Rows(0)("Amount") = ld_Amount
+            Using ld As New Dialogs() With {.Answer = RecordScreenTests.Reply("")}
+                Click(lf, lf.TB, "kRefresh")
+                Assert.True(ld.Saw("Save the changes?"))
+            End Using
+            Assert.Equal(-ld_Amount, CDec(Balance(cAccountsPayable)))
+            Assert.Equal(ld_Amount, CDec(Balance("6000")))
+        Next
+    End Sub
+
+    <Fact>
     Public Sub PayVendorBills_WritesOnePaymentPerVendorFromTheBank_AndWhatIsStillOwedStaysOpen()
         Dim lf As frmVendorBills = Opened(Of frmVendorBills)("kVendorBills")
         EnterBill(lf, "V1", "B-1", "6000", 100D)
