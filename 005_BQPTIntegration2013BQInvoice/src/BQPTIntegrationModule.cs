@@ -91,7 +91,7 @@ public static class BQPTIntegrationModule
             progress.Show();
             if (invoices)
             {
-                const string sent = "SELECT COUNT(*) FROM TransactionTable WHERE PTLinkID IS NOT NULL";
+                const string sent = "SELECT COUNT(DISTINCT TransactionInvNum) FROM TransactionTable WHERE PTLinkID IS NOT NULL";
                 int before = int.Parse(GlbProc.gf_ExecuteQueryScalar(sent, ref conn));
                 var transfer = new clsBQInvoice();
                 transfer.SendInvoices(ref conn, ref company, ref progress);

@@ -102,9 +102,9 @@ namespace BQPTIntegration2013
                 return Convert.ToString(cmd.ExecuteScalar());
         }
 
-        public static int gf_ExecuteQuery(string pSQL, ref OleDbConnection pConn)
+        public static int gf_ExecuteQuery(string pSQL, ref OleDbConnection pConn, params object[] pValues)
         {
-            using (OleDbCommand cmd = ff_Command(pConn, pSQL))
+            using (OleDbCommand cmd = ff_Command(pConn, pSQL, pValues))
                 return cmd.ExecuteNonQuery();
         }
 

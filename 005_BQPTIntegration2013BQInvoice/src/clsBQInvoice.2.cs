@@ -190,6 +190,8 @@ namespace BQPTIntegration2013.BQInvoice
                 }
 
 
+                fsSendWhere = SQL.Substring(SQL.IndexOf("WHERE ") + 6);
+
                 if (Operators.CompareString(bqDataProvider, "JET", false) == 0)
                 {
                     // Grouping by invoice number collapses all transactions of one invoice into
@@ -514,6 +516,7 @@ namespace BQPTIntegration2013.BQInvoice
                         // Inserts invoice detail if necessary
                         if (Operators.CompareString(TransactionManInv, "-1", false) == 0 & !invBreakoutOverride)
                         {
+                            StreamWriter myFile = null;
                             try
                             {
                                 sManInvSQL = "SELECT ManInvDetailDesc,ManInvDetailAmt,ManInvDetailTaxAmt,ManInvDetailTot,ExpFlag,ManInvItemID FROM ManInvDetail ";
@@ -535,7 +538,7 @@ namespace BQPTIntegration2013.BQInvoice
                                 // ManInv.csv sits in the startup folder and is overwritten for
                                 // each invoice. The finally block deletes it whether the import
                                 // works or not.
-                                StreamWriter myFile = new StreamWriter(Application.StartupPath + "\\ManInv.csv");
+                                myFile = new StreamWriter(Application.StartupPath + "\\ManInv.csv");
 
                                 // write single invoice misc lines to CSV file
                                 for (int i = 0, loopTo = nMManCounter - 1; i <= loopTo; i++)
@@ -770,6 +773,8 @@ namespace BQPTIntegration2013.BQInvoice
                             }
                             finally
                             {
+                                if (myFile != null)
+                                    myFile.Close();
                                 FileSystem.Kill(Application.StartupPath + @"\ManInv.csv");
                             }
                         }
@@ -1293,9 +1298,9 @@ namespace BQPTIntegration2013.BQInvoice
                         sUpdateTransaction = Conversions.ToString(Operators.ConcatenateObject(Operators.ConcatenateObject("UPDATE TransactionTable SET ", GlbProc.gf_AppendSQLUpdateString("PTLinkID", UpdateFlag, "guid", bqDataProvider)), " WHERE "));
 
 
-                        sUpdateTransaction = Conversions.ToString(Operators.AddObject(sUpdateTransaction, Operators.ConcatenateObject(GlbProc.gf_AppendSQLUpdateString("TransactionID", InvoiceID, "guid", bqDataProvider), ";")));
+                        sUpdateTransaction = Conversions.ToString(Operators.AddObject(sUpdateTransaction, Operators.ConcatenateObject(Operators.ConcatenateObject("(", GlbProc.gf_AppendSQLUpdateString("TransactionID", InvoiceID, "guid", bqDataProvider)), " OR ((" + fsSendWhere + ") AND TransactionInvNum = ?));")));
 
-                        GlbProc.gf_ExecuteQuery(sUpdateTransaction, ref BQConn);
+                        GlbProc.gf_ExecuteQuery(sUpdateTransaction, ref BQConn, TransactionInvNum);
 
                         // Inv.csv is deleted only when everything succeeds (a manual invoice wrote
                         // none). After a failure it stays until the next invoice overwrites it.

@@ -1001,10 +1001,10 @@ namespace BQPTIntegration2013.BQInvoice
                     strCreateTable = Conversions.ToString(Operators.ConcatenateObject(strCreateTable, " WHERE "));
                     strCreateTable = Conversions.ToString(Operators.AddObject(strCreateTable,
                         Operators.ConcatenateObject(
-                            GlbProc.gf_AppendSQLUpdateString("TransactionID", TransactionID, "guid",
+                            "(" + GlbProc.gf_AppendSQLUpdateString("TransactionID", TransactionID, "guid",
                                 BQPTMain.bqDataProvider),
-                            ";")));
-                    GlbProc.gf_ExecuteQuery(strCreateTable, ref BQConn);
+                            " OR ((" + fsSendWhere + ") AND TransactionInvNum = ?));")));
+                    GlbProc.gf_ExecuteQuery(strCreateTable, ref BQConn, TransactionInvNum);
                 }
 
                 // True is returned even when the import gave back no GUIDs and no link was stored.

@@ -35,6 +35,9 @@ namespace BQPTIntegration2013.BQInvoice
         DataSet dsClient;
         DataSet fdsPTProjects;
         DataTable fdsBQClients;
+        // The conditions of the unsent query: every transaction row that they and the invoice
+        // number select is linked to the invoice sent for it.
+        string fsSendWhere;
 
         /// <summary>
         /// Only dsProject and dsArrAcount are created here; the other DataSets and tables stay null
