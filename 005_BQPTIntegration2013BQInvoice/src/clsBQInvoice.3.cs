@@ -119,8 +119,9 @@ namespace BQPTIntegration2013.BQInvoice
                 rstTEEL = GlbProc.gf_GetDataTable(ref BQPTMain.cnGlobal, strCreateTable, 0, 10, 500000, true);
 
                 // Above 548 rows the entries are queried again, grouped per activity ID and per
-                // expense ID. If that still gives more than 548 rows, they are collapsed into one
-                // services line and one expenses line. In the grouped forms, Rate and WUDMK are
+                // expense ID, each with its billable flag. If that still gives more than 548 rows,
+                // they are collapsed into one services line and one expenses line for each billable
+                // flag. In the grouped forms, Rate and WUDMK are
                 // sums over the group rather than per-entry values, and these sums are what reach
                 // the Qty and Rate columns below.
                 if (rstTEEL.Rows.Count > 548)
@@ -142,7 +143,7 @@ namespace BQPTIntegration2013.BQInvoice
                              "MAX(TEBill) AS Bill,0 AS Type,SUM(TETax1) AS Tax1,SUM(TETax2) AS Tax2,SUM(TETax3) AS Tax3";
                     InvSQL = InvSQL + " FROM TimeEntry ";
                     InvSQL = InvSQL + " " + TEInvSQL;
-                    InvSQL = InvSQL + " GROUP BY ActivityID ";
+                    InvSQL = InvSQL + " GROUP BY ActivityID, TEBill ";
 
                     EEInvSQL =
                         "SELECT MAX(ProjectID), ExpID AS ID, SUM(ElUnits) AS HrsUnits, MAX(ELDescription) AS Description, SUM(ELCost) AS Rate, SUM(ELMarkup) AS WUDMK, ";
@@ -161,7 +162,7 @@ namespace BQPTIntegration2013.BQInvoice
                                " ,MAX(ELBillable) AS Bill,1 AS Type, SUM(ELTax1) AS Tax1, SUM(ELTax2) AS Tax2, SUM(ELTax3) AS Tax3 ";
                     EEInvSQL = EEInvSQL + " FROM ExpenseLog ";
                     EEInvSQL = EEInvSQL + " " + TEInvSQL;
-                    EEInvSQL = EEInvSQL + " GROUP BY ExpID ";
+                    EEInvSQL = EEInvSQL + " GROUP BY ExpID, ELBillable ";
 
                     strCreateTable = InvSQL + "  UNION ALL " + EEInvSQL + " ;";
                     rstTEEL = GlbProc.gf_GetDataTable(ref BQPTMain.cnGlobal, strCreateTable, 0, 10, 500000, true);
@@ -169,7 +170,7 @@ namespace BQPTIntegration2013.BQInvoice
                     if (rstTEEL.Rows.Count > 548)
                     {
                         // Fully collapsed form: one 'Act:WELLEZA' services line and one 'Expense'
-                        // line. Both carry the caller's ProjectID, which may have been blanked
+                        // line for each billable flag. All carry the caller's ProjectID, which may have been blanked
                         // above.
                         InvSQL =
                             "SELECT '" + (ProjectID ?? "").Replace("'", "''") + "' AS ProjectID, 'Act:WELLEZA' AS ID, SUM(TEHours) AS HrsUnits, 'Services' AS Description, SUM(TEBillRate) AS Rate, SUM(WUD) AS WUDMK,";
@@ -188,7 +189,7 @@ namespace BQPTIntegration2013.BQInvoice
                                  "MAX(TEBill) AS Bill,0 AS Type,SUM(TETax1) AS Tax1,SUM(TETax2) AS Tax2,SUM(TETax3) AS Tax3";
                         InvSQL = InvSQL + " FROM TimeEntry ";
                         InvSQL = InvSQL + " " + TEInvSQL;
-                        InvSQL = InvSQL + " GROUP BY ProjectID ";
+                        InvSQL = InvSQL + " GROUP BY ProjectID, TEBill ";
 
                         EEInvSQL =
                             "SELECT '" + (ProjectID ?? "").Replace("'", "''") + "' AS ProjectID, 'Expense' AS ID, SUM(ElUnits) AS HrsUnits, 'Expenses' AS Description, SUM(ELCost) AS Rate, SUM(ELMarkup) AS WUDMK,";
@@ -207,7 +208,7 @@ namespace BQPTIntegration2013.BQInvoice
                                    " , MAX(ELBillable) AS Bill,1 AS Type, SUM(ELTax1) AS Tax1, SUM(ELTax2) AS Tax2, SUM(ELTax3) AS Tax3";
                         EEInvSQL = EEInvSQL + " FROM ExpenseLog ";
                         EEInvSQL = EEInvSQL + " " + TEInvSQL;
-                        EEInvSQL = EEInvSQL + " GROUP BY ProjectID ";
+                        EEInvSQL = EEInvSQL + " GROUP BY ProjectID, ELBillable ";
 
                         strCreateTable = InvSQL + "  UNION ALL " + EEInvSQL + " ;";
                         rstTEEL = GlbProc.gf_GetDataTable(ref BQPTMain.cnGlobal, strCreateTable, 0, 10, 500000, true);

@@ -49,6 +49,28 @@ namespace Parts.Tests
                 Assert.Equal(links.Select(l => "{" + l.ToString().ToUpperInvariant() + "}"), sage.Rows.Cast<DataRow>().Select(r => (string)r["GUID"]).Distinct());
                 // 1001 goes line by line (its time and its expense entry), 1002 as its manual line.
                 Assert.Equal(new[] { "-200", "-36", "-500" }, sage.Rows.Cast<DataRow>().Select(r => (string)r["F42"]));
+
+                // A joint invoice over two transactions is sent once: both get its Sage ID. Of 1004's
+                // 549 entries, grouped per activity above 548, the billable one keeps its charge.
+                const string more = "INSERT INTO TransactionTable (TransactionID, TransactionInvNum, ClientID, ProjectID, TransactionDate, InvoiceDate, ServiceAmt, TransactionInvBillAmt, TransactionJointInv, IsDraft) VALUES (?, ?, 'C1', 'P1', ?, ?, ?, ?, ?, 0)";
+                Guid[] ids = { Guid.NewGuid(), Guid.NewGuid(), Guid.NewGuid() };
+                Guid big = ids[2];
+                co.Exec(more, ids[0], "1003", DateTime.Today, DateTime.Today, 100m, 100m, -1);
+                co.Exec(more, ids[1], "1003", DateTime.Today, DateTime.Today, 50m, 50m, -1);
+                co.Exec(more, big, "1004", DateTime.Today, DateTime.Today, 200m, 200m, 0);
+                for (int i = 0; i < 551; i++)
+                    co.Exec("INSERT INTO TimeEntry (TEID, TransactionID, ProjectID, ActivityID, TEHours, TEBillRate, WUD, TEDescription, TEBill) VALUES (?, ?, 'P1', 'ACT01', ?, 80, 1, 'Survey', ?)", Guid.NewGuid(), ids[Math.Min(i, 2)], i < 3 ? 2.5 : 1, i < 3 ? -1 : 0);
+                BQPTIntegrationModule.Connection = co.Conn;
+                using (var dialogs = new Dialogs())
+                {
+                    BQPTIntegrationModule.SendDataToPT("Invoice");
+                    BQPTIntegrationModule.SendDataToPT("Invoice");
+                    Assert.Equal(new[] { "VelroVio <--> Sage 50: Invoices sent to Sage 50: 2.", "VelroVio <--> Sage 50: Invoices sent to Sage 50: 0." }, dialogs.Seen);
+                }
+                BQPTIntegrationModule.Connection = null;
+                Assert.Equal(1, Convert.ToInt32(co.Scalar("SELECT COUNT(DISTINCT PTLinkID) FROM TransactionTable WHERE TransactionInvNum = '1003' AND PTLinkID IS NOT NULL")));
+                string bigLink = "{" + co.Scalar("SELECT PTLinkID FROM TransactionTable WHERE TransactionInvNum = '1004'").ToString().ToUpperInvariant() + "}";
+                Assert.Contains("-200", SageInvoices(co).Rows.Cast<DataRow>().Where(r => (string)r["GUID"] == bigLink).Select(r => (string)r["F42"]));
             }
         }
 
