@@ -198,7 +198,7 @@ namespace BQUserManagment2013
 		
 		/// <summary>
 		/// Runs before a cell commits. Setting e.Cancel rejects the edit and puts the old value
-		/// back. Any exception is swallowed, so the edit then goes through.
+		/// back. Any exception is shown to the user and the edit is rejected.
 		/// </summary>
 		private void grdDetails_BeforeCellUpdate(object sender, Infragistics.Win.UltraWinGrid.BeforeCellUpdateEventArgs e)
 		{
@@ -249,8 +249,8 @@ namespace BQUserManagment2013
 
 						// Settings holds the encrypted password before the first "|". Everything
 						// from the "|" on is kept, and only the password part is replaced. A value
-						// with no "|" makes Substring throw, and the catch leaves the stored value
-						// unchanged.
+						// with no "|" makes Substring throw: the catch shows the error and rejects the
+						// edit, and the stored value stays unchanged.
 						sConstruct = sConstruct.Substring(sConstruct.IndexOf("|"), sConstruct.Length - sConstruct.IndexOf("|"));
 						sConstruct = mdlGProc.DoEncrypt(sPswd) + sConstruct;
 						
@@ -340,6 +340,8 @@ namespace BQUserManagment2013
 			{
 				ProjectData.SetProjectError(excep);
 				Exception ex = excep;
+				MessageBox.Show(ex.Message);
+				e.Cancel = true;
 				ProjectData.ClearProjectError();
 			}
 		}
