@@ -19,9 +19,9 @@ Public Class NoRowBorders_DrawFilter
     Public Function DrawElement(ByVal drawPhase As Infragistics.Win.DrawPhase, ByRef drawParams As Infragistics.Win.UIElementDrawParams) As Boolean Implements Infragistics.Win.IUIElementDrawFilter.DrawElement
         Select Case drawPhase
 
-            Case Infragistics.Win.DrawPhase.BeforeDrawElement
+            Case Infragistics.Win.DrawPhase.BeforeDrawBorders
                 ' Returning True tells the grid this phase was handled, skipping its default
-                ' drawing.
+                ' border drawing.
                 Return True
 
 
@@ -45,7 +45,7 @@ Public Class NoRowBorders_DrawFilter
         Dim phase As Infragistics.Win.DrawPhase
         ' Other elements keep the default phase value of zero, so they are never filtered.
         If TypeOf drawParams.Element Is Infragistics.Win.UltraWinGrid.CellUIElement Then
-            phase = Infragistics.Win.DrawPhase.BeforeDrawElement Or Infragistics.Win.DrawPhase.AfterDrawElement
+            phase = Infragistics.Win.DrawPhase.BeforeDrawBorders Or Infragistics.Win.DrawPhase.AfterDrawElement
         End If
 
         Return phase

@@ -12,8 +12,8 @@ Public Class DrawFilterTests
         Using bmp As New Bitmap(40, 40), g As Graphics = Graphics.FromImage(bmp)
             g.Clear(Color.White)
             Dim cell As New UIElementDrawParams(New CellUIElement(New Rectangle(5, 10, 20, 10)), g, Color.Black)
-            Assert.Equal(DrawPhase.BeforeDrawElement Or DrawPhase.AfterDrawElement, filter.GetPhasesToFilter(cell))
-            Assert.True(filter.DrawElement(DrawPhase.BeforeDrawElement, cell))
+            Assert.Equal(DrawPhase.BeforeDrawBorders Or DrawPhase.AfterDrawElement, filter.GetPhasesToFilter(cell))
+            Assert.True(filter.DrawElement(DrawPhase.BeforeDrawBorders, cell))
             Assert.Equal(Color.White.ToArgb(), bmp.GetPixel(24, 15).ToArgb())
             Assert.True(filter.DrawElement(DrawPhase.AfterDrawElement, cell))
             ' Right side only, one pixel above and below the cell so neighbouring rows' lines join.
@@ -22,6 +22,25 @@ Public Class DrawFilterTests
             Assert.Equal(Color.White.ToArgb(), bmp.GetPixel(5, 15).ToArgb())
             Assert.Equal(Color.White.ToArgb(), bmp.GetPixel(15, 10).ToArgb())
             Assert.False(filter.DrawElement(DrawPhase.BeforeDrawFocus, cell))
+        End Using
+
+        ' On a grid, the cells' background and text are still drawn.
+        Using f As New Form(), lGrid As New UltraGrid(), t As New DataTable()
+            t.Columns.Add("Name")
+            t.Rows.Add("WWWWWWWW")
+            lGrid.SetBounds(0, 0, 200, 80)
+            f.Controls.Add(lGrid)
+            lGrid.DataSource = t
+            lGrid.DrawFilter = filter
+            f.Show()
+            Dim lView As DataGridView = lGrid.Controls.OfType(Of DataGridView)().First()
+            Application.DoEvents()
+            Using bmp As New Bitmap(lView.Width, lView.Height)
+                lView.DrawToBitmap(bmp, New Rectangle(Point.Empty, bmp.Size))
+                Dim r As Rectangle = Rectangle.Inflate(lView.GetCellDisplayRectangle(0, 0, False), -2, -2)
+                Dim lColours = From x In Enumerable.Range(r.Left, r.Width), y In Enumerable.Range(r.Top, r.Height) Select bmp.GetPixel(x, y).ToArgb() Distinct
+                Assert.True(lColours.Count() > 2)
+            End Using
         End Using
     End Sub
 

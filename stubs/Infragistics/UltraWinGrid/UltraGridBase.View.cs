@@ -970,9 +970,14 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 p = new UIElementDrawParams(new CellUIElement(e.CellBounds), e.Graphics, View.GridColor);
                 phases = filter.GetPhasesToFilter(ref p);
-                // A filter that handles the element's own drawing takes over its borders; the
-                // cell's background and content (its child elements) are still drawn.
+                // A filter that handles the element's drawing takes over all of it; one that
+                // handles the borders takes over only those.
                 if ((phases & DrawPhase.BeforeDrawElement) != 0 && filter.DrawElement(DrawPhase.BeforeDrawElement, ref p))
+                {
+                    e.Handled = true;
+                    return;
+                }
+                if ((phases & DrawPhase.BeforeDrawBorders) != 0 && filter.DrawElement(DrawPhase.BeforeDrawBorders, ref p))
                     parts &= ~DataGridViewPaintParts.Border;
                 if ((phases & DrawPhase.BeforeDrawFocus) != 0 && filter.DrawElement(DrawPhase.BeforeDrawFocus, ref p))
                     parts &= ~DataGridViewPaintParts.Focus;
