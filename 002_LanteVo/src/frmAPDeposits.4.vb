@@ -229,7 +229,7 @@ Partial Public Class frmAPDeposits
 
                 ' A row from NewRow stays detached until Rows.Add. Existing rows are already in
                 ' the table and must not be added again.
-                If ldrCurrentRow.RowState = DataRowState.Added Or ldrCurrentRow.RowState = DataRowState.Detached Then
+                If ldrCurrentRow.RowState = DataRowState.Detached Then
                     fds_APDeposit.Tables("APTransactionTable").Rows.Add(ldrCurrentRow)
                 End If
                 ldrCurrentRow = Nothing
@@ -259,7 +259,7 @@ Partial Public Class frmAPDeposits
                 ldrCurrentRow("LastUpdated") = Date.UtcNow
                 ldrCurrentRow("LastUpdatedBy") = gs_UserID
                 ldrCurrentRow.EndEdit()
-                If ldrCurrentRow.RowState = DataRowState.Added Or ldrCurrentRow.RowState = DataRowState.Detached Then
+                If ldrCurrentRow.RowState = DataRowState.Detached Then
                     fds_APDeposit.Tables("APTransactionDetails").Rows.Add(ldrCurrentRow)
                 End If
 
@@ -286,7 +286,7 @@ Partial Public Class frmAPDeposits
                 ldrCurrentRow("LastUpdated") = Date.UtcNow
                 ldrCurrentRow("LastUpdatedBy") = gs_UserID
                 ldrCurrentRow.EndEdit()
-                If ldrCurrentRow.RowState = DataRowState.Added Or ldrCurrentRow.RowState = DataRowState.Detached Then
+                If ldrCurrentRow.RowState = DataRowState.Detached Then
                     fds_APDeposit.Tables("Deposit").Rows.Add(ldrCurrentRow)
                 End If
 
@@ -333,7 +333,7 @@ Partial Public Class frmAPDeposits
                     ldrCurrentRow("LastUpdated") = Date.UtcNow
                     ldrCurrentRow("LastUpdatedBy") = gs_UserID
                     ldrCurrentRow.EndEdit()
-                    If ldrCurrentRow.RowState = DataRowState.Added Or ldrCurrentRow.RowState = DataRowState.Detached Then
+                    If ldrCurrentRow.RowState = DataRowState.Detached Then
                         fds_APDeposit.Tables("APTransactionDetails").Rows.Add(ldrCurrentRow)
                     End If
 
@@ -372,7 +372,7 @@ Partial Public Class frmAPDeposits
                     ldrCurrentRow("PayID") = ldr_Deposit(i)("PayID")
 
                     ldrCurrentRow.EndEdit()
-                    If ldrCurrentRow.RowState = DataRowState.Added Or ldrCurrentRow.RowState = DataRowState.Detached Then
+                    If ldrCurrentRow.RowState = DataRowState.Detached Then
                         fds_APDeposit.Tables("DepositDetails").Rows.Add(ldrCurrentRow)
                     End If
 
