@@ -344,7 +344,7 @@ Public Class frmClientMerge
     End Sub
 
     Private Sub fp_CheckForLinkedRecords()
-        For X As Integer = 0 To Me.gridClients.Selected.Rows.Count - 1
+        For X As Integer = Me.gridClients.Selected.Rows.Count - 1 To 0 Step -1
             If Me.gridClients.Selected.Rows(X).Cells("Linked").Value = "1" Then
                 If MessageBox.Show(gs_Client_CusLabels(0) & ": " & gridClients.Selected.Rows(X).Cells(0).Text.Trim & " is linked to an accounting software. Are you sure you want to merge it?", My.Resources.ApplicationName, MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.No Then
                     Me.gridClients.Selected.Rows(X).Selected = False
