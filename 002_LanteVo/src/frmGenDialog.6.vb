@@ -295,9 +295,10 @@ Partial Public Class frmGenDialog
 
                         sSQL = "SELECT EmployeeGroupDetail.EmployeeID FROM BudgetActivity INNER JOIN EmployeeGroupDetail "
                         sSQL += "ON BudgetActivity.EGID = EmployeeGroupDetail.EGID WHERE "
-                        sSQL = sSQL & "((BudgetActivity.BudgetID = '" & Replace(sMinHours, "'", "''") & "'));"
+                        sSQL = sSQL & "((BudgetActivity.BudgetID = '" & Replace(sMinHours, "'", "''") & "')) AND EmployeeGroupDetail.EmployeeID = ?;"
 
                         cmd.CommandText = sSQL
+                        cmd.Parameters.AddWithValue("?", objTE.EmployeeID)
 
                         rd = cmd.ExecuteReader
 

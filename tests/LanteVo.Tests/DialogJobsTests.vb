@@ -183,6 +183,13 @@ Public Class DialogJobsTests
             lf.cmbToDoTEEmployeeID.Value = "E1"
             lf.cmbToDoTEActivityID.Value = "ACT1"
             lf.txtToDoTEHours.Text = "2"
+            ' The project takes time only from its budget's employees, here a group that E1 is not in.
+            gf_ExecuteQuery("UPDATE Project SET BudgetID = 'B1', Use_EmpfromBudgetOnly = -1 WHERE ProjectID = 'P1'", cnGlobal)
+            gf_ExecuteQuery("INSERT INTO BudgetActivity (LineID, BudgetID, EGID) VALUES ('" & Guid.NewGuid().ToString() & "', 'B1', 'G1')", cnGlobal)
+            gf_ExecuteQuery("INSERT INTO EmployeeGroupDetail (EGID, EmployeeID) VALUES ('G1', 'E2')", cnGlobal)
+            Click(lf.TB, "kOK")
+            Assert.True(lDialogs.Saw("You are not allowed to record time against this"), String.Join("|", lDialogs.Seen))
+            gf_ExecuteQuery("INSERT INTO EmployeeGroupDetail (EGID, EmployeeID) VALUES ('G1', 'E1')", cnGlobal)
             Click(lf.TB, "kOK")
             Assert.True(lDialogs.Saw(gs_TimeEntry_CusLabels(0) & " saved successfully."), String.Join("|", lDialogs.Seen))
             Assert.Equal(DialogResult.OK, lf.DialogResult)
@@ -399,6 +406,7 @@ Public Class DialogJobsTests
     Public Sub ClientMerge_RefusesNoSelection_NoTarget_AndAClientIntoItself()
         TestCompany.Open()
         AddClients()
+        gf_ExecuteQuery("UPDATE Client SET PTLinkID = '" & Guid.NewGuid().ToString() & "' WHERE ClientID IN ('C2', 'C3')", cnGlobal)
         Using lDialogs As New Dialogs(), lf As New frmClientMerge
             lf.Show()
             Merge(lf, "C1")
@@ -407,6 +415,11 @@ Public Class DialogJobsTests
             Assert.True(lDialogs.Saw("Please select an existing " & gs_Client_CusLabels(0) & " from the list"))
             Merge(lf, "C1", "C1")
             Assert.True(lDialogs.Saw("You cannot Merge " & gs_Client_CusLabels(0) & ": C1 into itself."))
+            ' No to each linked client leaves none to merge.
+            lDialogs.Answer = Sub(f) f.DialogResult = DialogResult.No
+            Merge(lf, "C1", "C2", "C3")
+            Assert.True(lDialogs.Saw(": C3 is linked to an accounting software."), String.Join("|", lDialogs.Seen))
+            Assert.EndsWith("Please select at least one " & gs_Client_CusLabels(0) & "(s) to be Merged", lDialogs.Seen.Last())
             Assert.False(lf.ClientsMerged)
         End Using
         Assert.Equal("3", Scalar("SELECT COUNT(*) FROM Client"))
