@@ -102,7 +102,7 @@ Partial Public Class frmMain
 		Catch excep As Exception
 			MsgBox(excep.StackTrace)
 		Finally
-			llst_UserMod.Close()
+			If llst_UserMod IsNot Nothing Then llst_UserMod.Close()
 			llst_UserMod = Nothing
 		End Try
 

@@ -91,6 +91,10 @@ Public Class MainWindowJobsTests
             gb_Allow = False
             Assert.True(CBool(fo_Main.fp_ViewAllLoggedUsers(False)))
             Assert.Equal(1, ld.Seen.Count)
+            ' A company file without the table: the error is shown and the caller goes on.
+            Exec("DROP TABLE BQUsers")
+            Assert.True(CBool(fo_Main.fp_ViewAllLoggedUsers(True)))
+            Assert.Equal(2, ld.Seen.Count)
         End Using
         Assert.True(gb_Allow)
     End Sub
