@@ -384,7 +384,8 @@ Partial Public Class frmNavRole
         Me.FormBorderStyle = Windows.Forms.FormBorderStyle.None
 
         ' Any exception here skips all the remaining steps, including the message check, the theme
-        ' colors and the company name.
+        ' colors and the company name; it is written to the error log, and the form stops counting as
+        ' loading.
         Try
             Dim as_x As Integer
             Dim as_y As Integer
@@ -393,9 +394,11 @@ Partial Public Class frmNavRole
 
             ' This centers the form in its parent. With a client width of 1000 and a form width of
             ' 800, x is 100. Integer "/" gives a Double, and CInt rounds half to even, so (1001 -
-            ' 800) / 2 = 100.5 becomes 100. A form with no parent throws here.
-            as_x = CInt((Me.Parent.ClientSize.Width - Me.Width) / 2)
-            as_y = CInt((Me.Parent.ClientSize.Height - Me.Height) / 2)
+            ' 800) / 2 = 100.5 becomes 100. A form with no parent (separate windows) keeps 0, 0.
+            If Me.Parent IsNot Nothing Then
+                as_x = CInt((Me.Parent.ClientSize.Width - Me.Width) / 2)
+                as_y = CInt((Me.Parent.ClientSize.Height - Me.Height) / 2)
+            End If
 
             ' The current designer size is the fallback when no width or height has been saved.
             li_width_registry_Value = Me.Width
@@ -469,7 +472,8 @@ Partial Public Class frmNavRole
             fb_FormLoading = False
 
         Catch ex As Exception
-
+            fb_FormLoading = False
+            gp_ExceptionHandler(ex, False, True)
         End Try
 
 

@@ -81,6 +81,19 @@ Public Class NavigatorsMenusLinksTests
         Dim lo_Grid As UltraGrid = Controls(lf.GrpRemainders).OfType(Of frmReminder)().Single().gridReminder
         Assert.True(lf.GrpRemainders.Expanded)
         Assert.Equal({"Renew the insurance"}, lo_Grid.Rows.Cast(Of UltraGridRow)().Select(Function(r) CStr(r.Cells("Subject").Value)))
+
+        ' In separate windows the navigator has no parent window, and is set up all the same.
+        lf.Close()
+        gb_NonMdi = True
+        Try
+            Main().fp_LoadNavigator("frmNavRole", "")
+            lf = Shown(Of frmNavRole)()
+            WaitFor(Function() Controls(lf.GrpRemainders).OfType(Of frmReminder)().Any())
+            Assert.True(lf.GrpRemainders.Expanded)
+            Assert.Equal(gs_CoName, lf.lblCompanyName.Text)
+        Finally
+            gb_NonMdi = False
+        End Try
     End Sub
 
     ''' <summary>The messages screen is open and the main window has looked for messages since it was filled.</summary>
