@@ -77,10 +77,12 @@ PROC_ERR:
             Case 5
                 'dont display error..... usually cancel btn was pressed on the control.....
                 Err.Clear()
-                ' Error 5 retries with a fresh document, and the loop repeats for as long as the
-                ' dialog keeps raising error 5. VelroVioPrinter stays unchanged until OK.
-                PrtDialog.Document = New System.Drawing.Printing.PrintDocument
-                Resume TRY_AGAIN
+                ' Error 5 retries once with a fresh document. If the dialog raises it again, the
+                ' printer choice stays as it was. VelroVioPrinter stays unchanged until OK.
+                If PrtDialog.Document Is VelroVioPrinter Then
+                    PrtDialog.Document = New System.Drawing.Printing.PrintDocument
+                    Resume TRY_AGAIN
+                End If
 
             Case Else
 
