@@ -380,9 +380,9 @@ Partial Public Class frmChartOfAccounts
     End Sub
 
     ''' <summary>
-    ''' Returns one OR clause per child row in SubAccount, e.g. child 1010 adds " OR
-    ''' {AccountList.AccountID}='1010' ". With no children it returns Nothing, which &amp; treats as
-    ''' empty, leaving the filter on the account alone.
+    ''' Returns one OR clause per child row in SubAccount and, through itself, per row below those,
+    ''' e.g. child 1010 adds " OR {AccountList.AccountID}='1010' ". With no children it returns
+    ''' Nothing, which &amp; treats as empty, leaving the filter on the account alone.
     ''' </summary>
     Private Function ff_GetChildAccountsInQuery(ByRef pAccountID As String) As String
         Dim lsFilter As String
@@ -393,7 +393,7 @@ Partial Public Class frmChartOfAccounts
             If larChildRows.Length > 0 Then
                 For i = 0 To larChildRows.Length - 1
                     lsFilter = lsFilter & " OR {AccountList.AccountID}='" & larChildRows(i).Item("AccountID").ToString & "' "
-                    ff_GetChildAccountsInQuery(larChildRows(i).Item("AccountID").ToString & "")
+                    lsFilter = lsFilter & ff_GetChildAccountsInQuery(larChildRows(i).Item("AccountID").ToString & "")
                 Next
             End If
         Catch ex As Exception

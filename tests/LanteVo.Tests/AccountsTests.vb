@@ -277,6 +277,7 @@ Public Class AccountsTests
         Company()
         Exec("INSERT INTO APTransactionDetails (APTransDetailID, ThisAccountID, DebitAccountID, DebitAmount, TransactionDate) VALUES (?, '1010', '1010', 70, ?)", Guid.NewGuid(), Today)
         Exec("INSERT INTO APTransactionDetails (APTransDetailID, ThisAccountID, CreditAccountID, CreditAmount, TransactionDate) VALUES (?, '1010', '1010', 20, ?)", Guid.NewGuid(), Today.AddDays(1))
+        Exec("INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, ParentAccountID, IsInActive, AccountLevel) VALUES ('40100', 8, 'Sub', '40000', 0, 1), ('40110', 8, 'Sub Sub', '40100', 0, 2)")
         Dim f As frmChartOfAccounts = Shown(Of frmChartOfAccounts)()
         f.gridChartOfAccounts.ActiveRow = Row(f.gridChartOfAccounts, "AccountID", "1010")
         Click(f, "kOpenRegister")
@@ -285,7 +286,9 @@ Public Class AccountsTests
         r.Close()
         f.gridChartOfAccounts.ActiveRow = Row(f.gridChartOfAccounts, "AccountID", "40000")
         Raise(f, "gridChartOfAccounts_DoubleClickRow", Nothing)
-        Assert.Contains("{AccountList.AccountID}='40000'", Report("Account Quick Report"))
+        Dim q As String = Report("Account Quick Report")
+        Assert.Contains("{AccountList.AccountID}='40000'", q)
+        Assert.Contains("{AccountList.AccountID}='40110'", q)
         f.Close()
     End Sub
 
