@@ -404,7 +404,7 @@ Partial Public Class frmChartOfAccounts
         Dim s_AccountNo As String = ""
         Dim dblHas_AP_Entries As Double = 0
         If Not Me.gridChartOfAccounts.ActiveRow Is Nothing And fb_IsNewMode = False Then
-            pAccountNo = Me.gridChartOfAccounts.ActiveRow.Cells("AccountID").Value
+            s_AccountNo = Me.gridChartOfAccounts.ActiveRow.Cells("AccountID").Value
             s_AccTypeName = Me.gridChartOfAccounts.ActiveRow.Cells("AccountTypeName").Value
             i_AccTypeID = Me.gridChartOfAccounts.ActiveRow.Cells("AccountTypeID").Value
             dblHas_AP_Entries = Me.gridChartOfAccounts.ActiveRow.Cells("HasAPEntries").Value

@@ -289,6 +289,11 @@ Public Class AccountsTests
         Dim q As String = Report("Account Quick Report")
         Assert.Contains("{AccountList.AccountID}='40000'", q)
         Assert.Contains("{AccountList.AccountID}='40110'", q)
+        f.gridChartOfAccounts.ActiveRow = Row(f.gridChartOfAccounts, "AccountID", "1010")
+        Raise(f, "cmdOpeningBal_Click", EventArgs.Empty)
+        r = Application.OpenForms.OfType(Of frmAccountRegister)().Last()
+        Assert.Equal(2, r.gridRegister.Rows.Count)
+        r.Close()
         f.Close()
     End Sub
 
