@@ -11,10 +11,9 @@ Partial Public Class frmChartOfAccounts
 
         Select Case pAccountID
             Case Else
-                ' When any rows are selected, the last selected row is returned without checking
-                ' its AccountID. The scan by AccountID runs only when nothing is selected, and
-                ' Nothing comes back if no row matches.
-                If gridChartOfAccounts.Selected.Rows.Count > 0 Then
+                ' When the last selected row has this AccountID it is returned. Otherwise the rows
+                ' are scanned by AccountID, and Nothing comes back if no row matches.
+                If gridChartOfAccounts.Selected.Rows.Count > 0 AndAlso gridChartOfAccounts.Selected.Rows(gridChartOfAccounts.Selected.Rows.Count - 1).Cells("AccountID").Value.ToString = pAccountID Then
                     Return gridChartOfAccounts.Selected.Rows(gridChartOfAccounts.Selected.Rows.Count - 1)
                 ElseIf pAccountID <> "" Then
                     For Each lGridRow1 In gridChartOfAccounts.Rows

@@ -189,7 +189,11 @@ Public Class AccountsTests
     Public Sub EditRenamesTheAccount()
         Company()
         Dim f As frmChartOfAccounts = Shown(Of frmChartOfAccounts)()
+        Row(f.gridChartOfAccounts, "AccountID", "1010").Selected = True
         f.gridChartOfAccounts.ActiveRow = Row(f.gridChartOfAccounts, "AccountID", "40000")
+        Click(f, "kEdit")
+        Click(f, "kBack")
+        Assert.Equal("40000", f.gridChartOfAccounts.ActiveRow.Cells("AccountID").Value & "")
         Click(f, "kEdit")
         Type(f, f.txtAccountName, "Consulting Fees")
         Click(f, "kSave")
