@@ -319,7 +319,7 @@ ErrHand:
         On Error Resume Next
         ' Tab and Delete are excluded so they keep their grid meaning instead of driving the
         ' type-ahead search.
-        If Asc(CStr(e.KeyCode)) >= 48 And Asc(CStr(e.KeyCode)) <= 122 And e.KeyCode <> Keys.Tab And e.KeyCode <> Keys.Delete Then
+        If e.KeyValue >= 48 And e.KeyValue <= 122 And e.KeyCode <> Keys.Tab And e.KeyCode <> Keys.Delete Then
             Select Case gridTimer.ActiveCell.Column.Key.ToUpper
 
                 Case "PROJECTID"

@@ -106,4 +106,16 @@ Public Class AllocationAndTimerPanelTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub TimerPanel_AnArrowKeyInAProjectCellLeavesItsListShut()
+        Using d As New Dialogs()
+            Dim lPanel As frmTimerControl = OpenPanel(1)
+            Dim lGrid As UltraGrid = lPanel.gridTimer
+            lGrid.ActiveCell = lGrid.Rows(0).Cells("ProjectID")
+            lPanel.GetType().GetMethod("gridTimer_KeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lPanel, {lGrid, New KeyEventArgs(Keys.Right)})
+            Assert.False(lGrid.ActiveCell.DroppedDown)
+            DialogJobsTests.ClosePanel(lPanel, d)
+        End Using
+    End Sub
+
 End Class
