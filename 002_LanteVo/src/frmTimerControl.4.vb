@@ -216,7 +216,10 @@ Partial Public Class frmTimerControl
 							If EmpOnly = True Then
 								cmbemp.DataSource = lfrm_Timer.cmbEmp.DataSource
 								gp_SetFirstRowStyle(cmbemp, 0, My.Resources.AddNewText)
-                               
+								If lfrm_Timer.fb_DCAA_CMPT = True OrElse lfrm_Timer.fb_LimitEditingtoSelf = True Then
+									cmbemp.DisplayLayout.Bands(0).ColumnFilters("EmployeeID").ClearFilterConditions()
+									cmbemp.DisplayLayout.Bands(0).ColumnFilters("EmployeeID").FilterConditions.Add(FilterComparisionOperator.Equals, gs_UserID)
+								End If
 							End If
 							Exit For
 						End If
