@@ -394,13 +394,12 @@ Partial Public Class frmTimerControl
                         If frmTmr.fs_handle = frmHandle Then
                             If StartPressed = True Then
                                 frmTmr.cmdStart_Click()
-                                ' Status is written to the active row, not to the row that owns
-                                ' frmHandle, so the row for that timer must be active when this is
-                                ' called.
-                                gridTimer.ActiveRow.Cells("Status").Value = "ON"
+                                ' Status is written to the row that owns frmHandle, which need not
+                                ' be the active one.
+                                dt.Select("frmHandle = '" & frmHandle & "'")(0)("Status") = "ON"
                             Else
                                 frmTmr.cmdStop_Click()
-                                gridTimer.ActiveRow.Cells("Status").Value = "OFF"
+                                dt.Select("frmHandle = '" & frmHandle & "'")(0)("Status") = "OFF"
                             End If
                             Exit For
                         End If
@@ -416,10 +415,10 @@ Partial Public Class frmTimerControl
                         If frmTmr.fs_handle = frmHandle Then
                             If StartPressed = True Then
                                 frmTmr.cmdStart_Click()
-                                gridTimer.ActiveRow.Cells("Status").Value = "ON"
+                                dt.Select("frmHandle = '" & frmHandle & "'")(0)("Status") = "ON"
                             Else
                                 frmTmr.cmdStop_Click()
-                                gridTimer.ActiveRow.Cells("Status").Value = "OFF"
+                                dt.Select("frmHandle = '" & frmHandle & "'")(0)("Status") = "OFF"
                             End If
                             Exit For
                         End If
