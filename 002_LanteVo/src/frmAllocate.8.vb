@@ -227,7 +227,8 @@ Partial Public Class frmAllocate
             If CBool(ldr_UpdateRows.Length > 0) = True Then
                 ' Notifies only for a new row (no original version) or when Units, EmployeeID or
                 ' IsEmployeeGroup changed.
-                If Not ldr_UpdateRows(0).HasVersion(DataRowVersion.Original) OrElse (ldr_UpdateRows(0)("Units", DataRowVersion.Original) <> ldr_UpdateRows(0)("Units", DataRowVersion.Current) Or ldr_UpdateRows(0)("EmployeeID", DataRowVersion.Original) <> ldr_UpdateRows(0)("EmployeeID", DataRowVersion.Current) Or ldr_UpdateRows(0)("IsEmployeeGroup", DataRowVersion.Original) <> ldr_UpdateRows(0)("IsEmployeeGroup", DataRowVersion.Current)) Then
+                ' Equals compares the versions without failing on a null Units or EmployeeID.
+                If Not ldr_UpdateRows(0).HasVersion(DataRowVersion.Original) OrElse (Not Object.Equals(ldr_UpdateRows(0)("Units", DataRowVersion.Original), ldr_UpdateRows(0)("Units", DataRowVersion.Current)) Or Not Object.Equals(ldr_UpdateRows(0)("EmployeeID", DataRowVersion.Original), ldr_UpdateRows(0)("EmployeeID", DataRowVersion.Current)) Or Not Object.Equals(ldr_UpdateRows(0)("IsEmployeeGroup", DataRowVersion.Original), ldr_UpdateRows(0)("IsEmployeeGroup", DataRowVersion.Current))) Then
                     If ldr_UpdateRows(0)("IsEmployeeGroup") = 0 Then
                         ReDim Users(0)
                         Users(0) = ldr_UpdateRows(0)("EmployeeID")
