@@ -160,10 +160,14 @@ Partial Public Class frmAllocate
                     'in the case of the blank row (the add new rows view ignore and move on
                     If lsOldLineID = "" Then
                         'this is a blank row, remove it
-                        ln = Array.IndexOf(larrOldLineID, lsOldLineID)
-                        ' The blank add-new row gets no copy; the table row removed is the one at
-                        ' the blank row's position in the selection.
-                        ds_EmpProjData.Tables("EmployeeProjectData").Rows.RemoveAt(ln)
+                        ' The blank add-new row gets no copy: while it is being added the add is
+                        ' cancelled, and once in the table that row itself is removed.
+                        If lugrRow.IsAddRow Then
+                            lugrRow.CancelUpdate()
+                        Else
+                            ln = ds_EmpProjData.Tables("EmployeeProjectData").Rows.IndexOf(CType(lugrRow.ListObject, DataRowView).Row)
+                            ds_EmpProjData.Tables("EmployeeProjectData").Rows.RemoveAt(ln)
+                        End If
                         Continue For
                     End If
 
