@@ -231,24 +231,24 @@ Partial Public Class frmAllocate
 
             Select Case ln_ModuleID
                 Case 1
-                    If ls_mSettings.Length >= 11 Then
+                    If ls_mSettings.Length > 11 Then
                         lb_AllowedAccess = CBool(ls_mSettings(11))
                         Return lb_AllowedAccess
                     End If
                 Case 21
-                    If ls_mSettings.Length >= 11 Then
+                    If ls_mSettings.Length > 11 Then
                         lb_AllowedAccess = CBool(ls_mSettings(11))
                         Return lb_AllowedAccess
                     End If
                 Case 16
-                    If ls_mSettings.Length >= 14 Then
+                    If ls_mSettings.Length > 14 Then
                         lb_AllowedAccess = CBool(ls_mSettings(14))
                         Return lb_AllowedAccess
                     End If
             End Select
 
         Catch ex As Exception
-            Return True
+            Return False
         End Try
     End Function
 
