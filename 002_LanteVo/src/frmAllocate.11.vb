@@ -138,9 +138,10 @@ Partial Public Class frmAllocate
 
                 End Try
                 ' Recomputes both dates from the predecessor's stored EndDate. Start is that date
-                ' plus Delay. End is that date plus Duration plus Delay, so Duration 3 and Delay 2
-                ' give an end five days after the predecessor ends. Each date is shifted on its
-                ' own if it lands on a weekend, and weekends in between are not skipped.
+                ' plus Delay. End is that date plus Duration less one (Duration counts both ends)
+                ' plus Delay, so Duration 3 and Delay 2 give an end four days after the predecessor
+                ' ends. Each date is shifted on its own if it lands on a weekend, and weekends in
+                ' between are not skipped.
                 If fb_DelayChanged Then
                     If fn_DelayValue <> 0 Then
                         Dim ln_PrevrowDelay As Integer
@@ -160,9 +161,9 @@ Partial Public Class frmAllocate
                             ls_PredecessorTaskDate = ""
                         End If
 
-                        ' A non-numeric Duration counts as zero days, so End equals Start before
+                        ' A non-numeric Duration counts as one day, so End equals Start before
                         ' the weekend shift.
-                        If IsNumeric(gridEmployeeProjectData.ActiveRow.Cells("Duration").Value) Then ln_SourceTaskDelay = gridEmployeeProjectData.ActiveRow.Cells("Duration").Value Else ln_SourceTaskDelay = 0
+                        If IsNumeric(gridEmployeeProjectData.ActiveRow.Cells("Duration").Value) Then ln_SourceTaskDelay = gridEmployeeProjectData.ActiveRow.Cells("Duration").Value - 1 Else ln_SourceTaskDelay = 0
                         If ls_PredecessorTaskDate <> "" Then
                             Dim ls_StartDate, ls_EndDate As String
 
