@@ -133,6 +133,10 @@ Partial Public Class frmAllocate
                     Try
                         fp = New StreamWriter(strLogPath & "\" & strDBName, True, System.Text.Encoding.Default)
                     Catch ex As System.Exception
+                        ' Without its file the task cannot be sent: the send stops with the error.
+                        MessageBox.Show(ex.Message, My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                        gridEmployeeProjectData.EndUpdate()
+                        Exit Sub
                     End Try
 
                     ' Grow the attachment array by one slot for each task file.
