@@ -565,14 +565,16 @@ Partial Public Class frmAllocate
 
             End If
             ' The global g_dt timestamps are compared with this form's last refresh time. A list
-            ' is rebuilt only when one of its source tables changed since then.
+            ' is rebuilt only when one of its source tables changed since then; both checks use
+            ' the time from before this refresh.
+            Dim ld_LastRefreshed As Date = f_dtLastRefreshed
             If f_dtLastRefreshed < g_dtEmployee OrElse f_dtLastRefreshed < g_dtProject OrElse f_dtLastRefreshed < g_dtEG Then
                 ' View by employee is detected by matching cmbViewBy against the first custom
                 ' employee label.
                 fp_FillEmpPrjCombo(If(cmbViewBy.Value = gs_Employee_CusLabels(0), True, False))
                 f_dtLastRefreshed = Now
             End If
-            If f_dtLastRefreshed < g_dtActivity OrElse f_dtLastRefreshed < g_dtExpense OrElse f_dtLastRefreshed < g_dtAG OrElse f_dtLastRefreshed < g_dtEXG Then
+            If ld_LastRefreshed < g_dtActivity OrElse ld_LastRefreshed < g_dtExpense OrElse ld_LastRefreshed < g_dtAG OrElse ld_LastRefreshed < g_dtEXG Then
                 fp_fillGridCombos("", If(cmbViewBy.Value = gs_Employee_CusLabels(0), True, False))
                 f_dtLastRefreshed = Now
             End If
