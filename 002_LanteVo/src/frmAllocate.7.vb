@@ -168,6 +168,8 @@ Partial Public Class frmAllocate
             Dim dtVoucherDetails As DataTable = Me.gridEmployeeProjectData.DataSource
             If dtVoucherDetails IsNot Nothing Then
                 For Each dtr As DataRow In dtVoucherDetails.Select("PredecessorTask <>''")
+                    ' Each row looks for its own pair: a task found for an earlier row is dropped.
+                    tTask = Nothing : ptTask = Nothing
                     For i As Integer = 0 To .Tasks.Count - 1
                         ' An error inside one summary task skips only that summary task.
                         Try
