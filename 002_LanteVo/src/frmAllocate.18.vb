@@ -325,6 +325,7 @@ Partial Public Class frmAllocate
                         ' parent actual minus the children's sum, e.g. 40 - (25 + 10) = 5. If the
                         ' children exceed the parent, the row is negative.
                         If ldec_SumHours <> CDec(ls_ActHrs) Then
+                            lb_Updated = False
                             ' Employee groups (IsEmployeeGroup = -1) take the children's sum as
                             ' their own actual instead of getting a balancing row.
                             If pViewBy = "Employee" AndAlso IsDBNull(pMaintable.Rows(li_Cnt).Item("IsEmployeeGroup")) = False AndAlso pMaintable.Rows(li_Cnt).Item("IsEmployeeGroup") = -1 Then
