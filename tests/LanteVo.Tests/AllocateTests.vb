@@ -146,6 +146,38 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
+    Public Sub J3_UnitsGivenToALineWithoutUnitsAreSaved()
+        Using d As New Dialogs(), f As frmAllocate = Open()
+            Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
+            Exec("UPDATE EmployeeProjectData SET Units = NULL")
+            Pick(f, "P1")
+            f.gridEmployeeProjectData.ActiveRow = Row(f, a)
+            f.gridEmployeeProjectData.ActiveRow.Cells("Units").Value = 16
+            f.gridEmployeeProjectData.ActiveRow.Update()
+            Assert.Equal(16.0, CDbl(Scalar("SELECT Units FROM EmployeeProjectData WHERE LineID = ?", a)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J3_ADelayKeepsTheTaskItsLength()
+        Using d As New Dialogs(), f As frmAllocate = Open()
+            Dim a As Guid = AddLine("E1", #12/7/2026#, #12/8/2026#)
+            Dim b As Guid = AddLine("E2", #12/9/2026#, #12/10/2026#, predecessor:=a)
+            Pick(f, "P1")
+            Dim grid As UltraGrid = f.gridEmployeeProjectData
+            grid.DisplayLayout.Bands(0).Columns("Delay").Hidden = False
+            grid.ActiveRow = Row(f, b)
+            grid.ActiveCell = grid.ActiveRow.Cells("Delay")
+            grid.PerformAction(UltraGridAction.EnterEditMode)
+            grid.Controls.OfType(Of DataGridView)().Single().EditingControl.Text = "1"
+            grid.PerformAction(UltraGridAction.ExitEditMode)
+            grid.ActiveRow.Update()
+            Assert.Equal(#12/9/2026#, CDate(Scalar("SELECT StartDate FROM EmployeeProjectData WHERE LineID = ?", b)))
+            Assert.Equal(#12/10/2026#, CDate(Scalar("SELECT EndDate FROM EmployeeProjectData WHERE LineID = ?", b)))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub J4_DeletedLineGoesAndItsDependentLosesTheLink()
         Using d As New Dialogs() With {.Answer = AddressOf Yes}, f As frmAllocate = Open()
             Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
@@ -190,6 +222,26 @@ Public Class AllocateTests
             Assert.Equal(2, CInt(Scalar("SELECT COUNT(*) FROM EmployeeProjectData WHERE PercentComplete = 0 AND LineID <> ? AND LineID <> ?", a, b)))
             ' The copy of B follows the copy of A.
             Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM EmployeeProjectData c INNER JOIN EmployeeProjectData p ON c.PredecessorTask = p.LineID WHERE p.LineID <> ? AND p.EmployeeID = 'E1'", a)))
+        End Using
+    End Sub
+
+    <Theory, InlineData(False), InlineData(True)>
+    Public Sub J5_TheNewLineAmongThePastedOnesIsDroppedAlone(ByVal incomplete As Boolean)
+        Using d As New Dialogs(), f As frmAllocate = Open()
+            Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
+            Dim b As Guid = AddLine("E2", #12/7/2026#, #12/10/2026#)
+            Pick(f, "P1")
+            Tool(f, "kAddNew")
+            If incomplete Then PickCell(f, f.cmbEmployeeIDForGrid, "EmployeeID", "E1") : f.gridEmployeeProjectData.ActiveRow.Update() : d.Seen.Clear()
+            f.gridEmployeeProjectData.ActiveRow.Selected = True
+            Row(f, b).Selected = True
+            Raise(f, "lnkCopy_LinkClicked", f.lnkCopy, New LinkLabelLinkClickedEventArgs(Nothing))
+            Raise(f, "lnkPaste_LinkClicked", f.lnkPaste, New LinkLabelLinkClickedEventArgs(Nothing))
+            Assert.Equal(3, CInt(Scalar("SELECT COUNT(*) FROM EmployeeProjectData WHERE ProjectID = 'P1'")))
+            Assert.Equal(3, Lines(f).Rows.Count)
+            Assert.Equal(2, Lines(f).Select("EmployeeID = 'E2'").Length)
+            Assert.Single(Lines(f).Select("LineID = '" & a.ToString & "'"))
+            Assert.Empty(d.Seen)
         End Using
     End Sub
 
@@ -278,6 +330,25 @@ Public Class AllocateTests
             Tool(f, "kSendEmail")
             Assert.True(d.Saw("Nothing selected."))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub J7_AFolderThatCannotTakeTheFileStopsTheMailWithAMessage()
+        Dim ls_Log As String = gs_NetLogPath
+        Try
+            Using d As New Dialogs(), f As frmAllocate = Open()
+                Exec("INSERT INTO BQSTABLE (ParamName, ParamValue) VALUES ('SUPERVISOR_EMAIL_ADDRESS', 'boss@example.com')")
+                gs_NetLogPath = IO.Path.Combine(IO.Path.GetTempPath(), "VelroVioTests", Guid.NewGuid().ToString("N"))
+                Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
+                Pick(f, "P1")
+                Row(f, a).Selected = True
+                Tool(f, "kSendEmail")
+                Assert.Single(d.Seen)
+                Assert.False(d.Saw("sent successfully"))
+            End Using
+        Finally
+            gs_NetLogPath = ls_Log
+        End Try
     End Sub
 
     <Fact>
@@ -439,6 +510,25 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
+    Public Sub J12_EachEmployeeAfterAGroupGetsItsOtherTasksLine()
+        Using f As frmAllocate = Open()
+            Dim main As New DataTable
+            main.Columns.Add("EmployeeID", GetType(String)) : main.Columns.Add("Actual Hours", GetType(Decimal)) : main.Columns.Add("IsEmployeeGroup", GetType(Integer))
+            main.Rows.Add("G1", 10D, -1) : main.Rows.Add("E1", 10D, 0)
+            Dim subs As New DataTable
+            For Each ls As String In {"EmployeeID", "ProjectID", "EmployeeTitle"}
+                subs.Columns.Add(ls, GetType(String))
+            Next
+            For Each ls As String In {"Actual Hours", "SchHours", "COL1", "COL2", "COL3", "COL4", "COL5", "COL6", "COL7", "COL8", "COL9", "COL10"}
+                subs.Columns.Add(ls, GetType(Decimal))
+            Next
+            subs.Rows.Add("G1", "P1", "Design", 4D) : subs.Rows.Add("E1", "P1", "Design", 4D)
+            f.GetType().GetMethod("fp_AddMissingRows", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, {main, subs, "Employee"})
+            Assert.Equal(6D, CDec(subs.Select("EmployeeID = 'E1' AND EmployeeTitle = 'Other Tasks'").Single()("Actual Hours")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub J12_TheCalendarNeedsProOrEnterprise()
         Dim ls_Flavor As String = gs_ProdFlavor
         Try
@@ -505,6 +595,17 @@ Public Class AllocateTests
                 p.Close()
                 gb_NonMdi = lb_NonMdi
             End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub J14_EmployeesAndActivitiesChangedTogetherRefreshBothLists()
+        Using d As New Dialogs(), f As frmAllocate = Open()
+            Raise(f, "frmAllocate_Activated", f, EventArgs.Empty)
+            Exec("INSERT INTO Activity (ActivityID, ActivityDescription, IsInActive) VALUES ('A2', 'Survey', 0)")
+            g_dtEmployee = Now : g_dtActivity = Now
+            Raise(f, "frmAllocate_Activated", f, EventArgs.Empty)
+            Assert.Contains(f.cmbItemIDForGrid.Rows.Cast(Of UltraGridRow)(), Function(r) CStr(r.Cells("ID").Value) = "A2")
         End Using
     End Sub
 
