@@ -165,8 +165,7 @@ Partial Public Class frmAllocate
                         If lugrRow.IsAddRow Then
                             lugrRow.CancelUpdate()
                         Else
-                            ln = ds_EmpProjData.Tables("EmployeeProjectData").Rows.IndexOf(CType(lugrRow.ListObject, DataRowView).Row)
-                            ds_EmpProjData.Tables("EmployeeProjectData").Rows.RemoveAt(ln)
+                            ds_EmpProjData.Tables("EmployeeProjectData").Rows.Remove(CType(lugrRow.ListObject, DataRowView).Row)
                         End If
                         Continue For
                     End If
