@@ -327,6 +327,8 @@ Partial Public Class frmAPDeposits
                     Dim lsAPRecons As DataRow()
 
                     'We need to delete from APTransactionTable , APTransactionDetails, Detailtable and DepositDetailTable
+                    ' The tables hold the deposit last opened, or none, so this deposit's are loaded.
+                    fp_FillDataTables(gridPreviousDeposits.Selected.Rows(lICounter).Cells("DepositTransactionID").Value.ToString)
                     If fds_APDeposit.Tables("APTransactionTable").Rows(0).RowState <> DataRowState.Added Then
                         lsAPRecons = fds_APDeposit.Tables("APTransactionDetails").Select("APTransactionID='" & gridPreviousDeposits.Selected.Rows(lICounter).Cells("APTransactionID").Value.ToString & "'")
                         For Each lDRow As DataRow In lsAPRecons

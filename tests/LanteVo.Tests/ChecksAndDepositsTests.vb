@@ -84,6 +84,21 @@ Public Class ChecksAndDepositsTests
         Next
     End Sub
 
+    <Fact>
+    Public Sub DeletingADeposit_TakesItsReconciledLineOutOfTheReconciliation()
+        DepositBoth()
+        Exec("INSERT INTO Reconciliation (ReconID, AccountID, Debits, IsDraftRecon) VALUES (?, '1010', 150, -1)", Guid.NewGuid())
+        Exec("UPDATE APTransactionDetails SET ReconID = (SELECT ReconID FROM Reconciliation), IsCleared = -1 WHERE ThisAccountID = '1010'")
+        Dim lf As frmAPDeposits = Opened(Of frmAPDeposits)("kMakeDeposits")
+        lf.utcDeposits.Tabs(1).Selected = True
+        CType(lf.GetType().GetProperty("gridPreviousDeposits", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(lf), Infragistics.Win.UltraWinGrid.UltraGrid).Rows(0).Selected = True
+        Using ld As New Dialogs() With {.Answer = AddressOf DialogJobsTests.Yes}
+            ClickTool(lf, "kDelete")
+        End Using
+        Assert.Equal("0", Scalar("SELECT COUNT(*) FROM Deposit"))
+        Assert.Equal(0.0, CDbl(Scalar("SELECT Debits FROM Reconciliation")))
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         CloseWindows()
         gb_NonMdi = False
