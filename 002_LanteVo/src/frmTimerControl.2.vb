@@ -156,7 +156,7 @@ Partial Public Class frmTimerControl
                         End If
                         If f.Name.ToUpper = "FRMTIMER" Then
                             Dim frmTmr As frmTimer = f
-                            If frmTmr.fs_handle = gridTimer.ActiveRow.Cells("frmHandle").Value Then
+                            If frmTmr.fs_handle = gridTimer.Selected.Rows(0).Cells("frmHandle").Value Then
                                 frmTmr.WindowState = FormWindowState.Normal
                                 f.Visible = True
                                 f.Opacity = 100

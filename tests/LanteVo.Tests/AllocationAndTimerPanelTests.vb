@@ -107,6 +107,21 @@ Public Class AllocationAndTimerPanelTests
     End Sub
 
     <Fact>
+    Public Sub TimerPanel_CloseSelectedClosesTheSelectedTimer()
+        Using d As New Dialogs() With {.Answer = Sub(f As Form) f.DialogResult = DialogResult.No}
+            Dim lPanel As frmTimerControl = OpenPanel(2)
+            Dim lGrid As UltraGrid = lPanel.gridTimer
+            Dim ls_Kept As String = CStr(lGrid.Rows(0).Cells("frmHandle").Value)
+            lGrid.Rows(0).Activate()
+            lGrid.Selected.Rows.Clear()
+            lGrid.Rows(1).Selected = True
+            DialogJobsTests.Click(lPanel.TB, "kCloseSelected")
+            Assert.Equal({ls_Kept}, mdlMain.Forms.OfType(Of frmTimer)().Select(Function(t) t.fs_handle).ToArray())
+            DialogJobsTests.ClosePanel(lPanel, d)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TimerPanel_AnArrowKeyInAProjectCellLeavesItsListShut()
         Using d As New Dialogs()
             Dim lPanel As frmTimerControl = OpenPanel(1)
