@@ -206,7 +206,7 @@ Partial Public Class frmAPDeposits
             If e.Row.Cells("SEL").Value = 1 Then
                 ldbl_DepositTotal = CDbl((ldbl_DepositTotal + e.Row.Cells("PayAmt").Value) - (ldbl_OrigPayAmt))
             Else
-                ldbl_DepositTotal = CDbl((ldbl_DepositTotal) - (e.Row.Cells("PayAmt").Value) - (ldbl_OrigPayAmt))
+                ' An unselected row is not in the total, so its amount leaves the total as it is.
             End If
             lblDepositTotal.Text = ldbl_DepositTotal.ToString("c")
 
@@ -222,7 +222,7 @@ Partial Public Class frmAPDeposits
             ' Commits the checkbox edit first, so SEL below holds the new state rather than the
             ' one before the click.
             gridUnDepositedPayments.UpdateData()
-            If Not e.Cell.Row.Cells("PayAmt").Value Is Nothing Then
+            If e.Cell.Row.Cells("PayAmt").Value & "" <> "" Then
                 If e.Cell.Row.Cells("SEL").Value = 1 Then
                     ldbl_DepositTotal = CDbl(ldbl_DepositTotal + e.Cell.Row.Cells("PayAmt").Value)
                 Else

@@ -99,6 +99,29 @@ Public Class ChecksAndDepositsTests
         Assert.Equal(0.0, CDbl(Scalar("SELECT Debits FROM Reconciliation")))
     End Sub
 
+    <Fact>
+    Public Sub MakeDeposits_AnUnselectedLineLeavesTheTotal()
+        Dim lf As frmAPDeposits = Opened(Of frmAPDeposits)("kMakeDeposits")
+        Dim lr As Infragistics.Win.UltraWinGrid.UltraGridRow = lf.gridUnDepositedPayments.DisplayLayout.Bands(0).AddNew()
+        lr.Cells("FromAccount").Value = "6100"
+        lr.Cells("SEL").Value = 0
+        lr.Cells("PayAmt").Value = 20
+        Assert.True(lr.Update())
+        Assert.Equal(0.0, CDbl(lf.lblDepositTotal.Text))
+    End Sub
+
+    <Fact>
+    Public Sub MakeDeposits_TickingALineWithNoAmountLeavesTheTotal()
+        Exec("INSERT INTO Payment (PayID, ClientID, PayDate, PayMethod, IsLegacy) VALUES ('3', 'C1', ?, '1', 0)", Today)
+        Dim lf As frmAPDeposits = Opened(Of frmAPDeposits)("kMakeDeposits")
+        Dim lc As Infragistics.Win.UltraWinGrid.UltraGridCell = lf.gridUnDepositedPayments.Rows.First(Function(r) CStr(r.Cells("PayID").Value) = "3").Cells("SEL")
+        lc.Value = 1
+        Using ld As New Dialogs()
+            lf.GetType().GetMethod("gridUnDepositedPayments_CellChange", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lf, {lf.gridUnDepositedPayments, New Infragistics.Win.UltraWinGrid.CellEventArgs(lc)})
+        End Using
+        Assert.Equal(0.0, CDbl(lf.lblDepositTotal.Text))
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         CloseWindows()
         gb_NonMdi = False
