@@ -12,7 +12,7 @@ Partial Public Class frmTimerControl
 
 
         Sub AggregateCustomSummary(ByVal summarySettings As Infragistics.Win.UltraWinGrid.SummarySettings, ByVal row As Infragistics.Win.UltraWinGrid.UltraGridRow) Implements ICustomSummaryCalculator.AggregateCustomSummary
-            On Error Resume Next
+            On Error GoTo SkipRow
 
 
             Dim exitHuors As String
@@ -64,6 +64,8 @@ Partial Public Class frmTimerControl
             ' Kept in the same layout it is split from, because the next row parses it again.
             totals = exitHuors & ls_TimeSep & totalSecs & ls_TimeSep & totalMilSecs
 
+            ' A time that can't be read, such as empty text, adds nothing and leaves the total as it was.
+SkipRow:
         End Sub
 
         Function EndCustomSummary(ByVal summarySettings As Infragistics.Win.UltraWinGrid.SummarySettings, ByVal rows As Infragistics.Win.UltraWinGrid.RowsCollection) As Object Implements ICustomSummaryCalculator.EndCustomSummary

@@ -122,6 +122,18 @@ Public Class AllocationAndTimerPanelTests
     End Sub
 
     <Fact>
+    Public Sub TimerPanel_ARowWithNoTimeLeavesTheTotal()
+        Using d As New Dialogs()
+            Dim lPanel As frmTimerControl = OpenPanel(2)
+            Dim lGrid As UltraGrid = lPanel.gridTimer
+            Dim ls_Time As String = CStr(lGrid.Rows(0).Cells("TimeSpent").Value)
+            lGrid.Rows(1).Cells("TimeSpent").Value = ""
+            Assert.Equal(ls_Time, lGrid.Rows.SummaryValues("TimeSpent").Value)
+            DialogJobsTests.ClosePanel(lPanel, d)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TimerPanel_AnArrowKeyInAProjectCellLeavesItsListShut()
         Using d As New Dialogs()
             Dim lPanel As frmTimerControl = OpenPanel(1)
