@@ -292,21 +292,21 @@ Partial Public Class frmMain
         ' Errors are skipped. For example, if frmSearch is not open, Item returns Nothing and the
         ' Visible check below fails without stopping the method.
         On Error Resume Next
-        Dim lv_ChildForm As Form, lv_CheckStr As String
+        Dim lv_ChildForm As Form, lv_CheckForm As Form
         If gb_NonMdi = True Then
             'improves preformance on screen changes
             Dim lv_counter As Integer
             ' Closing removes a form from OpenForms and shifts the later ones down, so the index
-            ' is stepped back. If a form with the name just closed comes up again, it did not
-            ' close, and the loop stops.
+            ' is stepped back. If the form just closed comes up again, it did not close, and the
+            ' loop stops.
             For lv_counter = 0 To System.Windows.Forms.Application.OpenForms.Count - 1
                 lv_ChildForm = System.Windows.Forms.Application.OpenForms.Item(lv_counter)
-                If lv_ChildForm.Name = lv_CheckStr Then
+                If lv_ChildForm Is lv_CheckForm Then
                     Exit For
                 End If
                 ' The main window itself is never closed here.
                 If lv_ChildForm.Name <> "frmMain" Then
-                    lv_CheckStr = lv_ChildForm.Name
+                    lv_CheckForm = lv_ChildForm
                     lv_ChildForm.Close()
                     lv_ChildForm.Dispose()
                     lv_counter = lv_counter - 1

@@ -277,6 +277,21 @@ Public Class MainWindowJobsTests
         Assert.Equal("Cole Partners LLP", CStr(lf.gridClient.Rows(0).Cells("ClientCompany").Value))
     End Sub
 
+    ''' <summary>Outside the main window, switching companies closes both of two open windows of one kind.</summary>
+    <Fact>
+    Public Sub SwitchingCompanies_ClosesTwoWindowsOfOneKind()
+        Dim la As Form() = {New Form With {.Name = "frmNavRole"}, New Form With {.Name = "frmNavRole"}}
+        Dim lb_NonMdi As Boolean = gb_NonMdi
+        gb_NonMdi = True
+        Try
+            la(0).Show() : la(1).Show()
+            GetType(frmMain).GetMethod("fp_CloseOpenForms", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(fo_Main, Nothing)
+        Finally
+            gb_NonMdi = lb_NonMdi
+        End Try
+        Assert.True(la(0).IsDisposed And la(1).IsDisposed)
+    End Sub
+
     ''' <summary>A project of the user coming due sends him one notice a day, which the message poll then shows.</summary>
     <Fact>
     Public Sub DueProject_SendsOneNoticeADay_WhichThePollShows()
