@@ -99,7 +99,8 @@ Public Class frmNotification
                 ' With Show Active Only checked, a null Status counts as active.
                 ls_Str += " WHERE (((Employee.Status)='Active' Or (Employee.Status) Is Null)) "
             Else
-                ls_Str += " WHERE (((Employee.Status)<>'Active' Or (Employee.Status) Is NOT Null)) "
+                ' Unchecked, every status is listed, a null one too.
+                ls_Str += " WHERE (((Employee.Status) Is Null Or (Employee.Status) Is NOT Null)) "
             End If
         Else
             ls_Str = "SELECT Employee.EmployeeID, Employee.EmpFName as Name, Employee.EmpMI ,Employee.EmpLName , Employee.IsSub, 0 as IsGroup  "
@@ -107,7 +108,7 @@ Public Class frmNotification
             If chkActive.Checked Then 'Checks the Active Status of Employees only
                 ls_Str += " WHERE (((Employee.Status)='Active' Or (Employee.Status) Is Null)) and Employee.IsSub = 0 "
             Else
-                ls_Str += " WHERE (((Employee.Status)<>'Active' Or (Employee.Status) Is NOT Null)) and Employee.IsSub = 0 "
+                ls_Str += " WHERE (((Employee.Status) Is Null Or (Employee.Status) Is NOT Null)) and Employee.IsSub = 0 "
             End If
 
         End If

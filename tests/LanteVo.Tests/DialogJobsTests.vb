@@ -298,6 +298,7 @@ Public Class DialogJobsTests
     Public Sub Notification_AddsAndRemovesWhoIsNotified()
         TestCompany.Open()
         AddTimeRecords()
+        gf_ExecuteQuery("INSERT INTO Employee (EmployeeID, EmpFName, EmpLName, Status, IsSub) VALUES ('E3', 'Cy', 'Moe', NULL, 0)", cnGlobal)
         Dim ls_ID As String = "{" & Guid.NewGuid.ToString & "}"
         Using lDialogs As New Dialogs()
             lDialogs.Answer = AddressOf Yes
@@ -306,6 +307,10 @@ Public Class DialogJobsTests
                 lf.EntryType = enuNotify.Task
                 lf.LinkedRecordID = ls_ID
                 lf.Show()
+                ' Show Active Only unchecked lists everyone, E3 with no status too.
+                lf.chkActive.Checked = False
+                Assert.Equal({"E1", "E2", "E3"}, CType(lf.cmbEmployee.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("EmployeeID"))).OrderBy(Function(x) x).ToArray())
+                lf.chkActive.Checked = True
                 Dim lRow = lf.grdNotification.DisplayLayout.Bands(0).AddNew()
                 lRow.Cells("EmployeeID").Value = "E2"
                 lRow.Cells("NotificationMethod").Value = 1
