@@ -384,10 +384,10 @@ Partial Public Class frmNavCompany
                 Case 11
                 Case 12
                 Case 13
-                    ' Index 13 is handled after index 4 in the loop, so its value is the final
-                    ' Enabled state of the invoice-review item.
-                    ImgIR.Enabled = gi_MainSec(liCtr)
-                    lblIR.Enabled = gi_MainSec(liCtr)
+                    ' Index 13 is handled after index 4 in the loop, so it can only further deny
+                    ' the invoice-review item, never undo a denial from index 4.
+                    ImgIR.Enabled = ImgIR.Enabled And gi_MainSec(liCtr) <> 0
+                    lblIR.Enabled = lblIR.Enabled And gi_MainSec(liCtr) <> 0
                     If ImgIR.Enabled = False Then
                         ImgIR.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\invoice_review_75x75_Grey.png")
                     End If
@@ -455,13 +455,13 @@ Partial Public Class frmNavCompany
                 Case 27
                 Case 28
                     ImgSecurity.Enabled = gi_MainSec(liCtr)
+                    lblSecurity.Enabled = gi_MainSec(liCtr)
                     If ImgSecurity.Enabled = False Then
                         ImgSecurity.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\Permissions_75x75_Grey.png")
                     End If
                 Case 29
                     ImgVendor.Enabled = gi_MainSec(liCtr)
                     lblVendor.Enabled = gi_MainSec(liCtr)
-                    lblSecurity.Enabled = gi_MainSec(liCtr)
                     If ImgVendor.Enabled = False Then
                         ImgVendor.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\invoice_review_75x75_Grey.png")
                     End If

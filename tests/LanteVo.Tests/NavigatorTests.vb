@@ -99,6 +99,24 @@ Public Class NavigatorTests
         End Using
     End Sub
 
+    ''' <summary>Each tile of the company navigator follows its own permission; a later one does not undo an earlier denial.</summary>
+    <Fact>
+    Public Sub CompanyNavigator_TilesFollowTheirOwnPermissions()
+        gb_SecurityOn = False
+        gp_fillSecurityArrays()
+        gi_MainSec(28) = 0 : gi_BillReviewSec(0) = 0
+        gb_SecurityOn = True
+        Try
+            Using lf As New frmNavCompany()
+                GetType(frmNavCompany).GetMethod("fp_SetSecurity", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lf, Nothing)
+                Assert.Equal({False, False, True}, {lf.ImgIR.Enabled, lf.lblSecurity.Enabled, lf.lblVendor.Enabled})
+            End Using
+        Finally
+            gb_SecurityOn = False
+            gp_fillSecurityArrays()
+        End Try
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         If cnGlobal IsNot Nothing Then cnGlobal.Close()
     End Sub
