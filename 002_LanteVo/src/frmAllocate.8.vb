@@ -216,8 +216,8 @@ Partial Public Class frmAllocate
 
             Dim ls_Type As String = "New"
             Dim i As Integer
-            ' The type depends on any modified row in the dataset, not only this one.
-            If ds_EmpProjData.HasChanges(DataRowState.Modified) Then
+            ' A row saved for the first time is New even while other rows are modified.
+            If ds_EmpProjData.HasChanges(DataRowState.Modified) AndAlso isNewRow = False Then
                 ls_Type = "Modify"
             End If
             Dim ldr_UpdateRows() As DataRow _

@@ -193,6 +193,23 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
+    Public Sub J4_ALineAddedAfterADeleteIsSaved()
+        Using d As New Dialogs() With {.Answer = AddressOf Yes}, f As frmAllocate = Open()
+            Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
+            AddLine("E2", #12/11/2026#, #12/11/2026#, predecessor:=a)
+            Pick(f, "P1")
+            f.gridEmployeeProjectData.ActiveRow = Row(f, a)
+            Tool(f, "kDelete")
+            Tool(f, "kAddNew")
+            PickCell(f, f.cmbEmployeeIDForGrid, "EmployeeID", "E1")
+            PickCell(f, f.cmbItemIDForGrid, "ID", "A1")
+            f.gridEmployeeProjectData.ActiveRow.Cells("Units").Value = 16
+            f.gridEmployeeProjectData.ActiveRow.Update()
+            Assert.Equal(2, CInt(Scalar("SELECT COUNT(*) FROM EmployeeProjectData")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub J4_DeleteWithNothingSelectedSaysSo()
         Using d As New Dialogs(), f As frmAllocate = Open()
             AddLine("E1", #12/7/2026#, #12/10/2026#)
