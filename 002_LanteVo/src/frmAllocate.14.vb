@@ -380,7 +380,7 @@ Partial Public Class frmAllocate
             Next
 
             ' All new rows go to the database in one Update after the loop; an exception here ends
-            ' in the outer Catch with no message.
+            ' in the outer Catch, which shows its message.
             da_EmpProjData.Update(ds_EmpProjData.Tables("EmployeeProjectData"))
 
             If blnPred = True Then
@@ -388,6 +388,7 @@ Partial Public Class frmAllocate
             End If
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message, My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
 
     End Sub

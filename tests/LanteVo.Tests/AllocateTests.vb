@@ -242,6 +242,19 @@ Public Class AllocateTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub J5_APasteTheDatabaseRefusesSaysSo()
+        Using d As New Dialogs(), f As frmAllocate = Open()
+            Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
+            Pick(f, "P1")
+            Row(f, a).Selected = True
+            Raise(f, "lnkCopy_LinkClicked", f.lnkCopy, New LinkLabelLinkClickedEventArgs(Nothing))
+            Exec("CREATE TRIGGER NoCopies BEFORE INSERT ON EmployeeProjectData BEGIN SELECT RAISE(ABORT, 'The disk is full'); END")
+            Raise(f, "lnkPaste_LinkClicked", f.lnkPaste, New LinkLabelLinkClickedEventArgs(Nothing))
+            Assert.True(d.Saw("The disk is full"))
+        End Using
+    End Sub
+
     <Theory, InlineData(False), InlineData(True)>
     Public Sub J5_TheNewLineAmongThePastedOnesIsDroppedAlone(ByVal incomplete As Boolean)
         Using d As New Dialogs(), f As frmAllocate = Open()
