@@ -405,11 +405,12 @@ EndOfDependency:
                 For Each utTask As UltraWinSchedule.Task In .Tasks
                     For Each tTask As UltraWinSchedule.Task In utTask.Tasks
                         Try
-                            ' The hours, budget and project flag are reset before each sub task is
-                            ' looked up.
+                            ' The hours, budget, percentage and project flag are reset before each
+                            ' sub task is looked up.
                             ldblHrs = 0
                             vIsProject = False
                             budgetUnits = 0
+                            Percentage = 0
                             If cmbViewBy.Text = gs_Employee_CusLabels(0) Then 'Project wise
                                 ' In project view the parent bar is the project and the combo
                                 ' holds the employee; in employee view it is the other way round.

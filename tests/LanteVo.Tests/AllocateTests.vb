@@ -482,6 +482,24 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
+    Public Sub J10_ABarWithoutBudgetShowsNoProgress()
+        Using d As New Dialogs(), f As frmAllocate = Open()
+            Exec("INSERT INTO Activity (ActivityID, ActivityDescription, IsInActive) VALUES ('A2', 'Survey', 0)")
+            Exec("INSERT INTO BudgetActivity (BudgetID, EmployeeID, ActivityID, BADescription, BAHours) VALUES ('B1', 'E1', 'A1', 'Design', 8)")
+            Exec("INSERT INTO TimeEntry (TEID, EmployeeID, ProjectID, ActivityID, TEDate, TEHours) VALUES (?, 'E1', 'P1', 'A1', #12/8/2026#, 4)", Guid.NewGuid())
+            AddLine("E1", #12/7/2026#, #12/10/2026#)
+            Dim b As Guid = AddLine("E1", #12/8/2026#, #12/10/2026#)
+            Exec("UPDATE EmployeeProjectData SET ID = 'A2' WHERE LineID = ?", b)
+            Pick(f, "P1")
+            If Not f.pnlGANTT.Visible Then Tool(f, "kGANTTView")
+            Dim bars As List(Of Infragistics.Win.UltraWinSchedule.Task) = f.gvGANTT.CalendarInfo.Tasks(0).Tasks.Cast(Of Infragistics.Win.UltraWinSchedule.Task)().ToList()
+            Assert.Equal({"A1", "A2"}, bars.Select(Function(t) t.Name).ToArray())
+            Assert.Equal(50.0, CDbl(bars(0).PercentComplete))
+            Assert.Equal(0.0, CDbl(bars(1).PercentComplete))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub J10_ZoomStepsThroughDaysToWeeksAndBack()
         Using d As New Dialogs(), f As frmAllocate = Open()
             Dim lo As Infragistics.Win.UltraWinSchedule.DateInterval = f.gvGANTT.TimelineSettings.PrimaryInterval
