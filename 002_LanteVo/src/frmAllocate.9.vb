@@ -317,13 +317,13 @@ Partial Public Class frmAllocate
                 If e.Cell.Row.Cells("StartDate").Text & "" <> "" AndAlso e.Cell.Row.Cells("Units").Text & "" <> "" _
                 AndAlso e.Cell.Row.Cells("IsExpense").Text <> "-1" AndAlso e.Cell.Row.Cells("EndDate").Text & "" = "" Then
                     ' Units are hours at 8 per day. A remainder above 5 rounds to whole days,
-                    ' otherwise one day is added. For example, 14 hours leaves 6, and 1.75 rounds
-                    ' to 2 days. 10 hours leaves 2, and 1.25 + 1 becomes 2 days. Either way the
-                    ' end is start + 1.
+                    ' otherwise one day is added to the whole days. For example, 14 hours leaves
+                    ' 6, and 1.75 rounds to 2 days. 10 hours leaves 2, and 1 + 1 becomes 2 days.
+                    ' Either way the end is start + 1.
                     If CDbl(e.Cell.Row.Cells("Units").Text) Mod 8 > 5 Then
                         lnElapsedDays = Val(e.Cell.Row.Cells("Units").Text) / 8
                     Else
-                        lnElapsedDays = (Val(e.Cell.Row.Cells("Units").Text) / 8) + 1
+                        lnElapsedDays = Int(Val(e.Cell.Row.Cells("Units").Text) / 8) + 1
                     End If
                     e.Cell.Row.Cells("EndDate").Value = DateAdd(DateInterval.Day, CInt(lnElapsedDays) - 1, CDate(e.Cell.Row.Cells("StartDate").Value))
                     If CDate(e.Cell.Row.Cells("EndDate").Value).DayOfWeek = DayOfWeek.Saturday Then e.Cell.Row.Cells("EndDate").Value = DateAdd(DateInterval.Day, 2, CDate(e.Cell.Row.Cells("EndDate").Value))

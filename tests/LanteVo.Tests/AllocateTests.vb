@@ -688,6 +688,19 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
+    Public Sub Rule_HalfADayOverWholeDaysAddsOneDay()
+        Using d As New Dialogs(), f As frmAllocate = Open()
+            Pick(f, "P1")
+            Tool(f, "kAddNew")
+            Dim grid As UltraGrid = f.gridEmployeeProjectData
+            grid.ActiveRow.Cells("Units").Value = 20
+            grid.ActiveRow.Cells("StartDate").Value = Monday
+            grid.ActiveCell = grid.ActiveRow.Cells("EndDate")
+            Assert.Equal(Monday.AddDays(2), CDate(grid.ActiveRow.Cells("EndDate").Value))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Rule_AnEmptyStartIsTheNextBusinessDay()
         Using d As New Dialogs(), f As frmAllocate = Open()
             Pick(f, "P1")
