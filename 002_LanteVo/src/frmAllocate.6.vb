@@ -155,9 +155,10 @@ Partial Public Class frmAllocate
                     strActivityDetails += "*******************************************************" & vbCrLf & vbCrLf
 
                     Dim stb As New System.Text.StringBuilder
-                    ' CDate parses the grid text with the current culture settings.
+                    ' CDate parses the grid text with the current culture settings. An all-day
+                    ' event ends before its DTEND, so DTEND is the day after the task's end date.
                     Dim dtStart As Date = CDate(dr.Cells("StartDate").Text)
-                    Dim dtEnd As Date = CDate(dr.Cells("EndDate").Text)
+                    Dim dtEnd As Date = CDate(dr.Cells("EndDate").Text).AddDays(1)
                     stb.AppendLine("BEGIN:VCALENDAR")
                     stb.AppendLine("VERSION:2.0")
                     stb.AppendLine("BEGIN:VEVENT")

@@ -348,6 +348,9 @@ Public Class AllocateTests
             Dim ls_Mail As String = IO.File.ReadAllText(IO.Directory.GetFiles(ls_Pickup).Single())
             Assert.Contains("e1@example.com", ls_Mail)
             Assert.Contains("name=Tasks_E1", ls_Mail)
+            ' The invite's last day is the task's end date, 10 December: its DTEND is the day after.
+            Dim ls_Ics As String = Text.Encoding.UTF8.GetString(Convert.FromBase64String(Text.RegularExpressions.Regex.Match(ls_Mail, "filename=Tasks_E1\S*\s+([A-Za-z0-9+/=\s]+)").Groups(1).Value))
+            Assert.Contains("DTEND;VALUE=DATE:20261211", ls_Ics)
         End Using
     End Sub
 
