@@ -111,7 +111,7 @@ Partial Public Class frmAllocate
             ' the last interval's end. It is not split by period.
             ls_Query = ls_Query & "FROM TIMEENTRY WHERE TEDATE>='" & lsa_FromDateArray(1) & "' AND TEDATE<='" & lsa_ToDateArray(fi_NumberofIntervals) & "' GROUP BY ProjectID  "
             ls_Query = ls_Query & "UNION ALL "
-            ls_Query = ls_Query & " SELECT EG.EGID as EmployeeID,Sum(aHOURS)  FROM EmployeeGroupDetail EG "
+            ls_Query = ls_Query & " SELECT EG.EGID as EmployeeID," & If(cmbViewByCal.Text.EndsWith("Amounts"), "SUM(TEHOURS * TEBillRate * WUD)", "Sum(aHOURS)") & "  FROM EmployeeGroupDetail EG "
             ls_Query = ls_Query & "INNER JOIN TimeEntry TE ON TE.EmployeeID=EG.EmployeeID WHERE TEDATE>='" & lsa_FromDateArray(1) & "' "
             ls_Query = ls_Query & "AND TEDATE<='" & lsa_ToDateArray(fi_NumberofIntervals) & "' GROUP BY EGID  "
             ls_Query = ls_Query & " ) TE "
@@ -169,7 +169,7 @@ Partial Public Class frmAllocate
             End If
             ls_Query = ls_Query & "FROM TIMEENTRY WHERE TEDATE>=#" & lsa_FromDateArray(1) & "# AND TEDATE<=#" & lsa_ToDateArray(fi_NumberofIntervals) & "#  GROUP BY ProjectID  " ''09/21/2011
             ls_Query = ls_Query & "UNION ALL "
-            ls_Query = ls_Query & " SELECT EG.EGID as EmployeeID,Sum(aHOURS)  FROM EmployeeGroupDetail EG "
+            ls_Query = ls_Query & " SELECT EG.EGID as EmployeeID," & If(cmbViewByCal.Text.EndsWith("Amounts"), "SUM(TEHOURS * TEBillRate * WUD)", "Sum(aHOURS)") & "  FROM EmployeeGroupDetail EG "
             ls_Query = ls_Query & "INNER JOIN TimeEntry TE ON TE.EmployeeID=EG.EmployeeID WHERE TEDATE>=#" & lsa_FromDateArray(1) & "# "
             ls_Query = ls_Query & "AND TEDATE<=#" & lsa_ToDateArray(fi_NumberofIntervals) & "# GROUP BY EGID  "
             ls_Query = ls_Query & " ) TE "
@@ -216,7 +216,7 @@ Partial Public Class frmAllocate
             ls_Query = ls_Query & "FROM TIMEENTRY WHERE TEDATE>='" & lsa_FromDateArray(1) & "' AND TEDATE<='" & lsa_ToDateArray(fi_NumberofIntervals) & "' "
             ls_Query = ls_Query & "GROUP BY ProjectID,EmployeeID,ActivityID   "
             ls_Query = ls_Query & "UNION ALL "
-            ls_Query = ls_Query & " SELECT ProjectID,EG.EGID as EmployeeID,ActivityID,Sum(aHOURS)  FROM EmployeeGroupDetail EG INNER JOIN TimeEntry TE ON TE.EmployeeID=EG.EmployeeID WHERE TEDATE>='" & lsa_FromDateArray(1) & "' "
+            ls_Query = ls_Query & " SELECT ProjectID,EG.EGID as EmployeeID,ActivityID," & If(cmbViewByCal.Text.EndsWith("Amounts"), "SUM(TEHOURS * TEBillRate * WUD)", "Sum(aHOURS)") & "  FROM EmployeeGroupDetail EG INNER JOIN TimeEntry TE ON TE.EmployeeID=EG.EmployeeID WHERE TEDATE>='" & lsa_FromDateArray(1) & "' "
             ls_Query = ls_Query & "AND TEDATE<='" & lsa_ToDateArray(fi_NumberofIntervals) & "' GROUP BY ProjectID,EGID,ActivityID  "
             ls_Query = ls_Query & " ) TE "
             ' Actuals are matched per project, activity and employee. MAX above keeps each total
@@ -253,7 +253,7 @@ Partial Public Class frmAllocate
             End If
             ls_Query = ls_Query & "FROM TIMEENTRY WHERE TEDATE>=#" & lsa_FromDateArray(1) & "# AND TEDATE<=#" & lsa_ToDateArray(fi_NumberofIntervals) & "#  GROUP BY ProjectID,EmployeeID,ActivityID "
             ls_Query = ls_Query & "UNION ALL "
-            ls_Query = ls_Query & " SELECT ProjectID,EG.EGID as EmployeeID,ActivityID,Sum(aHOURS)  FROM EmployeeGroupDetail EG "
+            ls_Query = ls_Query & " SELECT ProjectID,EG.EGID as EmployeeID,ActivityID," & If(cmbViewByCal.Text.EndsWith("Amounts"), "SUM(TEHOURS * TEBillRate * WUD)", "Sum(aHOURS)") & "  FROM EmployeeGroupDetail EG "
             ls_Query = ls_Query & "INNER JOIN TimeEntry TE ON TE.EmployeeID=EG.EmployeeID WHERE TEDATE>=#" & lsa_FromDateArray(1) & "# "
             ls_Query = ls_Query & "AND TEDATE<=#" & lsa_ToDateArray(fi_NumberofIntervals) & "# GROUP BY  ProjectID,EGID,ActivityID   "
             ls_Query = ls_Query & " ) TE "
