@@ -425,7 +425,7 @@ Partial Public Class frmChartOfAccounts
                 If gs_DataProvider.ToUpper = "JET" Then
                     lsLinkedQuery = "Select SWITCH(Not (QBLinkID Is Null AND ptlinkid Is Null AND  MYOBLinkID Is Null AND SBAlinkID Is Null),1, (QBLinkID Is Null AND ptlinkid Is Null AND  MYOBLinkID Is Null AND SBAlinkID Is Null),0) AS Linked From AccountList Where AccountID ='" & gf_CleanString(gridChartOfAccounts.ActiveRow.Cells("AccountID").Value) & "'"
                 Else
-                    lsLinkedQuery = "Select Linked = CASE WHEN Client.QBLinkID IS NULL AND ptlinkid Is Null AND  MYOBLinkID Is Null AND SBAlinkID Is Null THEN 0 ELSE 1 END From AccountList Where AccountID ='" & gf_CleanString(gridChartOfAccounts.ActiveRow.Cells("AccountID").Value) & "'"
+                    lsLinkedQuery = "Select Linked = CASE WHEN QBLinkID IS NULL AND ptlinkid Is Null AND  MYOBLinkID Is Null AND SBAlinkID Is Null THEN 0 ELSE 1 END From AccountList Where AccountID ='" & gf_CleanString(gridChartOfAccounts.ActiveRow.Cells("AccountID").Value) & "'"
                 End If
                 ' Any result other than "0", including an empty one, asks for confirmation.
                 If gf_ExecuteQueryScalar(lsLinkedQuery, cnGlobal, False) <> "0" Then

@@ -21,9 +21,20 @@ Public Class AccountsTests
         End Using
     End Function
 
-    ''' <summary>The company; the screens open as windows of their own (not inside a main window).</summary>
-    Private Shared Sub Company()
+    ''' <summary>
+    ''' The company; the screens open as windows of their own (not inside a main window). On SQL
+    ''' Server: a new database made by the SQL Server dialog on the stand-in's server, and opened.
+    ''' </summary>
+    Private Shared Sub Company(Optional ByVal pbSqlServer As Boolean = False)
         TestCompany.Open()
+        If pbSqlServer Then
+            Using s As New frmSSDB With {.NewDatabase = True}
+                s.txtServer.Text = "OFFICE\SQLEXPRESS"
+                s.txtDatabase.Text = "Co " & Guid.NewGuid().ToString("N")
+                ClickTool(s, "kOK")
+            End Using
+            Assert.True(gf_OpenSQLCompany())
+        End If
         gb_NonMdi = True
         gp_FloodCustomLabels("ALL")
         Exec("INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, IsInActive, AccountLevel) VALUES ('1010', 2, 'Checking', 0, 0), ('40000', 8, 'Fees', 0, 0)")
@@ -233,6 +244,19 @@ Public Class AccountsTests
         Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM AccountList WHERE AccountID = '6100'")))
         Assert.Equal(4, CInt(Scalar("SELECT COUNT(*) FROM AccountList WHERE AccountID IN ('1010', '6000', '40000', ?)", cUnDepositedFundAccount)))
         Assert.Null(Row(f.gridChartOfAccounts, "AccountID", "6100"))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub MergeOnSqlServerAsksNothingOfAnUnlinkedAccount()
+        Company(True)
+        Dim f As frmChartOfAccounts = Shown(Of frmChartOfAccounts)()
+        f.gridChartOfAccounts.ActiveRow = Row(f.gridChartOfAccounts, "AccountID", "40000")
+        Using d As New Dialogs()
+            Click(f, "kMerge")
+            Assert.True(d.Saw("Merge Account"), String.Join("|", d.Seen))
+            Assert.False(d.Saw("linked to Accounting Software"))
+        End Using
         f.Close()
     End Sub
 
