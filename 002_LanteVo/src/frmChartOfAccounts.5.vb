@@ -196,7 +196,7 @@ Partial Public Class frmChartOfAccounts
                         ls_SQL = ls_SQL & ", ParentAccountID = '" & Replace(cmbSubAccount.Value & "", "'", "''") & "'"
                         ls_SQL = ls_SQL & ", AccountDesc = '" & gf_CleanString(txtMemo.Text.Trim()) & "' "
                         ls_SQL = ls_SQL & ", AccountLevel = " & gf_GetAccountLevel(txtAccountNo.Text.Trim(), cmbSubAccount.Value, 0) & " "
-                        ls_SQL = ls_SQL & ", ExcludeFromBalanceSheet = 0 "
+                        ls_SQL = ls_SQL & ", ExcludeFromBalanceSheet = " & Val(cmbAccountType.SelectedRow.Cells("ExcludeFromBalanceSheet").Value & "") & " "
                         ' A blank balance is written back into the text box as "0". Any other
                         ' value is replaced in the box by its cleaned form before parsing.
                         If txtOpeningBalance.Text = "" Then
@@ -295,7 +295,7 @@ Partial Public Class frmChartOfAccounts
                 If gridChartOfAccounts.Selected.Rows(lnIndex).Cells("IsSystemType").Value & "" = "-1" Then
                     MessageBox.Show("Account ID '" & gridChartOfAccounts.Selected.Rows(lnIndex).Cells("AccountID").Text & "' cannot be deleted as it is a System Account." & ControlChars.NewLine & ControlChars.NewLine & "Please make this account Inactive instead.", My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 ElseIf ff_HasEntry(llngAccountID) Then
-                    Exit Sub
+                    Exit For
                 ElseIf llngAccountID <> "" Then
                     lsSQLStmt = "SELECT COUNT(ParentAccountID) FROM AccountList WHERE ParentAccountID = '" & llngAccountID.Trim().Replace("'", "''") & "';"
                     ' The scalar is compared as text. Any count other than "0" keeps the account

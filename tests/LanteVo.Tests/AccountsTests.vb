@@ -209,6 +209,7 @@ Public Class AccountsTests
         Type(f, f.txtAccountName, "Consulting Fees")
         Click(f, "kSave")
         Assert.Equal("Consulting Fees", Scalar("SELECT AccountName FROM AccountList WHERE AccountID = '40000'"))
+        Assert.Equal(-1, CInt(Scalar("SELECT ExcludeFromBalanceSheet FROM AccountList WHERE AccountID = '40000'")))
         f.Close()
     End Sub
 
@@ -243,6 +244,26 @@ Public Class AccountsTests
         End Using
         Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM AccountList WHERE AccountID = '6100'")))
         Assert.Equal(4, CInt(Scalar("SELECT COUNT(*) FROM AccountList WHERE AccountID IN ('1010', '6000', '40000', ?)", cUnDepositedFundAccount)))
+        Assert.Null(Row(f.gridChartOfAccounts, "AccountID", "6100"))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub DeleteOfSeveralThatStopsAtAnAccountWithEntriesListsNoDeletedOne()
+        Company()
+        Exec("INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, IsInActive, AccountLevel) VALUES ('6100', 6, 'Postage', 0, 0)")
+        Exec("INSERT INTO TransactionDetail (AccountID, [Date]) VALUES ('40000', ?)", #2/1/2026#)
+        Dim f As frmChartOfAccounts = Shown(Of frmChartOfAccounts)()
+        f.gridChartOfAccounts.ActiveRow = Row(f.gridChartOfAccounts, "AccountID", "6100")
+        f.gridChartOfAccounts.Selected.Rows.Clear()
+        Row(f.gridChartOfAccounts, "AccountID", "6100").Selected = True
+        Row(f.gridChartOfAccounts, "AccountID", "40000").Selected = True
+        Using d As New Dialogs()
+            d.Answer = Sub(box) Pressing(If(d.Seen.Last().Contains("merge"), "No", "Yes")).Invoke(box)
+            Click(f, "kDelete")
+            Assert.True(d.Saw("Account number 40000 cannot be deleted"))
+        End Using
+        Assert.Equal(0, CInt(Scalar("SELECT COUNT(*) FROM AccountList WHERE AccountID = '6100'")))
         Assert.Null(Row(f.gridChartOfAccounts, "AccountID", "6100"))
         f.Close()
     End Sub
