@@ -30,11 +30,10 @@ Partial Public Class frmChartOfAccounts
                 End If
             Case "kCancel"
 
-                ' New mode is cleared before the save prompt, so it stays cleared even when the
-                ' prompt stops the cancel.
-                fb_IsNewMode = False
-
+                ' New mode is cleared after the save prompt, so it stays set when the prompt
+                ' stops the cancel.
                 If Not fpAskForSave() Then Exit Sub
+                fb_IsNewMode = False
 
                 If Me.gridChartOfAccounts.Selected.Rows.Count > 0 Then
                     TB.Tools("kEdit").SharedProps.Enabled = fbAllowUpdate

@@ -214,6 +214,27 @@ Public Class AccountsTests
     End Sub
 
     <Fact>
+    Public Sub NewAccountKeptAtTheCancelPromptIsStillNewWhenSaved()
+        Company()
+        Dim f As frmChartOfAccounts = Shown(Of frmChartOfAccounts)()
+        Click(f, "kTBNew")
+        f.cmbAccountType.SelectedRow = f.cmbAccountType.Rows.First(Function(r) r.Cells("AccountTypeName").Text = "Bank")
+        f.cmbAccountType.PerformAction(UltraComboAction.CloseDropdown)
+        Type(f, f.txtAccountName, "Savings")
+        Type(f, f.txtAccountNo, "1010")
+        Using d As New Dialogs()
+            d.Answer = Pressing("Cancel")
+            Click(f, "kCancel")
+            d.Answer = Nothing
+            Click(f, "kSave")
+            Assert.True(d.Saw("is already being used"), String.Join("|", d.Seen))
+            d.Answer = Pressing("No")
+            f.Close()
+        End Using
+        Assert.Equal("Checking", Scalar("SELECT AccountName FROM AccountList WHERE AccountID = '1010'"))
+    End Sub
+
+    <Fact>
     Public Sub DeleteRemovesAnUnusedAccountOnly()
         Company()
         Exec("INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, ParentAccountID, IsInActive, AccountLevel) VALUES ('1011', 2, 'Sub', '1010', 0, 1)")
