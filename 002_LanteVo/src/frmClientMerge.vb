@@ -236,6 +236,7 @@ Public Class frmClientMerge
     End Sub
 
     Private Function fp_MergeClients() As Short
+        Dim lTrans As OleDbTransaction = Nothing
         Try
             Dim sClientChosen, sClientIDList, sSQL As String
             Dim bFirstPass As Boolean
@@ -280,6 +281,8 @@ Public Class frmClientMerge
                 End If
             Next
 
+            gp_cnGlobal(True)
+            lTrans = cnGlobal.BeginTransaction
             aryTableNames = New ArrayList
             aryTableNames.Add("ClientContact")
             aryTableNames.Add("ClientGroupDetail")
@@ -298,11 +301,11 @@ Public Class frmClientMerge
                 Else
                     sSQL = "UPDATE " & t & " SET ClientID='" & Replace(sClientChosen, "'", "''") & "' WHERE '[' + ClientID + ']' IN (" & sClientIDList & ");"
                 End If
-                gf_ExecuteQuery(sSQL, Nothing)
+                ff_ExecuteQuery(sSQL, lTrans)
             Next t
 
             sSQL = "DELETE FROM Client  WHERE '[' + ClientID + ']' IN (" & sClientIDList & ");"
-            gf_ExecuteQuery(sSQL, Nothing)
+            ff_ExecuteQuery(sSQL, lTrans)
 
             sTemp = sClientIDList.Split(CChar(","))
             For Each sID As String In sTemp
@@ -311,25 +314,35 @@ Public Class frmClientMerge
 
             '...Merge ToDo list entries for merged client.
             sSQL = "SELECT MAX(TaskNumber) FROM ToDoTable WHERE '[' + LinkedRecordID + ']'='[" & Replace(sClientChosen, "'", "''") & "]' AND EntryType=2;"
-            queryResult = gf_ExecuteQueryScalar(sSQL, cnGlobal, True)
+            queryResult = Val(ff_ExecuteQuery(sSQL, lTrans))
             sSQL = "UPDATE ToDoTable " & _
                         "SET LinkedRecordID = '" & Replace(sClientChosen, "'", "''") & "' ," & _
                         "TaskNumber = TaskNumber + " & queryResult & " " & _
                         "WHERE '[' + LinkedRecordID + ']' IN (" & sClientIDList & ") AND EntryType=2;"
-            gf_ExecuteQuery(sSQL, Nothing)
+            ff_ExecuteQuery(sSQL, lTrans)
 
             '...Merge linked files for merged client.
             sSQL = "UPDATE LinkedFiles SET LinkedRecordID = '" & Replace(sClientChosen, "'", "''") & "' " & _
                 "WHERE '[' + LinkedRecordID + ']' IN (" & sClientIDList & ") AND EntryType=4;"
-            gf_ExecuteQuery(sSQL, Nothing)
+            ff_ExecuteQuery(sSQL, lTrans)
+            lTrans.Commit()
 
             Me.ClientsMerged = True
             Return 1
 
         Catch ex As Exception
+            If lTrans IsNot Nothing Then lTrans.Rollback()
             gp_ExceptionHandler(ex, False, False)
             Me.ClientsMerged = False
         End Try
+    End Function
+
+    ''' <summary>gf_ExecuteQuery on cnGlobal within the merge's transaction.</summary>
+    Private Shared Function ff_ExecuteQuery(ByVal pSQL As String, ByVal pTrans As OleDbTransaction) As String
+        Using lcmd As New OleDbCommand(pSQL, cnGlobal) With {.Transaction = pTrans}
+            If pSQL.TrimStart.StartsWith("SELECT", StringComparison.OrdinalIgnoreCase) Then Return lcmd.ExecuteScalar() & ""
+            Return CStr(lcmd.ExecuteNonQuery())
+        End Using
     End Function
 
     Private Sub fp_CheckForInvalidSelection()
