@@ -301,11 +301,11 @@ Public Class frmClientMerge
                 Else
                     sSQL = "UPDATE " & t & " SET ClientID='" & Replace(sClientChosen, "'", "''") & "' WHERE '[' + ClientID + ']' IN (" & sClientIDList & ");"
                 End If
-                ff_ExecuteQuery(sSQL, lTrans)
+                gf_ExecuteQuery(sSQL, cnGlobal, lTrans)
             Next t
 
             sSQL = "DELETE FROM Client  WHERE '[' + ClientID + ']' IN (" & sClientIDList & ");"
-            ff_ExecuteQuery(sSQL, lTrans)
+            gf_ExecuteQuery(sSQL, cnGlobal, lTrans)
 
             sTemp = sClientIDList.Split(CChar(","))
             For Each sID As String In sTemp
@@ -314,17 +314,17 @@ Public Class frmClientMerge
 
             '...Merge ToDo list entries for merged client.
             sSQL = "SELECT MAX(TaskNumber) FROM ToDoTable WHERE '[' + LinkedRecordID + ']'='[" & Replace(sClientChosen, "'", "''") & "]' AND EntryType=2;"
-            queryResult = Val(ff_ExecuteQuery(sSQL, lTrans))
+            queryResult = Val(gf_ExecuteQuery(sSQL, cnGlobal, lTrans))
             sSQL = "UPDATE ToDoTable " & _
                         "SET LinkedRecordID = '" & Replace(sClientChosen, "'", "''") & "' ," & _
                         "TaskNumber = TaskNumber + " & queryResult & " " & _
                         "WHERE '[' + LinkedRecordID + ']' IN (" & sClientIDList & ") AND EntryType=2;"
-            ff_ExecuteQuery(sSQL, lTrans)
+            gf_ExecuteQuery(sSQL, cnGlobal, lTrans)
 
             '...Merge linked files for merged client.
             sSQL = "UPDATE LinkedFiles SET LinkedRecordID = '" & Replace(sClientChosen, "'", "''") & "' " & _
                 "WHERE '[' + LinkedRecordID + ']' IN (" & sClientIDList & ") AND EntryType=4;"
-            ff_ExecuteQuery(sSQL, lTrans)
+            gf_ExecuteQuery(sSQL, cnGlobal, lTrans)
             lTrans.Commit()
 
             Me.ClientsMerged = True
@@ -335,14 +335,6 @@ Public Class frmClientMerge
             gp_ExceptionHandler(ex, False, False)
             Me.ClientsMerged = False
         End Try
-    End Function
-
-    ''' <summary>gf_ExecuteQuery on cnGlobal within the merge's transaction.</summary>
-    Private Shared Function ff_ExecuteQuery(ByVal pSQL As String, ByVal pTrans As OleDbTransaction) As String
-        Using lcmd As New OleDbCommand(pSQL, cnGlobal) With {.Transaction = pTrans}
-            If pSQL.TrimStart.StartsWith("SELECT", StringComparison.OrdinalIgnoreCase) Then Return lcmd.ExecuteScalar() & ""
-            Return CStr(lcmd.ExecuteNonQuery())
-        End Using
     End Function
 
     Private Sub fp_CheckForInvalidSelection()

@@ -62,10 +62,10 @@ Module mdlGDatabase
 
     ''' <summary>
     ''' Runs one statement. A SELECT gives its first value as text ("" for none); any other
-    ''' statement gives the number of rows it changed.
+    ''' statement gives the number of rows it changed. With pTrans it runs in that transaction.
     ''' </summary>
-    Public Function gf_ExecuteQuery(ByVal pSQL As String, Optional ByVal pCN As Object = Nothing) As String
-        Using lcmd As New OleDbCommand(pSQL, gf_Connection(pCN))
+    Public Function gf_ExecuteQuery(ByVal pSQL As String, Optional ByVal pCN As Object = Nothing, Optional ByVal pTrans As OleDbTransaction = Nothing) As String
+        Using lcmd As New OleDbCommand(pSQL, gf_Connection(pCN)) With {.Transaction = pTrans}
             If pSQL.TrimStart.StartsWith("SELECT", StringComparison.OrdinalIgnoreCase) Then
                 Dim lo As Object = lcmd.ExecuteScalar()
                 If lo Is Nothing OrElse IsDBNull(lo) Then Return ""
