@@ -106,8 +106,8 @@ Partial Public Class frmAllocate
             Exit Sub
         End If
 
-        ' Units is used as a number of hours when no end date is given.
-        pGanttRow("Duration") = pGridRow.Cells("Units").Value & ""
+        ' Units is used as a number of hours when no end date is given; blank Units counts as 0.
+        pGanttRow("Duration") = IIf(pGridRow.Cells("Units").Value & "" = "", 0, pGridRow.Cells("Units").Value)
         Dim s As String = pGridRow.Cells("StartDate").Value & ""
         Dim sEnd As String
         ' A blank start date falls back to today.
@@ -324,6 +324,8 @@ EndOfDependency:
             Dim dvTasks As DataView
             With gvGANTT.CalendarInfo
 
+                ' The handler is taken off first, so each rebuild leaves it attached once.
+                RemoveHandler .TaskConstraintViolation, New UltraWinSchedule.TaskConstraintViolationHandler(AddressOf TaskConstraintViolationHandler)
                 AddHandler .TaskConstraintViolation, New UltraWinSchedule.TaskConstraintViolationHandler(AddressOf TaskConstraintViolationHandler)
 
                 If pGridRow Is Nothing Then

@@ -503,6 +503,17 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
+    Public Sub J10_ALineWithoutUnitsKeepsItsBar()
+        Using d As New Dialogs(), f As frmAllocate = Open()
+            Dim a As Guid = AddLine("E1", #12/7/2026#, #12/9/2026#)
+            Exec("UPDATE EmployeeProjectData SET Units = NULL WHERE LineID = ?", a)
+            Pick(f, "P1")
+            If Not f.pnlGANTT.Visible Then Tool(f, "kGANTTView")
+            Assert.Equal(a.ToString, CStr(f.gvGANTT.CalendarInfo.Tasks(0).Tasks(0).Tag))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub J10_ZoomStepsThroughDaysToWeeksAndBack()
         Using d As New Dialogs(), f As frmAllocate = Open()
             Dim lo As Infragistics.Win.UltraWinSchedule.DateInterval = f.gvGANTT.TimelineSettings.PrimaryInterval
