@@ -466,19 +466,19 @@ Partial Public Class frmAllocate
                     ' A group is listed only if at least one of its activities is permitted to the
                     ' user through EmployeeControl.
                     If fb_SkipEmployeeControl = False And gs_UserID.ToUpper() <> "SUPERVISOR" And gb_SecurityOn = True Then
-                        ls_SQLString = ls_SQLString & "AND ActivityGroup.AGID IN("
+                        ls_SQLString = ls_SQLString & "AND ActivityGroup.AGID IN"
                         ls_SQLString = ls_SQLString & " (SELECT DISTINCT ActivityGroupDetail.AGID FROM ActivityGroupDetail  "
                         ls_SQLString = ls_SQLString & "INNER JOIN EmployeeControl on ActivityGroupDetail.ActivityID = EmployeeControl.ControlID "
-                        ls_SQLString = ls_SQLString & " WHERE (EmployeeControl.EmployeeID='" & Replace(gs_UserID, "'", "''") & "') AND (EmployeeControl.ControlType=2))) "
+                        ls_SQLString = ls_SQLString & " WHERE (EmployeeControl.EmployeeID='" & Replace(gs_UserID, "'", "''") & "') AND (EmployeeControl.ControlType=2)) "
                     End If
                     ls_SQLString = ls_SQLString & " UNION "
                     ls_SQLString = ls_SQLString & "SELECT ExpenseGroup.XGID as ID , ExpenseGroup.XGName as Description, 'Expense' as Type, -1 as IsGroup FROM ExpenseGroup "
                     ls_SQLString = ls_SQLString & "WHERE (ExpenseGroup.IsInActive = 0 OR ExpenseGroup.IsInActive IS NULL) "
                     If fb_SkipEmployeeControl = False And gs_UserID.ToUpper() <> "SUPERVISOR" And gb_SecurityOn = True Then
-                        ls_SQLString = ls_SQLString & "AND ExpenseGroup.XGID IN("
+                        ls_SQLString = ls_SQLString & "AND ExpenseGroup.XGID IN"
                         ls_SQLString = ls_SQLString & " (SELECT DISTINCT ExpenseGroupDetail.XGID FROM ExpenseGroupDetail  "
                         ls_SQLString = ls_SQLString & "INNER JOIN EmployeeControl on ExpenseGroupDetail.ExpID = EmployeeControl.ControlID "
-                        ls_SQLString = ls_SQLString & " WHERE (EmployeeControl.EmployeeID='" & Replace(gs_UserID, "'", "''") & "') AND (EmployeeControl.ControlType=3))) "
+                        ls_SQLString = ls_SQLString & " WHERE (EmployeeControl.EmployeeID='" & Replace(gs_UserID, "'", "''") & "') AND (EmployeeControl.ControlType=3)) "
                     End If
                     ls_SQLString = ls_SQLString & ";"
 

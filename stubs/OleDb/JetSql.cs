@@ -207,9 +207,9 @@ namespace System.Data.OleDb
                         level.InsertRange(g, new[] { new Node('W', " ") }.Concat(items).Concat(new[] { new Node('W', " ") }));
                     }
                 }
-                else if (t.Is("IN") && after != null && after.Kind == 'G' && after.Items.Count(x => x.Kind != 'W') == 1
+                else if (!tsql && t.Is("IN") && after != null && after.Kind == 'G' && after.Items.Count(x => x.Kind != 'W') == 1
                          && after.Items.First(x => x.Kind != 'W') is Node inner && inner.Kind == 'G' && inner.Items.FirstOrDefault(x => x.Kind != 'W')?.Is("SELECT") == true)
-                    after.Items = inner.Items;   // IN ((SELECT …)) is a subquery to Jet, a one-row value to SQLite
+                    after.Items = inner.Items;   // IN ((SELECT …)) is a subquery to Jet; to SQL Server, as to SQLite, a list of one value
                 else if (t.Is("/")) level[i] = new Node('O', "*1.0/");   // Jet's / never truncates to an integer
             }
             RewritePlus(level);

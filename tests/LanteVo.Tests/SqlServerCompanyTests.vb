@@ -221,6 +221,35 @@ Public Class SqlServerCompanyTests
         Assert.Equal("1", Scalar("SELECT COUNT(*) FROM NotificationMembers WHERE LinkedRecordID <> ? AND LastUpdated > ?", "{" & lg.ToString & "}", Date.UtcNow.AddMinutes(-5)))
     End Sub
 
+    ''' <summary>IN ((SELECT …)) is a list of one value to SQL Server: an employee under control is offered each group he may use.</summary>
+    <Fact>
+    Public Sub AllocateByEmployee_OffersEachGroupOfTheActivitiesTheEmployeeMayUse()
+        Dim la_Rights() As Integer = CType(gi_AllocateHoursUnits.Clone(), Integer())
+        Dim li_Users As Integer = gvi_NumOfPaidUsers
+        NewCompany()
+        Exec("INSERT INTO Employee (EmployeeID, EmpFName, Status, IsSub) VALUES ('E1', 'Eve', 'Active', 0)")
+        Exec("INSERT INTO Activity (ActivityID, ActivityDescription, IsInActive) VALUES ('A1', 'Design', 0), ('A2', 'Survey', 0)")
+        Exec("INSERT INTO ActivityGroup (AGID, AGDesc, IsInActive) VALUES ('G1', 'Design work', 0), ('G2', 'Site work', 0)")
+        Exec("INSERT INTO ActivityGroupDetail (AGID, ActivityID) VALUES ('G1', 'A1'), ('G2', 'A2')")
+        Exec("INSERT INTO EmployeeControl (EmployeeID, ControlType, ControlID) VALUES ('E1', 2, 'A1'), ('E1', 2, 'A2')")
+        Try
+            gb_SecurityOn = True : gs_UserID = "E1" : gvi_NumOfPaidUsers = 5
+            For i As Integer = 0 To gi_AllocateHoursUnits.Length - 1
+                gi_AllocateHoursUnits(i) = If(i = 6, 0, 1)
+            Next
+            Using d As New Dialogs(), f As New frmAllocate
+                f.Show()
+                f.cmbViewBy.Value = gs_Employee_CusLabels(0)
+                f.cmbEmpPrj.Value = "E1"
+                Application.DoEvents()
+                Assert.Equal({"G1", "G2"}, f.cmbItemIDForGrid.Rows.Cast(Of UltraGridRow)().Where(Function(r) CInt(r.Cells("IsGroup").Value) <> 0).Select(Function(r) CStr(r.Cells("ID").Value)).OrderBy(Function(x) x).ToArray())
+            End Using
+        Finally
+            gb_SecurityOn = False : gs_UserID = "SUPERVISOR" : gvi_NumOfPaidUsers = li_Users
+            la_Rights.CopyTo(gi_AllocateHoursUnits, 0)
+        End Try
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         CloseWindows()
         gs_ProdFlavor = fs_Flavor
