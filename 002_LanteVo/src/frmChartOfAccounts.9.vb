@@ -70,7 +70,7 @@ Partial Public Class frmChartOfAccounts
                     End If
                     ' A newly created equity account always gets AccountID '30000' and the entered
                     ' amount as its OpenBalance.
-                    lStrQuery = "INSERT INTO AccountList(AccountID,AccountTypeID,AccountName,OpenBalance,IsInActive, OpenBalanceDate, LastUpdated ) VALUES ('30000',5,'Opening Balance Equity'," & CDbl(txtOpeningBalance.Text.Trim()) & ",0," & lStrOpeningBalanceDate & ", " & lStrOpeningBalanceDate & ");"
+                    lStrQuery = "INSERT INTO AccountList(AccountID,AccountTypeID,AccountName,OpenBalance,IsInActive, OpenBalanceDate, LastUpdated ) VALUES ('30000',5,'Opening Balance Equity'," & gf_CleanNumber(CDbl(txtOpeningBalance.Text.Trim())) & ",0," & lStrOpeningBalanceDate & ", " & lStrOpeningBalanceDate & ");"
                     If (Me.ff_ExecuteQueryTransaction(lStrQuery, lOleAPTransaction, cnGlobal) = -1) Then
                         MessageBox.Show("Please make sure you have account 'Opening Balance Equity' of type 'Equity' in your Chart of Account listing. ", My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Return False
@@ -279,7 +279,7 @@ Partial Public Class frmChartOfAccounts
             End If
 
             lStrSql = lStrSql & "'" & Replace(pDepositToAcId, "'", "''") & "',"
-            lStrSql = lStrSql & pDepositAmt & ","
+            lStrSql = lStrSql & gf_CleanNumber(pDepositAmt) & ","
 
             If UCase(gs_DataProvider) = "SQL" Then
                 lStrSql = lStrSql & "'" & gf_ConvertDateToISOFormat(Now) & "',"
@@ -321,7 +321,7 @@ Partial Public Class frmChartOfAccounts
             End If
 
             lStrSql = lStrSql & "'" & Replace(PDepositFromAcId, "'", "''") & "',"
-            lStrSql = lStrSql & pDepositAmt & ","
+            lStrSql = lStrSql & gf_CleanNumber(pDepositAmt) & ","
 
             If UCase(gs_DataProvider) = "SQL" Then
                 lStrSql = lStrSql & "'" & gf_ConvertDateToISOFormat(Now) & "',"
@@ -339,7 +339,7 @@ Partial Public Class frmChartOfAccounts
             If UCase(gs_DataProvider) = "JET" Then
                 ' This picks the entry's detail row that posts to the deposit-from account. The
                 ' entry holds one row per account, so the scalar finds at most one match.
-                lStrSql = lStrSql & " ,{guid {" & gf_ExecuteQueryScalar("SELECT APTransDetailID FROM APTransactionDetails WHERE APTransactionID='" & pAPID & "' AND (CreditAccountID='" & Replace(PDepositFromAcId, "'", "''") & "' OR DebitAccountID='" & Replace(PDepositFromAcId, "'", "''") & "')", Nothing, False) & "}}"
+                lStrSql = lStrSql & " ,{guid {" & gf_ExecuteQueryScalar("SELECT APTransDetailID FROM APTransactionDetails WHERE APTransactionID={guid {" & pAPID & "}} AND (CreditAccountID='" & Replace(PDepositFromAcId, "'", "''") & "' OR DebitAccountID='" & Replace(PDepositFromAcId, "'", "''") & "')", Nothing, False) & "}}"
             Else
                 lStrSql = lStrSql & ", '{" & gf_ExecuteQueryScalar("SELECT APTransDetailID FROM APTransactionDetails WHERE APTransactionID='" & pAPID & "' AND (CreditAccountID='" & Replace(PDepositFromAcId, "'", "''") & "' OR DebitAccountID='" & Replace(PDepositFromAcId, "'", "''") & "')", Nothing, False) & "}'"
             End If

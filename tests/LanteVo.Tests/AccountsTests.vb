@@ -164,6 +164,23 @@ Public Class AccountsTests
     End Sub
 
     <Fact>
+    Public Sub OpeningBalanceWithADecimalCommaIsSavedWhereTheCultureWritesOne()
+        Dim lo_Culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Company()
+            Dim f As frmChartOfAccounts = Shown(Of frmChartOfAccounts)()
+            AddAccount(f, "Bank", "1099", "Savings", "12,5")
+            Assert.Equal(12.5, CDbl(Scalar("SELECT OpenBalance FROM AccountList WHERE AccountID = '30000'")))
+            Assert.Equal(12.5, CDbl(Scalar("SELECT DepositTotal FROM Deposit WHERE DepositToAccountID = '1099'")))
+            Assert.Equal(12.5, CDbl(Scalar("SELECT Amount FROM DepositDetails WHERE DepositFromAccountID = '30000'")))
+            f.Close()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = lo_Culture
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub OpeningBalanceOfACreditAccountIsACreditBalance()
         Company()
         Dim f As frmChartOfAccounts = Shown(Of frmChartOfAccounts)()
