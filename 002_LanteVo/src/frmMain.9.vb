@@ -147,12 +147,12 @@ Partial Public Class frmMain
                     ' forms and opening the new file. A failed login can then put the previous
                     ' company back.
                     If UCase(gs_DataProvider) = "SQL" Then
+                        ' A SQL Server company's gs_DBDir ("<database> at <server>") reopens it.
+                        db_Dir = gs_DBDir
                         gs_DataProviderCopy = "SQL"
                         gs_ConnectStringCopy = gs_ConnectString
                         gs_DBDirCopy = DefInstance.sbFrmMain.Items(1).Text
                     Else
-                        ' db_Dir is only set on the JET path. The reopen calls below pass it even
-                        ' when the previous provider was SQL.
                         db_Dir = gs_DBDir
                         gs_DataProviderCopy = "JET"
                         gs_ConnectStringCopy = gs_ConnectString
