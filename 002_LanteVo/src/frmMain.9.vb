@@ -181,6 +181,7 @@ Partial Public Class frmMain
                                     gs_ConnectString = gs_ConnectStringCopy
                                     DefInstance.sbFrmMain.Items(1).Text = gs_DBDirCopy
                                     DefInstance.sbFrmMain.Items(1).ToolTipText = gs_DBDirCopy
+                                    fp_OpenAccessDB(True, db_Dir)
                                 Else
                                     DefInstance.sbFrmMain.Items(1).Text = gs_DBDirCopy
                                     DefInstance.sbFrmMain.Items(1).ToolTipText = gs_DBDirCopy
@@ -324,8 +325,7 @@ Partial Public Class frmMain
 
                             gp_SecurityCheck()
 
-                            ' Both branches restore the same copies. Only the JET branch also
-                            ' reopens the previous file.
+                            ' Both branches restore the same copies and reopen the previous company.
                             If gb_LoginFailed Then
                                 DefInstance.sbFrmMain.Items(0).Text = " Login failed ..."
                                 If DataProviderCopy = "SQL" Then
@@ -333,6 +333,7 @@ Partial Public Class frmMain
                                     gs_ConnectString = ConnectStringCopy
                                     gs_DBDir = DBDirCopy
                                     gs_DataProvider = DataProviderCopy
+                                    fp_OpenAccessDB(True, DBDirCopy)
                                 Else
                                     sbFrmMain.Items(0).Text = DBDirTextCopy
                                     gs_ConnectString = ConnectStringCopy

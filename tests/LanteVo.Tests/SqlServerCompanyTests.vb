@@ -100,6 +100,25 @@ Public Class SqlServerCompanyTests
         Assert.Equal(ls_Types, Scalar("SELECT COUNT(*) FROM AccountTypeList"))
     End Sub
 
+    ''' <summary>A company file whose login is cancelled under File > Open leaves the SQL Server company open, not the file.</summary>
+    <Fact>
+    Public Sub OpenCompanyFile_WhoseLoginIsCancelled_ReturnsToTheSqlServerCompany()
+        Dim ls_File As String = TestCompany.Open()
+        Exec("INSERT INTO BQSTABLE (ParamName, ParamValue) VALUES ('SECURITY_LOGIN_SECURITY', '-1')")
+        Dim ls As String = NewCompany()
+        Using d As New Dialogs() With {.Answer = Sub(f)
+                                                     If f.Text <> "Open Company" Then Exit Sub
+                                                     Dim lo_Flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                                                     CType(GetType(FileDialog).GetField("fileNameComboBox", lo_Flags).GetValue(Main().diaFileOpen), ComboBox).Text = ls_File
+                                                     CType(GetType(FileDialog).GetField("openSaveButton", lo_Flags).GetValue(Main().diaFileOpen), Button).PerformClick()
+                                                 End Sub}
+            Menu("mnuOpenADB")
+            Assert.True(d.Saw(" Login: "))
+        End Using
+        Assert.Equal("SQLOLEDB", cnGlobal.Provider)
+        Assert.Equal(ls & " at " & Server, gs_DBDir)
+    End Sub
+
     <Fact>
     Public Sub HotList_ReopensTheSqlServerCompany()
         Dim ls As String = NewCompany()
