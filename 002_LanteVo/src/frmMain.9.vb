@@ -146,14 +146,13 @@ Partial Public Class frmMain
                     ' Provider, connection string and status-bar text are saved before closing
                     ' forms and opening the new file. A failed login can then put the previous
                     ' company back.
+                    ' A SQL Server company's gs_DBDir ("<database> at <server>") reopens it as a file's path does.
+                    db_Dir = gs_DBDir
                     If UCase(gs_DataProvider) = "SQL" Then
-                        ' A SQL Server company's gs_DBDir ("<database> at <server>") reopens it.
-                        db_Dir = gs_DBDir
                         gs_DataProviderCopy = "SQL"
                         gs_ConnectStringCopy = gs_ConnectString
                         gs_DBDirCopy = DefInstance.sbFrmMain.Items(1).Text
                     Else
-                        db_Dir = gs_DBDir
                         gs_DataProviderCopy = "JET"
                         gs_ConnectStringCopy = gs_ConnectString
                         gs_DBDirCopy = DefInstance.sbFrmMain.Items(1).Text
