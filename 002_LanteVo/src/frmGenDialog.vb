@@ -65,7 +65,7 @@ Partial Public Class frmGenDialog
     ''' This is the dialog mode passed to the constructor. It is separate from the m_DialogType
     ''' string field.
     ''' </summary>
-#If False Then ' DialogType stands twice; the build takes the full property of frmGenDialog.2.vb.
+#If False Then ' DialogType stands twice; the build takes the full property of frmGenDialog.Initialize.vb.
     Public Property DialogType As frmGenDialog.DlgType
 #End If
 
