@@ -2,7 +2,7 @@
 # Builds the program and starts it under Mono; without a display it runs inside Xvfb.
 set -euo pipefail
 cd "$(dirname "$0")"
-dotnet build 002_LanteVo/src/LanteVo.vbproj -nologo -clp:ErrorsOnly
+dotnet build LanteVo/LanteVo.vbproj -nologo -clp:ErrorsOnly
 cd bin
 export MONO_IOMAP=all
 # Without a locale Mono formats amounts and dates in the invariant culture.

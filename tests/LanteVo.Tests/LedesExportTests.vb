@@ -20,10 +20,10 @@ Public Class LedesExportTests
         ms_Db = Path.Combine(ms_Dir, "Company.mdb")
         File.WriteAllBytes(ms_Db, New Byte() {})
         Dim ls_Schema As String = AppDomain.CurrentDomain.BaseDirectory
-        Do Until File.Exists(Path.Combine(ls_Schema, "002_LanteVo", "src", "Schema", "Company.sql"))
+        Do Until File.Exists(Path.Combine(ls_Schema, "LanteVo", "Schema", "Company.sql"))
             ls_Schema = Path.GetDirectoryName(ls_Schema.TrimEnd(Path.DirectorySeparatorChar))
         Loop
-        Dim ls_Script As String = String.Join(vbLf, File.ReadAllLines(Path.Combine(ls_Schema, "002_LanteVo", "src", "Schema", "Company.sql")).Where(Function(l) Not l.TrimStart.StartsWith("--")))
+        Dim ls_Script As String = String.Join(vbLf, File.ReadAllLines(Path.Combine(ls_Schema, "LanteVo", "Schema", "Company.sql")).Where(Function(l) Not l.TrimStart.StartsWith("--")))
         Using cn As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & ms_Db)
             cn.Open()
             For Each ls As String In ls_Script.Split(";"c).Where(Function(s) s.Trim <> "")
