@@ -86,7 +86,7 @@ Public Class AllocateTests
     End Function
 
     <Fact>
-    Public Sub J1_ProjectViewShowsExactlyThatProjectsLines()
+    Public Sub ProjectViewShowsExactlyThatProjectsLines()
         Using d As New Dialogs(), f As frmAllocate = Open()
             AddLine("E1", Monday, Monday) : AddLine("E2", Monday, Monday) : AddLine("E1", Monday, Monday, "P2")
             Pick(f, "P1")
@@ -96,7 +96,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J2_NewLineGetsItsEndDateFromUnitsAndIsSaved()
+    Public Sub NewLineGetsItsEndDateFromUnitsAndIsSaved()
         Using d As New Dialogs(), f As frmAllocate = Open()
             Pick(f, "P1")
             Tool(f, "kAddNew")
@@ -114,7 +114,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J3_LaterEndMovesTheDependentTaskOffTheWeekend()
+    Public Sub LaterEndMovesTheDependentTaskOffTheWeekend()
         Using d As New Dialogs() With {.Answer = AddressOf Yes}, f As frmAllocate = Open()
             Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
             Dim b As Guid = AddLine("E2", #12/11/2026#, #12/11/2026#, predecessor:=a)
@@ -131,7 +131,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J3_EndBeforeStartIsRefusedAndTheOldDateKept()
+    Public Sub EndBeforeStartIsRefusedAndTheOldDateKept()
         Using d As New Dialogs(), f As frmAllocate = Open()
             Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
             Pick(f, "P1")
@@ -146,7 +146,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J3_UnitsGivenToALineWithoutUnitsAreSaved()
+    Public Sub UnitsGivenToALineWithoutUnitsAreSaved()
         Using d As New Dialogs(), f As frmAllocate = Open()
             Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
             Exec("UPDATE EmployeeProjectData SET Units = NULL")
@@ -159,7 +159,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J3_ADelayKeepsTheTaskItsLength()
+    Public Sub ADelayKeepsTheTaskItsLength()
         Using d As New Dialogs(), f As frmAllocate = Open()
             Dim a As Guid = AddLine("E1", #12/7/2026#, #12/8/2026#)
             Dim b As Guid = AddLine("E2", #12/9/2026#, #12/10/2026#, predecessor:=a)
@@ -178,7 +178,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J4_DeletedLineGoesAndItsDependentLosesTheLink()
+    Public Sub DeletedLineGoesAndItsDependentLosesTheLink()
         Using d As New Dialogs() With {.Answer = AddressOf Yes}, f As frmAllocate = Open()
             Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
             Dim b As Guid = AddLine("E2", #12/11/2026#, #12/11/2026#, predecessor:=a)
@@ -193,7 +193,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J4_ALineAddedAfterADeleteIsSaved()
+    Public Sub ALineAddedAfterADeleteIsSaved()
         Using d As New Dialogs() With {.Answer = AddressOf Yes}, f As frmAllocate = Open()
             Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
             AddLine("E2", #12/11/2026#, #12/11/2026#, predecessor:=a)
@@ -210,7 +210,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J4_DeleteWithNothingSelectedSaysSo()
+    Public Sub DeleteWithNothingSelectedSaysSo()
         Using d As New Dialogs(), f As frmAllocate = Open()
             AddLine("E1", #12/7/2026#, #12/10/2026#)
             Pick(f, "P1")
@@ -222,7 +222,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J5_CopiedLinesArePastedAsNewLinesWithNoProgress()
+    Public Sub CopiedLinesArePastedAsNewLinesWithNoProgress()
         Using d As New Dialogs(), f As frmAllocate = Open()
             Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
             Dim b As Guid = AddLine("E2", #12/11/2026#, #12/11/2026#, predecessor:=a)
@@ -243,7 +243,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J5_APasteTheDatabaseRefusesSaysSo()
+    Public Sub APasteTheDatabaseRefusesSaysSo()
         Using d As New Dialogs(), f As frmAllocate = Open()
             Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
             Pick(f, "P1")
@@ -256,7 +256,7 @@ Public Class AllocateTests
     End Sub
 
     <Theory, InlineData(False), InlineData(True)>
-    Public Sub J5_TheNewLineAmongThePastedOnesIsDroppedAlone(ByVal incomplete As Boolean)
+    Public Sub TheNewLineAmongThePastedOnesIsDroppedAlone(ByVal incomplete As Boolean)
         Using d As New Dialogs(), f As frmAllocate = Open()
             Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
             Dim b As Guid = AddLine("E2", #12/7/2026#, #12/10/2026#)
@@ -276,7 +276,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J5_PasteSpecialMovesTheCopiesToAnotherProjectAndLater()
+    Public Sub PasteSpecialMovesTheCopiesToAnotherProjectAndLater()
         Using d As New Dialogs(), f As frmAllocate = Open()
             Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
             Pick(f, "P1")
@@ -296,7 +296,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J5_CopyWithNothingSelectedSaysSo()
+    Public Sub CopyWithNothingSelectedSaysSo()
         Using d As New Dialogs(), f As frmAllocate = Open()
             Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
             Pick(f, "P1")
@@ -310,7 +310,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J6_BudgetLinesBecomeTasks()
+    Public Sub BudgetLinesBecomeTasks()
         Using d As New Dialogs() With {.Answer = AddressOf Yes}, f As frmAllocate = Open()
             Exec("INSERT INTO Budget (BudgetID) VALUES ('B1')")
             Exec("INSERT INTO BudgetActivity (BudgetID, EmployeeID, ActivityID, BADescription, BAHours) VALUES ('B1', 'E1', 'A1', 'Design', 12)")
@@ -325,7 +325,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J6_AProjectWithoutBudgetSaysSo()
+    Public Sub AProjectWithoutBudgetSaysSo()
         Using d As New Dialogs(), f As frmAllocate = Open()
             Pick(f, "P2")
             Tool(f, "kBudget")
@@ -334,7 +334,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J7_TasksAreMailedAsCalendarInvites()
+    Public Sub TasksAreMailedAsCalendarInvites()
         Using d As New Dialogs(), f As frmAllocate = Open()
             Dim ls_Pickup As String = IO.Path.Combine(IO.Path.GetTempPath(), "VelroVioTests", Guid.NewGuid().ToString("N"))
             IO.Directory.CreateDirectory(ls_Pickup)
@@ -355,7 +355,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J7_NoMailWithNothingSelected()
+    Public Sub NoMailWithNothingSelected()
         Using d As New Dialogs(), f As frmAllocate = Open()
             AddLine("E1", #12/7/2026#, #12/10/2026#)
             Pick(f, "P1")
@@ -366,7 +366,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J7_AFolderThatCannotTakeTheFileStopsTheMailWithAMessage()
+    Public Sub AFolderThatCannotTakeTheFileStopsTheMailWithAMessage()
         Dim ls_Log As String = gs_NetLogPath
         Try
             Using d As New Dialogs(), f As frmAllocate = Open()
@@ -385,7 +385,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J8_NotifiedPeopleAreSetForASavedLine()
+    Public Sub NotifiedPeopleAreSetForASavedLine()
         Dim ls_Flavor As String = gs_ProdFlavor
         Try
             gs_ProdFlavor = "ENT"
@@ -412,7 +412,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J8_NotificationsNeedTheEnterpriseVersion()
+    Public Sub NotificationsNeedTheEnterpriseVersion()
         Dim ls_Flavor As String = gs_ProdFlavor
         Try
             gs_ProdFlavor = "PRO"
@@ -428,7 +428,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J9_TheMemoIsSavedAsRtfWithItsLine()
+    Public Sub TheMemoIsSavedAsRtfWithItsLine()
         Using d As New Dialogs(), f As frmAllocate = Open()
             Dim a As Guid = AddLine("E1", #12/7/2026#, #12/10/2026#)
             Pick(f, "P1")
@@ -444,7 +444,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J9_WithoutMemoRightsTheMemoIsReadOnly()
+    Public Sub WithoutMemoRightsTheMemoIsReadOnly()
         Dim la_Rights() As Integer = CType(gi_AllocateHoursUnits.Clone(), Integer())
         Try
             Using f0 As frmAllocate = Open()
@@ -469,7 +469,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J10_DraggingABarTwoDaysMovesTheLineTwoDays()
+    Public Sub DraggingABarTwoDaysMovesTheLineTwoDays()
         Using d As New Dialogs(), f As frmAllocate = Open()
             Dim a As Guid = AddLine("E1", #12/7/2026#, #12/9/2026#)
             Pick(f, "P1")
@@ -485,7 +485,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J10_ABarWithoutBudgetShowsNoProgress()
+    Public Sub ABarWithoutBudgetShowsNoProgress()
         Using d As New Dialogs(), f As frmAllocate = Open()
             Exec("INSERT INTO Activity (ActivityID, ActivityDescription, IsInActive) VALUES ('A2', 'Survey', 0)")
             Exec("INSERT INTO BudgetActivity (BudgetID, EmployeeID, ActivityID, BADescription, BAHours) VALUES ('B1', 'E1', 'A1', 'Design', 8)")
@@ -503,7 +503,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J10_ALineWithoutUnitsKeepsItsBar()
+    Public Sub ALineWithoutUnitsKeepsItsBar()
         Using d As New Dialogs(), f As frmAllocate = Open()
             Dim a As Guid = AddLine("E1", #12/7/2026#, #12/9/2026#)
             Exec("UPDATE EmployeeProjectData SET Units = NULL WHERE LineID = ?", a)
@@ -514,7 +514,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J10_ZoomStepsThroughDaysToWeeksAndBack()
+    Public Sub ZoomStepsThroughDaysToWeeksAndBack()
         Using d As New Dialogs(), f As frmAllocate = Open()
             Dim lo As Infragistics.Win.UltraWinSchedule.DateInterval = f.gvGANTT.TimelineSettings.PrimaryInterval
             lo.Interval = 4 : lo.IntervalUnits = Infragistics.Win.UltraWinSchedule.DateIntervalUnits.Days
@@ -527,7 +527,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J10_PrintingTheChartWithoutAPrinterSaysSo()
+    Public Sub PrintingTheChartWithoutAPrinterSaysSo()
         Using d As New Dialogs(), f As frmAllocate = Open()
             Pick(f, "P1")
             Tool(f, "kPrintGanttView")
@@ -536,7 +536,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J11_AStartInsideAnotherTaskOfTheEmployeeWarns()
+    Public Sub AStartInsideAnotherTaskOfTheEmployeeWarns()
         Using d As New Dialogs(), f As frmAllocate = Open()
             AddLine("E1", #12/7/2026#, #12/11/2026#, "P2")
             Pick(f, "P1")
@@ -550,7 +550,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J12_AnOverbookedWeekIsRedOnTheCapacityCalendar()
+    Public Sub AnOverbookedWeekIsRedOnTheCapacityCalendar()
         Dim ls_Flavor As String = gs_ProdFlavor
         Try
             gs_ProdFlavor = "ENT"
@@ -572,7 +572,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J12_EachEmployeeAfterAGroupGetsItsOtherTasksLine()
+    Public Sub EachEmployeeAfterAGroupGetsItsOtherTasksLine()
         Using f As frmAllocate = Open()
             Dim main As New DataTable
             main.Columns.Add("EmployeeID", GetType(String)) : main.Columns.Add("Actual Hours", GetType(Decimal)) : main.Columns.Add("IsEmployeeGroup", GetType(Integer))
@@ -591,7 +591,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J12_TheCalendarNeedsProOrEnterprise()
+    Public Sub TheCalendarNeedsProOrEnterprise()
         Dim ls_Flavor As String = gs_ProdFlavor
         Try
             gs_ProdFlavor = "BAS"
@@ -606,7 +606,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J13_TheProjectsAllocationReportIsPreviewed()
+    Public Sub TheProjectsAllocationReportIsPreviewed()
         Using d As New Dialogs(), f As frmAllocate = Open()
             Pick(f, "P1")
             d.Answer = Sub(box)
@@ -627,7 +627,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J13_CancellingThePickerPrintsNothing()
+    Public Sub CancellingThePickerPrintsNothing()
         Using d As New Dialogs(), f As frmAllocate = Open()
             Pick(f, "P1")
             Tool(f, "kPrint")
@@ -637,7 +637,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J14_AProjectQuickAddedFromThePickerIsPicked()
+    Public Sub AProjectQuickAddedFromThePickerIsPicked()
         ' Without a main window shown, the screens open as windows of their own.
         Dim lb_NonMdi As Boolean = gb_NonMdi
         gb_NonMdi = True
@@ -661,7 +661,7 @@ Public Class AllocateTests
     End Sub
 
     <Fact>
-    Public Sub J14_EmployeesAndActivitiesChangedTogetherRefreshBothLists()
+    Public Sub EmployeesAndActivitiesChangedTogetherRefreshBothLists()
         Using d As New Dialogs(), f As frmAllocate = Open()
             Raise(f, "frmAllocate_Activated", f, EventArgs.Empty)
             Exec("INSERT INTO Activity (ActivityID, ActivityDescription, IsInActive) VALUES ('A2', 'Survey', 0)")

@@ -1,4 +1,3 @@
-Imports System.Data.OleDb
 Imports System.Linq
 Imports Infragistics.Win.UltraWinTree
 
@@ -83,11 +82,6 @@ Public Class NavigatorTests
 
     <Fact>
     Public Sub MessagesGrid_ListsTheMessagesSentToTheUser()
-        ' The schema has no Messages table yet (gp_SendBQMessage's columns); made here until it does.
-        Try
-            Exec("CREATE TABLE Messages (MessageID GUID, SentTo TEXT, SentFrom TEXT, MessageText LONGTEXT, ActionType LONG, SentOn DATETIME, IsRead SHORT)")
-        Catch ex As OleDbException
-        End Try
         gp_SendBQMessage("Please approve my hours.", "SUPERVISOR", "E2", MessageActionType.LOGS_IN)
         gp_SendBQMessage("Not for the supervisor.", "E1", "E2", MessageActionType.LOGS_IN)
         Using lf_Role As New frmNavRole()

@@ -54,10 +54,9 @@ namespace Parts.Tests
                 // 549 entries, grouped per activity above 548, the billable one keeps its charge.
                 const string more = "INSERT INTO TransactionTable (TransactionID, TransactionInvNum, ClientID, ProjectID, TransactionDate, InvoiceDate, ServiceAmt, TransactionInvBillAmt, TransactionJointInv, IsDraft) VALUES (?, ?, 'C1', 'P1', ?, ?, ?, ?, ?, 0)";
                 Guid[] ids = { Guid.NewGuid(), Guid.NewGuid(), Guid.NewGuid() };
-                Guid big = ids[2];
                 co.Exec(more, ids[0], "1003", DateTime.Today, DateTime.Today, 100m, 100m, -1);
                 co.Exec(more, ids[1], "1003", DateTime.Today, DateTime.Today, 50m, 50m, -1);
-                co.Exec(more, big, "1004", DateTime.Today, DateTime.Today, 200m, 200m, 0);
+                co.Exec(more, ids[2], "1004", DateTime.Today, DateTime.Today, 200m, 200m, 0);
                 for (int i = 0; i < 551; i++)
                     co.Exec("INSERT INTO TimeEntry (TEID, TransactionID, ProjectID, ActivityID, TEHours, TEBillRate, WUD, TEDescription, TEBill) VALUES (?, ?, 'P1', 'ACT01', ?, 80, 1, 'Survey', ?)", Guid.NewGuid(), ids[Math.Min(i, 2)], i < 3 ? 2.5 : 1, i < 3 ? -1 : 0);
                 BQPTIntegrationModule.Connection = co.Conn;

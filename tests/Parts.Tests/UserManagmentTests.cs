@@ -12,7 +12,7 @@ using Xunit;
 namespace Parts.Tests
 {
     /// <summary>
-    /// Part 007 opened as the program opens it (frmMain kLicUserMgt) on a new company file. Message
+    /// The user management part opened as the program opens it (frmMain kLicUserMgt) on a new company file. Message
     /// boxes are noted and closed; input boxes and the new group dialog get what the test types.
     /// </summary>
     [Collection("Windows")]
