@@ -102,7 +102,7 @@ namespace BQPTIntegration2013
             var keys = new List<object>();
             var left = new List<string>();
             HashSet<string> taken = Linked();
-            int linked = 0, count = Array.IndexOf(Fields, (short)32);
+            int linked = 0, countAt = Array.IndexOf(Fields, (short)32);
             foreach (DataRow row in Query(Unsent).Rows)
             {
                 DataRow same = SameColumn == null ? null : Sage(Kind).Rows.Cast<DataRow>().FirstOrDefault(r => !taken.Contains(clsSageList.ff_GUID(r["GUID"])) && ff_Same(F(r, SameField), row[SameColumn]));
@@ -117,7 +117,7 @@ namespace BQPTIntegration2013
                 var why = new List<string>();
                 ToSage(row, own, why);
                 if (why.Count > 0) { left.Add(Describe(row) + ": " + string.Join("; ", why) + "."); continue; }
-                if (count >= 0) foreach (string[] line in own) line[count] = own.Count.ToString();
+                if (countAt >= 0) foreach (string[] line in own) line[countAt] = own.Count.ToString();
                 lines.AddRange(own);
                 keys.Add(row[Key]);
             }

@@ -12,17 +12,13 @@ namespace BQPTSmartMatch2013
 		/// </summary>
 		public bool DrawElement( Infragistics.Win.DrawPhase drawPhase, ref Infragistics.Win.UIElementDrawParams drawParams)
 		{            
-			bool retVal = true;
-
-			return retVal;
+			return true;
 		}
 		public Infragistics.Win.DrawPhase GetPhasesToFilter(ref Infragistics.Win.UIElementDrawParams drawParams)
 		{
             // Only the AfterDrawFocus phase is requested, so DrawElement is called for nothing
             // else.
-            Infragistics.Win.DrawPhase retVal = Infragistics.Win.DrawPhase.AfterDrawFocus;
-
-			return retVal;
+            return Infragistics.Win.DrawPhase.AfterDrawFocus;
 		}		
 	}		
 }

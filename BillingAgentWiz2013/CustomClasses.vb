@@ -7,8 +7,7 @@ Public Class NoFocusRect
     End Function
 
     Public Function GetPhasesToFilter(ByRef drawParams As Infragistics.Win.UIElementDrawParams) As Infragistics.Win.DrawPhase Implements Infragistics.Win.IUIElementDrawFilter.GetPhasesToFilter
-        Dim phase As Infragistics.Win.DrawPhase = Infragistics.Win.DrawPhase.BeforeDrawFocus
-        Return phase
+        Return Infragistics.Win.DrawPhase.BeforeDrawFocus
     End Function
 End Class
 
