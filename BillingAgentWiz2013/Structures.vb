@@ -1,4 +1,4 @@
-' The record kinds clsCL carries; the first commit names them and uses none of their members.
+' The record kinds clsCL carries; it uses none of their members.
 Friend Class strucActivity
 End Class
 

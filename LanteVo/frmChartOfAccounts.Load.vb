@@ -203,7 +203,6 @@ Partial Public Class frmChartOfAccounts
 			'initialise Level
 			llLevel = 0
 
-            ' Bug # 715
             Dim lsParent As String = CStr(IIf(lDR("ParentAccountID").Equals(DBNull.Value) = True, "", lDR("ParentAccountID")))
             ' Walks up the parent chain and counts one per step. Example: root 100 is level 0, its
             ' child 110 is level 1, and 110's child 111 is level 2. The chain has to end at a row
@@ -225,7 +224,6 @@ Partial Public Class frmChartOfAccounts
                         GoTo MoveNext
                     Else
 
-                        ' Bug # 715
                         lsParent = CStr(IIf(dRows(0)("ParentAccountID").Equals(DBNull.Value) = True, "", dRows(0)("ParentAccountID")))
                         llLevel = llLevel + 1
                     End If
@@ -508,7 +506,6 @@ ExitFunction:
                 Dim sValue As String = pAccountTypeID
 
                 For Each row In cmbAccountType.Rows
-                    ' Bug # 745
                     If row.Cells("AccountTypeID").Value.ToString() = sValue Then
                         Return row
                     End If
