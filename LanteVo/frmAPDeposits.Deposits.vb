@@ -242,7 +242,7 @@ Partial Public Class frmAPDeposits
                 lsSql = lsSql & " FROM "
                 lsSql = lsSql & " (DepositDetails INNER JOIN APTransactionDetails "
                 lsSql = lsSql & " ON DepositDetails.APTransDetailID = APTransactionDetails.APTransDetailID) LEFT JOIN Payment ON Payment.PayId=DepositDetails.PayID "
-                lsSql = lsSql & " WHERE APTransactionDetails.TransactionType = " & 3 & "  AND DepositDetails.DepositTransactionID = "
+                lsSql = lsSql & " WHERE APTransactionDetails.TransactionType = " & TransactionType.Deposit & "  AND DepositDetails.DepositTransactionID = "
                 Select Case UCase(gs_DataProvider)
                     Case "JET"
                         lsSql = lsSql & " {guid {" & lsDepositID & "}}"

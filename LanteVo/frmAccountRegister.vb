@@ -17,11 +17,11 @@ Partial Public Class frmAccountRegister
         Me.Text = "Register - " & psAccountID & " (" & psAccountTypeName & ")"
         Dim ldt As DataTable = gf_AccountLedger(psAccountID)
         ldt.Columns.Add("Balance", GetType(Decimal))
-        Dim ld_Sign As Integer = If(gf_IsCreditOrDebitAccount("", False, psAccountID) = "CREDIT", -1, 1)
+        Dim li_Sign As Integer = If(gf_IsCreditOrDebitAccount("", False, psAccountID) = "CREDIT", -1, 1)
         Dim ld_Balance As Decimal = 0
         For Each lRow As DataRow In ldt.Rows
             ld_Balance += CDec(Val(lRow("DebitAmount") & "") - Val(lRow("CreditAmount") & ""))
-            lRow("Balance") = ld_Sign * ld_Balance
+            lRow("Balance") = li_Sign * ld_Balance
         Next
         gridRegister.DataSource = ldt
     End Sub

@@ -44,7 +44,7 @@ Partial Public Class frmAllocate
         e.Layout.Override.RowAppearance.BorderAlpha = Alpha.Transparent
 
         Dim ls_Interval As String
-        Dim ls_SetupDate As DateTime
+        Dim ld_SetupDate As DateTime
         Dim ld_ToDate As DateTime
 
         Dim li_Cnt As Integer
@@ -73,17 +73,17 @@ Partial Public Class frmAllocate
 
         fs_FromDateString = cmbDate.Value
         fp_GetDefaults()
-        fp_GetDateFilter(cmbDate.Value, ls_SetupDate, ld_ToDate, False)
+        fp_GetDateFilter(cmbDate.Value, ld_SetupDate, ld_ToDate, False)
         ' The value read from the editor is replaced by the setup date that fp_GetDateFilter
         ' derives. That date is also the start passed to fp_FillDateRangeArrays.
-        fs_FromDateString = ls_SetupDate
+        fs_FromDateString = ld_SetupDate
         ls_Interval = cmbInterval.Text
         ' Both arrays are sized from fi_NumberofIntervals as it stands after the calls above. A VB
         ' bound is the upper index, so slots 0 to N exist, and the loops below use only 1 to N.
         Dim la_FromDates(fi_NumberofIntervals) As String
-        Dim la_Toates(fi_NumberofIntervals) As String
+        Dim la_ToDates(fi_NumberofIntervals) As String
 
-        fp_FillDateRangeArrays(la_FromDates, la_Toates, CDate(ls_SetupDate), ls_Interval, False)
+        fp_FillDateRangeArrays(la_FromDates, la_ToDates, ld_SetupDate, ls_Interval, False)
 
         ' Each caption puts the start year on its first line and the day range on its second. For
         ' 10 to 16 March 2014 a day-first culture shows "2014" over "10/3 - 16/3", and any other
@@ -93,10 +93,10 @@ Partial Public Class frmAllocate
             ' culture.
             If DateTimeFormatInfo.CurrentInfo.ShortDatePattern.ToUpper().StartsWith("D") Then
                 la_StringArray(li_Cnt) = CStr(Year(CDate(la_FromDates(li_Cnt)))) & ControlChars.NewLine & DateAndTime.Day(CDate(la_FromDates(li_Cnt))) & "/" & Month(CDate(la_FromDates(li_Cnt))) & " - "
-                la_StringArray(li_Cnt) = la_StringArray(li_Cnt) & DateAndTime.Day(CDate(la_Toates(li_Cnt))) & "/" & Month(CDate(la_Toates(li_Cnt)))
+                la_StringArray(li_Cnt) = la_StringArray(li_Cnt) & DateAndTime.Day(CDate(la_ToDates(li_Cnt))) & "/" & Month(CDate(la_ToDates(li_Cnt)))
             Else
                 la_StringArray(li_Cnt) = CStr(Year(CDate(la_FromDates(li_Cnt)))) & ControlChars.NewLine & Month(CDate(la_FromDates(li_Cnt))) & "/" & DateAndTime.Day(CDate(la_FromDates(li_Cnt))) & " - "
-                la_StringArray(li_Cnt) = la_StringArray(li_Cnt) & Month(CDate(la_Toates(li_Cnt))) & "/" & DateAndTime.Day(CDate(la_Toates(li_Cnt)))
+                la_StringArray(li_Cnt) = la_StringArray(li_Cnt) & Month(CDate(la_ToDates(li_Cnt))) & "/" & DateAndTime.Day(CDate(la_ToDates(li_Cnt)))
             End If
 
         Next

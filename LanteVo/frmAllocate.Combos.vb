@@ -223,7 +223,7 @@ Partial Public Class frmAllocate
 
             ' Inserted after the ORDER BY so the Add New entry stays first. Only ID is set; Name
             ' and ProjectManager stay DBNull.
-            Dim lRowNew As DataRow = DirectCast(f_dt.NewRow(), DataRow)
+            Dim lRowNew As DataRow = f_dt.NewRow()
             lRowNew("ID") = My.Resources.AddNewText
             f_dt.Rows.InsertAt(lRowNew, 0)
 
@@ -268,7 +268,7 @@ Partial Public Class frmAllocate
             ' The Add New row is inserted after sorting so it always stays at index 0. isSub and
             ' IsGroup are set to 0 so the row reads as a plain non-vendor employee; its other
             ' columns stay DBNull.
-            Dim rowAddNew As DataRow = DirectCast(f_dt.NewRow(), DataRow)
+            Dim rowAddNew As DataRow = f_dt.NewRow()
             rowAddNew("ID") = My.Resources.AddNewText
             rowAddNew("isSub") = 0
             rowAddNew("IsGroup") = 0

@@ -434,11 +434,11 @@ Partial Public Class frmAllocate
                     lsSQL = lsSQL & "NotifyUpon, LinkedRecordID, LastUpdated) VALUES("
                     ' Each inserted member gets a fresh GUID.
                     lsSQL = lsSQL & "{guid {" & System.Guid.NewGuid.ToString & "}},"
-                    lsSQL = lsSQL & "'" & gf_CleanString(lreaderData("EmployeeID")).ToString & "',"
-                    lsSQL = lsSQL & gf_CleanString(lreaderData("IsGroup")).ToString & ","
-                    lsSQL = lsSQL & gf_CleanString(lreaderData("NotificationMethod")).ToString & ","
-                    lsSQL = lsSQL & gf_CleanString(lreaderData("EntryType")).ToString & ","
-                    lsSQL = lsSQL & gf_CleanString(lreaderData("NotifyUpon")).ToString & ","
+                    lsSQL = lsSQL & "'" & gf_CleanString(lreaderData("EmployeeID")) & "',"
+                    lsSQL = lsSQL & gf_CleanString(lreaderData("IsGroup")) & ","
+                    lsSQL = lsSQL & gf_CleanString(lreaderData("NotificationMethod")) & ","
+                    lsSQL = lsSQL & gf_CleanString(lreaderData("EntryType")) & ","
+                    lsSQL = lsSQL & gf_CleanString(lreaderData("NotifyUpon")) & ","
                     lsSQL = lsSQL & "'{" & pNewID & "}',"
                     ' The date is written with # delimiters for the non-SQL provider.
                     lsSQL = lsSQL & "#" & MakeUSDATE(DateTime.UtcNow, True) & "#); "

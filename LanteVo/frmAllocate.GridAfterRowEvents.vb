@@ -129,7 +129,7 @@ Partial Public Class frmAllocate
             Else
                 txtMemo.Rtf = ""
                 fs_Memo = String.Empty
-                txtMemo.Text = gridEmployeeProjectData.ActiveRow.Cells("TextMemo").Text.ToString()
+                txtMemo.Text = gridEmployeeProjectData.ActiveRow.Cells("TextMemo").Text
                 fs_Memo = txtMemo.Text.Trim()
             End If
         End If

@@ -95,7 +95,7 @@ Partial Public Class frmAllocate
             End If
         ElseIf e.Cell.Column.ToString = "Delay" Then
             ' Only runs when the edited text differs from the stored value.
-            If e.Cell.Value.ToString <> e.Cell.Text.ToString Then
+            If e.Cell.Value.ToString <> e.Cell.Text Then
 
                 If IsDBNull(e.Cell.Value) Then
                     ln_DelayPrevCol = 0

@@ -325,7 +325,7 @@ Partial Public Class frmAllocate
                     Else
                         lnElapsedDays = Int(Val(e.Cell.Row.Cells("Units").Text) / 8) + 1
                     End If
-                    e.Cell.Row.Cells("EndDate").Value = DateAdd(DateInterval.Day, CInt(lnElapsedDays) - 1, CDate(e.Cell.Row.Cells("StartDate").Value))
+                    e.Cell.Row.Cells("EndDate").Value = DateAdd(DateInterval.Day, lnElapsedDays - 1, CDate(e.Cell.Row.Cells("StartDate").Value))
                     If CDate(e.Cell.Row.Cells("EndDate").Value).DayOfWeek = DayOfWeek.Saturday Then e.Cell.Row.Cells("EndDate").Value = DateAdd(DateInterval.Day, 2, CDate(e.Cell.Row.Cells("EndDate").Value))
                     If CDate(e.Cell.Row.Cells("EndDate").Value).DayOfWeek = DayOfWeek.Sunday Then e.Cell.Row.Cells("EndDate").Value = DateAdd(DateInterval.Day, 1, CDate(e.Cell.Row.Cells("EndDate").Value))
 

@@ -245,7 +245,7 @@ Partial Public Class frmChartOfAccounts
         If lObjectOutVal Is DBNull.Value Or lObjectOutVal Is Nothing Then
             lReturnValue = ""
         Else
-            lReturnValue = CStr(lObjectOutVal.ToString)
+            lReturnValue = lObjectOutVal.ToString
         End If
         ' With returnNumber set, a NULL or missing result is reported as "0" instead of "".
         If returnNumber And lReturnValue = "" Then

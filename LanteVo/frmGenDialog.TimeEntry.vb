@@ -205,7 +205,7 @@ Partial Public Class frmGenDialog
             If bEditTEdescription = False Then
 
                 'Is Minimum Days Limit violated.
-                Dim iMax As Integer = CInt(DateLimit)
+                Dim iMax As Integer = DateLimit
                 Dim iMin As Integer = lDateLimit
 
                 'Is Maximum Days Limit violated.
@@ -218,7 +218,7 @@ Partial Public Class frmGenDialog
                         If iDays > iMax Then
                             Dim str As String = "Your security settings restrict you from recording a time entry "
 
-                            str &= "that is more than " & CInt(iMax) & " days old."
+                            str &= "that is more than " & iMax & " days old."
 
                             rtnMessage = str
                             rtn = False
@@ -232,7 +232,7 @@ Partial Public Class frmGenDialog
                         End If
                         Dim strMin As String = "Your security settings restrict you from recording a time entry " & Microsoft.VisualBasic.ChrW(13) & Microsoft.VisualBasic.ChrW(10)
 
-                        strMin &= "that is more than " & CInt(iMin) & " days in advance."
+                        strMin &= "that is more than " & iMin & " days in advance."
 
                         rtnMessage = strMin
                         rtn = False

@@ -5,7 +5,7 @@ Partial Public Class frmGenDialog
 
 #Region "Function"
     Private Sub fp_ToDoTESave()
-        Dim li_RetVal As Boolean
+        Dim lb_RetVal As Boolean
         Dim ls_ErrMsg As String
 
         ' The Validated handler blanks a combo whose text matches no list row. Text that was typed
@@ -55,7 +55,7 @@ Partial Public Class frmGenDialog
         End If
 
         ' RTF is sent only when the memo has text, so an empty memo is saved as "".
-        li_RetVal = saveNewTimeEntry(dtpToDoTEDate.Value.ToString,
+        lb_RetVal = saveNewTimeEntry(dtpToDoTEDate.Value.ToString,
                                     txtToDoTEHours.Text,
                                     cmbToDoTEActivityID.Text,
                                     cmbToDoTEEmployeeID.Text,
@@ -63,18 +63,18 @@ Partial Public Class frmGenDialog
                                     txtToDoTEDescription.Text, If(txtToDoTEMemo.Text <> "", txtToDoTEMemo.Rtf, ""), ls_ErrMsg)
 
         ' Any message from the save is shown, even on failure, and the generic success text is
-        ' replaced with the custom label. The dialog closes only when li_RetVal is True. A False
+        ' replaced with the custom label. The dialog closes only when lb_RetVal is True. A False
         ' result with no message leaves it open without any notice.
         If ls_ErrMsg & "" <> "" Then
             If ls_ErrMsg.Trim = "Data saved successfully." Then
                 ls_ErrMsg = gs_TimeEntry_CusLabels(0) & " saved successfully."
             End If
             MessageBox.Show(ls_ErrMsg, My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
-            If li_RetVal Then
+            If lb_RetVal Then
                 DialogResult = System.Windows.Forms.DialogResult.OK
                 Me.Close()
             End If
-        ElseIf li_RetVal Then
+        ElseIf lb_RetVal Then
             MessageBox.Show(gs_TimeEntry_CusLabels(0) & " saved successfully.", My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
             DialogResult = System.Windows.Forms.DialogResult.OK
             Me.Close()

@@ -60,8 +60,7 @@ Partial Public Class frmInvRev
         Try
             Dim ld_From, ld_To As Date
             fp_Dates(ld_From, ld_To)
-            Dim ldt_Inv As DataTable = TEData.Invoices(cnGlobal, "InvoiceDate >= ? AND InvoiceDate < ?", ld_From, ld_To.AddDays(1))
-            gridIR.DataSource = ldt_Inv
+            gridIR.DataSource = TEData.Invoices(cnGlobal, "InvoiceDate >= ? AND InvoiceDate < ?", ld_From, ld_To.AddDays(1))
             fs_Loaded = fp_Signature(ld_From, ld_To)
         Catch ex As Exception
             gp_ExceptionHandler(ex, False, False)

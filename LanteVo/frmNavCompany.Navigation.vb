@@ -265,7 +265,7 @@ Partial Public Class frmNavCompany
 
         ' Chr(124) is "|". With the default value, index 1 is AppPath plus Tag field 2, and index
         ' 2 is Tag field 3.
-        lasPath = CType(locRtn, String).Split(Chr(124))
+        lasPath = locRtn.Split(Chr(124))
 
         Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
         Call gp_PrintReport("PV", lasPath(1).Trim(), lasPath(2).Trim(), _

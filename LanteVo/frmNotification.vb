@@ -298,7 +298,7 @@ Public Class frmNotification
     Private Sub grdNotification_AfterCellActivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdNotification.AfterCellActivate
         ' An empty NotificationID means the active row is the add-row template or a row not yet
         ' saved.
-        If Trim(grdNotification.ActiveRow.Cells("NotificationID").Text.ToString.Trim) = "" Then
+        If Trim(grdNotification.ActiveRow.Cells("NotificationID").Text.Trim) = "" Then
             fb_AddNewMode = True
         Else
             fb_AddNewMode = False

@@ -638,9 +638,8 @@ Partial Public Class frmRptFilter
 
         Dim lo_Word As Object = CreateObject("Word.Application")
         For Each lo_View As DataRowView In ldt.DefaultView
-            Dim lo_Row As DataRow = lo_View.Row
             Dim lo_Doc As Object = lo_Word.Documents.Add(fs_ReportName)
-            lo_Doc.Content.InsertAfter(ff_LetterText(lo_Row))
+            lo_Doc.Content.InsertAfter(ff_LetterText(lo_View.Row))
         Next
         lo_Word.Visible = True
     End Sub

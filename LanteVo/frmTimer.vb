@@ -450,7 +450,7 @@ Partial Public Class frmTimer
     ''' whether to save it; when the program itself closes, the timer stays in the registry.
     ''' </summary>
     Private Sub frmTimer_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        fi_ClosingState = 0
+        fi_ClosingState = eFormState.Normal
         If e.CloseReason = CloseReason.UserClosing Then
             If HideWhenClosing AndAlso gi_TimerControlObject IsNot Nothing Then
                 e.Cancel = True

@@ -15,7 +15,7 @@ Partial Public Class frmTimerControl
             On Error GoTo SkipRow
 
 
-            Dim exitHuors As String
+            Dim totalHours As String
             Dim currH(), totH() As String
 
 
@@ -29,7 +29,7 @@ Partial Public Class frmTimerControl
             End If
 
             Dim current As String = cellValue.ToString     ' get the time string
-            Dim totalSecs, totalMilSecs As String
+            Dim totalMinutes, totalSeconds As String
 
             ' Expects hours, minutes and seconds joined by the first character of ls_TimeSep.
             currH = current.Split(CChar(ls_TimeSep))       ' split time into hours, mins and secs
@@ -38,31 +38,31 @@ Partial Public Class frmTimerControl
             totH = totals.Split(CChar(ls_TimeSep))         ' split time into hours, mins and secs
 
             '   Add h, m, s 
-            exitHuors = CStr(Int32.Parse(currH(0)) + Int32.Parse(totH(0)))  ' hours
-            totalSecs = CStr(Int32.Parse(currH(1)) + Int32.Parse(totH(1)))  ' minutes
-            totalMilSecs = CStr(Int32.Parse(currH(2)) + Int32.Parse(totH(2)))  ' seconds
+            totalHours = CStr(Int32.Parse(currH(0)) + Int32.Parse(totH(0)))  ' hours
+            totalMinutes = CStr(Int32.Parse(currH(1)) + Int32.Parse(totH(1)))  ' minutes
+            totalSeconds = CStr(Int32.Parse(currH(2)) + Int32.Parse(totH(2)))  ' seconds
             ' If seconds > 59 then add 1 min and take the seconds modulo 60, and again if min > 59
             ' add hour and take the minutes modulo 60
-            If Int32.Parse(totalMilSecs) > 59 Then
+            If Int32.Parse(totalSeconds) > 59 Then
 
                 ' Seconds sum to at most 118 when each input is 59 or less, so one carry is
                 ' enough; 50+20 gives 1 minute 10 seconds.
-                totalSecs = CStr(Int32.Parse(totalSecs) + 1)
-                totalMilSecs = CStr(Int32.Parse(totalMilSecs) Mod 60)
+                totalMinutes = CStr(Int32.Parse(totalMinutes) + 1)
+                totalSeconds = CStr(Int32.Parse(totalSeconds) Mod 60)
             End If
 
             ' After that carry, minutes reach at most 119, so one carry to hours is enough.
-            If Int32.Parse(totalSecs) > 59 Then
-                exitHuors = CStr(Int32.Parse(exitHuors) + 1)
-                totalSecs = CStr(Int32.Parse(totalSecs) Mod 60)
+            If Int32.Parse(totalMinutes) > 59 Then
+                totalHours = CStr(Int32.Parse(totalHours) + 1)
+                totalMinutes = CStr(Int32.Parse(totalMinutes) Mod 60)
             End If
 
             '   Asing to timeSpent total
-            If exitHuors.Length = 1 Then exitHuors = "0" & exitHuors
-            If totalSecs.Length = 1 Then totalSecs = "0" & totalSecs
-            If totalMilSecs.Length = 1 Then totalMilSecs = "0" & totalMilSecs
+            If totalHours.Length = 1 Then totalHours = "0" & totalHours
+            If totalMinutes.Length = 1 Then totalMinutes = "0" & totalMinutes
+            If totalSeconds.Length = 1 Then totalSeconds = "0" & totalSeconds
             ' Kept in the same layout it is split from, because the next row parses it again.
-            totals = exitHuors & ls_TimeSep & totalSecs & ls_TimeSep & totalMilSecs
+            totals = totalHours & ls_TimeSep & totalMinutes & ls_TimeSep & totalSeconds
 
             ' A time that can't be read, such as empty text, adds nothing and leaves the total as it was.
 SkipRow:

@@ -17,7 +17,7 @@ Module mdlReports
 
     ''' <summary>Sets gs_ReportDir, the folder of the report files; it ends in "\".</summary>
     Public Sub gp_GetReportDir()
-        gs_ReportDir = CStr(AppPath).TrimEnd("\"c, "/"c) & "\Reports\"
+        gs_ReportDir = AppPath.TrimEnd("\"c, "/"c) & "\Reports\"
     End Sub
 
     ''' <summary>
@@ -82,7 +82,7 @@ Module mdlReports
         Dim ls As String = Trim(ps_ReportName & "")
         If ls = "" Then Return ""
         If gs_ReportDir = "" Then gp_GetReportDir()
-        Dim ls_App As String = CStr(AppPath).TrimEnd("\"c, "/"c)
+        Dim ls_App As String = AppPath.TrimEnd("\"c, "/"c)
         If ls.StartsWith(gs_ReportDir.TrimEnd("\"c), StringComparison.OrdinalIgnoreCase) _
                 OrElse (ls_App <> "" AndAlso ls.StartsWith(ls_App, StringComparison.OrdinalIgnoreCase)) _
                 OrElse ls.StartsWith("/") OrElse ls Like "[A-Za-z]:*" OrElse ls.StartsWith("\\") Then

@@ -104,22 +104,22 @@ Module mdlGDatabase
     Private ReadOnly fa_Key As Byte() = System.Text.Encoding.ASCII.GetBytes("VelroVio")
 
     Public Function DoEncrypt(ByVal pText As String) As String
-        Dim lb As Byte() = System.Text.Encoding.UTF8.GetBytes(If(pText, ""))
-        Dim ls As New System.Text.StringBuilder(lb.Length * 2)
-        For i As Integer = 0 To lb.Length - 1
-            ls.Append((lb(i) Xor fa_Key(i Mod fa_Key.Length)).ToString("X2"))
+        Dim la_Bytes As Byte() = System.Text.Encoding.UTF8.GetBytes(If(pText, ""))
+        Dim lsb As New System.Text.StringBuilder(la_Bytes.Length * 2)
+        For i As Integer = 0 To la_Bytes.Length - 1
+            lsb.Append((la_Bytes(i) Xor fa_Key(i Mod fa_Key.Length)).ToString("X2"))
         Next
-        Return ls.ToString
+        Return lsb.ToString
     End Function
 
     Public Function DoDecrypt(ByVal pText As String) As String
         pText = If(pText, "")
         If pText.Length Mod 2 <> 0 OrElse Not System.Text.RegularExpressions.Regex.IsMatch(pText, "^[0-9A-Fa-f]*$") Then Return pText
-        Dim lb(pText.Length \ 2 - 1) As Byte
-        For i As Integer = 0 To lb.Length - 1
-            lb(i) = Convert.ToByte(pText.Substring(i * 2, 2), 16) Xor fa_Key(i Mod fa_Key.Length)
+        Dim la_Bytes(pText.Length \ 2 - 1) As Byte
+        For i As Integer = 0 To la_Bytes.Length - 1
+            la_Bytes(i) = Convert.ToByte(pText.Substring(i * 2, 2), 16) Xor fa_Key(i Mod fa_Key.Length)
         Next
-        Return System.Text.Encoding.UTF8.GetString(lb)
+        Return System.Text.Encoding.UTF8.GetString(la_Bytes)
     End Function
 
 End Module

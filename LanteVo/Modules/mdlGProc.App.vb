@@ -203,9 +203,9 @@ Partial Module mdlGProc
             If pbPost Then
                 lReq.Method = "POST"
                 lReq.ContentType = "application/x-www-form-urlencoded"
-                Dim lb As Byte() = Text.Encoding.UTF8.GetBytes(If(psPostData, ""))
-                Using ls As IO.Stream = lReq.GetRequestStream
-                    ls.Write(lb, 0, lb.Length)
+                Dim la_Bytes As Byte() = Text.Encoding.UTF8.GetBytes(If(psPostData, ""))
+                Using lo_Stream As IO.Stream = lReq.GetRequestStream
+                    lo_Stream.Write(la_Bytes, 0, la_Bytes.Length)
                 End Using
             End If
             Using lResp As Net.WebResponse = lReq.GetResponse, lReader As New IO.StreamReader(lResp.GetResponseStream)
@@ -271,8 +271,7 @@ Partial Module mdlGProc
     ''' <summary>Refreshes the definitions of the views of an upsized SQL Server company.</summary>
     Public Sub gp_OptimizeViews(ByVal pbRefresh As Boolean, ByVal pbShowErrors As Boolean, ByVal pCN As OleDbConnection)
         Try
-            Dim ldt As DataTable = gf_GetDataTable("SELECT TABLE_NAME FROM INFORMATION_SCHEMA.VIEWS", pCN)
-            For Each lRow As DataRow In ldt.Rows
+            For Each lRow As DataRow In gf_GetDataTable("SELECT TABLE_NAME FROM INFORMATION_SCHEMA.VIEWS", pCN).Rows
                 If pbRefresh Then gf_ExecuteQuery("EXEC sp_refreshview '" & gf_CleanString(lRow(0)) & "'", pCN)
             Next
         Catch ex As Exception
