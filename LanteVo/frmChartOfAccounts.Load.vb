@@ -215,7 +215,7 @@ Partial Public Class frmChartOfAccounts
                 rowList(0) = lsParent
                 dRows = pDataTable.Select("AccountID ='" + lsParent.ToString + "'")
                 If dRows Is Nothing Then
-                    lsParent = CStr(0)
+                    lsParent = "0"
 
                 Else
                     If dRows.Length = 0 Then

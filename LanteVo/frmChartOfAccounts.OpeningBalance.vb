@@ -34,9 +34,9 @@ Partial Public Class frmChartOfAccounts
         ' compared in upper case, so "Debit" and "DEBIT" both count as debit.
         lIsDebitEntry = IIf(gf_IsCreditOrDebitAccount(lStrMemo, False, lStrParentAccountID).ToUpper = "DEBIT", True, False)
         If lIsDebitEntry Then
-            lIntTransType = gf_GetTransactionType(lStrParentAccountID, "", "", "", CStr(1), False, True, False, False, "")
+            lIntTransType = gf_GetTransactionType(lStrParentAccountID, "", "", "", "1", False, True, False, False, "")
         Else
-            lIntTransType = gf_GetTransactionType(lStrParentAccountID, "", "", CStr(1), "", False, True, False, False, "")
+            lIntTransType = gf_GetTransactionType(lStrParentAccountID, "", "", "1", "", False, True, False, False, "")
         End If
         ' If no type is found (-1), lStrTransType stays empty. CInt then throws when the equity
         ' row is written, and the whole entry rolls back.

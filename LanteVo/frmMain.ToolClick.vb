@@ -345,7 +345,7 @@ Partial Public Class frmMain
 
                 ' This is set before Close so that it is already in place when the closing code
                 ' runs.
-                gs_SkipExitWarn = CStr(1)
+                gs_SkipExitWarn = "1"
                 DefInstance.Close()
             End If
 
