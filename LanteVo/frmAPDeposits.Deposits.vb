@@ -118,7 +118,8 @@ Partial Public Class frmAPDeposits
             lcb_APTransactionDetail = New OleDbCommandBuilder(lda_APTransactionDetail)
             lcb_APTransactionDetail.ConflictOption = ConflictOption.OverwriteChanges
         Catch ex As Exception
-
+            gp_ExceptionHandler(ex)
+            Throw
         End Try
     End Sub
 
@@ -264,7 +265,7 @@ Partial Public Class frmAPDeposits
             gridUnDepositedPayments.DataSource = fdt_GridDepositsDataSource
 
         Catch ex As Exception
-
+            gp_ExceptionHandler(ex)
         End Try
     End Function
 
