@@ -289,7 +289,7 @@ Partial Public Class frmAPDeposits
 				Case "FromAccount"
 					If gridUnDepositedPayments.ActiveCell.DroppedDown = False AndAlso e.KeyCode <> Keys.Tab Then
 						cmbGridAccounts.SelectedRow.Selected = False
-						cmbGridAccounts.Rows(cmbBankAccount.Rows.GetRowAtVisibleIndex(0).Index).Selected = True
+						cmbGridAccounts.Rows(cmbGridAccounts.Rows.GetRowAtVisibleIndex(0).Index).Selected = True
 						gridUnDepositedPayments.ActiveCell.DroppedDown = True
 					End If
 				Case "Pay Method"
