@@ -172,7 +172,7 @@ Partial Public Class frmAllocate
             End If
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             gridEmployeeProjectData.EventManager.AllEventsEnabled = True
         End Try
