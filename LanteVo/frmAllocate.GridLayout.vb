@@ -117,6 +117,7 @@ Partial Public Class frmAllocate
                 ' If building this icon list fails, the error is swallowed and the rest of the
                 ' layout still runs, leaving IsExpense without its icons.
                 Try
+                    If e.Layout.ValueLists.Exists("IsExpense") Then e.Layout.ValueLists.Remove(e.Layout.ValueLists("IsExpense"))
                     Dim vl As Infragistics.Win.ValueList = e.Layout.ValueLists.Add("IsExpense")
                     vl.DisplayStyle = Infragistics.Win.ValueListDisplayStyle.Picture
 
@@ -157,6 +158,7 @@ Partial Public Class frmAllocate
                 .Columns("IsEmployeeGroup").Hidden = True
 
                 ' For IsEmployeeGroup, 0 shows no image and -1 shows the group icon.
+                If e.Layout.ValueLists.Exists("IsEmployeeGroup") Then e.Layout.ValueLists.Remove(e.Layout.ValueLists("IsEmployeeGroup"))
                 Dim vlIsEmpGrp As Infragistics.Win.ValueList = e.Layout.ValueLists.Add("IsEmployeeGroup")
                 vlIsEmpGrp.DisplayStyle = Infragistics.Win.ValueListDisplayStyle.Picture
 
@@ -182,6 +184,7 @@ Partial Public Class frmAllocate
                 .Columns("HasNotification").Hidden = True
                 .Columns("HasNotification").Header.VisiblePosition = 15
 
+                If e.Layout.ValueLists.Exists("HasNotification") Then e.Layout.ValueLists.Remove(e.Layout.ValueLists("HasNotification"))
                 Dim vlHasNotify As Infragistics.Win.ValueList = e.Layout.ValueLists.Add("HasNotification")
                 vlHasNotify.DisplayStyle = Infragistics.Win.ValueListDisplayStyle.Picture
                 ' Only -1 has an item, so only rows with a notification get the icon.
