@@ -67,6 +67,7 @@ Partial Public Class frmAllocate
             End If
             cmbPredecessorTask.DataSource = gf_GetDataTable(StrSQL, cnGlobal)
         Catch Ex As Exception
+            MessageBox.Show(Ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -143,7 +144,6 @@ Partial Public Class frmAllocate
         gp_RegistrySetColWidths(Me, gridEmployeeProjectData, gridEmployeeProjectData.DisplayLayout.Bands(0).Columns.Count)
         gp_RegistrySetRowHeight(Me, gridEmployeeProjectData)
         gp_RegistrySetColPos(Me, gridEmployeeProjectData, gridEmployeeProjectData.DisplayLayout.Bands(0).Columns.Count)
-        gf_SaveRegSetting("BQ2013", Me.Name, cmbEmpPrj.Name, cmbEmpPrj.Value)
         gf_SaveRegSetting("BQ2013", Me.Name, cmbViewBy.Name, cmbViewBy.Value)
         gf_SaveRegSetting("BQ2013", Me.Name, cmbInterval.Name, cmbInterval.Text)
         gf_SaveRegSetting("BQ2013", Me.Name, cmbViewByCal.Name, cmbViewByCal.Value)
