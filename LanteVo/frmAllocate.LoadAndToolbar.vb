@@ -355,11 +355,10 @@ Partial Public Class frmAllocate
                     gridEmployeeProjectData.ActiveCell = gridEmployeeProjectData.ActiveRow.Cells(If(cmbViewBy.Value = gs_Employee_CusLabels(0), "ProjectID", "EmployeeID"))
 
 
-                    ' Any failure here is swallowed, so the grid may be left without a new row and
-                    ' with no message.
+                    ' Any failure here is reported to the user.
                     gridEmployeeProjectData.PerformAction(UltraGridAction.EnterEditMode)
                 Catch oex As Exception
-
+                    gp_ExceptionHandler(oex, False, False)
                 End Try
 
             Case "kSelectAll"
