@@ -619,7 +619,7 @@ Partial Class frmAllocate
         '
         Me.TBSpell.AlphaBlendMode = Infragistics.Win.AlphaBlendMode.Disabled
         Me.TBSpell.DesignerFlags = 1
-        Me.TBSpell.DockWithinContainer = Me.SplitContainer.Panel2
+        Me.TBSpell.DockWithinContainer = Me.grpExpMemo
         Me.TBSpell.FloatingToolbarFadeDelay = 10
         Me.TBSpell.MdiMergeable = False
         Me.TBSpell.RuntimeCustomizationOptions = Infragistics.Win.UltraWinToolbars.RuntimeCustomizationOptions.None
