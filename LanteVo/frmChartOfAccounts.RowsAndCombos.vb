@@ -74,7 +74,7 @@ Partial Public Class frmChartOfAccounts
                 e.Row.Cells("HasAPEntries").Value = -1
             End If
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
     Private Sub gridChartOfAccounts_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles gridChartOfAccounts.KeyDown
@@ -116,13 +116,13 @@ Partial Public Class frmChartOfAccounts
             lsCurrentType = cmbAccountType.ActiveRow.Cells("AccountTypeName").Value
 
             ' The filter drops the account itself, the listed IDs and any account whose type name
-            ' differs from the chosen type. Values are joined into the filter without escaping.
-            lswhereclause = "(AccountID <> '" & txtAccountNo.Text.Trim & "'"
+            ' differs from the chosen type. Single quotes in the account number and type name are doubled.
+            lswhereclause = "(AccountID <> '" & Replace(txtAccountNo.Text.Trim, "'", "''") & "'"
 
 
             lswhereclause = lswhereclause & " AND   AccountID NOT IN " & "(" & lsSubAccounts & ")"
 
-            lswhereclause = lswhereclause & " AND AccountTypeName ='" & lsCurrentType & "')"
+            lswhereclause = lswhereclause & " AND AccountTypeName ='" & Replace(lsCurrentType, "'", "''") & "')"
 
 
             leFilteredView.RowFilter = lswhereclause

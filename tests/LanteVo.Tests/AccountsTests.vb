@@ -252,6 +252,23 @@ Public Class AccountsTests
     End Sub
 
     <Fact>
+    Public Sub NewAccountNumberWithAnApostropheStillListsTheParentAccounts()
+        Company()
+        Dim f As frmChartOfAccounts = Shown(Of frmChartOfAccounts)()
+        Click(f, "kTBNew")
+        Type(f, f.txtAccountNo, "1010'A")
+        Dim lo_Bank As UltraGridRow = f.cmbAccountType.Rows.First(Function(r) r.Cells("AccountTypeName").Text = "Bank")
+        f.cmbAccountType.SelectedRow = lo_Bank
+        f.cmbAccountType.ActiveRow = lo_Bank
+        f.cmbAccountType.PerformAction(UltraComboAction.CloseDropdown)
+        Assert.NotNull(Row(f.cmbSubAccount, "AccountID", "1010"))
+        Using d As New Dialogs()
+            d.Answer = Pressing("No")
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DeleteRemovesAnUnusedAccountOnly()
         Company()
         Exec("INSERT INTO AccountList (AccountID, AccountTypeID, AccountName, ParentAccountID, IsInActive, AccountLevel) VALUES ('1011', 2, 'Sub', '1010', 0, 1)")
