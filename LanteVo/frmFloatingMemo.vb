@@ -39,12 +39,15 @@ Public Class frmFloatingMemo
                 DirectCast(f_Containerform, frmProject).f_FloatingMemo = Nothing
                 DirectCast(f_Containerform, frmProject).fb_IsMemoInFloatingMode = False
             ElseIf f_ContainerName = "FRMCLIENT" Then
+                RemoveHandler DirectCast(f_Containerform, frmClient).txtCliMemo.DataBindings(0).BindingManagerBase.PositionChanged, AddressOf fp_UpdatePosition
                 DirectCast(f_Containerform, frmClient).f_FloatingMemo = Nothing
                 DirectCast(f_Containerform, frmClient).fb_IsMemoInFloatingMode = False
             ElseIf f_ContainerName = "FRMEMP" Then
+                RemoveHandler DirectCast(f_Containerform, frmEmp).txtMemo.DataBindings(0).BindingManagerBase.PositionChanged, AddressOf fp_UpdatePosition
                 DirectCast(f_Containerform, frmEmp).f_FloatingMemo = Nothing
                 DirectCast(f_Containerform, frmEmp).fb_IsMemoInFloatingMode = False
             ElseIf f_ContainerName = "FRMVENDOR" Then
+                RemoveHandler DirectCast(f_Containerform, frmVendor).txtVendorID.DataBindings(0).BindingManagerBase.PositionChanged, AddressOf fp_UpdatePosition
                 DirectCast(f_Containerform, frmVendor).f_FloatingMemo = Nothing
                 DirectCast(f_Containerform, frmVendor).fb_IsMemoInFloatingMode = False
             ElseIf f_ContainerName = "FRMPROJECTCENTER" Then
