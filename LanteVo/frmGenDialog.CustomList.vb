@@ -169,10 +169,12 @@ Partial Public Class frmGenDialog
             ' the CustomddList table.
             dsCustomFields.Tables("CustomddList").RejectChanges()
             ' The generic OleDb error -2147467259 (0x80004005) is treated as a duplicate name.
-            ' Other OleDb errors show no message.
+            ' Other OleDb errors show their own message.
             If ex.ErrorCode = -2147467259 Then
                 MessageBox.Show("The list name already exists.", My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 utxtListName.Focus()
+            Else
+                MessageBox.Show(ex.Message, My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End If
         End Try
     End Sub
@@ -213,13 +215,15 @@ Partial Public Class frmGenDialog
 
     ''' <summary>
     ''' Deletions are written to the database immediately. If the save fails with an OleDb error,
-    ''' nothing is shown or logged.
+    ''' the error is shown and the pending changes are undone.
     ''' </summary>
     Private Sub gridCustomListDetail_AfterRowsDeleted(ByVal sender As Object, ByVal e As System.EventArgs) Handles gridCustomListDetail.AfterRowsDeleted
         Try
             daCustomddListDetail.Update(dsCustomFields.Tables("CustomddListDetail"))
             WriteToEventLogFile(mdlSecurity.gs_UserID & "~" & Chr(246) & "~" & "Custom List" & "~" & Chr(246) & "~" & "Modify" & "~" & Chr(246) & "~" & cmbddList.Text)
         Catch ex As OleDbException
+            dsCustomFields.Tables("CustomddListDetail").RejectChanges()
+            MessageBox.Show(ex.Message, My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
     End Sub
 
@@ -232,8 +236,11 @@ Partial Public Class frmGenDialog
             daCustomddListDetail.Update(dsCustomFields.Tables("CustomddListDetail"))
             WriteToEventLogFile(mdlSecurity.gs_UserID & "~" & Chr(246) & "~" & "Custom List" & "~" & Chr(246) & "~" & "Modify" & "~" & Chr(246) & "~" & e.Row.Cells(2).Value.ToString.Trim())
         Catch ex As OleDbException
+            dsCustomFields.Tables("CustomddListDetail").RejectChanges()
             If ex.ErrorCode = -2147467259 Then
                 MessageBox.Show("The list item already exists.", My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Else
+                MessageBox.Show(ex.Message, My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End If
         End Try
     End Sub
