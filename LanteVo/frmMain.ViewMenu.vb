@@ -352,6 +352,7 @@ Partial Public Class frmMain
 					MessageBox.Show(ls_UserLogin, "Currently Logged Users", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
 				Catch ex As Exception
+					MessageBox.Show(ex.Message, My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Error)
 				Finally
 					' drLogin is Nothing if the failure came before ExecuteReader returned.
 					If drLogin IsNot Nothing Then drLogin.Close()
