@@ -66,7 +66,7 @@ Partial Public Class frmMain
                     Refresh()
 
                 Catch ex As Exception
-
+                    MessageBox.Show(ex.Message, My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Try
 
                 MainMenu.Tools.Item("kPTORequest").SharedProps.Enabled = True
@@ -105,7 +105,7 @@ Partial Public Class frmMain
                     Refresh()
 
                 Catch ex As Exception
-
+                    MessageBox.Show(ex.Message, My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Try
 
                 MainMenu.Tools.Item("kPTO").SharedProps.Enabled = True
@@ -249,7 +249,7 @@ Partial Public Class frmMain
                     Cursor.Current = System.Windows.Forms.Cursors.Default
 
                 Catch ex As Exception
-
+                    MessageBox.Show(ex.Message, My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Try
             ' The reviewer needs at least 5 paid users and the ENT edition. The count tests run
             ' first, so 1 user gets the Lite message and 2 to 4 users get the Basic one.
@@ -286,7 +286,7 @@ Partial Public Class frmMain
                     Refresh()
 
                 Catch ex As Exception
-
+                    MessageBox.Show(ex.Message, My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Try
 
                 MainMenu.Tools.Item("kReviewer").SharedProps.Enabled = True
@@ -325,7 +325,7 @@ Partial Public Class frmMain
                     ' it or creates it empty, so a user with no saved timers just finds no
                     ' subkeys.
                     Dim xName As String = "SOFTWARE\BRINOMEX\BQ2013\frmTimer\" & gs_UserID
-                    Dim myRegKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(xName)
+                    Using myRegKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(xName)
                     Dim keyCount As Int16 = CType(myRegKey.SubKeyCount, Int16)
 
                     If keyCount > 0 Then
@@ -349,9 +349,10 @@ Partial Public Class frmMain
                     End If
 
                     myRegKey.Close()
+                    End Using
 
                 Catch ex As Exception
-
+                    MessageBox.Show(ex.Message, My.Resources.ApplicationName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Try
 
         End Select
