@@ -72,6 +72,11 @@ Partial Public Class frmMain
 		' The compacted file replaces the original and is then deleted, so only the ".Pr" copy is
 		' left behind.
 		ll_Rtn = CopyFile(gs_DBDir & "2.mdb", gs_DBDir, 0)
+		If ll_Rtn = 0 Then
+			ls_Msg = " An error occurred while attempting to repair the database " & vbCrLf
+			ls_Msg = ls_Msg & " The compacted copy could not replace the original and was kept as " & gs_DBDir & "2.mdb"
+			GoTo 101
+		End If
 		Kill(gs_DBDir & "2.mdb")
 		Cursor.Current = Cursors.Default
 		MsgBox("Database Repair Successfully Completed", MsgBoxStyle.Exclamation, My.Resources.ApplicationName)
