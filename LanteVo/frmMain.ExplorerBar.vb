@@ -17,8 +17,8 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Single handler for every explorer-bar item. The item's Tag picks the case, and a Tag that
     ''' matches no Case does nothing. The wizard cases catch their own exceptions so they can show a
-    ''' message. Anything else thrown here ends the click without a message, because the outer Catch
-    ''' is empty.
+    ''' message. Anything else thrown here ends the click and is passed to gp_ExceptionHandler by the
+    ''' outer Catch.
     ''' </summary>
     Private Sub MainExpBar_ItemClick(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinExplorerBar.ItemEventArgs) Handles MainExpBar.ItemClick
 
@@ -215,13 +215,18 @@ Partial Public Class frmMain
                                 End If
                                 ldTimer.Show()
                                 ldTimer.BringToFront()
+                            Else
+                                ldTimer.Dispose()
                             End If
+                        Else
+                            ldTimer.Dispose()
                         End If
-                        ' The cursor is reset only when no exception reaches the inner Catch.
+                        ' The cursor is reset here and also in the inner Catch.
                         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
 
-                    Catch
-                        'prosto ignoruem
+                    Catch ex As Exception
+                        System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+                        Call gp_ExceptionHandler(ex, False, False)
                     End Try
 
                 Case "Billing Review"
@@ -611,6 +616,7 @@ Partial Public Class frmMain
             End Select
 
         Catch ex As Exception
+            Call gp_ExceptionHandler(ex, False, False)
         End Try
 
     End Sub
