@@ -624,8 +624,8 @@ Partial Public Class frmMain
             ' parentheses.
             WriteToEventLogFile(gs_UserID + "~" + Chr(246) + "~Login~" + Chr(246) + "~Logged Out~" & Chr(246) & "~" & Trim(gs_CoName) & " -- " & gs_DBDir.Trim & " (" + gs_UserID + ")")
 
-        Catch
-
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, My.Resources.ApplicationName)
         Finally
             ' Close the connection
             cnGlobal.Close()
