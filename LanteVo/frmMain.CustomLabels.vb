@@ -35,8 +35,8 @@ Partial Public Class frmMain
                 lp_TimeEntryCap = MainMenu.Tools("mnuQBSendTimeEntries").SharedProps.Caption
                 lp_ExpenseLogCap = .MainMenu.Tools("mnuProjectsExpense").SharedProps.Caption
                 ' The vendor word comes from a tooltip, and this method writes that tooltip as the
-                ' label plus "s". After one run with "Supplier", the search text read here on the
-                ' next call is "Suppliers".
+                ' label plus "s". The change-ID caption holds the singular word, so its Replace
+                ' drops a trailing "s" from this text ("Suppliers" finds "Change Supplier ID").
                 lp_VendorCap = .MainMenu.Toolbars(1).Tools("kVendor").SharedProps.ToolTipText
                 lp_ActivityCap = .MainMenu.Tools("mnuQBSendActivity").SharedProps.Caption
                 lp_ExpenseCap = .MainMenu.Tools("mnuExpWizard").SharedProps.Caption
@@ -92,7 +92,7 @@ Partial Public Class frmMain
                         .MainMenu.Tools("mnuProject4").SharedProps.Caption = Replace(.MainMenu.Tools("mnuProject4").SharedProps.Caption, lp_BudgetCap, gs_Budget_Cuslabels(0))
                         .MainMenu.Tools("mnuChangeBudgetID").SharedProps.Caption = Replace(.MainMenu.Tools("mnuChangeBudgetID").SharedProps.Caption, lp_BudgetCap, gs_Budget_Cuslabels(0))
 
-                        .MainMenu.Tools("mnuChangeVendorID").SharedProps.Caption = Replace(.MainMenu.Tools("mnuChangeVendorID").SharedProps.Caption, lp_VendorCap, gs_Vendor_CusLabels(0))
+                        .MainMenu.Tools("mnuChangeVendorID").SharedProps.Caption = Replace(.MainMenu.Tools("mnuChangeVendorID").SharedProps.Caption, If(lp_VendorCap.EndsWith("s"), lp_VendorCap.Substring(0, lp_VendorCap.Length - 1), lp_VendorCap), gs_Vendor_CusLabels(0))
                         .MainMenu.Tools("mnuChangeExpenseID").SharedProps.Caption = Replace(.MainMenu.Tools("mnuChangeExpenseID").SharedProps.Caption, lp_ExpenseCap, gs_ExpenseCode_CusLabels(0))
                         .MainMenu.Tools("mnuChangeActivityID").SharedProps.Caption = Replace(.MainMenu.Tools("mnuChangeActivityID").SharedProps.Caption, lp_ActivityCap, gs_ActivityCode_CusLabels(0))
 

@@ -204,16 +204,19 @@ Public Class MainWindowJobsTests
     Public Sub CustomLabels_ReachTheMenus_AndTurningThemOffRestoresTheDefaults()
         Dim lo_Off As StateButtonTool = CType(fo_Main.MainMenu.Tools("mnuCustomLabelsOff"), StateButtonTool)
         Exec("INSERT INTO CustomLabel (ScreenName, FieldNo, Caption) VALUES ('Project', 0, 'Matter')")
+        Exec("INSERT INTO CustomLabel (ScreenName, FieldNo, Caption) VALUES ('Vendor', 0, 'Supplier')")
         Try
             gp_FloodCustomLabels("ALL")
             Assert.Equal("&Matter", fo_Main.MainMenu.Tools("mnuProjects").SharedProps.Caption)
             Assert.Equal("Matter Information", fo_Main.MainMenu.Tools("mnuProjectsReview").SharedProps.Caption)
+            Assert.Equal("Change Supplier ID...", fo_Main.MainMenu.Tools("mnuChangeVendorID").SharedProps.Caption)
 
             fo_Main.fb_IgnoreToolClick = True
             lo_Off.Checked = True
             fo_Main.mnuSettings(fo_Main.MainMenu, Tool("mnuCustomLabelsOff"))
             Assert.Equal("&Project", fo_Main.MainMenu.Tools("mnuProjects").SharedProps.Caption)
             Assert.Equal("Project Information", fo_Main.MainMenu.Tools("mnuProjectsReview").SharedProps.Caption)
+            Assert.Equal("Change Vendor ID...", fo_Main.MainMenu.Tools("mnuChangeVendorID").SharedProps.Caption)
         Finally
             lo_Off.Checked = False
             fo_Main.mnuSettings(fo_Main.MainMenu, Tool("mnuCustomLabelsOff"))
