@@ -39,8 +39,11 @@ Partial Public Class frmMain
                     Case "mnufile", "mnufilenew", "mnufileopen", "mnufileopensample"
                         ' The timer is stopped only for the time the file menu handler runs.
                         TmrMain.Enabled = False
-                        mnuFile(sender, e)
-                        TmrMain.Enabled = True
+                        Try
+                            mnuFile(sender, e)
+                        Finally
+                            TmrMain.Enabled = True
+                        End Try
                     Case "mnuedit"
                         mnuEdit(sender, e)
                     Case "mnuview"
