@@ -40,15 +40,19 @@ Partial Public Class frmNavRole
 
         ' Only Ocean, ClearSky and Venice get a full-form background. Every other theme, Blue
         ' included, clears it, so those themes need no NavRole_background file.
+        Dim lo_old_form_image As Image = Me.BackgroundImage
         If gs_CurrentTheme = "Ocean" Or gs_CurrentTheme = "ClearSky" Or gs_CurrentTheme = "Venice" Then
             Me.BackgroundImage = Image.FromFile(fs_LoadPath & "\NavRole_background" & ls_theme_color & ".jpg")
         Else
             Me.BackgroundImage = Nothing
         End If
+        If lo_old_form_image IsNot Nothing Then lo_old_form_image.Dispose()
         ' The panel image is loaded for every theme, so a NavRole file must exist for each theme
         ' name that can be selected. Image.FromFile throws if the file is missing and keeps the
         ' file open while the image is in use.
+        Dim lo_old_panel_image As Image = Me.PnlMain1.BackgroundImage
         Me.PnlMain1.BackgroundImage = Image.FromFile(fs_LoadPath & "\NavRole" & ls_theme_color & ".jpg")
+        If lo_old_panel_image IsNot Nothing Then lo_old_panel_image.Dispose()
         ' Repaints at once so the new images show without waiting for the next paint message.
         Me.Refresh()
 
