@@ -123,10 +123,11 @@ Partial Public Class frmNavRole
                             End If
                         Catch excp As Exception
                             'Form Close error...
+                            MessageBox.Show(excp.Message)
                         End Try
 
                         ' Submitting happens only for "Submit Time" and only when rows pass the
-                        ' filter. Any exception here, or in the block above, is swallowed with no
+                        ' filter. Any exception here, or in the block above, is shown as a bare
                         ' message. The outer Catch sees only errors raised outside these blocks.
                         Try
                             If SubmitType = "Submit Time" Then
@@ -142,6 +143,7 @@ Partial Public Class frmNavRole
                             End If
                         Catch excp As Exception
                             'Form Close error...
+                            MessageBox.Show(excp.Message)
                         End Try
                     End With
 
@@ -199,6 +201,7 @@ Partial Public Class frmNavRole
                             End If
                         Catch excp As Exception
                             'Form Close error...
+                            MessageBox.Show(excp.Message)
                         End Try
 
                         Try
@@ -215,6 +218,7 @@ Partial Public Class frmNavRole
                             End If
                         Catch excp As Exception
                             'Form Close error...
+                            MessageBox.Show(excp.Message)
                         End Try
                     End With
             End Select
@@ -274,7 +278,7 @@ Partial Public Class frmNavRole
 		' tile, not on every MouseMove. PnlMain_MouseMove sets every flag back to 0.
 		If sender.tag = 0 Then
             sender.tag = 1
-            Img1.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & fs_Img1_Glow)
+            gp_SetBackImage(Img1, fs_LoadPath & fs_Img1_Glow)
             lbl1.ForeColor = System.Drawing.Color.DarkGoldenrod
 
             ' DoEvents runs only when fb_FormLoading is False. While it stays True, the glow
@@ -290,7 +294,7 @@ Partial Public Class frmNavRole
 	Private Sub Img2_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Img2.MouseMove
 		If sender.tag = 0 Then
             sender.tag = 1
-            Img2.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & fs_Img2_Glow)
+            gp_SetBackImage(Img2, fs_LoadPath & fs_Img2_Glow)
             lbl2.ForeColor = System.Drawing.Color.DarkGoldenrod
 
             If Not fb_FormLoading Then System.Windows.Forms.Application.DoEvents()
@@ -302,7 +306,7 @@ Partial Public Class frmNavRole
 	Private Sub Img3_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Img3.MouseMove
 		If sender.tag = 0 Then
             sender.tag = 1
-            Img3.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & fs_Img3_Glow)
+            gp_SetBackImage(Img3, fs_LoadPath & fs_Img3_Glow)
             lbl3.ForeColor = System.Drawing.Color.DarkGoldenrod
 
             If Not fb_FormLoading Then System.Windows.Forms.Application.DoEvents()
@@ -314,7 +318,7 @@ Partial Public Class frmNavRole
 	Private Sub Img4_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Img4.MouseMove
 		If sender.tag = 0 Then
             sender.tag = 1
-            Img4.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & fs_Img4_Glow)
+            gp_SetBackImage(Img4, fs_LoadPath & fs_Img4_Glow)
             lbl4.ForeColor = System.Drawing.Color.DarkGoldenrod
 
             If Not fb_FormLoading Then System.Windows.Forms.Application.DoEvents()
@@ -326,7 +330,7 @@ Partial Public Class frmNavRole
 	Private Sub Img5_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Img5.MouseMove
 		If sender.tag = 0 Then
             sender.tag = 1
-            Img5.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & fs_Img5_Glow)
+            gp_SetBackImage(Img5, fs_LoadPath & fs_Img5_Glow)
             lbl5.ForeColor = System.Drawing.Color.DarkGoldenrod
 
             If Not fb_FormLoading Then System.Windows.Forms.Application.DoEvents()
@@ -338,7 +342,7 @@ Partial Public Class frmNavRole
 	Private Sub Img6_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Img6.MouseMove
         If sender.tag = 0 Then
             sender.tag = 1
-            Img6.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & fs_Img6_Glow)
+            gp_SetBackImage(Img6, fs_LoadPath & fs_Img6_Glow)
             lbl6.ForeColor = System.Drawing.Color.DarkGoldenrod
 
             If Not fb_FormLoading Then System.Windows.Forms.Application.DoEvents()
@@ -356,16 +360,16 @@ Partial Public Class frmNavRole
                 ' A tile is restored only if it is Enabled and its Tag is nonzero. A disabled tile
                 ' keeps whatever image it has. Every Tag is still reset to 0 below, so the next
                 ' hover loads the glow image again.
-                If Img1.Enabled And Img1.Tag <> 0 Then Img1.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & fs_Img1)
-                If Img2.Enabled And Img2.Tag <> 0 Then Img2.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & fs_Img2)
-                If Img3.Enabled And Img3.Tag <> 0 Then Img3.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & fs_Img3)
-                If Img4.Enabled And Img4.Tag <> 0 Then Img4.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & fs_Img4)
-                If Img5.Enabled And Img5.Tag <> 0 Then Img5.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & fs_Img5)
-                If Img6.Enabled And Img6.Tag <> 0 Then Img6.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & fs_Img6)
+                If Img1.Enabled And Img1.Tag <> 0 Then gp_SetBackImage(Img1, fs_LoadPath & fs_Img1)
+                If Img2.Enabled And Img2.Tag <> 0 Then gp_SetBackImage(Img2, fs_LoadPath & fs_Img2)
+                If Img3.Enabled And Img3.Tag <> 0 Then gp_SetBackImage(Img3, fs_LoadPath & fs_Img3)
+                If Img4.Enabled And Img4.Tag <> 0 Then gp_SetBackImage(Img4, fs_LoadPath & fs_Img4)
+                If Img5.Enabled And Img5.Tag <> 0 Then gp_SetBackImage(Img5, fs_LoadPath & fs_Img5)
+                If Img6.Enabled And Img6.Tag <> 0 Then gp_SetBackImage(Img6, fs_LoadPath & fs_Img6)
 
                 ' The banner has its own Tag flag and is reloaded only when that flag is nonzero.
                 If pnlNavRoleBanner.Tag <> 0 Then
-                    pnlNavRoleBanner.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\NavBanner.png")
+                    gp_SetBackImage(pnlNavRoleBanner, fs_LoadPath & "\NavBanner.png")
                 End If
 
                 lbl1.ForeColor = System.Drawing.Color.DimGray

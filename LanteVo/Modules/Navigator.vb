@@ -21,6 +21,16 @@ Module Navigator
         Return IO.Path.Combine(AppPath, "Misc", "Navigator") & IO.Path.DirectorySeparatorChar
     End Function
 
+    ''' <summary>
+    ''' Shows the picture file ps_File as the control's background and frees the picture it
+    ''' replaces, so hovering over the navigators' tiles keeps no old pictures or their files open.
+    ''' </summary>
+    Friend Sub gp_SetBackImage(ByVal po_Control As System.Windows.Forms.Control, ByVal ps_File As String)
+        Dim lo_Old As System.Drawing.Image = po_Control.BackgroundImage
+        po_Control.BackgroundImage = System.Drawing.Image.FromFile(ps_File)
+        If lo_Old IsNot Nothing Then lo_Old.Dispose()
+    End Sub
+
     '*******************************************************************************
     'Effect: opens what was double-clicked in a navigator's approvals tree (fp_FillTreeNode):
     '        submitted time in the time card and submitted expenses in the expense log, for
