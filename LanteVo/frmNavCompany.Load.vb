@@ -21,14 +21,16 @@ Partial Public Class frmNavCompany
         End If
         ' Only these three themes get a form background image; the rest clear it. This test is
         ' repeated in Load, so both must stay in step.
+        Dim lo_OldImage As System.Drawing.Image = Me.BackgroundImage
         If gs_CurrentTheme = "Ocean" Or gs_CurrentTheme = "ClearSky" Or gs_CurrentTheme = "Venice" Then
             Me.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\NavRole_background" & ls_Theme & ".jpg")
         Else
             Me.BackgroundImage = Nothing
         End If
+        If lo_OldImage IsNot Nothing Then lo_OldImage.Dispose()
         ' This image is loaded for every theme, so each theme needs its own companyNavBG file.
         ' Image.FromFile throws when the file is absent.
-        pnlCompany.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\companyNavBG" & ls_Theme & ".jpg")
+        gp_SetBackImage(pnlCompany, fs_LoadPath & "\companyNavBG" & ls_Theme & ".jpg")
         Me.Refresh()
     End Sub
 
@@ -378,7 +380,7 @@ Partial Public Class frmNavCompany
         ' reloading the glow image from disk.
         If ImgEmployee.Tag = 0 Then
             ImgEmployee.Tag = "1"
-            ImgEmployee.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\employees_75x75_Glow.png")
+            gp_SetBackImage(ImgEmployee, fs_LoadPath & "\employees_75x75_Glow.png")
             lblEmployee.ForeColor = System.Drawing.Color.OliveDrab
             Application.DoEvents()
         End If
@@ -390,7 +392,7 @@ Partial Public Class frmNavCompany
     Private Sub ImgAC_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles ImgAC.MouseMove
         If ImgAC.Tag = 0 Then
             ImgAC.Tag = "1"
-            ImgAC.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\activity_codes_75x75_Glow.png")
+            gp_SetBackImage(ImgAC, fs_LoadPath & "\activity_codes_75x75_Glow.png")
             lblAC.ForeColor = System.Drawing.Color.OliveDrab
             Application.DoEvents()
         End If
@@ -401,7 +403,7 @@ Partial Public Class frmNavCompany
     Private Sub ImgBackup_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles ImgBackup.MouseMove
         If ImgBackup.Tag = 0 Then
             ImgBackup.Tag = "1"
-            ImgBackup.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\backup_75x75_Glow.png")
+            gp_SetBackImage(ImgBackup, fs_LoadPath & "\backup_75x75_Glow.png")
             lblBackup.ForeColor = System.Drawing.Color.OliveDrab
             Application.DoEvents()
         End If
@@ -413,7 +415,7 @@ Partial Public Class frmNavCompany
     Private Sub imgClient_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles imgClient.MouseMove
         If imgClient.Tag = 0 Then
             imgClient.Tag = "1"
-            imgClient.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\client_75x75_Glow.png")
+            gp_SetBackImage(imgClient, fs_LoadPath & "\client_75x75_Glow.png")
             lblClient.ForeColor = System.Drawing.Color.OliveDrab
             Application.DoEvents()
         End If
@@ -424,7 +426,7 @@ Partial Public Class frmNavCompany
     Private Sub ImgEC_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles ImgEC.MouseMove
         If ImgEC.Tag = 0 Then
             ImgEC.Tag = "1"
-            ImgEC.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\expense_codes_75x75_Glow.png")
+            gp_SetBackImage(ImgEC, fs_LoadPath & "\expense_codes_75x75_Glow.png")
             lblEC.ForeColor = System.Drawing.Color.OliveDrab
             Application.DoEvents()
         End If
@@ -435,7 +437,7 @@ Partial Public Class frmNavCompany
     Private Sub ImgIR_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles ImgIR.MouseMove
         If ImgIR.Tag = 0 Then
             ImgIR.Tag = "1"
-            ImgIR.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\invoice_review_75x75_Glow.png")
+            gp_SetBackImage(ImgIR, fs_LoadPath & "\invoice_review_75x75_Glow.png")
             lblIR.ForeColor = System.Drawing.Color.OliveDrab
             Application.DoEvents()
         End If
@@ -447,7 +449,7 @@ Partial Public Class frmNavCompany
     Private Sub ImgSecurity_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles ImgSecurity.MouseMove
         If ImgSecurity.Tag = 0 Then
             ImgSecurity.Tag = "1"
-            ImgSecurity.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\Permissions_75x75_Glow.png")
+            gp_SetBackImage(ImgSecurity, fs_LoadPath & "\Permissions_75x75_Glow.png")
             lblSecurity.ForeColor = System.Drawing.Color.OliveDrab
             Application.DoEvents()
         End If
@@ -458,7 +460,7 @@ Partial Public Class frmNavCompany
     Private Sub ImgPayment_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles ImgPayment.MouseMove
         If ImgPayment.Tag = 0 Then
             ImgPayment.Tag = "1"
-            ImgPayment.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\payment_75x75_Glow.png")
+            gp_SetBackImage(ImgPayment, fs_LoadPath & "\payment_75x75_Glow.png")
             lblPayment.ForeColor = System.Drawing.Color.OliveDrab
             Application.DoEvents()
         End If
@@ -469,7 +471,7 @@ Partial Public Class frmNavCompany
     Private Sub IMgProject_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles IMgProject.MouseMove
         If IMgProject.Tag = 0 Then
             IMgProject.Tag = "1"
-            IMgProject.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\project_75x75_Glow.png")
+            gp_SetBackImage(IMgProject, fs_LoadPath & "\project_75x75_Glow.png")
             lblProject.ForeColor = System.Drawing.Color.OliveDrab
             Application.DoEvents()
         End If
@@ -480,7 +482,7 @@ Partial Public Class frmNavCompany
     Private Sub IMgRestore_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles IMgRestore.MouseMove
         If IMgRestore.Tag = 0 Then
             IMgRestore.Tag = "1"
-            IMgRestore.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\restore_75x75_Glow.png")
+            gp_SetBackImage(IMgRestore, fs_LoadPath & "\restore_75x75_Glow.png")
             lblRestore.ForeColor = System.Drawing.Color.OliveDrab
             Application.DoEvents()
         End If
@@ -491,7 +493,7 @@ Partial Public Class frmNavCompany
     Private Sub ImgTutorial_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles ImgTutorial.MouseMove
         If ImgTutorial.Tag = 0 Then
             ImgTutorial.Tag = "1"
-            ImgTutorial.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\Tutorial_75x75_Glow.png")
+            gp_SetBackImage(ImgTutorial, fs_LoadPath & "\Tutorial_75x75_Glow.png")
             lblTutorial.ForeColor = System.Drawing.Color.OliveDrab
             Application.DoEvents()
         End If
@@ -502,7 +504,7 @@ Partial Public Class frmNavCompany
     Private Sub ImgVendor_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles ImgVendor.MouseMove
         If ImgVendor.Tag = 0 Then
             ImgVendor.Tag = "1"
-            ImgVendor.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\Vendor_75x75_Glow.png")
+            gp_SetBackImage(ImgVendor, fs_LoadPath & "\Vendor_75x75_Glow.png")
             lblVendor.ForeColor = System.Drawing.Color.OliveDrab
             Application.DoEvents()
         End If
@@ -514,7 +516,7 @@ Partial Public Class frmNavCompany
     Private Sub ImgCompany_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles ImgCompany.MouseMove
         If ImgCompany.Tag = 0 Then
             ImgCompany.Tag = "1"
-            ImgCompany.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\Company_75x75_Glow.png")
+            gp_SetBackImage(ImgCompany, fs_LoadPath & "\Company_75x75_Glow.png")
             lblCompany.ForeColor = System.Drawing.Color.OliveDrab
             Application.DoEvents()
         End If
