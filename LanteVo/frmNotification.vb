@@ -195,7 +195,7 @@ Public Class frmNotification
 
         ' Size and position are saved only in the normal state, so a maximized close keeps the
         ' last normal bounds. State "0" and "2" follow FormWindowState Normal and Maximized.
-        If Not Me.WindowState() = FormWindowState.Maximized Then
+        If Me.WindowState() = FormWindowState.Normal Then
 
             ls_Section = "BQ2013"
             ls_Variable = Me.Name
@@ -277,10 +277,6 @@ Public Class frmNotification
         chkShowVendors.Checked = GetRegistrySettings.gf_GetRegSetting("BQ2013", Me.Name, "chkShowVendors", 0)
 
         GetRegistrySettings.gp_GetPreferences(Me.Name, grdNotification, grdNotification.DisplayLayout.Bands(0).Columns.Count, False, False)
-
-        If Not objBQInstrumentGlobal Is Nothing Then
-            objBQInstrumentGlobal.StartUsageTrack(Me.Name)
-        End If
 
         ' The combos are filled before the grid gets data, so InitializeLayout binds value lists
         ' that already hold their rows.
