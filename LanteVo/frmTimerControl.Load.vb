@@ -312,7 +312,11 @@ Partial Public Class frmTimerControl
 					If gridTimer.ActiveRow IsNot Nothing Then
 						If gridTimer.ActiveRow.Cells("frmHandle").Value = pfrmHandle Then
 							txtDescription.Text = pDescription
-							txtMemo.Rtf = pMemo
+							Try
+								txtMemo.Rtf = pMemo
+							Catch ex As Exception
+								txtMemo.Text = pMemo
+							End Try
 						End If
 					End If
 					lcol_Row(0)("EmployeeID") = pEmpID
