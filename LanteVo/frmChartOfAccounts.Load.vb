@@ -388,9 +388,9 @@ ExitFunction:
 
             ' The parent choices leave out the account itself and all its descendants, so no chain
             ' can loop back. They also require the same account type.
-            lsFilter = lsFilter + " (AccountID <> '" & txtAccountNo.Text.Trim & "'"
+            lsFilter = lsFilter + " (AccountID <> '" & Replace(txtAccountNo.Text.Trim, "'", "''") & "'"
             lsFilter = lsFilter + " AND   AccountID NOT IN (" & lsAllParentStr & ")"
-            lsFilter = lsFilter + " AND AccountTypeName ='" & lsAccountType & "')"
+            lsFilter = lsFilter + " AND AccountTypeName ='" & Replace(lsAccountType, "'", "''") & "')"
 
             lDV.RowFilter = lsFilter
             lDV.Sort = "AccountTypeName"
@@ -438,7 +438,7 @@ ExitFunction:
                 lDR = lCmd.ExecuteReader
                 While lDR.Read
                     lalChildList.Add(lDR("AccountID"))
-                    lsChildString.Append("'" & lDR("AccountID") & "',")
+                    lsChildString.Append("'" & Replace(lDR("AccountID") & "", "'", "''") & "',")
                 End While
                 llCTR += 1
                 ' The reader is closed on every pass before the command runs again on the same
