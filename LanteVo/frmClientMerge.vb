@@ -21,7 +21,7 @@ Public Class frmClientMerge
     Private Sub frmClientMerge_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
             With Me
-                If .WindowState <> FormWindowState.Maximized Then
+                If .WindowState = FormWindowState.Normal Then
                     gf_SaveRegSetting("BQ2013", .Name, "Top", .Top) 'Frmtop
                     gf_SaveRegSetting("BQ2013", .Name, "Height", .Height)
                     gf_SaveRegSetting("BQ2013", .Name, "Width", .Width)
