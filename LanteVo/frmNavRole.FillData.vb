@@ -255,7 +255,7 @@ Partial Public Class frmNavRole
     Private Sub pnlNavRoleBanner_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlNavRoleBanner.MouseMove
         If sender.tag = 0 Then
             sender.tag = 1
-            pnlNavRoleBanner.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\NavBanner_Glow.png")
+            gp_SetBackImage(pnlNavRoleBanner, fs_LoadPath & "\NavBanner_Glow.png")
             If Not fb_FormLoading Then System.Windows.Forms.Application.DoEvents()
         End If
         fb_GlowOn = True
