@@ -24,71 +24,71 @@ Partial Public Class frmNavCompany
             ' Tag 1 marks an image showing its hover look, and the reset sets it back to 0.
             ' Disabled images are skipped so the grey image set by fp_SetSecurity stays in place.
             If ImgEmployee.Enabled = True And ImgEmployee.Tag = 1 Then
-                ImgEmployee.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\employees_75x75.png")
+                gp_SetBackImage(ImgEmployee, fs_LoadPath & "\employees_75x75.png")
                 ImgEmployee.Tag = 0
                 lblEmployee.ForeColor = Color.DimGray
             End If
             If ImgAC.Enabled = True And ImgAC.Tag = 1 Then
-                ImgAC.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\activity_codes_75x75.png")
+                gp_SetBackImage(ImgAC, fs_LoadPath & "\activity_codes_75x75.png")
                 ImgAC.Tag = 0
                 lblAC.ForeColor = Color.DimGray
             End If
             If imgClient.Enabled = True And imgClient.Tag = 1 Then
-                imgClient.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\client_75x75.png")
+                gp_SetBackImage(imgClient, fs_LoadPath & "\client_75x75.png")
                 imgClient.Tag = 0
                 lblClient.ForeColor = Color.DimGray
             End If
             If ImgEC.Enabled = True And ImgEC.Tag = 1 Then
-                ImgEC.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\expense_codes_75x75.png")
+                gp_SetBackImage(ImgEC, fs_LoadPath & "\expense_codes_75x75.png")
                 ImgEC.Tag = 0
                 lblEC.ForeColor = Color.DimGray
             End If
             If ImgIR.Enabled = True And ImgIR.Tag = 1 Then
-                ImgIR.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\invoice_review_75x75.png")
+                gp_SetBackImage(ImgIR, fs_LoadPath & "\invoice_review_75x75.png")
                 ImgIR.Tag = 0
                 lblIR.ForeColor = Color.DimGray
             End If
 
             If ImgPayment.Enabled = True And ImgPayment.Tag = 1 Then
-                ImgPayment.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\payment_75x75.png")
+                gp_SetBackImage(ImgPayment, fs_LoadPath & "\payment_75x75.png")
                 ImgPayment.Tag = 0
                 lblPayment.ForeColor = Color.DimGray
             End If
 
             If IMgProject.Enabled = True And IMgProject.Tag = 1 Then
-                IMgProject.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\project_75x75.png")
+                gp_SetBackImage(IMgProject, fs_LoadPath & "\project_75x75.png")
                 IMgProject.Tag = 0
                 lblProject.ForeColor = Color.DimGray
             End If
             If ImgVendor.Enabled = True And ImgVendor.Tag = 1 Then
-                ImgVendor.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\Vendor_75x75.png")
+                gp_SetBackImage(ImgVendor, fs_LoadPath & "\Vendor_75x75.png")
                 ImgVendor.Tag = 0
                 lblVendor.ForeColor = Color.DimGray
             End If
 
             If ImgCompany.Enabled = True And ImgCompany.Tag = 1 Then
-                ImgCompany.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\Company_75x75.png")
+                gp_SetBackImage(ImgCompany, fs_LoadPath & "\Company_75x75.png")
                 ImgCompany.Tag = 0
                 lblCompany.ForeColor = Color.DimGray
             End If
 
             If ImgSecurity.Enabled = True And ImgSecurity.Tag = 1 Then
-                ImgSecurity.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\Permissions_75x75.png")
+                gp_SetBackImage(ImgSecurity, fs_LoadPath & "\Permissions_75x75.png")
                 ImgSecurity.Tag = 0
                 lblSecurity.ForeColor = Color.DimGray
             End If
             If ImgBackup.Enabled = True And ImgBackup.Tag = 1 Then
-                ImgBackup.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\backup_75x75.png")
+                gp_SetBackImage(ImgBackup, fs_LoadPath & "\backup_75x75.png")
                 ImgBackup.Tag = 0
                 lblBackup.ForeColor = Color.DimGray
             End If
             If IMgRestore.Enabled = True And IMgRestore.Tag = 1 Then
-                IMgRestore.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\restore_75x75.png")
+                gp_SetBackImage(IMgRestore, fs_LoadPath & "\restore_75x75.png")
                 IMgRestore.Tag = 0
                 lblRestore.ForeColor = Color.DimGray
             End If
             If ImgTutorial.Enabled = True And ImgTutorial.Tag = 1 Then
-                ImgTutorial.BackgroundImage = System.Drawing.Image.FromFile(fs_LoadPath & "\Tutorial_75x75.png")
+                gp_SetBackImage(ImgTutorial, fs_LoadPath & "\Tutorial_75x75.png")
                 ImgTutorial.Tag = 0
                 lblTutorial.ForeColor = Color.DimGray
             End If
