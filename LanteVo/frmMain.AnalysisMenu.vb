@@ -22,8 +22,8 @@ Partial Public Class frmMain
             Exit Sub
         End If
 
-        ' The form comes from DefInstance rather than being created here. This handler never
-        ' resets it, so any property a case leaves unassigned keeps whatever value it already had.
+        ' The form comes from DefInstance rather than being created here. fp_SaveFilters below
+        ' clears its report settings, so a property a case leaves unassigned starts empty.
         Dim f As frmRptFilter = frmRptFilter.DefInstance
         Dim rsSQL As String
         ' Runs while the form still holds its previous report settings, before any case overwrites

@@ -52,9 +52,8 @@ Partial Public Class frmMain
         Dim strReportKey As String
         Dim lrow As DataRow
         Dim Ltable As DataTable
-        ' Every report reuses this one dialog instance, so each case sets every visibility flag
-        ' itself instead of relying on defaults. A flag that a case leaves out keeps whatever the
-        ' previously opened report set.
+        ' Every report reuses this one dialog instance. fp_SaveFilters below clears its report
+        ' settings first, so a flag that a case leaves out stays False.
         With frmRptFilter.DefInstance
             ' Runs before any property below is changed, so it acts on the dialog as the previous
             ' report left it.

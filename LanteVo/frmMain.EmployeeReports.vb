@@ -34,9 +34,9 @@ Partial Public Class frmMain
         ' It is reassigned before every use, so no value carries from one filter to the next.
         Dim rsSQL As String
 
-        ' frmRptFilter.DefInstance is one dialog reused by every report. Any property a Case
-        ' leaves unset keeps the value from the last report shown. That is why every Case sets
-        ' every visibility flag, even for controls it hides.
+        ' frmRptFilter.DefInstance is one dialog reused by every report. fp_SaveFilters clears its
+        ' report settings first, so a property a Case leaves unset starts empty; only the option
+        ' check boxes keep their states.
         With frmRptFilter.DefInstance
             ' Runs before any property below is changed, so it sees the dialog as the previous
             ' report left it.
@@ -45,7 +45,7 @@ Partial Public Class frmMain
             ' before the dialog is shown.
             Call fp_AssignParent(frmRptFilter.DefInstance)
             ' There is no Case Else. An unmatched key still reaches Show, and the dialog opens
-            ' with the previous report's file, filters and queries.
+            ' with no report file, filters or queries.
             Select Case e.Tool.Key
                 '**********************************
                 'Employee Time Card Summary Report
@@ -71,8 +71,8 @@ Partial Public Class frmMain
                     .blnApprovedVisible = True
                     .strApproved = "TE"
 
-                    ' Only the visibility flag is set here. strOT keeps whatever an earlier report
-                    ' stored, and that is harmless only while the OT option stays hidden.
+                    ' Only the visibility flag is set here. strOT stays empty, as fp_SaveFilters
+                    ' left it.
                     .blnOTVisible = False
 
                     .dateVisible1 = True

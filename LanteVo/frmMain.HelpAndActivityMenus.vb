@@ -76,8 +76,8 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' Sets up the one shared report filter form for the chosen report, then shows it. Each branch
-    ''' sets every visibility flag explicitly. Any caption, field or SQL a branch leaves unset keeps
-    ''' the value from the last report run on this form.
+    ''' sets every visibility flag explicitly. fp_SaveFilters clears every caption, field and SQL
+    ''' first, so one a branch leaves unset stays empty.
     ''' </summary>
     Public Sub mnuActivity(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs)
 

@@ -11,11 +11,10 @@ Partial Public Class frmMain
     Public Sub mnuProjectReports(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs)
         Dim SQLTemp As String
         Dim rptfrm As frmRptFilter
-        ' DefInstance hands back one shared filter form, so each setting below stays on it until a
-        ' later menu pick overwrites it. A property a Case leaves unassigned keeps whatever the
-        ' previously opened report set. In mnuProject1, for example, strBillable is never
-        ' assigned. Each new Case must therefore set every flag, caption, field and query its
-        ' report relies on.
+        ' DefInstance hands back one shared filter form. fp_SaveFilters below clears its report
+        ' settings before the Select Case, so a property a Case leaves unassigned starts empty. In
+        ' mnuProject1, for example, strBillable is never assigned. Each new Case must therefore
+        ' set every flag, caption, field and query its report relies on.
         rptfrm = frmRptFilter.DefInstance
         ' fp_SaveFilters runs before any property is reassigned, so it still sees the form as
         ' configured for the last report opened. Moved below the Select Case, it would see the new
@@ -28,7 +27,7 @@ Partial Public Class frmMain
 
         ' Both "mnuProject" and "mnuproject" spellings occur among these keys, so a new Case must
         ' copy the key exactly as the toolbar tool defines it. A key with no matching Case runs no
-        ' branch, and the form opens with the previous report's settings still in place.
+        ' branch, and the form opens with its report settings cleared.
         Select Case e.Tool.Key
             Case "mnuBudgetforPhased"
                 rptfrm.fs_ReportName = gs_ReportDir & "Budget\Budget Comparison (By Phase).rpt"
@@ -530,7 +529,7 @@ Partial Public Class frmMain
                 rptfrm.blnApprovedVisible = True
                 rptfrm.strApproved = "EL"
                 ' Overtime is hidden and strOT is not assigned for this expense report, so strOT
-                ' keeps the value left by an earlier report.
+                ' stays empty, as fp_SaveFilters left it.
                 rptfrm.blnOTVisible = False
                 rptfrm.dateVisible1 = True
                 rptfrm.dateCaption1 = "All Dates"

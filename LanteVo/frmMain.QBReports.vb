@@ -10,9 +10,9 @@ Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Every menu key reconfigures the one shared frmRptFilter instance, so any property a case
-    ''' leaves unassigned keeps the value set for the previous report. There is no Case Else, so an
-    ''' unlisted key opens the form with the previous settings unchanged.
+    ''' Every menu key reconfigures the one shared frmRptFilter instance after fp_SaveFilters has
+    ''' cleared its report settings, so a property a case leaves unassigned starts empty. There is
+    ''' no Case Else, so an unlisted key opens the form with its settings cleared.
     ''' </summary>
     Public Sub mnuQBReports(ByVal eventSender As System.Object, ByVal eventArgs As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs)
         Dim rstmp As String
@@ -209,8 +209,7 @@ Partial Public Class frmMain
                     rstmp = "SELECT ClientID, ClientCompany, ClientFName, ClientLName FROM Client ORDER BY ClientID; "
                     .rsSQL2 = rstmp
 
-                    ' The third filter is switched off here because the shared form may still show
-                    ' it from an earlier report.
+                    ' This report uses no third filter.
                     .filterVisible3 = False
 
                 Case "MnuQbPayment"
@@ -254,8 +253,7 @@ Partial Public Class frmMain
                     rstmp = "SELECT EmployeeID, EmpFName, EmpLname FROM Employee Where IsSub = -1 ORDER BY EmployeeID;"
                     .rsSQL1 = rstmp
                     .filterVisible2 = False
-                    ' Filters two and three are hidden here for the same reason, since the shared
-                    ' form may still show them from an earlier report.
+                    ' This report uses neither the second nor the third filter.
                     .filterVisible3 = False
 
             End Select
