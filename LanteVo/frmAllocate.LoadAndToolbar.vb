@@ -342,13 +342,14 @@ Partial Public Class frmAllocate
 
                     If Not gridEmployeeProjectData.ActiveRow Is Nothing Then
                         gridEmployeeProjectData.Selected.Rows.Clear()
-                        ' Discards pending edits on the first row, not on the active row, before a
-                        ' new row is added.
+                        ' The band shows added rows on top, so the first row is a new row still
+                        ' pending, if there is one, or else the top row. Its pending edits are
+                        ' discarded before another row is added.
                         gridEmployeeProjectData.GetRow(ChildRow.First).CancelUpdate()
                         gridEmployeeProjectData.PerformAction(Infragistics.Win.UltraWinGrid.UltraGridAction.ExitEditMode)
                     End If
                     gridEmployeeProjectData.DisplayLayout.Bands(0).AddNew()
-                    ' Assumes the new row is the first row of the band.
+                    ' The new row shows first in the band (AllowAddNew on top).
                     gridEmployeeProjectData.ActiveRow = gridEmployeeProjectData.GetRow(ChildRow.First)
 
                     ' In employee view the user picks the project; in project view, the employee.
