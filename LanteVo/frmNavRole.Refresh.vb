@@ -50,9 +50,7 @@ Partial Public Class frmNavRole
         ' The panel image is loaded for every theme, so a NavRole file must exist for each theme
         ' name that can be selected. Image.FromFile throws if the file is missing and keeps the
         ' file open while the image is in use.
-        Dim lo_old_panel_image As Image = Me.PnlMain1.BackgroundImage
-        Me.PnlMain1.BackgroundImage = Image.FromFile(fs_LoadPath & "\NavRole" & ls_theme_color & ".jpg")
-        If lo_old_panel_image IsNot Nothing Then lo_old_panel_image.Dispose()
+        gp_SetBackImage(Me.PnlMain1, fs_LoadPath & "\NavRole" & ls_theme_color & ".jpg")
         ' Repaints at once so the new images show without waiting for the next paint message.
         Me.Refresh()
 
